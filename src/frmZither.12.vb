@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Printing
 Imports System.Math
-Partial Public Class frmZither
+Partial Friend Class frmZither
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
