@@ -11,7 +11,7 @@ Partial Friend Class frmZither
 	''' any state set elsewhere is overwritten on the next tick. Later blocks override earlier ones,
 	''' which makes the order of the blocks part of the logic.
 	''' </summary>
-	Private Sub tmrBedienung_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub tmrBedienung_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmrBedienung.Tick
 
 		If InfoAnzeige = True Then
 			lblinfo.Visible = True

@@ -8,7 +8,7 @@ Partial Public Class ZitherScanner
     Inherits System.Windows.Forms.Form
 
 #Region "Menu Untersuchen"
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' The flag is cleared before drawing, so a request raised during the redraw is handled on
         ' the next tick.
         If NeuZeichnenStart = True Then
@@ -89,31 +89,31 @@ Partial Public Class ZitherScanner
             butSWBild.Enabled = True
         End If
     End Sub
-    Private Sub butAbbruch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub butAbbruch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butAbbruch.Click
         Abbruch = True
     End Sub
-    Private Sub butSWBild_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub butSWBild_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butSWBild.Click
         BildGrauWertZuSchwarzWeiss()
         PunkteZeichnen()
     End Sub
-    Private Sub butTestGrafikOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub butTestGrafikOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butTestGrafikOk.Click
         MausAktion = 14
         PunkteZeichnen()
     End Sub
-    Private Sub mnuUntersuchenStoppunktSetzen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuUntersuchenStoppunktSetzen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUntersuchenStoppunktSetzen.Click
         MausAktion = 1
     End Sub
-    Private Sub mnuUntersuchenNotenLinienMarkieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuUntersuchenNotenLinienMarkieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUntersuchenNotenLinienMarkieren.Click
         MausAktion = 0
         NotenLinienSuchen()
         LinienSuchZeit = VB.Timer - SuchStartZeit
         TestAnzeigeSchreiben()
     End Sub
-    Private Sub mnuUntersuchenNotenLinienWeg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuUntersuchenNotenLinienWeg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUntersuchenNotenLinienEntfernen.Click
         MausAktion = 0
         NotenLinienEntfernen()
     End Sub
-    Private Sub mnuUntersuchenMusterVergleich_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuUntersuchenMusterVergleich_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUntersuchenMusterVergleich.Click
         MausAktion = 0
         ' Pattern matching works on the staff lines already found through the line menu items; no
         ' line search is done here.
@@ -130,7 +130,7 @@ Partial Public Class ZitherScanner
         ProgressBar1.Visible = False
         lblFortSchritt.Visible = False
     End Sub
-    Private Sub mnuUntersuchenAusgabeOhneDekodierung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuUntersuchenAusgabeOhneDekodierung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUntersuchenAusgabeOhneDekodierung.Click
         NotenBlattKonstruieren()
         BildNotenBildGenerieren()
         NotenBlattKorrigieren()
@@ -138,20 +138,20 @@ Partial Public Class ZitherScanner
 #End Region
 
 #Region "Menu Bearbeiten"
-    Private Sub mnuBearbeitenStimmenLöschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuBearbeitenStimmenLöschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBearbeitenStimmenReduzieren.Click
         StimmenReduzieren()
         ' The hand-over to the zither editor happens only in normal operation, but the result file
         ' is always written.
         If ScannerNormalBetrieb = True Then AusgabeZither()
         AusgabeDatei("Schluss_StimmenReduzieren")
     End Sub
-    Private Sub mnuBearbeitenZusammenfügen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuBearbeitenZusammenfügen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBearbeitenZusammenfügen.Click
         BildStimme = 12
         BildStimmenZusammenFügen()
         If ScannerNormalBetrieb = True Then AusgabeZither()
         AusgabeDatei("Schluss_Zusammenfügen")
     End Sub
-    Private Sub mnuBearbeitenAkkordeLöschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuBearbeitenAkkordeLöschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBearbeitenAkkordeLöschen.Click
         AkkordeLöschen()
         If ScannerNormalBetrieb = True Then AusgabeZither()
         AusgabeDatei("Schluss_Zusammenfügen")
@@ -159,7 +159,7 @@ Partial Public Class ZitherScanner
 #End Region
 
 #Region "Notendatenbild Anzeige, Menu Einfüg, Stoppunkte setzen"
-    Private Sub PictureBox1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub PictureBox1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseClick
         ' MausAktion 1 is the stop-point mode set by the menu; the timer shows the hand cursor for
         ' it.
         If MausAktion = 1 Then
@@ -173,7 +173,7 @@ Partial Public Class ZitherScanner
             End If
         End If
     End Sub
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
         Dim x As Integer, y As Integer
         ' In normal operation the mouse position is not tracked at all.
         If ScannerNormalBetrieb = False Then
@@ -200,7 +200,7 @@ Partial Public Class ZitherScanner
 #End Region
 
 #Region "Menu Ansicht, Vergrößerung"
-    Private Sub optLupeMal1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optLupeMal1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLupeMal1.CheckedChanged
         Dim xAlt As Integer, yAlt As Integer
         If optLupeMal1.Checked = True And BildBedienungAktiv = True Then
             BildTypNeu = False
@@ -217,7 +217,7 @@ Partial Public Class ZitherScanner
             NeuZeichnenStart = True
         End If
     End Sub
-    Private Sub optLupeMal2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optLupeMal2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLupeMal2.CheckedChanged
         Dim xAlt As Integer, yAlt As Integer
         If optLupeMal2.Checked = True And BildBedienungAktiv = True Then
             Lupe = 2
@@ -237,7 +237,7 @@ Partial Public Class ZitherScanner
             NeuZeichnenStart = True
         End If
     End Sub
-    Private Sub optLupeMal4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optLupeMal4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLupeMal4.CheckedChanged
         Dim xAlt As Integer, yAlt As Integer
         If optLupeMal4.Checked = True And BildBedienungAktiv = True Then
             Lupe = 4
@@ -252,7 +252,7 @@ Partial Public Class ZitherScanner
             NeuZeichnenStart = True
         End If
     End Sub
-    Private Sub optLupeMal6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optLupeMal6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLupeMal6.CheckedChanged
         Dim xAlt As Integer, yAlt As Integer
         If optLupeMal6.Checked = True And BildBedienungAktiv = True Then
             Lupe = 6
@@ -267,7 +267,7 @@ Partial Public Class ZitherScanner
             NeuZeichnenStart = True
         End If
     End Sub
-    Private Sub optLupeMalOriginal_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optLupeMalOriginal_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLupeOriginal.CheckedChanged
         If optLupeOriginal.Checked = True Then
             Lupe = 1
             PictureBox1.Image = BildNeu
@@ -290,10 +290,10 @@ Partial Public Class ZitherScanner
 #End Region
 
 #Region "Menu Ausgabe, Musterausgabe"
-    Private Sub mnuAusgabeMusterNeu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAusgabeMusterNeu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabeMusterNeu.Click
         Call MusterAusgabe(1, 1)
     End Sub
-    Private Sub mnuAusgabeMusterNeuRand_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAusgabeMusterNeuRand_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabeMusterNeuRand.Click
         Dim RandX As Integer, RandY As Integer
         ' The InputBox text is converted to Integer implicitly, so an empty or non-numeric entry
         ' raises a conversion error.
@@ -301,34 +301,34 @@ Partial Public Class ZitherScanner
         RandY = InputBox("yRand eingeben", , "1")
         Call MusterAusgabe(RandX, RandY)
     End Sub
-    Private Sub mnuAusgabeMusterDaten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAusgabeMusterDaten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabeMusterDaten.Click
         MusterDatenAusschreiben()
     End Sub
 #End Region
 
 #Region "Menu Ausgabe, Notendaten ergänzen, Zeilenauswahl"
-    Private Sub mnuAusgabNotenDatenZeilen123_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAusgabNotenDatenZeilen123_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabNotenDatenZeilen123.Click
         PictureBox1.Image = BildNeu : ZeilenAusgabe = 123 : AusgabeNotenBlatt()
     End Sub
-    Private Sub mnuAusgabNotenDatenZeilen1234_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAusgabNotenDatenZeilen1234_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabNotenDatenZeilen1234.Click
         PictureBox1.Image = BildNeu : ZeilenAusgabe = 1234 : AusgabeNotenBlatt()
     End Sub
-    Private Sub mnuAusgabNotenDatenZeilen135_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAusgabNotenDatenZeilen135_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabNotenDatenZeilen135.Click
         PictureBox1.Image = BildNeu : ZeilenAusgabe = 135 : AusgabeNotenBlatt()
     End Sub
-    Private Sub mnuAusgabNotenDatenZeilen246_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAusgabNotenDatenZeilen246_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabNotenDatenZeilen246.Click
         PictureBox1.Image = BildNeu : ZeilenAusgabe = 246 : AusgabeNotenBlatt()
     End Sub
-    Private Sub mnuAusgabNotenDatenZeilen1245_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAusgabNotenDatenZeilen1245_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabNotenDatenZeilen1245.Click
         PictureBox1.Image = BildNeu : ZeilenAusgabe = 1245 : AusgabeNotenBlatt()
     End Sub
-    Private Sub mnuAusgabNotenDatenZeilen147_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAusgabNotenDatenZeilen147_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabNotenDatenZeilen147.Click
         PictureBox1.Image = BildNeu : ZeilenAusgabe = 147 : AusgabeNotenBlatt()
     End Sub
-    Private Sub mnuAusgabNotenDatenZeilen258_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAusgabNotenDatenZeilen258_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabNotenDatenZeilen258.Click
         PictureBox1.Image = BildNeu : ZeilenAusgabe = 258 : AusgabeNotenBlatt()
     End Sub
-    Private Sub mnuAusgabeZeilenBereich_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAusgabeZeilenBereich_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabeZeilenBereich.Click
         ZeilenBereichAktiv = True
         MsgBox(frmZitherSprache.UebersetzenSatz("Zeilenbereichs-Eingabe registriert") & vbCrLf & frmZitherSprache.UebersetzenSatz(" --> weiter mit Ok und Ausgabe"), VB.MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Zither-Scanner"))
     End Sub
@@ -367,7 +367,7 @@ Partial Public Class ZitherScanner
         ScannerNotenTypVorgabe = 2
         ScannerNotenTyp = 0
     End Sub
-    Private Sub mnuAusgabeAbbrechen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAusgabeAbbrechen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabeAbbrechen.Click
         Abbruch = True
     End Sub
     Public Sub AusgabeNotenBlatt()

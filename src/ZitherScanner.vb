@@ -18,7 +18,7 @@ Partial Public Class ZitherScanner
 	Friend WithEvents mnuAusgabeNotenTypNormal As System.Windows.Forms.ToolStripMenuItem
 	Friend WithEvents mnuAusgabeNotenTypChorNoten As System.Windows.Forms.ToolStripMenuItem
 #End Region
-    Public Sub ZitherScanner_Load(sender As Object, e As EventArgs)
+    Public Sub ZitherScanner_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 		ScannerNormalBetrieb = True				'Start im normalen BetriebsModus (für Zither (ohne Test...), ohne Test - veränderbar
 		ScannerAusgabeDatei = False				'Standard ist False (nur Anzeige)
 		ScannerAktiv = True			'Flag
@@ -119,7 +119,7 @@ Partial Public Class ZitherScanner
         ' arguments closes every file opened with FileOpen.
         FileClose()
     End Sub
-    Private Sub mnuDateiÖffnenNeu_Click(sender As Object, e As EventArgs)
+    Private Sub mnuDateiÖffnenNeu_Click(sender As Object, e As EventArgs) Handles mnuDateiÖffnenNeu.Click
         ' Must match the step used in hscBild_ValueChanged and vscBild_ValueChanged, which
         ' multiply the scroll value by these steps.
         xOffsetSchritt = 50								 '50
@@ -227,7 +227,7 @@ Partial Public Class ZitherScanner
         MausAktion = 0															   'Daten sind jetzt reserviert
         ZeilenBereichAktiv = False												   'neue Zeile(n)..., zu Bereich, None
     End Sub
-    Private Sub mnuDateiStimme1Lesen_Click(sender As Object, e As EventArgs)
+    Private Sub mnuDateiStimme1Lesen_Click(sender As Object, e As EventArgs) Handles mnuDateiStimme1Lesen.Click
         OpenFileDialog2.InitialDirectory = ScannerPfad
         OpenFileDialog2.FileName = ""
         ' This replaces the picture filter set in mnuDateiÖffnenNeu_Click, which sets its own
@@ -246,7 +246,7 @@ Partial Public Class ZitherScanner
             End If
         End If
     End Sub
-    Private Sub mnuDateiStimme2Lesen_Click(sender As Object, e As EventArgs)
+    Private Sub mnuDateiStimme2Lesen_Click(sender As Object, e As EventArgs) Handles mnuDateiStimme2Lesen.Click
         OpenFileDialog2.InitialDirectory = ScannerPfad
         OpenFileDialog2.FileName = ""
         OpenFileDialog2.Filter = "Zither-Dateien (*.zit)|*.zit|Alle Dateien (*.*)|*.*"
@@ -263,7 +263,7 @@ Partial Public Class ZitherScanner
             End If
         End If
     End Sub
-    Private Sub mnuDateiBeenden_Click(sender As Object, e As EventArgs)
+    Private Sub mnuDateiBeenden_Click(sender As Object, e As EventArgs) Handles mnuDateiBeenden.Click
         Close()
     End Sub
     Function BildToByteArray(ByVal bild As System.Drawing.Image) As Byte()
@@ -309,7 +309,7 @@ Partial Public Class ZitherScanner
         hscBild.Value = BildOffsetX / HorizontalFaktor		  'kein Offset-veschieben in X-Richtung
         BildBedienungAktiv = True							  'die weiteren Prozeduren (von Bild-Verschieben) aufrufen
     End Sub
-    Private Sub hscSchwellWert_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub hscSchwellWert_ValueChanged(sender As Object, e As EventArgs) Handles hscSchwellWert.ValueChanged
         Dim tmpWert As Single = hscSchwellWert.Value	  'aktueller Schwell-Wert für Unterscheidung schwarz/weiss
         lblSchwellWert.Text = tmpWert					'Anzeige aktualisieren
         SchwellWertScrollBar = tmpWert					'Wert ist wichtig bei der Farbumwandlug
@@ -317,10 +317,10 @@ Partial Public Class ZitherScanner
         ' SchwelleSchwarzWeissInit.
         If Not ScannerNormalBetrieb Then SchwelleSchwarzWeiss = SchwellWertScrollBar	   'Wert ist wichtig bei der Farbumwandlug
     End Sub
-    Private Sub PictureBox1_Paint(sender As Object, e As PaintEventArgs)
+    Private Sub PictureBox1_Paint(sender As Object, e As PaintEventArgs) Handles PictureBox1.Paint
         BildUntersuchen.BildNeuZeichnen()
     End Sub
-    Private Sub hscBild_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub hscBild_ValueChanged(sender As Object, e As EventArgs) Handles hscBild.ValueChanged
         ' With a newly loaded picture the control itself is moved. Otherwise only the offset
         ' changes and the picture is redrawn.
         If BildTypNeu Then					'im Moment reines "verschieben"
@@ -343,7 +343,7 @@ Partial Public Class ZitherScanner
             NeuZeichnenStart = True						   '...neue Bildpunkte werden für Zeilen gesucht
         End If
     End Sub
-    Private Sub vscBild_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub vscBild_ValueChanged(sender As Object, e As EventArgs) Handles vscBild.ValueChanged
         If BildTypNeu Then					'im Moment reines "verschieben"
             If vscBild.Value > 0 Then	   'Lesebereich nach oben/unten verschieben
                 BildOffsetY = vscBild.Value * yOffsetSchritt

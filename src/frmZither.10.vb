@@ -6,7 +6,7 @@ Imports Microsoft.VisualBasic.FileIO
 Partial Friend Class frmZither
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmdSchrift_Click(sender As Object, e As EventArgs)
+    Private Sub cmdSchrift_Click(sender As Object, e As EventArgs) Handles cmdSchrift.Click
         ' The dialog opens on the font chosen last, whichever branch it was chosen in.
         FontDialog1.Font = LetzteSchriftWahl
         ' NotenTextAktiv picks the target: either the note text font settings, or the font of
@@ -56,7 +56,7 @@ Partial Friend Class frmZither
 
     End Sub
 
-    Private Sub TextBox1_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub TextBox1_MouseClick(sender As Object, e As MouseEventArgs) Handles TextBox1.MouseClick
 
         ' Click coordinates are relative to the text box, so dividing by PixelProMillimeter gives
         ' millimetres from the field's top-left corner. With 4 pixels per millimetre, a click at X
@@ -141,7 +141,7 @@ Partial Friend Class frmZither
 
     End Sub
 
-    Private Sub TextBox1_MouseMove(sender As Object, e As MouseEventArgs)
+    Private Sub TextBox1_MouseMove(sender As Object, e As MouseEventArgs) Handles TextBox1.MouseMove
 
         Select Case TextMausStatus
 
@@ -176,7 +176,7 @@ Partial Friend Class frmZither
 
     End Sub
 
-    Private Sub TextBox2_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub TextBox2_MouseClick(sender As Object, e As MouseEventArgs) Handles TextBox2.MouseClick
 
         ' Same handling as TextBox1_MouseClick, for field 2 of voice 1.
         Dim NeueBreite As Single = e.X / PixelProMillimeter
@@ -241,7 +241,7 @@ Partial Friend Class frmZither
     ''' <summary>
     ''' Same cursor rules as TextBox1_MouseMove, for field 2 of voice 1.
     ''' </summary>
-    Private Sub TextBox2_MouseMove(sender As Object, e As MouseEventArgs)
+    Private Sub TextBox2_MouseMove(sender As Object, e As MouseEventArgs) Handles TextBox2.MouseMove
 
         Select Case TextMausStatus
 
@@ -272,7 +272,7 @@ Partial Friend Class frmZither
 
     End Sub
 
-    Private Sub TextBox3_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub TextBox3_MouseClick(sender As Object, e As MouseEventArgs) Handles TextBox3.MouseClick
 
         ' Same handling as TextBox1_MouseClick, for field 3 of voice 1.
         Dim NeueBreite As Single = e.X / PixelProMillimeter
@@ -337,7 +337,7 @@ Partial Friend Class frmZither
     ''' <summary>
     ''' Same cursor rules as TextBox1_MouseMove, for field 3 of voice 1.
     ''' </summary>
-    Private Sub TextBox3_MouseMove(sender As Object, e As MouseEventArgs)
+    Private Sub TextBox3_MouseMove(sender As Object, e As MouseEventArgs) Handles TextBox3.MouseMove
 
         Select Case TextMausStatus
 
@@ -368,7 +368,7 @@ Partial Friend Class frmZither
 
     End Sub
 
-    Private Sub TextBox4_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub TextBox4_MouseClick(sender As Object, e As MouseEventArgs) Handles TextBox4.MouseClick
 
         Dim NeueBreite As Single = e.X / PixelProMillimeter
         Dim NeueHöhe As Single = e.Y / PixelProMillimeter
@@ -433,7 +433,7 @@ Partial Friend Class frmZither
 
     End Sub
 
-    Private Sub TextBox4_MouseMove(sender As Object, e As MouseEventArgs)
+    Private Sub TextBox4_MouseMove(sender As Object, e As MouseEventArgs) Handles TextBox4.MouseMove
 
         Select Case TextMausStatus
 
@@ -465,7 +465,7 @@ Partial Friend Class frmZither
 
     End Sub
 
-    Private Sub TextBox5_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub TextBox5_MouseClick(sender As Object, e As MouseEventArgs) Handles TextBox5.MouseClick
 
         ' Same handling as TextBox4_MouseClick, for field 2 of voice 2.
         Dim NeueBreite As Single = e.X / PixelProMillimeter
@@ -530,7 +530,7 @@ Partial Friend Class frmZither
     ''' <summary>
     ''' Same cursor rules as TextBox4_MouseMove, for field 2 of voice 2.
     ''' </summary>
-    Private Sub TextBox5_MouseMove(sender As Object, e As MouseEventArgs)
+    Private Sub TextBox5_MouseMove(sender As Object, e As MouseEventArgs) Handles TextBox5.MouseMove
 
         Select Case TextMausStatus
 

@@ -1,7 +1,7 @@
 Partial Friend Class frmZither
     Inherits System.Windows.Forms.Form
 
-    Private Sub TextBox6_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub TextBox6_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TextBox6.MouseClick
         ' Mouse coordinates are turned into millimetres, the unit that the field sizes and
         ' positions are stored in.
         Dim XNormal As Single = e.X / PixelProMillimeter
@@ -71,7 +71,7 @@ Partial Friend Class frmZither
 
     End Sub
 
-    Private Sub TextBox6_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub TextBox6_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TextBox6.MouseMove
         Select Case TextMausStatus
             Case "TextBearbeiten"
                 ' The I-beam shows only over a filled field 3; otherwise the hand signals that a
@@ -96,17 +96,17 @@ Partial Friend Class frmZither
         End Select
     End Sub
 
-    Private Sub mnuEinstellungenZitherblattTextMitRahmen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEinstellungenZitherblattTextMitRahmen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenZitherblattTextMitRahmen.Click
         ' This menu sets only the default; the check box below sets TextMitRahmen on the active
         ' sheet.
         TextMitRahmenDefault = 1
     End Sub
 
-    Private Sub mnuEinstellungenZitherblattTextOhneRahmen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEinstellungenZitherblattTextOhneRahmen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenZitherblattTextOhneRahmen.Click
         TextMitRahmenDefault = 0
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TextBox1.TextChanged
         If ZitherBlattAktiv Then
             ' Text is stored only while the zither sheet is active. TextBox1 to 3 fill row 1,
             ' columns 1 to 3, and TextBox4 to 6 fill row 2.
@@ -115,42 +115,42 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub TextBox2_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TextBox2_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TextBox2.TextChanged
         If ZitherBlattAktiv Then
             TextFeldText(1, 2) = TextBox2.Text
             DatenGeändert = True
         End If
     End Sub
 
-    Private Sub TextBox3_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TextBox3_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TextBox3.TextChanged
         If ZitherBlattAktiv Then
             TextFeldText(1, 3) = TextBox3.Text
             DatenGeändert = True
         End If
     End Sub
 
-    Private Sub TextBox4_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TextBox4_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TextBox4.TextChanged
         If ZitherBlattAktiv Then
             TextFeldText(2, 1) = TextBox4.Text
             DatenGeändert = True
         End If
     End Sub
 
-    Private Sub TextBox5_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TextBox5_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TextBox5.TextChanged
         If ZitherBlattAktiv Then
             TextFeldText(2, 2) = TextBox5.Text
             DatenGeändert = True
         End If
     End Sub
 
-    Private Sub TextBox6_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub TextBox6_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TextBox6.TextChanged
         If ZitherBlattAktiv Then
             TextFeldText(2, 3) = TextBox6.Text
             DatenGeändert = True
         End If
     End Sub
 
-    Private Sub mnuZitherBlatt_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnuZitherBlatt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuZitherBlatt.Click
         MausStatus = "Ruhe"
         panNotenblatt.Cursor = Cursors.Default
         ZeichenBewegt = False
@@ -158,39 +158,39 @@ Partial Friend Class frmZither
         ' Unlike the listening menu, this one also stops XML automatic mode.
         XML_AutomatBetrieb = False
     End Sub
-    Private Sub mnuHören_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHören_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHören.Click
         MausStatus = "Ruhe"
         panNotenblatt.Cursor = Cursors.Default
         ZeichenBewegt = False
         NoteBewegt = False
     End Sub
-    Private Sub mnuHörenWiederholungenKeine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenWiederholungenKeine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenWiederholungenKeine.Click
         ' The listening menus set a plain count: 0, 1, 2, 5 or 10 repeats.
         Wiederholungen = 0
     End Sub
-    Private Sub mnuHörenWiederholungenEine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenWiederholungenEine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenWiederholungenEine.Click
         Wiederholungen = 1
     End Sub
-    Private Sub mnuHörenWiederholungenZwei_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenWiederholungenZwei_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenWiederholungenZwei.Click
         Wiederholungen = 2
     End Sub
-    Private Sub mnuHörenWiederholungenFünf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenWiederholungenFünf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenWiederholungenFünf.Click
         Wiederholungen = 5
     End Sub
-    Private Sub mnuHörenWiederholungenZehn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenWiederholungenZehn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenWiederholungenZehn.Click
         Wiederholungen = 10
     End Sub
-    Private Sub mnuHörenVorschlägeZwei_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenVorschlägeZwei_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenVorschlägeZwei.Click
         Vorschläge = 2
     End Sub
-    Private Sub mnuHörenVorschlägeDrei_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenVorschlägeDrei_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenVorschlägeDrei.Click
         Vorschläge = 3
     End Sub
-    Private Sub mnuHörenVorschlägeVier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenVorschlägeVier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenVorschlägeVier.Click
         Vorschläge = 4
     End Sub
 
-    Private Sub HScrollBar1_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub HScrollBar1_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles HScrollBar1.ValueChanged
 
         If ZitherBlattAktiv Then
             ' A larger scroll value gives a more negative offset, which shifts the drawing left.
@@ -206,7 +206,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub lblTrennLinie_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub lblTrennLinie_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs) Handles lblTrennLinie.MouseClick
         ' Each click on the divider label toggles line editing and always turns text and picture
         ' editing off.
         If TrennLinieBearbeitenAktiv Then
@@ -221,7 +221,7 @@ Partial Friend Class frmZither
         BildBearbeitenAktiv = False
     End Sub
 
-    Private Sub hscReferenzSaite_Scroll(ByVal sender As Object, ByVal e As ScrollEventArgs)
+    Private Sub hscReferenzSaite_Scroll(ByVal sender As Object, ByVal e As ScrollEventArgs) Handles hscReferenzSaite.Scroll
         'geht alles über hscReferenzSaite
 
         If ZitherBlattAktiv = True Then
@@ -259,20 +259,20 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub mnuDruckenDruckvorschauEin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuDruckenDruckvorschauEin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDruckenDruckvorschauEin.Click
         DruckVorschauEin = 1
     End Sub
-    Private Sub mnuDruckenDruckvorschauAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuDruckenDruckvorschauAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDruckenDruckvorschauAus.Click
         DruckVorschauEin = 0
     End Sub
 
-    Private Sub mnuDruckenDruckbereichAnzeigen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuDruckenDruckbereichAnzeigen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDruckenDruckbereichAnzeigen.Click
         ' A form that is already open is closed first, so Show always gives a freshly opened form.
         If DruckBereichOffen Then frmZitherDruckbereich.Close()
         frmZitherDruckbereich.Show()
     End Sub
 
-    Private Sub ListBox1_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ListBox1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ListBox1.Click
 
         Dim Nummer As Short
         Dim Zeile1 As String
@@ -319,11 +319,11 @@ Partial Friend Class frmZither
 
     End Sub
 
-    Private Sub mnuEinstellungen_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnuEinstellungen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuEinstellungen.Click
         ListBox1.Visible = False
     End Sub
 
-    Private Sub chkLinieAuf_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub chkLinieAuf_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkLinieAuf.CheckedChanged
         If ZitherBlattAktiv Then
             If chkLinieAuf.Checked Then
                 KorrekturLinieAufAktiv = 1
@@ -334,7 +334,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub chkKorrekturFarben_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub chkKorrekturFarben_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkKorrekturFarben.CheckedChanged
         If ZitherBlattAktiv Then
             If chkKorrekturFarben.Checked Then
                 ' AbwechselndeNotenFarbenAktiv is a bit set: bit 1 is alternating correction
@@ -361,7 +361,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub mnuHilfeBedienung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHilfeBedienung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHilfeBedienung.Click
         If HilfeBeschreibungOffen Then frmZitherBeschreibung.Close()
         If Sprache = "D" Then frmZitherBeschreibung.rtbBeschreibung.LoadFile("ZitherBedienung.rtf")
         If Sprache = "F" Then frmZitherBeschreibung.rtbBeschreibung.LoadFile("ZitherOpération_F.rtf")
@@ -369,7 +369,7 @@ Partial Friend Class frmZither
         frmZitherBeschreibung.Show()
     End Sub
 
-    Private Sub mnuHilfeBeschreibung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHilfeBeschreibung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHilfeBeschreibung.Click
         If HilfeBeschreibungOffen Then frmZitherBeschreibung.Close()
         If Sprache = "D" Then frmZitherBeschreibung.rtbBeschreibung.LoadFile("ZitherBeschreibung.rtf")
         If Sprache = "F" Then frmZitherBeschreibung.rtbBeschreibung.LoadFile("ZitherDescription_F.rtf")
@@ -377,7 +377,7 @@ Partial Friend Class frmZither
         frmZitherBeschreibung.Show()
     End Sub
 
-    Private Sub mnuHilfeNeues_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHilfeNeues_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHilfeNeues.Click
         If HilfeBeschreibungOffen Then frmZitherBeschreibung.Close()
         If Sprache = "D" Then frmZitherBeschreibung.rtbBeschreibung.LoadFile("ZitherNeues.rtf")
         If Sprache = "F" Then frmZitherBeschreibung.rtbBeschreibung.LoadFile("ZitherNouvelle_F.rtf")
@@ -385,7 +385,7 @@ Partial Friend Class frmZither
         frmZitherBeschreibung.Show()
     End Sub
 
-    Private Sub mnuHilfeInstrumenDatei_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHilfeInstrumenDatei_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHilfeInstrumentDatei.Click
         If HilfeBeschreibungOffen Then frmZitherBeschreibung.Close()
         If Sprache = "D" Then frmZitherBeschreibung.rtbBeschreibung.LoadFile("ZitherInstrumentDatei_Beschreibung.rtf")
         If Sprache = "F" Then frmZitherBeschreibung.rtbBeschreibung.LoadFile("ZitherInstrumentDatei_Description_F.rtf")
@@ -393,7 +393,7 @@ Partial Friend Class frmZither
         frmZitherBeschreibung.Show()
     End Sub
 
-    Private Sub mnuHilfeZitherDekoder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHilfeZitherDekoder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHilfeZitherDekoder.Click
         If HilfeBeschreibungOffen Then frmZitherBeschreibung.Close()
         If Sprache = "D" Then frmZitherBeschreibung.rtbBeschreibung.LoadFile("ZitherDekoder_Beschreibung.rtf")
         ' The decoder description exists only in German, so all three languages load the same file
@@ -415,15 +415,15 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub mnuEinstellungenSchrägerblickEin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEinstellungenSchrägerblickEin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenSchrägerblickEin.Click
         KorrekturSchrägerBlickAktiv = 1
     End Sub
 
-    Private Sub mnuEinstellungenSchrägerblickAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEinstellungenSchrägerblickAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenSchrägerblickAus.Click
         KorrekturSchrägerBlickAktiv = 0
     End Sub
 
-    Private Sub mnuEinstellungenSchrägerblickProzent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEinstellungenSchrägerblickProzent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenSchrägerblickProzent.Click
         Dim Titel As String
         Dim Vorgabe As String
         Dim PositionLeft As Integer
@@ -454,7 +454,7 @@ Partial Friend Class frmZither
         End Try
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenLeerzeile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenLeerzeile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenLeerzeile.Click
         Dim Zeile As Integer
 
 
@@ -482,7 +482,7 @@ Partial Friend Class frmZither
         NotenBlattErstellenNötig = True
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenLeerTakt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenLeerTakt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenLeerTakt.Click
         'Taktpause
         MausStatus = "Ruhe"
         ZeichenBewegt = False
@@ -496,7 +496,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenStückInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenStückInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenStückInfo.Click
         ' Closing first makes the search form reopen in a known state before it is set up for
         ' "Setzen".
         frmZitherSuchen.Close()
@@ -515,29 +515,29 @@ Partial Friend Class frmZither
         frmZitherSuchen.IstBitAnzeigen()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenAkkordeEinfügenNormal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenAkkordeEinfügenNormal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenAkkordeEinfügenNormal.Click
         ' The table number must be set before AkkordGenerator runs, because it picks which chord
         ' table the generator uses.
         AkkGeniDekoderTabNr = 1
         AkkordGenerator()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenAkkordeEinfügenEinfach_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenAkkordeEinfügenEinfach_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenAkkordeEinfügenEinfach.Click
         AkkGeniDekoderTabNr = 2
         AkkordGenerator()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenAkkordeEinfügenMoll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenAkkordeEinfügenMoll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenAkkordeEinfügenMoll.Click
         AkkGeniDekoderTabNr = 3
         AkkordGenerator()
     End Sub
 
-    Private Sub mnuNotenblattBearbeiten2StimmeEinfügen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeiten2StimmeEinfügen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeiten2StimmeEinfügen.Click
         ZweitStimmeGenerator()
 
     End Sub
 
-    Private Sub chkTextMitRahmen_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub chkTextMitRahmen_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkTextMitRahmen.CheckedChanged
         If ZitherBlattAktiv Then
             If chkTextMitRahmen.Checked Then
                 TextMitRahmen = 1

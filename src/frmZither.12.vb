@@ -10,7 +10,7 @@ Partial Friend Class frmZither
     ''' this method and carry the position from page to page, so they must only be reset when the
     ''' last page is done.
     ''' </summary>
-    Private Sub PrintStückListe_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PrintStückListe_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintStückListe.PrintPage
         Dim files As String()
         Dim Dateidatum As Date = New Date
         Dim DateidatumLetztesSpeichern As Date = New Date
@@ -215,7 +215,7 @@ Partial Friend Class frmZither
 
     End Sub
 
-    Private Sub mnuNeuesInstrumentEinlesen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNeuesInstrumentEinlesen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNeuesInstrumentEinlesen.Click
         ListBox1.Visible = False
         CommonDialogDateiOpen.InitialDirectory = Pfad
         CommonDialogDateiOpen.FileName = ""
@@ -246,7 +246,7 @@ Partial Friend Class frmZither
         End If
 
     End Sub
-    Private Sub mnuNeuesInstrumentLöschen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuNeuesInstrumentLöschen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuNeuesInstrumentLöschen.Click
         Dim b As Short
         InstrumentLöschenAktiv = True
         InstrumentEinstellungAktiv = False
@@ -272,7 +272,7 @@ Partial Friend Class frmZither
         ListBox1.Items.Add(" --> " & frmZitherSprache.UebersetzenWort("Abbrechen"))
         ListBox1.Visible = True
     End Sub
-    Private Sub mnuNeuesInstrumentListe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNeuesInstrumentListe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNeuesInstrumentListe.Click
         Dim b As Short
         InstrumentEinstellungAktiv = False
         InstrumentLöschenAktiv = False
@@ -294,7 +294,7 @@ Partial Friend Class frmZither
         ListBox1.Items.Add(" --> " & frmZitherSprache.UebersetzenWort("Abbrechen"))
         ListBox1.Visible = True
     End Sub
-    Private Sub mnuNeuesInstrumentProgrammieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNeuesInstrumentProgrammieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNeuesInstrumentProgrammieren.Click
         Dim nb As MsgBoxResult
         ' The dimensions window is closed first and playback stopped before the sheet is replaced.
         If ZitherMasseOffen Then
@@ -318,7 +318,7 @@ Partial Friend Class frmZither
             ZitherInstrumentProgrammieren()
         End If
     End Sub
-    Private Sub mnuNeuesInstrumentSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNeuesInstrumentSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNeuesInstrumentSpeichern.Click
         Dim s1 As String = ""
         MausStatus = "Ruhe"
         panNotenblatt.Cursor = Cursors.Default
@@ -338,28 +338,28 @@ Partial Friend Class frmZither
             InstrumentDateiAusgabe()
         End If
     End Sub
-    Private Sub mnuNeuesInstrumentZitherBild_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuNeuesInstrumentZitherBild_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuNeuesInstrumentZitherBild.Click
         mnuNeuesInstrumentZitherBild.Enabled = False
         frmZitherMasse.Visible = True
     End Sub
-    Private Sub mnuNeuesInstrumentAbbrechen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuNeuesInstrumentAbbrechen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuNeuesInstrumentAbbrechen.Click
         NotenBlattZurückStellen()
     End Sub
-    Private Sub hscAkkordGrösser_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub hscAkkordGrösser_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles hscAkkordGrösser.Scroll
         If ZitherBlattAktiv Then
             AkkordGrösser = hscAkkordGrösser.Value
             lblAkkordGrösserWert.Text = AkkordGrösser
             DatenGeändert = True
         End If
     End Sub
-    Private Sub cmdAbspielenSchliessen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAbspielenSchliessen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAbspielenSchliessen.Click
         If AnsichtErsteStimme = True And AnsichtZweiteStimme = True Then
             AnsichtOriginalEinschalten()
         Else
             PlayerSchliessen()
         End If
     End Sub
-    Private Sub tmrZeichenErklärung_Tick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tmrZeichenErklärung_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrZeichenErklärung.Tick
         Dim p As Integer
         If ZeichenErklärungAktiv Then
             ' Example: VGFaktor 1.5 gives a font size of 13.
@@ -385,7 +385,7 @@ Partial Friend Class frmZither
             ZeichenErklärungZeit = 0
         End If
     End Sub
-    Private Sub panNotenblatt_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub panNotenblatt_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles panNotenblatt.MouseWheel
         Dim i As Integer
         If ZitherBlattAktiv Or RasterBlattAktiv Then
             ZitherBlattRadBehandeln(e)
@@ -407,29 +407,29 @@ Partial Friend Class frmZither
             End If
         End If
     End Sub
-    Private Sub lblZeichenErklärung_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub lblZeichenErklärung_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblZeichenErklärung.MouseMove
         ' Moving over the label deactivates the tooltip, and the next tick hides it.
         ZeichenErklärungAktiv = False
     End Sub
-    Private Sub TextBox1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox1_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox1.MouseWheel
         If ZitherBlattAktiv Then ZitherBlattRadBehandeln(e)
     End Sub
-    Private Sub TextBox2_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox2_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox2.MouseWheel
         If ZitherBlattAktiv Then ZitherBlattRadBehandeln(e)
     End Sub
-    Private Sub TextBox3_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox3_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox3.MouseWheel
         If ZitherBlattAktiv Then ZitherBlattRadBehandeln(e)
     End Sub
-    Private Sub TextBox4_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox4_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox4.MouseWheel
         If ZitherBlattAktiv Then ZitherBlattRadBehandeln(e)
     End Sub
-    Private Sub TextBox5_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox5_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox5.MouseWheel
         If ZitherBlattAktiv Then ZitherBlattRadBehandeln(e)
     End Sub
-    Private Sub TextBox6_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TextBox6_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox6.MouseWheel
         If ZitherBlattAktiv Then ZitherBlattRadBehandeln(e)
     End Sub
-    Private Sub PrintRasterblatt_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PrintRasterblatt_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintRasterblatt.PrintPage
         Dim n As Integer
         Dim x, x1, xa, y, y1 As Single
         Dim z As String
@@ -480,10 +480,10 @@ Partial Friend Class frmZither
         Next
 
     End Sub
-    Private Sub lblXML_DateiInfo_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lblXML_DateiInfo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblXML_DateiInfo.Click
         lblXML_DateiInfo.Visible = False
     End Sub
-    Private Sub picBild_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub picBild_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picBild.MouseClick
         ' Converts the click from pixels inside the picture to millimetres. Example: 4 px/mm and a
         ' click at (40, 20) moves the picture 10 mm right and 5 mm down.
         Dim x As Single = e.X / PixelProMillimeter
@@ -520,7 +520,7 @@ Partial Friend Class frmZither
 
 
     End Sub
-    Private Sub ListBox2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListBox2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBox2.Click
         NotenTextNummer = ListBox2.SelectedIndex + 1
         ' SelectedIndex is -1 when nothing is selected, which gives 0 here. Only caption numbers 1
         ' to 20 are accepted.
@@ -540,7 +540,7 @@ Partial Friend Class frmZither
         ListBox2.Visible = False
 
     End Sub
-    Private Sub TextBox_NotenText_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TextBox_NotenText_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox_NotenText.TextChanged
         Dim n, i, j As Integer
         Dim Param As String = ""
         Dim Text As String = ""

@@ -11,7 +11,7 @@ Partial Friend Class frmZither
 	Inherits System.Windows.Forms.Form
     Public WithEvents panNotenblatt As System.Windows.Forms.Panel
 #Region "Menü Datei Öffnen"
-	Sub mnuDateiÖffnen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub mnuDateiÖffnen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDateiÖffnen.Click
 		
 		Dim Antwort As Short
 		
@@ -77,7 +77,7 @@ Partial Friend Class frmZither
 #End Region
 	
 #Region "Datei Öffnen XML"
-	Private Sub mnuDateiÖffnenXML_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub mnuDateiÖffnenXML_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDateiÖffnenXML.Click
 		
 		Dim Antwort As Short
 		
@@ -126,7 +126,7 @@ Partial Friend Class frmZither
 #End Region
 
 #Region "Menü Datei Öffnen Bild"
-	Private Sub mnuDateiÖffnenBild_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub mnuDateiÖffnenBild_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDateiÖffnenBild.Click
 		' Menu Datei öffnen
 
 		CommonDialogDateiOpen.InitialDirectory = Pfad
@@ -191,7 +191,7 @@ Partial Friend Class frmZither
 #End Region
 
 #Region "Datei Anfügen"
-	Private Sub mnuDateiAnfügen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub mnuDateiAnfügen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDateiAnfügen.Click
 		
 		Dim Antwort As Short
 		
@@ -235,7 +235,7 @@ Partial Friend Class frmZither
 #End Region
 
 #Region "Menü Datei Speichern"
-	Sub mnuDateiSpeichern_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Sub mnuDateiSpeichern_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDateiSpeichern.Click
 		
 		' Programmzustand wieder auf "Ruhe" setzen
 		MausStatus = "Ruhe"

@@ -12,7 +12,7 @@ Partial Friend Class frmZither
 	''' Proposes a file name that marks the kind of edit via a suffix chosen by
 	''' StatusSpeichernUnter. An empty or unlisted status proposes the current name unchanged.
 	''' </summary>
-	Public Sub mnuDateiSpeichernUnter_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Public Sub mnuDateiSpeichernUnter_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuDateiSpeichernUnter.Click
 		Dim Erw As String = ""
 		Dim DateiNameNeu As String = ""
 
@@ -286,7 +286,7 @@ Partial Friend Class frmZither
 	''' Sends the current piece to the recycle bin. If the user cancels the confirmation, DoNothing
 	''' returns without an exception and the piece stays loaded.
 	''' </summary>
-	Private Sub mnuDateiLöschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub mnuDateiLöschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDateiLöschen.Click
 		Dim DateiNummer As Short
 
 		My.Computer.FileSystem.DeleteFile(
@@ -317,7 +317,7 @@ Partial Friend Class frmZither
 
 	End Sub
 
-	Private Sub mnuDateiSuchen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub mnuDateiSuchen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDateiSuchen.Click
 		' Closing first means Show opens a fresh default instance of the search window instead of
 		' reusing its old state.
 		frmZitherSuchen.Close()
@@ -331,19 +331,19 @@ Partial Friend Class frmZither
 		frmZitherSuchen.ListBoxenEnable()
 		frmZitherSuchen.BearbeitenDisable()
 	End Sub
-	Private Sub mnuDateiVergleichen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub mnuDateiVergleichen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDateiVergleichen.Click
 		frmZitherVergleichen.Close()
 		frmZitherVergleichen.Vergleichen()
 	End Sub
 
-	Private Sub mnuDrucken_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub mnuDrucken_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDrucken.Click
 		DruckbereichLesen()
 	End Sub
 	''' <summary>
 	''' Prints every active sheet in turn: zither, then notes, then raster. Cancel at any prompt
 	''' exits the whole routine, so the sheets after it are not printed either.
 	''' </summary>
-	Private Sub mnuDruckenSchwarzWeiss_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub mnuDruckenSchwarzWeiss_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDruckenSchwarzWeiss.Click
 		DruckenFarbig = False ' Druckfarben Variablen setzen
 		DruckenPDF = False
 

@@ -14,7 +14,7 @@ Partial Friend Class frmZither
     ''' Writes the same key value into every line from ObersteZeile to ZeilenMax, so lines above
     ''' ObersteZeile keep their own key. The other key handlers differ only in the stored value.
     ''' </summary>
-    Sub mnuTonartBDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnuTonartBDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTonartBDur.Click
         Dim Zeile As Short
 
         For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
@@ -25,7 +25,7 @@ Partial Friend Class frmZither
         DatenGeändert = True
     End Sub
 
-    Sub mnuTonartCDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnuTonartCDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTonartCDur.Click
         Dim Zeile As Short
 
         For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
@@ -35,7 +35,7 @@ Partial Friend Class frmZither
         DatenGeändert = True
     End Sub
 
-    Sub mnuTonartDDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnuTonartDDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTonartDDur.Click
         Dim Zeile As Short
 
         For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
@@ -45,7 +45,7 @@ Partial Friend Class frmZither
         DatenGeändert = True
     End Sub
 
-    Private Sub mnuTonartEsDur_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnuTonartEsDur_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuTonartEsDur.Click
         Dim Zeile As Short
 
         For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
@@ -55,7 +55,7 @@ Partial Friend Class frmZither
         DatenGeändert = True
     End Sub
 
-    Sub mnuTonartEDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnuTonartEDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTonartEDur.Click
         Dim Zeile As Short
 
         For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
@@ -65,7 +65,7 @@ Partial Friend Class frmZither
         DatenGeändert = True
     End Sub
 
-    Sub mnuTonartFDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnuTonartFDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTonartFDur.Click
         Dim Zeile As Short
 
         For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
@@ -75,7 +75,7 @@ Partial Friend Class frmZither
         DatenGeändert = True
     End Sub
 
-    Sub mnuTonartGDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Sub mnuTonartGDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTonartGDur.Click
         Dim Zeile As Short
 
         For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
@@ -90,7 +90,7 @@ Partial Friend Class frmZither
     ''' TiefHoch2Aktiv, the single-voice reference string is swapped in and stored back at the label
     ''' below, so it stays apart from the two-voice choice.
     ''' </summary>
-    Private Sub mnuZitherBlattErsteStimme_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnuZitherBlattErsteStimme_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuZitherBlattErsteStimme.Click
         If TiefHoch2Aktiv = True Then
             ReferenzSaiteWahl = ReferenzSaiteWahlTiefHochEinzel
         End If
@@ -142,7 +142,7 @@ ZitherBlattErsteStimme_:
     ''' <summary>
     ''' Same steps as the voice 1 handler, but guarded by TiefHoch1Aktiv instead of TiefHoch2Aktiv.
     ''' </summary>
-    Private Sub mnuZitherBlattZweiteStimme_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnuZitherBlattZweiteStimme_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuZitherBlattZweiteStimme.Click
         If TiefHoch1Aktiv = True Then
             ReferenzSaiteWahl = ReferenzSaiteWahlTiefHochEinzel
         End If
@@ -190,7 +190,7 @@ ZitherBlattErsteStimme_:
     ''' Lays voice 1 and voice 2 one below the other in one row table. Spacing and height reset only
     ''' when coming from "nein", so values set in a two-voice layout survive a redraw.
     ''' </summary>
-    Private Sub mnuZitherBlattBeideStimmen_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnuZitherBlattBeideStimmen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuZitherBlattBeideStimmen.Click
         Dim Zeile As Integer, saiteSave As Integer
 
         TextBearbeitenAktiv = False
@@ -296,7 +296,7 @@ ZitherBlattErsteStimme_:
     ''' Same layout as both voices, but voice 2 keeps TextStimme 1, the text fields of row 1 are
     ''' left as they are, and the title names voice 2 first.
     ''' </summary>
-    Private Sub mnuZitherBlattZweiStimmig_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnuZitherBlattZweiStimmig_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuZitherBlattZweiStimmig.Click
         Dim saiteSave As Integer
 
         TextBearbeitenAktiv = False
@@ -380,7 +380,7 @@ ZitherBlattErsteStimme_:
     ''' Only resets state and asks for saving under a new name. Nothing is redrawn, and
     ''' DatenGeändert is left as it is.
     ''' </summary>
-    Private Sub mnuZitherBlatt12ZurückSetzen_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub mnuZitherBlatt12ZurückSetzen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuZitherBlatt12ZurückSetzen.Click
         StatusStückBearbeiten = False
         TiefHoch1Aktiv = False
         TiefHoch2Aktiv = False

@@ -205,7 +205,7 @@ Partial Friend Class frmZither
 	End Sub
 	
 	
-	Private Sub mnuZitherBlattRaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub mnuZitherBlattRaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZitherBlattRaster.Click
 		'Noten-Notenblatt welches mit blossem Auge sichtbar ist
 		
 		RasterBlattAktiv = True
@@ -229,7 +229,7 @@ Partial Friend Class frmZither
 	End Sub
 	
 	
-	Private Sub EinstellungVonLesen(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub EinstellungVonLesen(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZitherBlattEinstellungVonLesen.Click
 		Dim Datei As Integer
 		Dim iVersionLesen As Integer
 		Dim Dateiname As String
@@ -292,7 +292,7 @@ Partial Friend Class frmZither
 		End If
 	End Sub
 	
-	Private Sub EinstellungVonSpeichern(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub EinstellungVonSpeichern(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZitherBlattEinstellungVonSpeichern.Click
 		
 		Dim Datei As Integer
 		Dim Dateiname As String
@@ -373,7 +373,7 @@ Partial Friend Class frmZither
 	End Sub
 	
 	
-	Private Sub mnuZitherBlattKontrolle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub mnuZitherBlattKontrolle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZitherBlattKontrolle.Click
 		
 		' Deleting a note by double-click clears TransponierenErlaubt, which blocks this window
 		' until the file is opened or saved again.
@@ -391,7 +391,7 @@ Partial Friend Class frmZither
 	End Sub
 	
 	
-	Private Sub mnuZitherBlattDekodieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub mnuZitherBlattDekodieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZitherBlattDekodieren.Click
 		If DekoderAktiv = False Then
 			frmZitherblattDekoder.ZitherblattDekodierung()
 		Else
@@ -400,7 +400,7 @@ Partial Friend Class frmZither
 	End Sub
 	
 	
-	Private Sub optNotenQuelle_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub optNotenQuelle_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optNotenQuelle.CheckedChanged
 		
 		If NotenBlattAktiv Then
 			
@@ -415,7 +415,7 @@ Partial Friend Class frmZither
 	End Sub
 	
 	
-	Private Sub optZeichenQuelle_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub optZeichenQuelle_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optZeichenQuelle.CheckedChanged
 		
 		If NotenBlattAktiv Then
 			
@@ -431,7 +431,7 @@ Partial Friend Class frmZither
 	''' <summary>
 	''' Deletes the found note when the double-click lands within 10 units of it in both directions.
 	''' </summary>
-	Private Sub panNotenblatt_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+	Private Sub panNotenblatt_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles panNotenblatt.MouseDoubleClick
 		
 		Dim NotenFeldAufZeiger_x As Integer
 		Dim NotenFeldAufZeiger_y As Integer

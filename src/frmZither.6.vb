@@ -19,7 +19,7 @@ Partial Friend Class frmZither
     ''' (1), X (2), Y (3), value (4), direction (5, 0 for symbols), NotenMidi value or text number
     ''' (6), position index (7) and voice (9).
     ''' </summary>
-    Private Sub panNotenblatt_MouseClick(sender As Object, e As MouseEventArgs)
+    Private Sub panNotenblatt_MouseClick(sender As Object, e As MouseEventArgs) Handles panNotenblatt.MouseClick
 
         Dim y As Short
         Dim pPosX, pPosY As Integer

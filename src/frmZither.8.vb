@@ -7,7 +7,7 @@ Partial Friend Class frmZither
 	Public WithEvents tmrCursor As System.Windows.Forms.Timer
 
 #Region "Formular Ereignisse"
-	Private Sub tmrCursor_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub tmrCursor_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tmrCursor.Tick
 		Dim intZähler As Short
 		Dim intCursorInterpolationIntervalle As Short
 		Dim sngDauer As Single
@@ -154,7 +154,7 @@ Partial Friend Class frmZither
 #End Region
 
 #Region "Notenblatt Drucken"
-	Private Sub PrintNotenblatt_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+	Private Sub PrintNotenblatt_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintNotenblatt.PrintPage
 		Dim RechnenBrush As New SolidBrush(Color.DarkRed)
 		Dim FussBrush As New SolidBrush(Color.DarkRed)
 		Dim TaktBrush As New SolidBrush(Color.DarkRed)
@@ -336,7 +336,7 @@ Partial Friend Class frmZither
 		End If
 	End Sub
 
-	Private Sub PrintZitherblatt_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+	Private Sub PrintZitherblatt_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintZitherblatt.PrintPage
 		e.Graphics.PageUnit = Drawing.GraphicsUnit.Millimeter
 		ZitherblattDrucken(e)
 	End Sub
@@ -347,7 +347,7 @@ Partial Friend Class frmZither
 	''' e.Cancel is never set, so every path lets the form close. Exit Sub only skips closing
 	''' frmZitherblattDekoder.
 	''' </summary>
-	Private Sub frmZither_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+	Private Sub frmZither_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 		Dim ProgrammEnde As Short
 		' Settings are written before the save question, on every close.
 		SubRoutinen.EinstellungenSpeichern(ZitherEinstellungen)
@@ -380,7 +380,7 @@ Partial Friend Class frmZither
 #End Region
 
 #Region "Programmstart"
-	Private Sub frmZither_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub frmZither_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		' The settings file is looked for in the current directory at start.
 		ZitherEinstellungen = CurDir() & "\" & "ZitherEinstellungen.txt"
 		ProgrammNameDeutsch = Me.Text
@@ -424,7 +424,7 @@ Partial Friend Class frmZither
 	''' CheckedChanged also fires on the button being unchecked, hence the Checked test. Choices
 	''' count only while the Zitherblatt is active: 0 none, 1 to 4 per button.
 	''' </summary>
-	Private Sub optZiffern_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub optZiffern_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optZiffernDur.CheckedChanged
 		If ZitherBlattAktiv = True Then
 			If optZiffernDur.Checked = True Then
 				AkkordWahl = 1
@@ -433,7 +433,7 @@ Partial Friend Class frmZither
 		End If
 	End Sub
 
-	Private Sub optBuchstaben_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub optBuchstaben_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optBuchstaben.CheckedChanged
 		If ZitherBlattAktiv = True Then
 			If optBuchstaben.Checked = True Then
 				AkkordWahl = 2
@@ -442,7 +442,7 @@ Partial Friend Class frmZither
 		End If
 	End Sub
 
-	Private Sub optZiffernImmer_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub optZiffernImmer_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optZiffernImmer.CheckedChanged
 		If ZitherBlattAktiv = True Then
 			If optZiffernImmer.Checked = True Then
 				AkkordWahl = 3
@@ -451,7 +451,7 @@ Partial Friend Class frmZither
 		End If
 	End Sub
 
-	Private Sub optBuchstabenNeu_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub optBuchstabenNeu_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optBuchstabenNeu.CheckedChanged
 		If ZitherBlattAktiv = True Then
 			If optBuchstabenNeu.Checked = True Then
 				AkkordWahl = 4
@@ -461,7 +461,7 @@ Partial Friend Class frmZither
 	End Sub
 
 
-	Private Sub optKeineAkkorde_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub optKeineAkkorde_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optKeineAkkorde.CheckedChanged
 		If ZitherBlattAktiv = True Then
 			If optKeineAkkorde.Checked = True Then
 				AkkordWahl = 0

@@ -9,7 +9,7 @@ Partial Friend Class frmZither
     'Menü Einstellungen ____________________________________________________________________________________
 
     'Zither: Querformat ----------------------------------------------
-    Private Sub chkQuerformat_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkQuerformat_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkQuerformat.CheckedChanged
         ' Changes only take effect while the zither sheet is active. Otherwise the box moves, but
         ' no setting or DatenGeändert follows.
         If ZitherBlattAktiv Then
@@ -21,7 +21,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub chkAkkordeBeiPausen_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkAkkordeBeiPausen_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAkkordeBeiPausen.CheckedChanged
         If ZitherBlattAktiv Then
             If chkAkkordeBeiPausen.Checked Then
                 ' AkkordBeiPausen is 0 when off, 1 with the first-beat option, and 2 without it.
@@ -40,7 +40,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub chkAkkordeBeiPausenSchlag1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkAkkordeBeiPausenSchlag1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAkkordeBeiPausenSchlag1.CheckedChanged
         If ZitherBlattAktiv Then
             If chkAkkordeBeiPausen.Checked Then
                 If chkAkkordeBeiPausenSchlag1.Checked Then
@@ -53,7 +53,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub chkNurErsterSchlag_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkNurErsterSchlag_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkNurErsterSchlag.CheckedChanged
         If ZitherBlattAktiv Then
             ' SchlagWahl is 1 for first beat only, 3 for beats 1 and 3, and 2 when neither box is
             ' checked.
@@ -74,7 +74,7 @@ Partial Friend Class frmZither
     End Sub
 
 
-    Private Sub chkSchlag13_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkSchlag13_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSchlag13.CheckedChanged
         If ZitherBlattAktiv Then
             If chkSchlag13.Checked Then
                 SchlagWahl = 3
@@ -90,7 +90,7 @@ Partial Friend Class frmZither
     End Sub
 
 
-    Private Sub chkAkkordeMollX_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkAkkordeMollX_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkAkkordeMollX.CheckedChanged
         If ZitherBlattAktiv Then
             If chkAkkordeMollX.Checked Then
                 AkkordMollX = 1
@@ -110,7 +110,7 @@ Partial Friend Class frmZither
     'Menü Noten - Transponieren ___________________________________________________________________
 
 
-    Private Sub mnuTransponierenNachEDurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachEDurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachEDurHöher.Click
         ' The target key is given as the number of sharps (positive) or flats (negative): EDur 4,
         ' ADur 3, DDur 2, GDur 1, CDur 0, FDur -1, BDur -2. TransponierenHöher chooses upward or
         ' downward.
@@ -122,7 +122,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachEDurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachEDurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachEDurTiefer.Click
         TonartNeu(1) = 4
         TransponierenHöher = False
         TransponierenStimme = 0
@@ -130,7 +130,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachADurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachADurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachADurHöher.Click
         TonartNeu(1) = 3
         TransponierenHöher = True
         TransponierenStimme = 0
@@ -138,7 +138,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachADurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachADurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachADurTiefer.Click
         TonartNeu(1) = 3
         TransponierenHöher = False
         TransponierenStimme = 0
@@ -146,7 +146,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachDDurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachDDurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachDDurHöher.Click
         TonartNeu(1) = 2
         TransponierenHöher = True
         TransponierenStimme = 0
@@ -154,7 +154,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachDDurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachDDurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachDDurTiefer.Click
         TonartNeu(1) = 2
         TransponierenHöher = False
         TransponierenStimme = 0
@@ -162,7 +162,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachGDurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachGDurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachGDurHöher.Click
         TonartNeu(1) = 1
         TransponierenHöher = True
         TransponierenStimme = 0
@@ -170,7 +170,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachGDurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachGDurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachGDurTiefer.Click
         TonartNeu(1) = 1
         TransponierenHöher = False
         TransponierenStimme = 0
@@ -178,7 +178,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachCDurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachCDurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachCDurHöher.Click
         TonartNeu(1) = 0
         TransponierenHöher = True
         TransponierenStimme = 0
@@ -186,7 +186,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachCDurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachCDurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachCDurTiefer.Click
         TonartNeu(1) = 0
         TransponierenHöher = False
         TransponierenStimme = 0
@@ -194,7 +194,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachFDurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachFDurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachFDurHöher.Click
         TonartNeu(1) = -1
         TransponierenHöher = True
         TransponierenStimme = 0
@@ -202,7 +202,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachFDurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachFDurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachFDurTiefer.Click
         TonartNeu(1) = -1
         TransponierenHöher = False
         TransponierenStimme = 0
@@ -210,7 +210,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachBDurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachBDurHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachBDurHöher.Click
         TonartNeu(1) = -2
         TransponierenHöher = True
         TransponierenStimme = 0
@@ -218,7 +218,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenNachBDurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachBDurTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachBDurTiefer.Click
         TonartNeu(1) = -2
         TransponierenHöher = False
         TransponierenStimme = 0
@@ -226,7 +226,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponierenOriginal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenOriginal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenOriginal.Click
         SubRoutinen.NotenBlattErstellen()
         ' ValueChanged fires only when Value actually changes. If it is already 1, the redraw has
         ' to be done here. Otherwise, setting Value to 1 redraws through VScrollBar1_ValueChanged.
@@ -239,7 +239,7 @@ Partial Friend Class frmZither
         TransponierenErlaubt = True
     End Sub
 
-    Private Sub mnuTransponierenNachViertelTakt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponierenNachViertelTakt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponierenNachViertelTakt.Click
         SubRoutinen.TransponierenTakt()
         ' Value may already equal ObersteZeile, in which case no ValueChanged fires, so the sheet
         ' is also drawn explicitly.
@@ -247,7 +247,7 @@ Partial Friend Class frmZither
         SubRoutinen.NotenblattZeichnen(ObersteZeile)
     End Sub
 
-    Private Sub mnuTransponieren2StimmeHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponieren2StimmeHöher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponieren2StimmeHöher.Click
         ' TonartNeu is not set here, so the target key is whatever TonartNeu(1) last held.
         TransponierenStimme = 2
         TransponierenHöher = True
@@ -255,7 +255,7 @@ Partial Friend Class frmZither
         SubRoutinen.Transponieren()
     End Sub
 
-    Private Sub mnuTransponieren2StimmeTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuTransponieren2StimmeTiefer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransponieren2StimmeTiefer.Click
         TransponierenStimme = 2
         TransponierenHöher = False
         TransponierenStimmeTiefHochAktiv = False
@@ -264,7 +264,7 @@ Partial Friend Class frmZither
 
 
     'Scroll Bar ---------------------------------------------
-    Private Sub VScrollBar1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub VScrollBar1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles VScrollBar1.ValueChanged
 
         'Scrollbar Zither / Quer
         If ZitherBlattAktiv = True Then
@@ -298,7 +298,7 @@ Partial Friend Class frmZither
     'Menü Zitherblatt-Layout ______________________________________________________________________________
 
 
-    Private Sub vscUntererRand_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub vscUntererRand_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles vscUntererRand.Scroll
         ' Holds the margin from before this scroll so that the case of exactly 30 can tell which
         ' direction the bar moved.
         Dim UntererRandVorher As Short
@@ -343,7 +343,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub vscLinkerRand_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub vscLinkerRand_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles vscLinkerRand.Scroll
         If ZitherBlattAktiv Then
             ' Inverted like the bottom margin, but in whole steps with no rounding.
             ZBLinkerRand = (vscLinkerRand.Minimum + vscLinkerRand.Maximum) - vscLinkerRand.Value
@@ -352,7 +352,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub vscNotenHöhe1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub vscNotenHöhe1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles vscNotenHöhe1.Scroll
         If ZitherBlattAktiv Then
             ' Same inverted mapping, scaled to tenths. A raw sum of 45 shows as 4.5, formatted
             ' with one decimal.
@@ -362,7 +362,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub vscNotenHöhe2_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub vscNotenHöhe2_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles vscNotenHöhe2.Scroll
         If ZitherBlattAktiv Then
             ' Inverted mapping in tenths, as for ZBNotenHöhe1.
             ZBNotenHöhe2 = ((vscNotenHöhe2.Minimum + vscNotenHöhe2.Maximum) - vscNotenHöhe2.Value) / 10
@@ -371,7 +371,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub vscNotenAbstand1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub vscNotenAbstand1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles vscNotenAbstand1.Scroll
         If ZitherBlattAktiv Then
             ' Inverted mapping in tenths, as for ZBNotenHöhe1.
             ZBNotenAbstand1 = ((vscNotenAbstand1.Minimum + vscNotenAbstand1.Maximum) - vscNotenAbstand1.Value) / 10
@@ -380,7 +380,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub vscNotenAbstand2_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub vscNotenAbstand2_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles vscNotenAbstand2.Scroll
         If ZitherBlattAktiv Then
             ' Inverted mapping in tenths, as for ZBNotenHöhe1.
             ZBNotenAbstand2 = ((vscNotenAbstand2.Minimum + vscNotenAbstand2.Maximum) - vscNotenAbstand2.Value) / 10
@@ -395,7 +395,7 @@ Partial Friend Class frmZither
 
     'Menu Bearbeiten _____________________________________________________________________________
 
-    Private Sub mnuNotenblattBearbeitenAnsichtOriginal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenAnsichtOriginal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenAnsichtOriginal.Click
         ' The sheet is rebuilt only when needed. The rebuild then ends transpose and edit modes
         ' and clears StatusSpeichernUnter. The view switch below happens either way.
         If NotenBlattErstellenNötig Then
@@ -407,57 +407,57 @@ Partial Friend Class frmZither
         SubRoutinen.AnsichtOriginalEinschalten()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenTeilNachOben1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenTeilNachOben1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenTeilNachOben1.Click
         StatusStückBearbeiten = False
         ' Part number 1 to 4, taken from the menu item.
         TeilNrNachOben = 1
         SubRoutinen.TeilNachObenSchieben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenTeilNachOben2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenTeilNachOben2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenTeilNachOben2.Click
         StatusStückBearbeiten = False
         TeilNrNachOben = 2
         SubRoutinen.TeilNachObenSchieben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenTeilNachOben3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenTeilNachOben3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenTeilNachOben3.Click
         StatusStückBearbeiten = False
         TeilNrNachOben = 3
         SubRoutinen.TeilNachObenSchieben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenTeilNachOben4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenTeilNachOben4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenTeilNachOben4.Click
         StatusStückBearbeiten = False
         TeilNrNachOben = 4
         SubRoutinen.TeilNachObenSchieben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenTeilLöschenTeil1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenTeilLöschenTeil1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenTeilLöschenTeil1.Click
         ' Part number 1 to 4, taken from the menu item.
         TeilStart = 1
         StatusStückBearbeiten = False
         SubRoutinen.TeilLöschen()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenTeilLöschenTeil2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenTeilLöschenTeil2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenTeilLöschenTeil2.Click
         TeilStart = 2
         StatusStückBearbeiten = False
         SubRoutinen.TeilLöschen()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenTeilLöschenTeil3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenTeilLöschenTeil3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenTeilLöschenTeil3.Click
         TeilStart = 3
         StatusStückBearbeiten = False
         SubRoutinen.TeilLöschen()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenTeilLöschenTeil4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenTeilLöschenTeil4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenTeilLöschenTeil4.Click
         TeilStart = 4
         StatusStückBearbeiten = False
         SubRoutinen.TeilLöschen()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenZusammenSchieben50Prozent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenZusammenSchieben50Prozent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenZusammenSchieben50Prozent.Click
         ' The factor is the menu percentage as a fraction (60 % → 0.6). The 120 % and 150 % items
         ' give factors above 1.
         ZusammenFaktor = 0.5
@@ -465,60 +465,60 @@ Partial Friend Class frmZither
         SubRoutinen.Zusammenschieben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenZusammenSchieben60Prozent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenZusammenSchieben60Prozent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenZusammenSchieben60Prozent.Click
         ZusammenFaktor = 0.6
         StatusStückBearbeiten = False
         SubRoutinen.Zusammenschieben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenZusammenSchieben70Prozent_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenZusammenSchieben70Prozent_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenZusammenSchieben70Prozent.Click
         ZusammenFaktor = 0.7
         StatusStückBearbeiten = False
         SubRoutinen.Zusammenschieben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenZusammenSchieben80Prozent_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenZusammenSchieben80Prozent_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenZusammenSchieben80Prozent.Click
         ZusammenFaktor = 0.8
         StatusStückBearbeiten = False
         SubRoutinen.Zusammenschieben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenZusammenSchieben90Prozent_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenZusammenSchieben90Prozent_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenZusammenSchieben90Prozent.Click
         ZusammenFaktor = 0.9
         StatusStückBearbeiten = False
         SubRoutinen.Zusammenschieben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenZusammenSchieben100Prozent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenZusammenSchieben100Prozent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenZusammenSchieben100Prozent.Click
         ZusammenFaktor = 1
         StatusStückBearbeiten = False
         SubRoutinen.Zusammenschieben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenZusammenSchieben120Prozent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenZusammenSchieben120Prozent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenZusammenSchieben120Prozent.Click
         ZusammenFaktor = 1.2
         StatusStückBearbeiten = False
         SubRoutinen.Zusammenschieben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenZusammenSchieben150Prozent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenZusammenSchieben150Prozent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenZusammenSchieben150Prozent.Click
         ZusammenFaktor = 1.5
         StatusStückBearbeiten = False
         SubRoutinen.Zusammenschieben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenStimmeLöschenStimme1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenStimmeLöschenStimme1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenStimmeLöschenStimme1.Click
         StatusStückBearbeiten = False
         ' Voice 1 or 2; both items pass "n".
         SubRoutinen.StimmeLöschen(1, "n")
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenStimmeLöschenStimme2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenStimmeLöschenStimme2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenStimmeLöschenStimme2.Click
         StatusStückBearbeiten = False
         SubRoutinen.StimmeLöschen(2, "n")
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenStimmeAustauschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenStimmeAustauschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenStimmeAustauschen.Click
         StatusStückBearbeiten = False
         SubRoutinen.StimmenAustauschen()
     End Sub
@@ -554,7 +554,7 @@ Partial Friend Class frmZither
     'Menu Bearbeiten - XML ________________________________________________________________________________
 
 
-    Private Sub mnuNotenblattBearbeitenRastern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenRastern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenRastern.Click
         StatusStückBearbeiten = False
         ' A single manual step runs with XML_AutomatBetrieb False. Only the automatic processing
         ' item sets it True.
@@ -562,7 +562,7 @@ Partial Friend Class frmZither
         XML_NotenRastern()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenWHEntfernen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenWHEntfernen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenWHEntfernen.Click
         StatusStückBearbeiten = False
         XML_AutomatBetrieb = False
         ' Abbruch is cleared before each run of XML_WiederholungenEntfernen.
@@ -570,12 +570,12 @@ Partial Friend Class frmZither
         XML_WiederholungenEntfernen()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenOktaveEntfernen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenOktaveEntfernen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenOktaveEntfernen.Click
         StatusStückBearbeiten = False
         SubRoutinen.OktavTakteKorrigieren()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenKomprimieren4Takte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenKomprimieren4Takte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenKomprimieren4Takte.Click
         StatusStückBearbeiten = False
         XML_AutomatBetrieb = False
         ' Minimum number of measures, as in the item name: 4, 3 or 2.
@@ -583,31 +583,31 @@ Partial Friend Class frmZither
         SubRoutinen.Komprimieren()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenKomprimieren3Takte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenKomprimieren3Takte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenKomprimieren3Takte.Click
         StatusStückBearbeiten = False
         XML_AutomatBetrieb = False
         KompMinimumTakte = 3
         SubRoutinen.Komprimieren()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenKomprimieren2Takte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenKomprimieren2Takte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenKomprimieren2Takte.Click
         StatusStückBearbeiten = False
         XML_AutomatBetrieb = False
         KompMinimumTakte = 2
         SubRoutinen.Komprimieren()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenXMLAutoVerarbeiten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenXMLAutoVerarbeiten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenXMLAutoVerarbeiten.Click
         StatusStückBearbeiten = False
         XML_AutomatBetrieb = True
         XML_AutomatVerabeitung()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenXMLDateiInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenXMLDateiInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenXMLDateiInfo.Click
         XML_DateiInfoSchreiben()
     End Sub
 
-    Private Sub mnuNotenblattBearbeitenXMLTakteFreistellen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuNotenblattBearbeitenXMLTakteFreistellen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNotenblattBearbeitenXMLTakteFreistellen.Click
 
         Dim Eingabe, TaktAnfang, TaktEnde As String
         Dim TrennerPos As Integer
@@ -679,7 +679,7 @@ Partial Friend Class frmZither
 
 
     'Instrument auswählen über Scroll-Bar -----------------------------------------------------
-    Private Sub vscInstrument_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub vscInstrument_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles vscInstrument.Scroll
         ' Inverted with an offset of one. With Maximum 20, Value 20 selects instrument 1 and Value
         ' 1 selects instrument 20.
         InstrumentNummer = (vscInstrument.Maximum + 1) - vscInstrument.Value
@@ -698,7 +698,7 @@ Partial Friend Class frmZither
     End Sub
 
     'Notenblatt anhören -------------------------------------------------
-    Private Sub mnuHörenAkkordeNormal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenAkkordeNormal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenAkkordeNormal.Click
         ' BegleitStatus codes are "n" for normal chords, "es" for first beat only, "1+3" for beats
         ' 1 and 3, and "" for no chords.
         BegleitStatus = "n"
@@ -706,25 +706,25 @@ Partial Friend Class frmZither
         Hören()
     End Sub
 
-    Private Sub mnuHörenAkkordeErsterSchlag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenAkkordeErsterSchlag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenAkkordeErsterSchlag.Click
         BegleitStatus = "es"
         MelodieHörbar = True
         Hören()
     End Sub
 
-    Private Sub mnuHörenAkkordeSchlag13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenAkkordeSchlag13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenAkkordeSchlag13.Click
         BegleitStatus = "1+3"
         MelodieHörbar = True
         Hören()
     End Sub
 
-    Private Sub mnuHörenOhneAkkorde_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenOhneAkkorde_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenOhneAkkorde.Click
         BegleitStatus = ""
         MelodieHörbar = True
         Hören()
     End Sub
 
-    Private Sub mnuHörenOhneMelodie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenOhneMelodie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenOhneMelodie.Click
         ' Chords stay normal; only the melody is muted.
         BegleitStatus = "n"
         MelodieHörbar = False
@@ -735,7 +735,7 @@ Partial Friend Class frmZither
     'Menu Instrumente - Tempo ___________________________________________________
 
 
-    Private Sub mnuHörenTempoLangsamer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenTempoLangsamer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenTempoLangsamer.Click
         ' A larger MidiTempo plays slower. Above 5 it grows by 2, otherwise by 1: 5 → 6 → 8 → 10.
         If MidiTempo > 5 Then
             MidiTempo = MidiTempo + 2
@@ -744,7 +744,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub mnuHörenTempoSchneller_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenTempoSchneller_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenTempoSchneller.Click
         ' Above 7 it shrinks by 2, otherwise by 1: 10 → 8 → 6 → 5. With these thresholds, 6 → 8
         ' slower and 8 → 6 faster retrace each other.
         If MidiTempo > 7 Then
@@ -754,25 +754,25 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub mnuHörenTempoNormal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenTempoNormal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenTempoNormal.Click
         ' Goes back to MidiTempoNormal regardless of how many steps were taken.
         MidiTempo = MidiTempoNormal
     End Sub
 
-    Private Sub mnuHörenStartVerzögerungAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenStartVerzögerungAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenStartVerzögerungAus.Click
         ' The value is in seconds, as the item names show. 0 starts playback at once.
         StartVerzögerung = 0
     End Sub
 
-    Private Sub mnuHörenStartVerzögerung2Sekunden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenStartVerzögerung2Sekunden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenStartVerzögerung2Sekunden.Click
         StartVerzögerung = 2
     End Sub
 
-    Private Sub mnuHörenStartVerzögerung4Sekunden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenStartVerzögerung4Sekunden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenStartVerzögerung4Sekunden.Click
         StartVerzögerung = 4
     End Sub
 
-    Private Sub mnuHörenStartVerzögerung6Sekunden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuHörenStartVerzögerung6Sekunden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenStartVerzögerung6Sekunden.Click
         StartVerzögerung = 6
     End Sub
 

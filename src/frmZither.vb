@@ -15,7 +15,7 @@ Partial Friend Class frmZither
     Public WithEvents lblTitel As System.Windows.Forms.Label
 
     Private Sub mnuAnsichtOriginal_Click(ByVal sender As System.Object,
-                                         ByVal e As System.EventArgs)
+                                         ByVal e As System.EventArgs) Handles mnuAnsichtOriginal.Click
 
         ' Rebuilding the note sheet ends transposing and note editing, and clears
         ' StatusSpeichernUnter so a plain save is possible again.
@@ -29,7 +29,7 @@ Partial Friend Class frmZither
     End Sub
 
     Private Sub mnuAnsichtErsteStimmeOriginal_Click(ByVal sender As System.Object,
-                                                    ByVal e As System.EventArgs)
+                                                    ByVal e As System.EventArgs) Handles mnuAnsichtErsteStimmeOriginal.Click
         ' Only the note sheet stays active; the zither and grid sheets are switched off, and
         ' AnsichtErsteStimme and AnsichtZweiteStimme choose the voice shown.
         ZitherBlattAktiv = False
@@ -63,7 +63,7 @@ Partial Friend Class frmZither
     End Sub
 
     Private Sub mnuAnsichtZweiteStimmeOriginal_Click(ByVal sender As System.Object,
-                                                     ByVal e As System.EventArgs)
+                                                     ByVal e As System.EventArgs) Handles mnuAnsichtZweiteStimmeOriginal.Click
         ZitherBlattAktiv = False
         RasterBlattAktiv = False
         NotenBlattAktiv = True
@@ -89,7 +89,7 @@ Partial Friend Class frmZither
     End Sub
 
     Private Sub mnuAnsichtErsteStimmeNotenGerecht_Click(ByVal sender As System.Object,
-                                                        ByVal e As System.EventArgs)
+                                                        ByVal e As System.EventArgs) Handles mnuAnsichtErsteStimmeNotenGerecht.Click
         ZitherBlattAktiv = False
         RasterBlattAktiv = False
         NotenBlattAktiv = True
@@ -115,7 +115,7 @@ Partial Friend Class frmZither
     End Sub
 
     Private Sub mnuAnsichtZweiteStimmeNotenGerecht_Click(ByVal sender As System.Object,
-                                                         ByVal e As System.EventArgs)
+                                                         ByVal e As System.EventArgs) Handles mnuAnsichtZweiteStimmeNotenGerecht.Click
         ZitherBlattAktiv = False
         RasterBlattAktiv = False
         NotenBlattAktiv = True
@@ -141,7 +141,7 @@ Partial Friend Class frmZither
         End If
     End Sub
 
-    Private Sub mnuAnsichtStückInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAnsichtStückInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAnsichtStückInfo.Click
 
         ' The search form is closed before it is shown, so the info view opens it anew; its
         ' buttons, list boxes and edit fields are then disabled to make it display-only.
@@ -167,7 +167,7 @@ Partial Friend Class frmZither
     End Sub
 
     Public Sub mnuDateiBeenden_Click(ByVal eventSender As System.Object,
-                                     ByVal eventArgs As System.EventArgs)
+                                     ByVal eventArgs As System.EventArgs) Handles mnuDateiBeenden.Click
         Dim antwort As Short
         Dim Anweisung As String
         Dim Titel As String
@@ -224,7 +224,7 @@ Partial Friend Class frmZither
     End Sub
 
     Public Sub mnuDateiNeu_Click(ByVal eventSender As System.Object,
-                                 ByVal eventArgs As System.EventArgs)
+                                 ByVal eventArgs As System.EventArgs) Handles mnuDateiNeu.Click
         Dim n1 As Short
         Dim antw As Short
         Dim Anweisung As String

@@ -1,6 +1,6 @@
 ' Stand-in for the Windows Media Player ActiveX control (AxWMPLib / WMPLib): a host program with no COM here.
 ' Only the members that the program calls; the Listening area gives it its behaviour.
-Namespace WMPLib
+Namespace Global.WMPLib
     Public Enum WMPPlayState
         wmppsUndefined = 0
         wmppsStopped = 1
@@ -20,7 +20,7 @@ Namespace WMPLib
     End Class
 End Namespace
 
-Namespace AxWMPLib
+Namespace Global.AxWMPLib
     Public Class AxWindowsMediaPlayer
         Inherits System.Windows.Forms.Control
         Implements System.ComponentModel.ISupportInitialize
