@@ -1,5 +1,5 @@
 Module Global_Renamed
-    ' Gemeinsame Variablen A..M (N..Z stehen in Global_Renamed.2.vb)
+    ' Gemeinsame Variablen des Programms, die alle Formulare und Module teilen.
 
     ' --- Speichergrösse ---
     Public Const SpeicherVoll As Integer = 1000                 ' max. Einträge in NotenBild (Scanner begrenzt auf 850)
@@ -217,8 +217,6 @@ Module Global_Renamed
     Public BildNotenMidi(21) As Integer
 
 
-    ' Gemeinsame Variablen N..Z (Teil 2 des Moduls Global_Renamed).
-    ' SpeicherVoll (Grenze der Notentabelle) steht im Teil A..M.
 
     '----- Konstanten -----
     Public Const ZeilenMax As Short = 9             'Anzahl Notenzeilen im Notenblatt
