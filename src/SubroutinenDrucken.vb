@@ -7,9 +7,61 @@ Imports System.Drawing.Printing
 Module SubroutinenDrucken
 
 #Region "Drucker"
+    ' Von DruckbereichLesen gelesen (Drucker des Zitherblatts), alle Masse in mm
+    Public DruckerName As String = ""               ' "" = kein Drucker installiert
+    Public DruckerRandLinks As Single               ' harter Rand links (nicht bedruckbar)
+    Public DruckerRandOben As Single                ' harter Rand oben
+    Public DruckbereichBreite As Single = 210       ' bedruckbarer Bereich
+    Public DruckbereichHöhe As Single = 297
+    Public PapierBreite As Single = 210             ' Papier (mit Ausrichtung)
+    Public PapierHöhe As Single = 297
+
     ' Ausrichtung und druckbaren Bereich der Drucker lesen
     Public Sub DruckbereichLesen()
-        Throw New NotImplementedException("Start")
+        Const mmProHundertstelZoll As Single = 0.254
+        Try
+            ' Ohne Drucker (unter Mono meist) bleiben Hochformat und ein A4-Blatt ohne Ränder
+            If PrinterSettings.InstalledPrinters.Count = 0 Then
+                KeinDrucker()
+                Exit Sub
+            End If
+            DruckenQuer = frmZither.PrintNotenblatt.DefaultPageSettings.Landscape
+            With frmZither.PrintZitherblatt.DefaultPageSettings
+                DruckenQuerZitherblatt = .Landscape
+                DruckerName = .PrinterSettings.PrinterName
+                DruckerRandLinks = .HardMarginX * mmProHundertstelZoll
+                DruckerRandOben = .HardMarginY * mmProHundertstelZoll
+                ' PaperSize gilt hochkant, im Querformat sind Breite und Höhe vertauscht
+                If .Landscape Then
+                    PapierBreite = .PaperSize.Height * mmProHundertstelZoll
+                    PapierHöhe = .PaperSize.Width * mmProHundertstelZoll
+                Else
+                    PapierBreite = .PaperSize.Width * mmProHundertstelZoll
+                    PapierHöhe = .PaperSize.Height * mmProHundertstelZoll
+                End If
+                DruckbereichBreite = .PrintableArea.Width * mmProHundertstelZoll
+                DruckbereichHöhe = .PrintableArea.Height * mmProHundertstelZoll
+                ' Mono liefert keinen druckbaren Bereich (0): dann Papier ohne die harten Ränder
+                If DruckbereichBreite = 0 Then
+                    DruckbereichBreite = PapierBreite - 2 * DruckerRandLinks
+                    DruckbereichHöhe = PapierHöhe - 2 * DruckerRandOben
+                End If
+            End With
+        Catch ex As InvalidPrinterException
+            KeinDrucker()
+        End Try
+    End Sub
+
+    Private Sub KeinDrucker()
+        DruckenQuer = False
+        DruckenQuerZitherblatt = False
+        DruckerName = ""
+        DruckerRandLinks = 0
+        DruckerRandOben = 0
+        DruckbereichBreite = 210
+        DruckbereichHöhe = 297
+        PapierBreite = 210
+        PapierHöhe = 297
     End Sub
 
     ' Seiteneinstellung Notenblatt, ZeileYDrucker(1..ZeilenZahl+1) füllen

@@ -82,7 +82,17 @@ Module ZitherBlatt
 #Region "Instrumente"
     ' vscInstrument.Maximum aus den vorhandenen Instrumenten setzen
     Public Sub InstrumentMaximumBerechnen()
-        Throw New NotImplementedException("Start")
+        Dim n As Short
+        Dim maximum As Short = frmZither.vscInstrument.Minimum
+        ' Höchster belegter Platz 1..9; leere Plätze darunter zeigt vscInstrument als "fehlt !"
+        For n = 1 To 9
+            If InstrumentNummerVorhanden(n) > 0 Then maximum = n
+        Next
+        frmZither.vscInstrument.Maximum = maximum
+        ' Umgekehrte Zuordnung wie in vscInstrument_Scroll: Value = Maximum + 1 - InstrumentNummer
+        If InstrumentNummer >= 1 And InstrumentNummer <= maximum Then
+            frmZither.vscInstrument.Value = maximum + 1 - InstrumentNummer
+        End If
     End Sub
 
     ' Instrument-Datei PfadUndInstrumentDateiName prüfen (setzt InstrumentDateiPrüfFehler)

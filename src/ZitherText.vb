@@ -5,24 +5,103 @@
 Module ZitherText
 
 #Region "Initialisierung und Timer"
+    ' Vorgaben eines neuen Textfelds (mm, Punkt)
+    Private Const StandardFeldBreite As Single = 50
+    Private Const StandardFeldHöhe As Single = 8
+    Private Const StandardSchriftName As String = "Arial"
+    Private Const StandardSchriftGrösse As Single = 12
+
+    ' Hintergrund des aktiven Textfelds (wie TextBox1 im Designer)
+    Private ReadOnly AktivFarbe As Color = Color.FromArgb(192, 255, 192)
+
+    ' TextBox1..3 = Felder 1..3 der Stimme 1, TextBox4..6 = Felder 1..3 der Stimme 2
+    Private Function TextFeldBox(ByVal stimmeNr As Short, ByVal feld As Short) As TextBox
+        Select Case (stimmeNr - 1) * 3 + feld
+            Case 1 : Return frmZither.TextBox1
+            Case 2 : Return frmZither.TextBox2
+            Case 3 : Return frmZither.TextBox3
+            Case 4 : Return frmZither.TextBox4
+            Case 5 : Return frmZither.TextBox5
+            Case Else : Return frmZither.TextBox6
+        End Select
+    End Function
+
     ' Schriften, Farben und Standard-Texte der Textfelder beim Start
     Public Sub ZitherTextFelderInit()
-        Throw New NotImplementedException("Start")
+        Dim s, f As Short
+        Dim box As TextBox
+
+        TextFeldMinimum = 5     ' mm, kleinste Breite und Höhe eines Textfelds
+        LetzteSchriftWahl = New Font(StandardSchriftName, StandardSchriftGrösse)
+        TextMausStatus = "TextBearbeiten"
+        For s = 1 To 2
+            For f = 1 To 3
+                ' Standard-Text wie im Designer: "Stimme.Feld"
+                FeldStandartText(s, f) = CStr(s) & "." & CStr(f)
+                box = TextFeldBox(s, f)
+                box.BackColor = SystemColors.Window
+                box.BorderStyle = BorderStyle.FixedSingle
+                box.Visible = False
+            Next
+        Next
+        TextfelderRuhePosition()
     End Sub
 
     ' Textfeld-Arrays (Text, Lage, Grösse, Schrift) auf die Standardwerte setzen
     Public Sub TextFeldArrayInit()
-        Throw New NotImplementedException("Start")
+        Dim s, f As Short
+        For s = 1 To 2
+            For f = 1 To 3
+                TextFeldBelegt(s, f) = 0
+                TextFeldText(s, f) = FeldStandartText(s, f)
+                TextFeldXPos(s, f) = 0
+                TextFeldYPos(s, f) = 0
+                TextFeldBreite(s, f) = StandardFeldBreite
+                TextFeldHöhe(s, f) = StandardFeldHöhe
+                SchriftName(s, f) = StandardSchriftName
+                SchriftGrösse(s, f) = StandardSchriftGrösse
+                SchriftFett(s, f) = 0
+                SchriftSchräg(s, f) = 0
+            Next
+        Next
     End Sub
 
     ' Textfelder nur im Zitherblatt und für die aktive Stimme zeigen (jeder Timer-Tick)
     Public Sub TextFelderSichtbarMachen()
-        Throw New NotImplementedException("Start")
+        Dim s, f As Short
+        For s = 1 To 2
+            For f = 1 To 3
+                ' Bei "ja" (Stimme1 + Stimme2) beide Stimmen, sonst nur die Felder von TextStimme
+                TextFeldBox(s, f).Visible = ZitherBlattAktiv And (ZitherBeideStimmen = "ja" Or s = TextStimme)
+            Next
+        Next
+        frmZither.lblZitherBlattTextFelder.Visible = ZitherBlattAktiv
+        ' cmdSchrift wählt die Schrift des aktiven Textfelds oder, bei NotenTextAktiv, der Notentexte
+        frmZither.cmdSchrift.Visible = (ZitherBlattAktiv And TextBearbeitenAktiv) Or NotenTextAktiv
+        ' Ohne Text-Bearbeitung beginnt der nächste Klick auf ein Textfeld wieder von vorne
+        If TextBearbeitenAktiv = False Then TextMausStatus = "TextBearbeiten"
     End Sub
 
     ' Aktives Textfeld grün markieren (jeder Timer-Tick)
     Public Sub TextFeldMarkieren()
-        Throw New NotImplementedException("Start")
+        Dim s, f As Short
+        Dim box As TextBox
+        For s = 1 To 2
+            For f = 1 To 3
+                box = TextFeldBox(s, f)
+                If TextBearbeitenAktiv And s = TextStimme And f = TextFeldNummer Then
+                    box.BackColor = AktivFarbe
+                Else
+                    box.BackColor = SystemColors.Window
+                End If
+                ' Gesetzte Felder mit oder ohne Rahmen, leere Felder in der Ruhe-Position immer mit
+                If TextFeldBelegt(s, f) > 0 And TextMitRahmen = 0 Then
+                    box.BorderStyle = BorderStyle.None
+                Else
+                    box.BorderStyle = BorderStyle.FixedSingle
+                End If
+            Next
+        Next
     End Sub
 #End Region
 
@@ -39,7 +118,17 @@ Module ZitherText
 
     ' TextBox1..6 in die Ruhe-Position unter dem Blatt
     Public Sub TextfelderRuhePosition()
-        Throw New NotImplementedException("Sheet fields")
+        Dim s, f As Short
+        Dim box As TextBox
+        For s = 1 To 2
+            For f = 1 To 3
+                box = TextFeldBox(s, f)
+                ' Lage, Grösse und Schrift aus dem Designer, mit VGFaktor vergrössert
+                ZitherVergrösserung.OriginalMassSetzen(box)
+                ' Ein leeres Feld zeigt wieder seinen Standard-Text
+                If TextFeldBelegt(s, f) = 0 Then box.Text = FeldStandartText(s, f)
+            Next
+        Next
     End Sub
 
     ' Textfelder ausserhalb des Blatts wieder hinein setzen

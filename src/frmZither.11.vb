@@ -323,6 +323,10 @@ Partial Friend Class frmZither
         ListBox1.Visible = False
     End Sub
 
+    Private Sub mnuEinstellungenSprache_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenSprache.Click
+        frmZitherSprache.Show()
+    End Sub
+
     Private Sub chkLinieAuf_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkLinieAuf.CheckedChanged
         If ZitherBlattAktiv Then
             If chkLinieAuf.Checked Then

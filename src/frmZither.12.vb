@@ -385,6 +385,28 @@ Partial Friend Class frmZither
             ZeichenErklärungZeit = 0
         End If
     End Sub
+    Private Sub mnuEinstellungenVergrösserung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenVergrösserung.Click
+        Dim Eingabe As String
+        Dim Faktor As Single
+
+        Eingabe = InputBox(frmZitherSprache.UebersetzenSatz("Vergrösserung des Bildschirms (Faktor) !") & vbCrLf & frmZitherSprache.UebersetzenSatz(" --> zwischen 0.8 und 2.0") & vbCrLf & frmZitherSprache.UebersetzenSatz("  --> Wichtig! Punkt und nicht Komma"), frmZitherSprache.UebersetzenWort("Einstellungen"), Format(VGFaktor, "0.00"), Me.Left + 400, Me.Top + 100)
+        ' An empty result, as from Cancel, leaves the zoom unchanged.
+        If Eingabe = "" Then Exit Sub
+        Try
+            Faktor = Eingabe
+        Catch ex As Exception
+            MsgBox(frmZitherSprache.UebersetzenWort("Eingabe-Fehler !") & vbCrLf & frmZitherSprache.UebersetzenSatz("Wahrscheinlich war da ein Komma statt ein Punkt !?") & vbCrLf & frmZitherSprache.UebersetzenSatz(" --> Bitte nochmals versuchen !"), MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Einstellungen"))
+            Exit Sub
+        End Try
+        If Faktor >= 0.8 And Faktor <= 2 Then
+            ' The window is scaled from its design sizes, then the sheet is drawn at the new size.
+            VGFaktor = Faktor
+            ZitherVergrösserung.Vergrössern()
+            NotenblattZeichnen(ObersteZeile)
+        Else
+            MsgBox(frmZitherSprache.UebersetzenSatz("Vergrösserung ausserhalb vom Bereich !"), MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Einstellungen"))
+        End If
+    End Sub
     Private Sub panNotenblatt_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles panNotenblatt.MouseWheel
         Dim i As Integer
         If ZitherBlattAktiv Or RasterBlattAktiv Then

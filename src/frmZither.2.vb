@@ -253,4 +253,150 @@ Partial Friend Class frmZither
 		
 	End Sub
 #End Region
+#Region "Menü Stück"
+	Private Sub mnuStückTitel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStückTitel.Click
+		Dim n1 As Short
+		Dim Anweisung As String
+		Dim Titel As String
+		Dim Preis As String
+
+		Anweisung = frmZitherSprache.UebersetzenSatz("Titel eingeben !")
+		Titel = frmZitherSprache.UebersetzenWort("Stückname")
+		Preis = InputBox(Anweisung, Titel, StückName, Me.Left + 100, Me.Top + 100)
+		' Ein leerer Titel (auch Abbrechen) lässt den Titel wie er ist
+		If Preis = "" Then Exit Sub
+		n1 = CShort(Preis.IndexOf(Chr(34)))
+		If n1 >= 0 Then
+			Anweisung = frmZitherSprache.UebersetzenSatz("Anführungszeichen sind nicht gestattet !")
+			Titel = frmZitherSprache.UebersetzenSatz("Unerlaubtes Zeichen !")
+			MsgBox(Anweisung, MsgBoxStyle.Exclamation, Titel)
+			Exit Sub
+		End If
+		StückName = Preis
+		lblTitel.Text = StückName
+		DatenGeändert = True
+	End Sub
+
+	Private Sub mnuStückKomponist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStückKomponist.Click
+		Dim n1 As Short
+		Dim Anweisung As String
+		Dim Titel As String
+		Dim Preis As String
+
+		Anweisung = frmZitherSprache.UebersetzenSatz("Komponist eingeben !")
+		Titel = frmZitherSprache.UebersetzenWort("Komponist")
+		Preis = "" & InputBox(Anweisung, Titel, Komponist, Me.Left + 100, Me.Top + 100)
+		' Leere Eingabe (auch Abbrechen) lässt den Komponisten wie er ist
+		If Preis = "" Then Exit Sub
+		n1 = CShort(Preis.IndexOf(Chr(34)))
+		If n1 >= 0 Then
+			Anweisung = frmZitherSprache.UebersetzenSatz("Anführungszeichen sind nicht gestattet !")
+			Titel = frmZitherSprache.UebersetzenSatz("Unerlaubtes Zeichen !")
+			MsgBox(Anweisung, MsgBoxStyle.Exclamation, Titel)
+			Exit Sub
+		End If
+		Komponist = Preis
+		lblKomponist.Text = Komponist
+		DatenGeändert = True
+	End Sub
+
+	Private Sub mnuStückStimmeBezeichnungStimme1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStückStimmeBezeichnungStimme1.Click
+		Dim Preis As String
+
+		Preis = StimmeBezeichnungEingeben(StimmeBezeichnung1)
+		If Preis = "" Then Exit Sub
+		StimmeBezeichnung1 = Preis
+		DatenGeändert = True
+		NotenblattZeichnen(ObersteZeile)
+	End Sub
+
+	Private Sub mnuStückStimmeBezeichnungStimme2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStückStimmeBezeichnungStimme2.Click
+		Dim Preis As String
+
+		Preis = StimmeBezeichnungEingeben(StimmeBezeichnung2)
+		If Preis = "" Then Exit Sub
+		StimmeBezeichnung2 = Preis
+		DatenGeändert = True
+		NotenblattZeichnen(ObersteZeile)
+	End Sub
+
+	' Gibt die neue Bezeichnung zurück, oder "" wenn nichts geändert wird
+	Private Function StimmeBezeichnungEingeben(ByVal Bezeichnung As String) As String
+		Dim n1 As Short
+		Dim Anweisung As String
+		Dim Titel As String
+		Dim Preis As String
+
+		Anweisung = frmZitherSprache.UebersetzenSatz("Stimme-Bezeichnung eingeben !")
+		Titel = frmZitherSprache.UebersetzenWort("Stimme-Bezeichnung")
+		Preis = "" & InputBox(Anweisung, Titel, Bezeichnung, Me.Left + 100, Me.Top + 100)
+		If Preis = "" Then Return ""
+		n1 = CShort(Preis.IndexOf(Chr(34)))
+		If n1 >= 0 Then
+			Anweisung = frmZitherSprache.UebersetzenSatz("Anführungszeichen sind nicht gestattet !")
+			Titel = frmZitherSprache.UebersetzenSatz("Unerlaubtes Zeichen !")
+			MsgBox(Anweisung, MsgBoxStyle.Exclamation, Titel)
+			Return ""
+		End If
+		Return Preis
+	End Function
+#End Region
+
+#Region "Menü Einstellungen Notenblatt-Text"
+	Private Sub mnuEinstellungenNotenTextBearbeiten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenNotenTextBearbeiten.Click
+		' Meine Texte aus Pfad lesen. Ohne Datei beginnt man mit den aktuellen Texten.
+		Try
+			NotenTexteLesen()
+		Catch ex As Exception
+			FileClose()
+			TextBox_NotenText.Text = NotenText_Text
+		End Try
+		NotenTextSchriftSetzen()
+		ListBox2.Visible = False
+		TextBox_NotenText.Visible = True
+		TextBox_NotenText.BringToFront()
+		TextBox_NotenText.Focus()
+		mnuEinstellungenNotenTextSpeichern.Enabled = True
+	End Sub
+
+	Private Sub mnuEinstellungenStückTextBearbeiten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenStückTextBearbeiten.Click
+		TextBox_NotenText.Text = NotenText_Text
+		NotenTextSchriftSetzen()
+		ListBox2.Visible = False
+		TextBox_NotenText.Visible = True
+		TextBox_NotenText.BringToFront()
+		TextBox_NotenText.Focus()
+		mnuEinstellungenNotenTextSpeichern.Enabled = False
+	End Sub
+
+	Private Sub mnuEinstellungenNotenTextSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenNotenTextSpeichern.Click
+		NotenTextÜbernehmen()
+		Try
+			NotenTexteSpeichern()
+		Catch ex As Exception
+			FileClose()
+			MsgBox(frmZitherSprache.UebersetzenSatz("Datei konnte nicht gespeichert werden !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Speichern-Fehler !"))
+		End Try
+	End Sub
+
+	Private Sub mnuEinstellungenNotenTextSchliessen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenNotenTextSchliessen.Click
+		If TextBox_NotenText.Visible = True Then NotenTextÜbernehmen()
+		TextBox_NotenText.Visible = False
+		mnuEinstellungenNotenTextSpeichern.Enabled = False
+	End Sub
+
+	' Text der TextBox als Notentexte übernehmen: Zeilen mit CrLf, auch die letzte Zeile
+	Private Sub NotenTextÜbernehmen()
+		Dim Text As String
+
+		Text = TextBox_NotenText.Text.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
+		If Text <> "" And Not Text.EndsWith(vbCrLf) Then Text = Text & vbCrLf
+		If Text <> NotenText_Text Then
+			NotenText_Text = Text
+			DatenGeändert = True
+		End If
+		ListBox2.Items.Clear()
+		NotenTextListBoxFüllen()
+	End Sub
+#End Region
 End Class

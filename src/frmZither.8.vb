@@ -417,6 +417,16 @@ Partial Friend Class frmZither
 		ZitherBlatt.InstrumentMaximumBerechnen()
 		SubroutinenDrucken.DruckbereichLesen()
 	End Sub
+	
+	' Einstellungen -> Alte Einstellung lesen: die Einstellungsdatei (Stand beim Programmstart)
+	' noch einmal lesen und Sprache, Vergrösserung und Blatt danach richten.
+	Private Sub mnuEinstellungenAlteEinstellungLesen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenAlteEinstellungLesen.Click
+		SubRoutinen.EinstellungenLesen()
+		frmZitherSprache.SprachUmschaltung()
+		ZitherVergrösserung.Vergrössern()
+		If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
+		If ZitherBlattAktiv Then ZitherGrafikZeichnen(False)
+	End Sub
 #End Region
 
 #Region "OptionButton Änderungen"
