@@ -110,10 +110,10 @@ Partial Module SubRoutinen
         Dim i As Integer
 
         Dim Text As String = PfadUndDateiName
-        ' Without a backslash, Pfad and DateiName keep their earlier values. Example:
+        ' Without a backslash (or, under Mono, a slash), Pfad and DateiName keep their earlier values. Example:
         ' "C:\Noten\Lied.txt" gives Pfad "C:\Noten\", DateiName "Lied.txt" and DateiNameOhneExt
         ' "Lied".
-        i = Text.LastIndexOf("\")
+        i = Text.LastIndexOfAny({"\"c, "/"c})
         If i >= 0 Then
             Pfad = Text.Substring(0, i + 1)
             DateiName = Text.Substring(i + 1, Len(Text) - i - 1)

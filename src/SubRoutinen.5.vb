@@ -187,17 +187,6 @@ Partial Module SubRoutinen
         Finally
             FileClose(Datei)
         End Try
-
-        ' Werte, ohne die das Programm nicht arbeiten kann
-        If Sprache <> "D" And Sprache <> "F" And Sprache <> "E" Then Sprache = "D"
-        If Pfad = "" Then Pfad = CurDir() & "\"
-        If Not Pfad.EndsWith("\") Then Pfad = Pfad & "\"
-        If Not System.IO.Directory.Exists(Pfad) Then Pfad = CurDir() & "\"
-        If XML_Pfad = "" Then XML_Pfad = Pfad
-        If ScannerPfad = "" Then ScannerPfad = Pfad
-        If VGFaktor <= 0 Then VGFaktor = 1
-        If MidiTempo < 2 Or MidiTempo > 18 Then MidiTempo = MidiTempoNormal
-        If InstrumentNummerDefault < 1 Or InstrumentNummerDefault > 9 Then InstrumentNummerDefault = 1
     End Sub
 
     ' Einstellungen nach Datei schreiben (beim Schliessen: ZitherEinstellungen und die Kopie
