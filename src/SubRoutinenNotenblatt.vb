@@ -8,7 +8,8 @@ Partial Module SubRoutinen
     ' Alle Lagen sind logische Einheiten; erst beim Zeichnen wird mit VGFaktor vergrössert.
     ' xNote / xZeichen: logisches x (mit NotenBlattLinkerRand). yNote / yZeichen: Spalte 3 +
     ' ZeileMitteY (ZeileMitteY ist schon vergrössert), Pixel-y = (y - ZeileMitteY) * VGFaktor +
-    ' ZeileMitteY. Notenkopf-Mitte = ZeileY + Spalte 3.
+    ' ZeileMitteY. Notenkopf-Mitte = ZeileY + Spalte 3 - 1 (Noten: Spalte 3 = NotenPosY + 1),
+    ' Zeichen an ZeileY + Spalte 3.
 
     ' Sortierschlüssel Zeile * 1000 + x je NotenBild-Eintrag
     Private NotenBildSortX(SpeicherVoll + 1) As Integer
@@ -21,14 +22,12 @@ Partial Module SubRoutinen
     Private NotenStrichBreite As Single
 
     ' Zeichen-Daten (ZeichenDatenBerechnen)
-    Private ZeichenVergrösserung As Single = 1
     Private ZeichenStrichBreite As Single = 1
     Private AkkordSchrift As Font
     Private ZahlSchrift As Font
     Private DynamikSchrift As Font
     Private TaktartSchrift As Font
     Private ZeilenNummerSchrift As Font
-    Private QuelleSchrift As Font
 
     '-----------------------------------------------------------------------------------------
     Public Sub SortierenNotenBild()
@@ -63,14 +62,19 @@ Partial Module SubRoutinen
 
         ' Schriften und Strichbreiten der Zeichen für das Ausgabegerät (Bildschirm: VGFaktor)
         f = ZeichenFaktor * Faktor
-        ZeichenVergrösserung = f
+        If AkkordSchrift IsNot Nothing Then
+            AkkordSchrift.Dispose()
+            ZahlSchrift.Dispose()
+            DynamikSchrift.Dispose()
+            TaktartSchrift.Dispose()
+            ZeilenNummerSchrift.Dispose()
+        End If
         ZeichenStrichBreite = 1.2 * f
         AkkordSchrift = New Font("Arial", 11 * f, FontStyle.Bold)
         ZahlSchrift = New Font("Arial", 10 * f, FontStyle.Bold Or FontStyle.Italic)
         DynamikSchrift = New Font("Times New Roman", 13 * f, FontStyle.Bold Or FontStyle.Italic)
         TaktartSchrift = New Font("Arial", 2.6 * NotenLinienAbstand * f, FontStyle.Bold, GraphicsUnit.Pixel)
         ZeilenNummerSchrift = New Font("Arial", 8 * f, FontStyle.Regular)
-        QuelleSchrift = New Font("Arial", 9 * f, FontStyle.Bold)
     End Sub
 
     '-----------------------------------------------------------------------------------------
@@ -585,10 +589,10 @@ Partial Module SubRoutinen
                 Else
                     nummer = nummer + 1
                 End If
-                ' Nummer nur, wenn danach noch eine Note folgt
+                ' Nummer nur, wenn danach noch eine Note oder Pause folgt
                 weitereNote = False
                 For k = i + 1 To pNotenBildMax
-                    If NotenBild(Sort(k), 1) > 0 And NotenBild(Sort(k), 5) <> 0 Then
+                    If NotenBild(Sort(k), 1) > 0 And (NotenBild(Sort(k), 5) <> 0 Or (NotenBild(Sort(k), 4) >= 2 And NotenBild(Sort(k), 4) <= 32)) Then
                         weitereNote = True
                         ' Taktstrich am Zeilenende: Nummer am Anfang der nächsten Zeile
                         If NotenBild(Sort(k), 1) <> NotenBild(eintrag, 1) Then NotenBildTaktNummer(eintrag, 4) = 1
@@ -610,7 +614,8 @@ Partial Module SubRoutinen
 
     Public Function ZeichenQuellePosX(ByVal Platz As Integer) As Integer
         ' Plätze 1-8 über "Zeichen", 9-14 über "Takt", 15-22 über "Akkorde", 23 dahinter;
-        ' 24-33 links unten (nur Zeichen-Quelle, an Stelle der Noten); ab 34 über "Teil-Nummer"
+        ' 24-33 links unten (nur Zeichen-Quelle, an Stelle der Noten); ab 34 über "Teil-Nummer".
+        ' Die Noten-Quelle zeigt nur die Plätze 1-22.
         If Platz <= 23 Then
             Return 214 + 15 * Platz
         ElseIf Platz <= 33 Then
@@ -620,11 +625,16 @@ Partial Module SubRoutinen
         End If
     End Function
 
+    Public Function QuellePosY() As Integer
+        ' Mitte der Quellen-Zeile
+        Return ZeichenQuelleY1
+    End Function
+
     '-----------------------------------------------------------------------------------------
     Public Sub NotenQuelleZeichnen()
         Dim i As Integer
 
-        ' Noten-Quelle: Noten beider Stimmen links, dahinter die Zeichen 1-23 (Zeichen, Takt,
+        ' Noten-Quelle: Noten beider Stimmen links, dahinter die Zeichen 1-22 (Zeichen, Takt,
         ' Akkorde), etwas kleiner als im Blatt
         QuelleMasseSetzen(True)
         ZeileMitteY = 0
@@ -633,15 +643,15 @@ Partial Module SubRoutinen
                 xNote = NotenQuellePosX(i)
                 If i < 11 Then
                     NotenFarbe = QuellFarbeAuf
-                    yNote = ZeichenQuelleY1 + NotenLinienAbstand + 1
+                    yNote = QuellePosY() + NotenLinienAbstand + 1
                 Else
                     NotenFarbe = QuellFarbeAb
-                    yNote = ZeichenQuelleY1 - NotenLinienAbstand + 1
+                    yNote = QuellePosY() - NotenLinienAbstand + 1
                 End If
                 NoteZeichnen(NotenQuelleWert(i), NotenQuelleRichtung(i), 10)
             End If
         Next
-        For i = 1 To 23
+        For i = 1 To 22
             QuellZeichenZeichnen(i)
         Next
         QuelleMasseSetzen(False)
@@ -664,7 +674,7 @@ Partial Module SubRoutinen
         If ZeichenQuelleWert(Platz) = 0 Then Exit Sub
         ZeichenFarbe = Color.Black
         xZeichen = ZeichenQuellePosX(Platz)
-        yZeichen = ZeichenQuelleY1
+        yZeichen = QuellePosY()
         ZeichenZeichnen(ZeichenQuelleWert(Platz), Tonart(ObersteZeile), 0)
     End Sub
 

@@ -84,6 +84,101 @@ Partial Friend Class frmZither
         NotenblattZeichnen(ObersteZeile)
         DatenGeändert = True
     End Sub
+
+    Sub mnuTonartADur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTonartADur.Click
+        Dim Zeile As Short
+
+        For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
+            Tonart(Zeile) = 3
+        Next
+        NotenblattZeichnen(ObersteZeile)
+        DatenGeändert = True
+    End Sub
+
+    Sub mnuTonartAsDur_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTonartAsDur.Click
+        Dim Zeile As Short
+
+        For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
+            Tonart(Zeile) = -4
+        Next
+        NotenblattZeichnen(ObersteZeile)
+        DatenGeändert = True
+    End Sub
+
+    ''' <summary>
+    ''' Like the key handlers: writes the meter code (numerator * 10 + denominator, 11 = open)
+    ''' into every line from ObersteZeile to ZeilenMax.
+    ''' </summary>
+    Sub mnuTaktartZweiviertel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTaktartZweiviertel.Click
+        Dim Zeile As Short
+
+        For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
+            Taktart(Zeile) = 24
+        Next
+        NotenblattZeichnen(ObersteZeile)
+        DatenGeändert = True
+    End Sub
+
+    Sub mnuTaktartDreiviertel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTaktartDreiviertel.Click
+        Dim Zeile As Short
+
+        For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
+            Taktart(Zeile) = 34
+        Next
+        NotenblattZeichnen(ObersteZeile)
+        DatenGeändert = True
+    End Sub
+
+    Sub mnuTaktartVierViertel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTaktartVierViertel.Click
+        Dim Zeile As Short
+
+        For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
+            Taktart(Zeile) = 44
+        Next
+        NotenblattZeichnen(ObersteZeile)
+        DatenGeändert = True
+    End Sub
+
+    Sub mnuTaktartDreiAchtel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTaktartDreiAchtel.Click
+        Dim Zeile As Short
+
+        For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
+            Taktart(Zeile) = 38
+        Next
+        NotenblattZeichnen(ObersteZeile)
+        DatenGeändert = True
+    End Sub
+
+    Sub mnuTaktartSechsAchtel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTaktartSechsAchtel.Click
+        Dim Zeile As Short
+
+        For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
+            Taktart(Zeile) = 68
+        Next
+        NotenblattZeichnen(ObersteZeile)
+        DatenGeändert = True
+    End Sub
+
+    Sub mnuTaktartNeunAchtel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTaktartNeunAchtel.Click
+        Dim Zeile As Short
+
+        For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
+            Taktart(Zeile) = 98
+        Next
+        NotenblattZeichnen(ObersteZeile)
+        DatenGeändert = True
+    End Sub
+
+    Sub mnuTaktartOffen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuTaktartOffen.Click
+        Dim Zeile As Short
+
+        ' 1/1 (offen): TaktartUntersuch setzt TaktartOffen beim Zeichnen
+        For Zeile = Global_Renamed.ObersteZeile To ZeilenMax
+            Taktart(Zeile) = 11
+        Next
+        NotenblattZeichnen(ObersteZeile)
+        DatenGeändert = True
+    End Sub
 #End Region
     ''' <summary>
     ''' Draws voice 1 alone in two passes over the rows, both starting at row 1. With
