@@ -3,8 +3,6 @@ Imports System.Threading
 Public Class StartTests
     Implements IDisposable
 
-    ' Die Standardinstanzen der Formulare des Programms
-    Private Shared ReadOnly Formulare As Global.Zither.My.MyProject.MyForms = Global.Zither.My.MyProject.Forms
 
     Private ReadOnly Ordner As String = Path.Combine(Path.GetTempPath(), "ZitherTest" & Guid.NewGuid().ToString("N"))
     Private ReadOnly AltesVerzeichnis As String = CurDir()
@@ -17,15 +15,8 @@ Public Class StartTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         ChDir(AltesVerzeichnis)
+        NotenBlattAktiv = False
         Directory.Delete(Ordner, True)
-    End Sub
-
-    Private Shared Sub Warten(ms As Integer)
-        Dim Ende = DateTime.Now.AddMilliseconds(ms)
-        Do While DateTime.Now < Ende
-            Application.DoEvents()
-            Thread.Sleep(20)
-        Loop
     End Sub
 
     <Fact>
@@ -44,9 +35,8 @@ Public Class StartTests
         MidiTempo = 9
         SubRoutinen.EinstellungenSpeichern(ZitherEinstellungen)
 
-        Dim f = Formulare.frmZither
-        f.Show()
-        Warten(2000)
+        Dim f = Starten(Ordner)
+        Warten(1000)
         Try
             Assert.False(NeuInstallation)
             Assert.True(AufstartFertig)
