@@ -441,8 +441,15 @@ Partial Module SubRoutinen
         Throw New NotImplementedException("Listening")
     End Sub
 
+    ' Player anhalten und die Midi-Datei freigeben, damit sie neu geschrieben werden kann
     Public Sub PlayerSchliessen()
-        Throw New NotImplementedException("Listening")
+        frmZither.Player.URL = ""
+        frmZither.gbxPlayer.Visible = False
+        frmZither.lblCursor.Visible = False
+        AbspielenLäuft = False
+        PlayerStartAktiv = False
+        StartVerzögerungAktiv = False
+        StatusMidiHören = False
     End Sub
 
     Public Sub TrioleMarkieren()

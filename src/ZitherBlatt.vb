@@ -17,9 +17,87 @@ Module ZitherBlatt
     End Sub
 
     ' Globale Werte in die Steuerelemente von gbxZitherblatt übertragen
+    ' (Umkehrung der Handler in frmZither.8/9/11/12; nur bei ZitherBlattAktiv = False aufrufen,
+    ' dann setzen die CheckedChanged-Handler weder Werte noch DatenGeändert)
     Public Sub ZitherBlattEinstellungenSetzen()
-        Throw New NotImplementedException("Zither sheet")
+        With frmZither
+            ' Rand (mm): Wert = Minimum + Maximum - Einstellung
+            .vscLinkerRand.Value = BalkenWert(.vscLinkerRand, .vscLinkerRand.Minimum + .vscLinkerRand.Maximum - ZBLinkerRand)
+            .lblLinkerRand.Text = CStr(ZBLinkerRand)
+            .vscUntererRand.Value = BalkenWert(.vscUntererRand, .vscUntererRand.Minimum + .vscUntererRand.Maximum - ZBUntererRand)
+            .lblUntererRand.Text = CStr(ZBUntererRand)
+
+            ' Notenabstand und Notenhöhe (mm) in Zehnteln
+            .vscNotenAbstand1.Value = BalkenWert(.vscNotenAbstand1, .vscNotenAbstand1.Minimum + .vscNotenAbstand1.Maximum - CInt(ZBNotenAbstand1 * 10))
+            .lblNotenAbstand1.Text = Format(ZBNotenAbstand1, "0.0")
+            .vscNotenAbstand2.Value = BalkenWert(.vscNotenAbstand2, .vscNotenAbstand2.Minimum + .vscNotenAbstand2.Maximum - CInt(ZBNotenAbstand2 * 10))
+            .lblNotenAbstand2.Text = Format(ZBNotenAbstand2, "0.0")
+            .vscNotenHöhe1.Value = BalkenWert(.vscNotenHöhe1, .vscNotenHöhe1.Minimum + .vscNotenHöhe1.Maximum - CInt(ZBNotenHöhe1 * 10))
+            .lblNotenHöhe1.Text = Format(ZBNotenHöhe1, "0.0")
+            .vscNotenHöhe2.Value = BalkenWert(.vscNotenHöhe2, .vscNotenHöhe2.Minimum + .vscNotenHöhe2.Maximum - CInt(ZBNotenHöhe2 * 10))
+            .lblNotenHöhe2.Text = Format(ZBNotenHöhe2, "0.0")
+
+            ' Instrument: Wert = Maximum + 1 - InstrumentNummer
+            .vscInstrument.Value = BalkenWert(.vscInstrument, .vscInstrument.Maximum + 1 - InstrumentNummer)
+            If InstrumentNummerVorhanden(InstrumentNummer) > 0 Then
+                .lblInstrument.Text = "Nr." & CStr(InstrumentNummer) & vbNewLine & InstrumentNameZeile1(InstrumentNummer) & _
+                                      vbNewLine & InstrumentNameZeile2(InstrumentNummer)
+            Else
+                .lblInstrument.Text = "Nr." & CStr(InstrumentNummer) & vbNewLine & frmZitherSprache.UebersetzenWort("Instrument") & vbNewLine & _
+                                      frmZitherSprache.UebersetzenWort("fehlt !")
+            End If
+
+            ' Referenz-Saite (0 = automatisch)
+            .hscReferenzSaite.Value = BalkenWert(.hscReferenzSaite, ReferenzSaiteWahl)
+            If ReferenzSaiteWahl > 0 Then
+                If Sprache = "D" Then
+                    .lblReferenzSaite.Text = NotenName(ZitherTöne(ReferenzSaiteWahl), 4)
+                Else
+                    .lblReferenzSaite.Text = NotenName(ZitherTöne(ReferenzSaiteWahl), 5)
+                End If
+            Else
+                .lblReferenzSaite.Text = "Aut"
+            End If
+
+            ' Akkorde grösser
+            .hscAkkordGrösser.Value = BalkenWert(.hscAkkordGrösser, AkkordGrösser)
+            .lblAkkordGrösserWert.Text = CStr(AkkordGrösser)
+
+            .chkQuerformat.Checked = ZeichnenQuer
+
+            ' AkkordBeiPausen: 0 aus, 1 mit Schlag 1, 2 ohne
+            .chkAkkordeBeiPausen.Checked = (AkkordBeiPausen > 0)
+            .chkAkkordeBeiPausenSchlag1.Checked = (AkkordBeiPausen = 1)
+
+            ' SchlagWahl: 1 nur erster Schlag, 3 Schlag 1 und 3, 2 keines
+            .chkNurErsterSchlag.Checked = (SchlagWahl = 1)
+            .chkSchlag13.Checked = (SchlagWahl = 3)
+
+            .chkAkkordeMollX.Checked = (AkkordMollX = 1)
+
+            ' AkkordWahl 0..4
+            .optKeineAkkorde.Checked = (AkkordWahl = 0)
+            .optZiffernDur.Checked = (AkkordWahl = 1)
+            .optBuchstaben.Checked = (AkkordWahl = 2)
+            .optZiffernImmer.Checked = (AkkordWahl = 3)
+            .optBuchstabenNeu.Checked = (AkkordWahl = 4)
+
+            .chkLinieAuf.Checked = (KorrekturLinieAufAktiv = 1)
+
+            ' AbwechselndeNotenFarbenAktiv: Bit 1 Korrektur-Farben, Bit 2 Linien schwarz
+            .chkKorrekturFarben.Checked = ((AbwechselndeNotenFarbenAktiv And 1) <> 0)
+            .chkLinienSchwarz.Checked = ((AbwechselndeNotenFarbenAktiv And 2) <> 0)
+
+            .chkTextMitRahmen.Checked = (TextMitRahmen = 1)
+        End With
     End Sub
+
+    ' Scroll-Wert innerhalb Minimum..Maximum des Balkens halten
+    Private Function BalkenWert(ByVal balken As ScrollBar, ByVal wert As Integer) As Integer
+        If wert < balken.Minimum Then Return balken.Minimum
+        If wert > balken.Maximum Then Return balken.Maximum
+        Return wert
+    End Function
 
     ' Konstanten des Zitherblatts (Papiermasse, Massstab, Scroll-Werte, Textfeld-Minimum ...)
     Public Sub KonstantenZitherBlatt()
@@ -53,10 +131,130 @@ Module ZitherBlatt
 #End Region
 
 #Region "Hilfsroutinen für Notenblatt, Bearbeiten, Hören und XML"
-    ' NotenBildTaktOffen / NotenBildTaktOffenPos für offene Taktart berechnen
+    ' NotenBildTaktOffen / NotenBildTaktOffenPos für offene Taktart (1/1 = 11) berechnen.
+    ' NotenBildTaktOffen(Eintrag): Taktart, die beim Eintrag gilt. In Zeilen mit fester Taktart
+    ' ist es Taktart(Zeile), in offenen Zeilen die Länge des Taktes (bis zum Taktstrich), als
+    ' Viertel (8 -> 14, 16 -> 24, 24 -> 34, 32 -> 44) oder sonst als Achtel (12 -> 38, 36 -> 98).
+    ' NotenBildTaktOffenPos(Eintrag, 1..2): wo der Taktwechsel gezeichnet wird (x wie Spalte 2,
+    ' Zeile); gezeichnet wird die Taktart des folgenden Eintrags (Sort(k + 1)).
+    ' modus: "aus" vom Notenblatt (einziger Aufruf)
     Public Sub TaktartOffenBerechnen(ByVal modus As String)
-        Throw New NotImplementedException("Note sheet")
+        Dim k, kVorher, eintrag, zeile As Integer
+        Dim takt, taktZahl As Integer
+        Dim wert As Integer
+        Dim summe1, summe2 As Integer
+        Dim taktart0, taktartVorher As Integer
+        Dim ersterEintrag As Boolean
+        Dim TaktNr(pNotenBildMax + 1) As Integer          'Takt je Leseposition k
+        Dim TaktTaktart(pNotenBildMax + 1) As Integer     'Taktart je Takt (0 = leerer Takt)
+
+        Array.Clear(NotenBildTaktOffen, 0, NotenBildTaktOffen.Length)
+        Array.Clear(NotenBildTaktOffenPos, 0, NotenBildTaktOffenPos.Length)
+        If pNotenBildMax < 1 Then Exit Sub
+
+        ' 1. Takte abzählen und ihre Länge messen (längere der beiden Stimmen, Pausen zählen
+        '    für beide Stimmen, wie beim Auftakt); der Taktstrich gehört zum Takt, den er schliesst
+        takt = 1
+        summe1 = 0
+        summe2 = 0
+        For k = 1 To pNotenBildMax
+            eintrag = Sort(k)
+            If NotenBild(eintrag, 1) < 1 Then Continue For       'gelöscht
+            TaktNr(k) = takt
+            wert = NotenBild(eintrag, 4)
+            If wert >= 2 And wert <= 32 Then
+                ' Triolen (falls markiert) mit ihrer wirklichen Länge
+                If NotenBildTriolen(eintrag, 1) > 0 Then wert = NotenBildTriolen(eintrag, 2)
+                If NotenBild(eintrag, 5) <> 0 Then
+                    If NotenBild(eintrag, 9) = 1 Then summe1 = summe1 + wert
+                    If NotenBild(eintrag, 9) = 2 Then summe2 = summe2 + wert
+                Else
+                    If NotenBild(eintrag, 9) <> 2 Then summe1 = summe1 + wert
+                    If NotenBild(eintrag, 9) <> 1 Then summe2 = summe2 + wert
+                End If
+            End If
+            If NotenBild(eintrag, 5) = 0 And NotenBild(eintrag, 4) = 103 Then
+                TaktTaktart(takt) = TaktartAusLänge(System.Math.Max(summe1, summe2))
+                takt = takt + 1
+                summe1 = 0
+                summe2 = 0
+            End If
+        Next
+        TaktTaktart(takt) = TaktartAusLänge(System.Math.Max(summe1, summe2))
+        taktZahl = takt
+
+        ' 2. Leere Takte (nur Zeichen) behalten die Taktart davor, am Anfang die des ersten Taktes
+        taktart0 = 0
+        For takt = 1 To taktZahl
+            If TaktTaktart(takt) > 0 Then
+                taktart0 = TaktTaktart(takt)
+                Exit For
+            End If
+        Next
+        If taktart0 = 0 Then taktart0 = 44
+        For takt = 1 To taktZahl
+            If TaktTaktart(takt) = 0 Then
+                TaktTaktart(takt) = taktart0
+            Else
+                taktart0 = TaktTaktart(takt)
+            End If
+        Next
+
+        ' 3. Taktart je Eintrag: feste Zeilen behalten ihre Taktart
+        For k = 1 To pNotenBildMax
+            eintrag = Sort(k)
+            zeile = NotenBild(eintrag, 1)
+            If zeile < 1 Then Continue For
+            If Taktart(zeile) = 11 Then
+                NotenBildTaktOffen(eintrag) = TaktTaktart(TaktNr(k))
+            Else
+                NotenBildTaktOffen(eintrag) = Taktart(zeile)
+            End If
+            taktart0 = NotenBildTaktOffen(eintrag)
+        Next
+        ' Sort(pNotenBildMax + 1) wird nach dem letzten Eintrag gelesen
+        NotenBildTaktOffen(0) = taktart0
+        NotenBildTaktOffen(pNotenBildMax + 1) = taktart0
+
+        ' 4. Wo sich die Taktart in einer offenen Zeile ändert: nach dem Taktstrich in derselben
+        '    Zeile (zwischen Taktstrich und nächstem Eintrag), am Zeilenanfang vor dem ersten
+        '    Eintrag (wo sonst die Taktart steht), ebenso beim ersten Takt des Stücks
+        ersterEintrag = True
+        kVorher = 0
+        taktartVorher = 0
+        For k = 1 To pNotenBildMax
+            eintrag = Sort(k)
+            zeile = NotenBild(eintrag, 1)
+            If zeile < 1 Then Continue For
+            If ersterEintrag Then
+                ersterEintrag = False
+                If Taktart(zeile) = 11 Then
+                    NotenBildTaktOffenPos(eintrag, 1) = NotenAnfangX - 22
+                    NotenBildTaktOffenPos(eintrag, 2) = zeile
+                End If
+            ElseIf TaktNr(k) <> TaktNr(kVorher) And Taktart(zeile) = 11 And NotenBildTaktOffen(eintrag) <> taktartVorher Then
+                If zeile <> NotenBild(Sort(kVorher), 1) Then
+                    ' Takt beginnt mit einer neuen Zeile: am Zeilenanfang
+                    NotenBildTaktOffenPos(eintrag, 1) = NotenAnfangX - 22
+                    NotenBildTaktOffenPos(eintrag, 2) = zeile
+                Else
+                    ' Takt beginnt nach dem Taktstrich Sort(kVorher) in derselben Zeile
+                    NotenBildTaktOffenPos(Sort(kVorher), 1) = (NotenBild(Sort(kVorher), 2) + NotenBild(eintrag, 2)) \ 2
+                    NotenBildTaktOffenPos(Sort(kVorher), 2) = zeile
+                End If
+            End If
+            taktartVorher = NotenBildTaktOffen(eintrag)
+            kVorher = k
+        Next
     End Sub
+
+    ' Taktart aus der Länge eines Taktes (Ganze = 32): Viertel, sonst Achtel; 0 = leer/unbestimmt
+    Private Function TaktartAusLänge(ByVal länge As Integer) As Integer
+        If länge <= 0 Then Return 0
+        If länge Mod 8 = 0 Then Return (länge \ 8) * 10 + 4
+        If länge Mod 4 = 0 Then Return (länge \ 4) * 10 + 8
+        Return 0
+    End Function
 
     ' NotenBildBegleitungStop für die Akkorde der Begleitung setzen
     Public Sub BegleitungStoppen(ByVal modus As Short)

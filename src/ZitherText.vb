@@ -144,8 +144,42 @@ Module ZitherText
     End Sub
 
     ' picBild an BildXpos/BildYpos der Stimme auf dem Blatt platzieren
+    ' Lage in mm ab der linken oberen Blattecke; auf panNotenblatt: x * PixelProMillimeter + xOffset,
+    ' y * PixelProMillimeter - yOffset (Scroll-Balken wie in HScrollBar1/VScrollBar1_ValueChanged).
+    ' Grösse wie gedruckt: Bildpunkte / dpi * 25.4 mm. Ohne Lage (BildPosAusserhalb) steht das
+    ' Bild klein an seinem Platz aus dem Designer, von dort wird es aufs Blatt geholt;
+    ' gelöscht (BildPosGelöscht) wird es nicht gezeigt.
     Public Sub BildFeldSetzen()
-        Throw New NotImplementedException("Sheet fields")
+        Dim xPos, yPos As Single
+        Dim dpi As Single
+
+        If BildVorhanden = False Then
+            frmZither.picBild.Visible = False
+            Exit Sub
+        End If
+
+        If ZitherStimme = 2 Then
+            xPos = BildXpos2
+            yPos = BildYpos2
+        Else
+            xPos = BildXpos1
+            yPos = BildYpos1
+        End If
+
+        With frmZither.picBild
+            .SizeMode = PictureBoxSizeMode.StretchImage
+            .Image = BildFeld
+            If xPos = BildPosGelöscht Or xPos = BildPosAusserhalb Then
+                ZitherVergrösserung.OriginalMassSetzen(frmZither.picBild)
+                .Visible = ZitherBlattAktiv And xPos = BildPosAusserhalb
+            Else
+                dpi = BildAuflösung
+                If dpi <= 0 Then dpi = 96                  'Auflösung unbekannt
+                .SetBounds(CInt(xPos * PixelProMillimeter + xOffset), CInt(yPos * PixelProMillimeter - yOffset), _
+                           CInt(BildFeld.Width / dpi * 25.4 * PixelProMillimeter), CInt(BildFeld.Height / dpi * 25.4 * PixelProMillimeter))
+                .Visible = ZitherBlattAktiv
+            End If
+        End With
     End Sub
 #End Region
 
