@@ -363,6 +363,7 @@ Module Global_Renamed
     Public ZusammenFaktor As Single
 
     '----- Anzeige-Optionen -----
+    Public NotenBlattKontrolleAktiv As Boolean      ' Einstellungen -> Notenblatt-Kontrolle (Ein/Aus)
     Public NotenNameAnzeigen As Boolean
     Public TaktNummerAnzeige As Short               '0..3
     Public TaktNummerFarbe As Color

@@ -378,9 +378,6 @@ Partial Module SubRoutinen
     '-----------------------------------------------------------------------------------------
     ' Bearbeiten: Notenbild umbauen, Transponieren
 
-    Public Sub NotenbildGelöschtesEntfernen()
-        Throw New NotImplementedException("Editing")
-    End Sub
 
     Public Sub MasstabFüllen()
         Throw New NotImplementedException("Editing")
@@ -437,9 +434,6 @@ Partial Module SubRoutinen
     '-----------------------------------------------------------------------------------------
     ' Hören: Midi vorbereiten, Player, Farben beim Abspielen
 
-    Public Sub HörenFarbeAblegen(ByVal Zeile As Integer)
-        Throw New NotImplementedException("Listening")
-    End Sub
 
     ' Player anhalten und die Midi-Datei freigeben, damit sie neu geschrieben werden kann
     Public Sub PlayerSchliessen()

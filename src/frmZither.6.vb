@@ -846,4 +846,156 @@ Partial Friend Class frmZither
 
     End Sub
 
+    ''' <summary>
+    ''' Hover over the score sheet: finds what lies under the mouse for the next click. Only while
+    ''' nothing is held (MausStatus "Ruhe" or "Gefunden"). In edit mode the palette is searched first
+    ''' (pNoteGefunden = NotenQuelle index, pZeichenGefunden = ZeichenQuelle index, with the sign
+    ''' tooltip), then the entries of the three visible lines (pBildGefunden = raw NotenBild entry,
+    ''' in Noten-Bereich mode the position in Sort, as NotenBereichClick reads it). A hit sets
+    ''' MausStatus "Gefunden" and the hand cursor, otherwise "Ruhe".
+    ''' </summary>
+    Private Sub panNotenblatt_MouseMove(sender As Object, e As MouseEventArgs) Handles panNotenblatt.MouseMove
+
+        Dim pPosX, pPosY As Integer
+        Dim pAbsX As Integer
+        Dim i, r As Integer
+        Dim pAbstand, pAbstandMin As Integer
+        Dim pQuelleY As Integer
+        Dim pBildAbstand As Integer
+
+        If NotenBlattAktiv = False Then Exit Sub
+        If TextBearbeitenAktiv Or TrennLinieBearbeitenAktiv Then Exit Sub
+        If StatusStückBearbeiten = False And NotenBereichAktiv = 0 Then Exit Sub
+
+        ' A held palette item or sheet entry keeps its finder until it is placed or released.
+        If MausStatus <> "Ruhe" And MausStatus <> "Gefunden" Then Exit Sub
+        ' The text list of symbol 120 is open: ListBox2_Click still needs pZeichenGefunden.
+        If NotenTextAktiv Then Exit Sub
+
+        ' Same conversion as panNotenblatt_MouseClick. Palette places are absolute x (margin included).
+        pPosX = (e.X / VGFaktor) - NotenBlattLinkerRand
+        pPosY = (e.Y / VGFaktor)
+        pAbsX = (e.X / VGFaktor)
+
+        pNoteGefunden = 0
+        pZeichenGefunden = 0
+        pBildGefunden = 0
+        ZeichenErklärungAktiv = False
+
+        ' Quelle (Palette)
+        ' ----------------
+        If StatusStückBearbeiten And NotenBereichAktiv = 0 And LeerTaktAktiv = False Then
+
+            pQuelleY = QuellePosY()
+
+            If Abs(pPosY - pQuelleY) < 3 * NotenLinienAbstand Then
+
+                ' Nearest palette place within 8 units, as drawn by NotenQuelleZeichnen /
+                ' ZeichenQuelleZeichnen.
+                pAbstandMin = 8
+
+                If optNotenQuelle.Checked Then
+
+                    For i = 1 To 21
+                        If NotenQuelleWert(i) = 0 Then Continue For
+                        pAbstand = Abs(pAbsX - NotenQuellePosX(i))
+                        If pAbstand < pAbstandMin Then
+                            pAbstandMin = pAbstand
+                            pNoteGefunden = i
+                        End If
+                    Next i
+
+                    For i = 1 To 22
+                        If ZeichenQuelleWert(i) = 0 Then Continue For
+                        pAbstand = Abs(pAbsX - ZeichenQuellePosX(i))
+                        If pAbstand < pAbstandMin Then
+                            pAbstandMin = pAbstand
+                            pNoteGefunden = 0
+                            pZeichenGefunden = i
+                        End If
+                    Next i
+
+                End If
+
+                If optZeichenQuelle.Checked Then
+
+                    For i = 1 To ZeichenQuelleWert.Length - 1
+                        If ZeichenQuelleWert(i) = 0 Then Continue For
+                        pAbstand = Abs(pAbsX - ZeichenQuellePosX(i))
+                        If pAbstand < pAbstandMin Then
+                            pAbstandMin = pAbstand
+                            pZeichenGefunden = i
+                        End If
+                    Next i
+
+                End If
+
+                ' Sign tooltip, shown by tmrZeichenErklärung_Tick after a short delay.
+                If pZeichenGefunden > 0 Then
+                    ZeichenPosition = pZeichenGefunden
+                    ZeichenErklärungPositionX = ZeichenQuellePosX(pZeichenGefunden)
+                    ZeichenErklärungAktiv = True
+                End If
+
+            End If
+
+        End If
+
+        ' Notenblatt: Einträge der drei sichtbaren Zeilen
+        ' ------------------------------------------------
+        If pNoteGefunden = 0 And pZeichenGefunden = 0 Then
+
+            ' Within 10 units in x and y of the stored position, as in
+            ' panNotenblatt_MouseDoubleClick. The nearest entry wins.
+            pAbstandMin = 1000
+
+            For i = 1 To pNotenBildMax
+
+                r = Sort(i)
+
+                If NotenBild(r, 1) < ObersteZeile Or NotenBild(r, 1) > ObersteZeile + 2 Then Continue For
+
+                ' Notes of a voice that is not shown cannot be taken.
+                If NotenBild(r, 9) = 1 And AnsichtErsteStimme = False Then Continue For
+                If NotenBild(r, 9) = 2 And AnsichtZweiteStimme = False Then Continue For
+
+                ' Leertakt: only a barline is clicked.
+                If LeerTaktAktiv And (NotenBild(r, 5) <> 0 Or NotenBild(r, 4) <> 103) Then Continue For
+
+                If Abs(pPosX - NotenBild(r, 2)) < 10 And Abs(NotenBild(r, 3) + ZeileY(NotenBild(r, 1)) - pPosY) < 10 Then
+
+                    pBildAbstand = Abs(pPosX - NotenBild(r, 2)) + Abs(NotenBild(r, 3) + ZeileY(NotenBild(r, 1)) - pPosY)
+
+                    If pBildAbstand < pAbstandMin Then
+
+                        pAbstandMin = pBildAbstand
+
+                        If NotenBereichAktiv > 0 Then
+                            pBildGefunden = i
+                        Else
+                            pBildGefunden = r
+                        End If
+
+                    End If
+
+                End If
+
+            Next i
+
+        End If
+
+        If pNoteGefunden > 0 Or pZeichenGefunden > 0 Or pBildGefunden > 0 Then
+
+            MausStatus = "Gefunden"
+            panNotenblatt.Cursor = Cursors.Hand
+
+        Else
+
+            If MausStatus = "Gefunden" Then panNotenblatt.Cursor = Cursors.Default
+            MausStatus = "Ruhe"
+
+        End If
+
+    End Sub
+
 End Class

@@ -102,6 +102,71 @@ Partial Friend Class frmZither
     End Sub
 
 
+    'Notenblatt: Notenname Anzeige -------------------------------------
+    Private Sub mnuEinstellungenNotannameAnzeigeEin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenNotannameAnzeigeEin.Click
+        NotenNameAnzeigen = True
+        If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
+    End Sub
+
+    Private Sub mnuEinstellungenNotannameAnzeigeAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenNotannameAnzeigeAus.Click
+        NotenNameAnzeigen = False
+        If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
+    End Sub
+
+    'Notenblatt: Takt-Nummerierung --------------------------------------
+    Private Sub mnuEinstellungenTaktnummerierungEinOhneAuftakt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenTaktnummerierungEinOhneAuftakt.Click
+        ' TaktNummerAnzeige: 0 aus, 1 ohne Auftakt, 2 mit Auftakt, 3 XML-Taktnummern
+        TaktNummerAnzeige = 1
+        If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
+    End Sub
+
+    Private Sub mnuEinstellungenTaktnummerierungEinMitAuftakt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenTaktnummerierungEinMitAuftakt.Click
+        TaktNummerAnzeige = 2
+        If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
+    End Sub
+
+    Private Sub mnuEinstellungenTaktnummerierungEinMitXMLTakt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenTaktnummerierungEinMitXMLTakt.Click
+        TaktNummerAnzeige = 3
+        If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
+    End Sub
+
+    Private Sub mnuEinstellungenTaktnummerierungAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenTaktnummerierungAus.Click
+        TaktNummerAnzeige = 0
+        If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
+    End Sub
+
+    'Notenblatt: Akkordgenerator Anzeige ---------------------------------
+    Private Sub mnuEinstellungenAkkordGeneratorAnzeigeEin1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenAkkordGeneratorAnzeigeEin1.Click
+        ' AkkordGeneratorAnzeige: 0 aus, 1 erste Stimme, 2 zweite Stimme, 3 beide Stimmen
+        AkkordGeneratorAnzeige = 1
+        If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
+    End Sub
+
+    Private Sub mnuEinstellungenAkkordGeneratorAnzeigeEin2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenAkkordGeneratorAnzeigeEin2.Click
+        AkkordGeneratorAnzeige = 2
+        If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
+    End Sub
+
+    Private Sub mnuEinstellungenAkkordGeneratorAnzeigeEin3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenAkkordGeneratorAnzeigeEin3.Click
+        AkkordGeneratorAnzeige = 3
+        If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
+    End Sub
+
+    Private Sub mnuEinstellungenAkkordGeneratorAnzeigeAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenAkkordGeneratorAnzeigeAus.Click
+        AkkordGeneratorAnzeige = 0
+        If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
+    End Sub
+
+    'Notenblatt: Notenblatt-Kontrolle ------------------------------------
+    Private Sub mnuEinstellungenNotenblattKontrolleEin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenNotenblattKontrolleEin.Click
+        NotenBlattKontrolleAktiv = True
+    End Sub
+
+    Private Sub mnuEinstellungenNotenblattKontrolleAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenNotenblattKontrolleAus.Click
+        NotenBlattKontrolleAktiv = False
+    End Sub
+
+
 #End Region
 
 #Region "Zither-Menu Noten"

@@ -372,8 +372,8 @@ Public Class frmZitherSprache
     Public Sub SpracheMenuEinstellungenNotenblattKontrolle()
         With frmZither
             Beschriften(.mnuEinstellungenNotenblattKontrolle)
-            Beschriften(.mnuEinstellungenNotenblattKontrolleEin)
-            Beschriften(.mnuEinstellungenNotenblattKontrolleAus)
+            Setze(.mnuEinstellungenNotenblattKontrolleEin, NotenBlattKontrolleAktiv)
+            Setze(.mnuEinstellungenNotenblattKontrolleAus, Not NotenBlattKontrolleAktiv)
         End With
     End Sub
 
