@@ -19,6 +19,12 @@ Partial Friend Class frmZither
     ''' (1), X (2), Y (3), value (4), direction (5, 0 for symbols), NotenMidi value or text number
     ''' (6), position index (7) and voice (9).
     ''' </summary>
+    ' Unter X11 stellt kein Fenstersystem das Bild unter einem geschlossenen Dialog wieder her:
+    ' das Notenblatt wird neu gezeichnet, wenn das Panel neu gemalt wird.
+    Private Sub panNotenblatt_Paint(sender As Object, e As PaintEventArgs) Handles panNotenblatt.Paint
+        If NotenBlattAktiv And AufstartFertig Then NotenblattZeichnen(ObersteZeile)
+    End Sub
+
     Private Sub panNotenblatt_MouseClick(sender As Object, e As MouseEventArgs) Handles panNotenblatt.MouseClick
 
         Dim y As Short
