@@ -1,0 +1,146 @@
+Imports System.Reflection
+
+Public Class NotenblattTests
+    Implements IDisposable
+
+    Private ReadOnly Ordner As String = Path.Combine(Path.GetTempPath(), "ZitherTest" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly AltesVerzeichnis As String = CurDir()
+    Private ReadOnly f As frmZither
+
+    Public Sub New()
+        Directory.CreateDirectory(Ordner)
+        f = Starten(Ordner)
+        StatusStückBearbeiten = True
+        pNotenBildMax = 0
+        pNotenBild = 1
+        For i = 1 To ZeilenMax
+            Tonart(i) = 0
+            Taktart(i) = 44
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DatenGeändert = False
+        f.Close()
+        NotenBlattAktiv = False
+        ChDir(AltesVerzeichnis)
+        Directory.Delete(Ordner, True)
+    End Sub
+
+    ' Ein Eintrag wie ihn die Maus anlegt: Note (Art 1/2) an Notenposition, oder Zeichen (Art 0)
+    Private Shared Function Note(zeile As Integer, x As Integer, pos As Integer, wert As Integer, Optional stimme As Integer = 1) As Integer
+        pNotenBildMax += 1
+        Dim i = pNotenBildMax
+        NotenBild(i, 1) = zeile : NotenBild(i, 2) = x : NotenBild(i, 3) = NotenPosY(pos) + 1
+        NotenBild(i, 4) = wert : NotenBild(i, 5) = stimme : NotenBild(i, 6) = NotenMidi(pos)
+        NotenBild(i, 7) = pos : NotenBild(i, 8) = NotenMidi(pos) : NotenBild(i, 9) = stimme
+        Sort(i) = i
+        Return i
+    End Function
+
+    Private Shared Function Zeichen(zeile As Integer, x As Integer, code As Integer, Optional pos As Integer = 0) As Integer
+        pNotenBildMax += 1
+        Dim i = pNotenBildMax
+        For j = 1 To 13
+            NotenBild(i, j) = 0
+        Next
+        NotenBild(i, 1) = zeile : NotenBild(i, 2) = x : NotenBild(i, 4) = code : NotenBild(i, 7) = pos
+        If pos > 0 Then NotenBild(i, 3) = NotenPosY(pos)
+        Sort(i) = i
+        Return i
+    End Function
+
+    ' Die Maus fährt auf den Punkt des Notenblatts und klickt dort, wie unter Windows Forms
+    Private Sub Maus(x As Integer, y As Integer, Optional taste As MouseButtons = MouseButtons.Left, Optional klicks As Integer = 1)
+        Dim p = f.panNotenblatt
+        Dim Auslösen = Sub(name As String, e As MouseEventArgs)
+                           GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(p, {e})
+                       End Sub
+        Auslösen("OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
+        Auslösen("OnMouseClick", New MouseEventArgs(taste, 1, x, y, 0))
+        If klicks = 2 Then Auslösen("OnMouseDoubleClick", New MouseEventArgs(taste, 2, x, y, 0))
+    End Sub
+
+    <Fact>
+    Public Sub EinträgeWerdenNachZeileUndXSortiert()
+        Dim a = Note(2, 100, 7, 8)
+        Dim b = Note(1, 300, 7, 8)
+        Dim c = Zeichen(1, 120, 103)
+        SubRoutinen.SortierenNotenBild()
+        Assert.Equal({c, b, a}, {Sort(1), Sort(2), Sort(3)})
+    End Sub
+
+    <Fact>
+    Public Sub VorzeichenFolgenTonartUndVersetzungImTakt()
+        Tonart(1) = 1                                   ' G-Dur: f klingt als fis
+        Dim f1 = Note(1, 100, 7, 8)
+        Zeichen(1, 115, -2, 7)                          ' Auflösungszeichen vor dem zweiten f
+        Dim f2 = Note(1, 120, 7, 8)
+        Dim f3 = Note(1, 140, 7, 8)                     ' gilt bis zum Taktstrich
+        Zeichen(1, 160, 103)
+        Dim f4 = Note(1, 180, 7, 8)
+        Zeichen(1, 195, -1, 11)                         ' b vor dem c''
+        Dim c2 = Note(1, 200, 11, 8)
+        SubRoutinen.SortierenNotenBild()
+        SubRoutinen.VorzeichenLogik()
+
+        Assert.Equal(NotenMidi(7) + 1, NotenBild(f1, 8))
+        Assert.Equal(NotenMidi(7), NotenBild(f2, 8))
+        Assert.Equal(NotenMidi(7), NotenBild(f3, 8))
+        Assert.Equal(NotenMidi(7) + 1, NotenBild(f4, 8))
+        Assert.Equal(NotenMidi(11) - 1, NotenBild(c2, 8))
+        Assert.Equal(-1, NotenBild(c2, 12))
+    End Sub
+
+    <Fact>
+    Public Sub TaktnummernZählenDenAuftaktNurWennGewünscht()
+        Note(1, 100, 7, 8)                              ' Auftakt: ein Viertel im 4/4-Takt
+        Dim t1 = Zeichen(1, 120, 103)
+        Note(1, 140, 7, 32)
+        Dim t2 = Zeichen(1, 180, 103)
+        Note(1, 200, 7, 32)
+        SubRoutinen.SortierenNotenBild()
+
+        TaktNummerAnzeige = 1                           ' ohne Auftakt
+        SubRoutinen.TakteNummerieren()
+        Assert.Equal({1, 2}, {NotenBildTaktNummer(t1, 3), NotenBildTaktNummer(t2, 3)})
+
+        TaktNummerAnzeige = 2                           ' mit Auftakt
+        SubRoutinen.TakteNummerieren()
+        Assert.Equal({2, 3}, {NotenBildTaktNummer(t1, 3), NotenBildTaktNummer(t2, 3)})
+        TaktNummerAnzeige = 0
+    End Sub
+
+    <Fact>
+    Public Sub NoteAusDerQuelleBekommtDieTonhöheDesKlicks()
+        NotenblattZeichnen(ObersteZeile)
+        Maus(NotenQuellePosX(5), QuellePosY())          ' Viertelnote der 1. Stimme
+        Assert.Equal("QuelleErfasst", MausStatus)
+        Maus(NotenBlattLinkerRand + 200, ZeileY(1) + NotenPosY(9) + 1)
+        Maus(NotenBlattLinkerRand + 300, ZeileY(2) + NotenPosY(4) + 1)
+        Maus(0, 0, MouseButtons.Right)
+
+        Assert.Equal(2, pNotenBildMax)
+        Assert.Equal({1, 200, 9, 8, 1}, {NotenBild(1, 1), NotenBild(1, 2), NotenBild(1, 7), NotenBild(1, 4), NotenBild(1, 9)})
+        Assert.Equal({2, 300, 4, NotenMidi(4)}, {NotenBild(2, 1), NotenBild(2, 2), NotenBild(2, 7), NotenBild(2, 6)})
+        Assert.True(DatenGeändert)
+    End Sub
+
+    <Fact>
+    Public Sub PapierkorbUndDoppelklickLöschen()
+        Note(1, 200, 9, 8)
+        Note(1, 300, 7, 8)
+        Note(1, 400, 5, 8)
+        NotenblattZeichnen(ObersteZeile)
+
+        Maus(NotenBlattLinkerRand + 300, ZeileY(1) + NotenPosY(7) + 1)      ' Note aufnehmen
+        Assert.Equal("BildErfasst", MausStatus)
+        Maus(xPosPapierkorb + 5, yPosPapierkorb + 5)                        ' in den Papierkorb
+        Assert.Equal(2, pNotenBildMax)
+        Assert.Equal({200, 400}, {NotenBild(1, 2), NotenBild(2, 2)})
+
+        Maus(NotenBlattLinkerRand + 200, ZeileY(1) + NotenPosY(9) + 1, klicks:=2)
+        Assert.Equal(1, pNotenBildMax)
+        Assert.Equal(400, NotenBild(1, 2))
+    End Sub
+End Class
