@@ -73,6 +73,27 @@ Public Class DateiTests
     End Sub
 
     <Fact>
+    Public Sub BildKommtMitDemStückZurück()
+        Dim Bilddatei = Ordner & "/bild.jpg"
+        Using b As New Bitmap(40, 20)
+            b.Save(Bilddatei, Imaging.ImageFormat.Jpeg)
+        End Using
+        StückFüllen()
+        BildPfadUndDateiname = Bilddatei
+        BildFeld = New Bitmap(Bilddatei)
+        SubRoutinen.BildLesen()
+        BildXpos1 = 20 : BildYpos1 = 30
+        PfadUndDateiName = Ordner & "\Lied.zit"
+        SubRoutinen.DateiSpeichern()
+
+        BildVorhanden = False : BildFeld = Nothing : BildXpos1 = 0 : BildYpos1 = 0
+        SubRoutinen.DateiLesen()
+        Assert.True(BildVorhanden)
+        Assert.Equal(40, BildFeld.Width)
+        Assert.Equal({20.0, 30.0}, {CDbl(BildXpos1), CDbl(BildYpos1)})
+    End Sub
+
+    <Fact>
     Public Sub AnfügenHängtDieZeilenUntenAn()
         StückFüllen()
         PfadUndDateiName = Ordner & "\Lied.zit"

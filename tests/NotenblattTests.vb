@@ -62,6 +62,26 @@ Public Class NotenblattTests
     End Sub
 
     <Fact>
+    Public Sub AnsichtenZeigenStimmenUndStückInformation()
+        Note(1, 200, 9, 8, 1)
+        Note(1, 200, 4, 8, 2)
+        StückName = "Jägerlied"
+        DiverseFunktionen = (1 << 9) Or &H5A             ' Kategorie: 2. Eintrag
+        f.mnuAnsichtErsteStimmeNotenGerecht.PerformClick()
+        Assert.True(AnsichtErsteStimme And AnsichtNotenGerecht And Not AnsichtZweiteStimme)
+        f.mnuAnsichtOriginal.PerformClick()
+        Assert.True(AnsichtErsteStimme And AnsichtZweiteStimme And Not AnsichtNotenGerecht)
+
+        f.mnuAnsichtStückInfo.PerformClick()
+        Dim Info = Formulare.frmZitherSuchen
+        Assert.True(Info.Visible)
+        Assert.Equal("Ansicht", SuchStatus)
+        Assert.Equal("Jägerlied", Info.txtStückName.Text)
+        Assert.Equal(Info.StückInfoText(SuchBitIstwert, "A", 0), "Walzer")
+        Info.Close()
+    End Sub
+
+    <Fact>
     Public Sub EinträgeWerdenNachZeileUndXSortiert()
         Dim a = Note(2, 100, 7, 8)
         Dim b = Note(1, 300, 7, 8)
