@@ -4,4 +4,12 @@
 ''' </summary>
 Public Class frmZitherBeschreibung
 
+    Private Sub frmZitherBeschreibung_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        HilfeBeschreibungOffen = True
+    End Sub
+
+    Private Sub frmZitherBeschreibung_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        HilfeBeschreibungOffen = False
+    End Sub
+
 End Class
