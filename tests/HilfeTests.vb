@@ -9,6 +9,7 @@ Public Class HilfeTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        NotenBlattAktiv = False
         ChDir(AltesVerzeichnis)
         Directory.Delete(Ordner, True)
     End Sub

@@ -35,10 +35,15 @@ Friend Module Programm
     ''' Beantwortet die nächsten modalen Dialoge: ein Eingabefeld bekommt die nächste Antwort,
     ''' jeder Dialog wird mit OK geschlossen. Die Titel der Dialoge landen in der Liste.
     ''' </summary>
+    ' Der Timer des letzten Aufrufs; ein neuer Aufruf hält ihn an
+    Private Beantworter As System.Windows.Forms.Timer
+
     Friend Function DialogeBeantworten(ParamArray Antworten() As String) As List(Of String)
         Dim Titel As New List(Of String)
         Dim Offen As New Queue(Of String)(Antworten)
+        If Beantworter IsNot Nothing Then Beantworter.Stop()
         Dim t As New System.Windows.Forms.Timer With {.Interval = 150}
+        Beantworter = t
         AddHandler t.Tick,
             Sub()
                 For Each d As Form In Application.OpenForms.Cast(Of Form)().ToList()
