@@ -269,7 +269,7 @@ Partial Module SubRoutinen
     End Function
 
     ' Teile 2 und 3: Tonart/Taktart je Zeile und NotenBild (DateiLesen und DateiAnfügen)
-    Private Sub NotenDatenLesen(ByVal Nummer As Integer, ByVal TonartZeile() As Short, ByVal TaktartZeile() As Short,
+    Friend Sub NotenDatenLesen(ByVal Nummer As Integer, ByVal TonartZeile() As Short, ByVal TaktartZeile() As Short,
                                 ByVal Noten(,) As Integer, ByRef NotenMax As Integer)
         Dim i, j As Integer
         Dim Anzahl As Integer

@@ -1,3 +1,4 @@
+Imports System.IO
 ''' <summary>
 ''' Suchen von Stücken nach Stück-Daten und Such-Bits (Kategorie, Land, Region, Anlass),
 ''' Anzeige der Stück-Info (SuchStatus "Ansicht") und Setzen der Such-Bits (SuchStatus "Setzen").
@@ -22,6 +23,13 @@ Public Class frmZitherSuchen
     Private SuchTextRegion(BitsProListe - 1) As String
     Private SuchTextAnlass(BitsProListe - 1) As String
 
+    ' Bearbeiten: OK setzt die Stück-Info des offenen Stücks, sonst sucht OK
+    Private StückBearbeiten As Boolean
+    ' Datenordner vor der Suche: beim Schliessen bekommt Pfad ihn zurück
+    Private PfadVorSuche As String = ""
+    ' Stück-Dateien von "Ordner einlesen" für "Ordner korrigieren"
+    Private OrdnerDateien As New List(Of String)
+
     Private Sub frmZitherSuchen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SuchTextKategorieFüllen()
         SuchTextLandFüllen()
@@ -29,16 +37,14 @@ Public Class frmZitherSuchen
         SuchTextAnlassFüllen()
     End Sub
 
-    ''' <summary>Die Stück-Daten (Bearbeiten) sperren.</summary>
+    ''' <summary>OK sucht mit der Auswahl ("Suchen"), statt sie dem Stück zu geben.</summary>
     Public Sub BearbeitenDisable()
-        txtStückName.ReadOnly = True
-        txtKomponist.ReadOnly = True
+        StückBearbeiten = False
     End Sub
 
-    ''' <summary>Die Stück-Daten (Bearbeiten) freigeben.</summary>
+    ''' <summary>OK gibt die Auswahl der Listen dem offenen Stück ("Setzen").</summary>
     Public Sub BearbeitenEnable()
-        txtStückName.ReadOnly = False
-        txtKomponist.ReadOnly = False
+        StückBearbeiten = True
     End Sub
 
     ''' <summary>Die in SuchBitIstwert gesetzten Bits in den Listen markieren.</summary>
@@ -133,6 +139,168 @@ Public Class frmZitherSuchen
             Tabelle(i) = frmZitherSprache.UebersetzenWort(Wörter(i))
         Next
         If Liste.Items.Count = 0 Then Liste.Items.AddRange(Tabelle)
+    End Sub
+
+    ''' <summary>Such-Bits der Auswahl in den vier Listen.</summary>
+    Public Function AuswahlBits() As Integer
+        Return ListeBits(lstKategorie, KategorieStartBit) Or ListeBits(lstLand, LandStartBit) Or
+               ListeBits(lstRegion, RegionStartBit) Or ListeBits(lstAnlass, AnlassStartBit)
+    End Function
+
+    Private Function ListeBits(ByVal Liste As ListBox, ByVal StartBit As Integer) As Integer
+        Dim Bits As Integer = 0
+        For Each i As Integer In Liste.SelectedIndices
+            Bits = Bits Or (1 << (StartBit + i))
+        Next
+        Return Bits
+    End Function
+
+    ''' <summary>
+    ''' Passt ein Stück zur Suche? Titel und Komponist müssen den Suchtext enthalten (Gross/Klein egal).
+    ''' Hat eine Liste eine Auswahl, muss das Stück mindestens eines ihrer Bits haben. Leere Suche: alles passt.
+    ''' </summary>
+    Public Function StückPasst(ByVal Titel As String, ByVal Komp As String, ByVal Bits As Integer,
+                               ByVal SuchTitel As String, ByVal SuchKomponist As String, ByVal SuchBits As Integer) As Boolean
+        Dim Maske As Integer
+        If Titel.IndexOf(SuchTitel.Trim(), StringComparison.CurrentCultureIgnoreCase) < 0 Then Return False
+        If Komp.IndexOf(SuchKomponist.Trim(), StringComparison.CurrentCultureIgnoreCase) < 0 Then Return False
+        For Each StartBit As Integer In {KategorieStartBit, LandStartBit, RegionStartBit, AnlassStartBit}
+            Maske = ((1 << BitsProListe) - 1) << StartBit
+            If (SuchBits And Maske) <> 0 And (Bits And SuchBits And Maske) = 0 Then Return False
+        Next
+        Return True
+    End Function
+
+    ' Kopf einer Stück-Datei: Titel, Komponist, 14 Zahlen, DiverseFunktionen (wie die Stück-Liste)
+    Private Function KopfLesen(ByVal Datei As String, ByRef Titel As String, ByRef Komp As String, ByRef Bits As Integer) As Boolean
+        Dim ff As Integer = FreeFile()
+        Dim Wert As Single
+        Dim i As Integer
+        Try
+            FileOpen(ff, Datei, OpenMode.Input)
+            Input(ff, Titel)
+            Input(ff, Komp)
+            For i = 1 To 14
+                Input(ff, Wert)
+            Next
+            Input(ff, Bits)
+            FileClose(ff)
+        Catch ex As Exception
+            FileClose(ff)
+            Return False
+        End Try
+        Titel = Titel.Replace(Chr(171), Chr(34))
+        Komp = Komp.Replace(Chr(171), Chr(34))
+        Return True
+    End Function
+
+    Private Sub butOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butOK.Click
+        If StückBearbeiten Then
+            ' Setzen: die unteren 8 Bits von DiverseFunktionen bleiben
+            SuchBitIstwert = AuswahlBits()
+            DiverseFunktionen = (DiverseFunktionen And &HFF) Or SuchBitIstwert
+            DatenGeändert = True
+            Me.Close()
+        Else
+            StückeSuchen()
+        End If
+    End Sub
+
+    ' Die Treffer im Datenordner kommen in den Ordner PfadSuchen (mit SearchInfo.txt). Pfad zeigt
+    ' dann dorthin: Datei → Öffnen zeigt die Treffer, und der Timer sperrt dabei das Ändern.
+    Private Sub StückeSuchen()
+        Dim Titel As String = ""
+        Dim Komp As String = ""
+        Dim Bits As Integer
+        Dim SuchBits As Integer = AuswahlBits()
+        Dim Treffer As New List(Of String)
+        Dim Teile As New List(Of String)
+        Dim ff As Integer
+
+        If Pfad <> PfadSuchen Then PfadVorSuche = Pfad
+        For Each Datei As String In Directory.GetFiles(PfadVorSuche, "*.zit")
+            If KopfLesen(Datei, Titel, Komp, Bits) AndAlso StückPasst(Titel, Komp, Bits, txtStückName.Text, txtKomponist.Text, SuchBits) Then
+                Treffer.Add(Datei)
+            End If
+        Next
+        If Treffer.Count = 0 Then
+            MsgBox(frmZitherSprache.UebersetzenSatz("Kein Stück gefunden !"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Suchen"))
+            Exit Sub
+        End If
+
+        PfadSuchen = PfadVorSuche & OrdnerSuchen & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(PfadSuchen)
+        For Each Datei As String In Directory.GetFiles(PfadSuchen, "*.zit")
+            File.Delete(Datei)
+        Next
+        For Each Datei As String In Treffer
+            File.Copy(Datei, PfadSuchen & Path.GetFileName(Datei), True)
+            File.SetLastWriteTime(PfadSuchen & Path.GetFileName(Datei), File.GetLastWriteTime(Datei))
+        Next
+
+        If txtStückName.Text.Trim() <> "" Then Teile.Add(txtStückName.Text.Trim())
+        If txtKomponist.Text.Trim() <> "" Then Teile.Add(txtKomponist.Text.Trim())
+        If SuchBits <> 0 Then Teile.Add(StückInfoText(SuchBits, "A", 0))
+        SearchInfoText = frmZitherSprache.UebersetzenWort("Suchen") & ": " & String.Join(" / ", Teile) & "  (" & Treffer.Count & ")"
+        ff = FreeFile()
+        FileOpen(ff, PfadSuchen & "SearchInfo.txt", OpenMode.Output)
+        WriteLine(ff, SearchInfoText.Replace(Chr(34), Chr(171)))
+        FileClose(ff)
+
+        Pfad = PfadSuchen
+        MsgBox(Treffer.Count & " " & frmZitherSprache.UebersetzenSatz("Stücke gefunden") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> Datei öffnen"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Suchen"))
+    End Sub
+
+    Private Sub frmZitherSuchen_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
+        ' Ende der Suche: Pfad zeigt wieder auf den Datenordner
+        If PfadVorSuche <> "" And Pfad = PfadSuchen Then Pfad = PfadVorSuche
+    End Sub
+
+    Private Sub butAuswahlLöschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butAuswahlLöschen.Click
+        lstKategorie.ClearSelected()
+        lstLand.ClearSelected()
+        lstRegion.ClearSelected()
+        lstAnlass.ClearSelected()
+    End Sub
+
+    ' Ordner einlesen: die Stück-Dateien des Datenordners
+    Private Sub butOrdnerEinlesen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butOrdnerEinlesen.Click
+        Dim Titel As String = ""
+        Dim Komp As String = ""
+        Dim Bits As Integer
+        Dim OhneInfo As Integer = 0
+
+        OrdnerDateien.Clear()
+        For Each Datei As String In Directory.GetFiles(Pfad, "*.zit")
+            If KopfLesen(Datei, Titel, Komp, Bits) Then
+                OrdnerDateien.Add(Datei)
+                If (Bits And &HFFFFFF00) = 0 Then OhneInfo = OhneInfo + 1
+            End If
+        Next
+        butOrdnerKorrigieren.Enabled = OrdnerDateien.Count > 0
+        MsgBox(Pfad & vbCrLf & OrdnerDateien.Count & " " & frmZitherSprache.UebersetzenWort("Stücke") & ", " & OhneInfo & " " & frmZitherSprache.UebersetzenSatz("ohne Stück-Info"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Ordner einlesen"))
+    End Sub
+
+    ' Ordner korrigieren: die Auswahl der Listen kommt zu den Such-Bits jeder eingelesenen Datei
+    ' (letztes Feld der ersten Zeile); mit "Datum lassen" behält die Datei ihr Datum.
+    Private Sub butOrdnerKorrigieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butOrdnerKorrigieren.Click
+        Dim Bits As Integer = AuswahlBits()
+        Dim Datum As Date
+        Dim Text, Kopf As String
+        Dim k, Neu As Integer
+
+        For Each Datei As String In OrdnerDateien
+            Datum = File.GetLastWriteTime(Datei)
+            Text = System.Text.Encoding.Default.GetString(File.ReadAllBytes(Datei))
+            Kopf = Text.Substring(0, Text.IndexOf(vbLf)).TrimEnd(Chr(13))
+            k = Kopf.LastIndexOf(",")
+            Neu = CInt(Kopf.Substring(k + 1)) Or Bits
+            Text = Kopf.Substring(0, k + 1) & Neu & Text.Substring(Kopf.Length)
+            File.WriteAllBytes(Datei, System.Text.Encoding.Default.GetBytes(Text))
+            If chkDatumLassen.Checked Then File.SetLastWriteTime(Datei, Datum)
+            If Datei = PfadUndDateiName Then DiverseFunktionen = Neu
+        Next
+        MsgBox(OrdnerDateien.Count & " " & frmZitherSprache.UebersetzenSatz("Stücke korrigiert"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Ordner korrigieren"))
     End Sub
 
 End Class
