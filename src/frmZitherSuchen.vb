@@ -224,6 +224,7 @@ Public Class frmZitherSuchen
             End If
         Next
         If Treffer.Count = 0 Then
+            Pfad = PfadVorSuche
             MsgBox(frmZitherSprache.UebersetzenSatz("Kein Stück gefunden !"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Suchen"))
             Exit Sub
         End If

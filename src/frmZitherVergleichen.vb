@@ -81,7 +81,7 @@ Public Class frmZitherVergleichen
         VergleichenAktiv = True
         NotenblattZeichnen(ObersteZeile)
 
-        lblVergleichen.Text = Datei & vbCrLf &
+        lblVergleichen.Text = IO.Path.GetFileName(Datei) & vbCrLf &
             Fehler1 & " " & frmZitherSprache.UebersetzenSatz("Einträge nur in dieser Datei (farbig markiert)") & vbCrLf &
             Fehler2 & " " & frmZitherSprache.UebersetzenSatz("Einträge nur im Notenblatt")
         Me.Show()
