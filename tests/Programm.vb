@@ -39,8 +39,11 @@ Friend Module Programm
         Dim Titel As New List(Of String)
         Dim Offen As New Queue(Of String)(Antworten)
         Dim t As New System.Windows.Forms.Timer With {.Interval = 150}
+        ' Der Timer gehört zum laufenden Test: mit dessen Hauptfenster endet er
+        Dim Haupt = Application.OpenForms.OfType(Of frmZither)().FirstOrDefault()
         AddHandler t.Tick,
             Sub()
+                If Haupt Is Nothing OrElse Haupt.IsDisposed Then t.Stop() : Return
                 For Each d As Form In Application.OpenForms.Cast(Of Form)().ToList()
                     If Not d.Modal OrElse d.Tag Is "beantwortet" Then Continue For
                     d.Tag = "beantwortet"
