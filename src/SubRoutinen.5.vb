@@ -485,8 +485,55 @@ Partial Module SubRoutinen
     '-----------------------------------------------------------------------------------------
     ' MusicXML: Takte freistellen
 
+    ' Läuft ein Takt ohne Taktstrich in die nächste Zeile weiter, gelten seine Vorzeichen dort
+    ' nicht mehr (VorzeichenLogik beginnt jede Zeile neu): sie werden vor der ersten Note
+    ' dieser Lage und Stimme in der neuen Zeile wiederholt.
     Public Sub VorzeichenNeueZeile()
-        Throw New NotImplementedException("MusicXML")
+        Dim i, e, zeile, lage, wert, x As Integer
+        Dim Offen As New Dictionary(Of Integer, Integer)      'Stimme * 100 + Lage -> Vorzeichen
+        Dim Übertrag As New Dictionary(Of Integer, Integer)
+        Dim taktOffen As Boolean
+        Dim pAlt As Integer = pNotenBildMax
+
+        SortierenNotenBild()
+        VorzeichenStimmeSetzen()
+        zeile = -1
+        For i = 1 To pAlt
+            e = Sort(i)
+            If NotenBild(e, 1) < 1 Then Continue For
+            If NotenBild(e, 1) <> zeile Then
+                zeile = NotenBild(e, 1)
+                Übertrag = If(taktOffen, New Dictionary(Of Integer, Integer)(Offen), New Dictionary(Of Integer, Integer))
+                Offen.Clear()
+            End If
+            wert = NotenBild(e, 4)
+            lage = NotenBild(e, 7)
+            taktOffen = True
+            If NotenBild(e, 5) = 0 Then
+                Select Case wert
+                    Case -2, -1, 1
+                        Offen(NotenBildZeichenStimme(e) * 100 + lage) = wert
+                        Übertrag.Remove(NotenBildZeichenStimme(e) * 100 + lage)
+                    Case 103, 104, 105
+                        Offen.Clear()
+                        Übertrag.Clear()
+                        taktOffen = False
+                End Select
+            ElseIf Übertrag.ContainsKey(NotenBild(e, 9) * 100 + lage) And pNotenBild <= SpeicherVoll Then
+                x = NotenBild(e, 2) - xRaster
+                NotenBild(pNotenBild, 1) = zeile
+                NotenBild(pNotenBild, 2) = x
+                NotenBild(pNotenBild, 3) = NotenPosY(lage)
+                NotenBild(pNotenBild, 4) = Übertrag(NotenBild(e, 9) * 100 + lage)
+                NotenBild(pNotenBild, 7) = lage
+                Sort(pNotenBild) = pNotenBild
+                Offen(NotenBild(e, 9) * 100 + lage) = NotenBild(pNotenBild, 4)
+                Übertrag.Remove(NotenBild(e, 9) * 100 + lage)
+                pNotenBild = pNotenBild + 1
+            End If
+        Next
+        pNotenBildMax = pNotenBild - 1
+        SortierenNotenBild()
     End Sub
 
 End Module

@@ -262,13 +262,101 @@ Module ZitherBlatt
     End Sub
 
     ' Vorzeichen in Takten und Zeilen prüfen (korrigieren = True: auch berichtigen)
+    ' Geprüft wird wie in VorzeichenLogik (je Stimme und Lage, bis zum Taktstrich): ein
+    ' Vorzeichen, das nichts ändert oder vor dem keine Note dieser Lage im Takt folgt, wird
+    ' gelöscht (korrigieren) oder rot markiert.
     Public Sub VorzeichenKontrolle(ByVal korrigieren As Boolean)
-        Throw New NotImplementedException("MusicXML")
+        Dim i, k, e, lage, stimme, wert, zeile As Integer
+        Dim Versetzung(2, NotenPosMax + 7) As Integer
+        Dim überflüssig, gefunden As Boolean
+
+        SortierenNotenBild()
+        VorzeichenStimmeSetzen()
+        zeile = -1
+        For i = 1 To pNotenBildMax
+            e = Sort(i)
+            If NotenBild(e, 1) < 1 Then Continue For
+            If NotenBild(e, 1) <> zeile Or (NotenBild(e, 5) = 0 And NotenBild(e, 4) >= 103 And NotenBild(e, 4) <= 105) Then
+                If NotenBild(e, 1) <> zeile Then
+                    zeile = NotenBild(e, 1)
+                    VorzeichenFüllen(CShort(zeile))
+                End If
+                Array.Clear(Versetzung, 0, Versetzung.Length)
+                For k = 0 To 2
+                    For lage = 1 To System.Math.Min(Vorzeichen.Length - 1, NotenPosMax + 7)
+                        Versetzung(k, lage) = Vorzeichen(lage)
+                    Next
+                Next
+            End If
+            If NotenBild(e, 5) <> 0 Or NotenBild(e, 4) < -2 Or NotenBild(e, 4) > 1 Or NotenBild(e, 4) = 0 Then Continue For
+
+            lage = NotenBild(e, 7)
+            If lage < 0 Or lage > NotenPosMax + 7 Then Continue For
+            wert = NotenBild(e, 4)
+            If wert = -2 Then wert = 0
+            stimme = NotenBildZeichenStimme(e)
+            überflüssig = True
+            For k = i + 1 To pNotenBildMax
+                If NotenBild(Sort(k), 1) <> zeile Then Exit For
+                If NotenBild(Sort(k), 5) = 0 And NotenBild(Sort(k), 4) >= 103 And NotenBild(Sort(k), 4) <= 105 Then Exit For
+                If NotenBild(Sort(k), 5) <> 0 And NotenBild(Sort(k), 7) = lage Then
+                    überflüssig = (Versetzung(stimme, lage) = wert)
+                    Exit For
+                End If
+            Next
+            If überflüssig Then
+                If korrigieren Then
+                    NotenBild(e, 1) = 0
+                    gefunden = True
+                Else
+                    NotenBildFehler(e) = "Vorzeichen"
+                    NotenBildFehlerZeile(e) = zeile
+                End If
+            ElseIf stimme = 0 Then
+                For k = 0 To 2
+                    Versetzung(k, lage) = wert
+                Next
+            Else
+                Versetzung(stimme, lage) = wert
+            End If
+        Next
+        If gefunden Then NotenbildGelöschtesEntfernen()
     End Sub
 
     ' Aufeinander liegende Noten löschen
+    ' (gleiche Zeile, x und y; von zwei Noten bleibt die der 1. Stimme, von zwei gleichen
+    ' Vorzeichen das erste)
     Public Sub AufeinanderLöschen()
-        Throw New NotImplementedException("MusicXML")
+        Dim i, k, a, b As Integer
+        Dim gefunden As Boolean
+
+        For i = 1 To pNotenBildMax
+            a = Sort(i)
+            For k = i + 1 To pNotenBildMax
+                b = Sort(k)
+                If NotenBild(a, 1) < 1 Then Exit For
+                If NotenBild(b, 1) < 1 Or NotenBild(b, 1) <> NotenBild(a, 1) Or NotenBild(b, 2) <> NotenBild(a, 2) Or NotenBild(b, 3) <> NotenBild(a, 3) Then Continue For
+                If NotenBild(a, 5) <> 0 And NotenBild(b, 5) <> 0 Then
+                    If NotenBild(a, 9) = 2 And NotenBild(b, 9) = 1 Then
+                        NotenBild(a, 1) = 0
+                    Else
+                        NotenBild(b, 1) = 0
+                    End If
+                    gefunden = True
+                ElseIf NotenBild(a, 5) = 0 And NotenBild(b, 5) = 0 And NotenBild(a, 4) = NotenBild(b, 4) And NotenBild(a, 4) >= -2 And NotenBild(a, 4) <= 1 Then
+                    NotenBild(b, 1) = 0
+                    gefunden = True
+                End If
+            Next
+        Next
+        If gefunden Then
+            NotenbildGelöschtesEntfernen()
+            If StatusSpeichernUnter.StartsWith("XML-Datei") Then
+                StatusSpeichernUnter = "XML-Datei+Aufeinander"
+            Else
+                StatusSpeichernUnter = "Aufeinander"
+            End If
+        End If
     End Sub
 
     ' Akkorde zur Melodie erzeugen (Tabelle AkkGeniDekoderTabNr)
