@@ -166,14 +166,14 @@ Module XML_Routinen
             XML_InfoText = XML_InfoText & s.Value & vbCrLf
         Next
         For i = 1 To Teile.Count
-            XML_InfoText = XML_InfoText & i & " = " & XML_TeilListe(i) & " (" & Teile(i - 1).Descendants("pitch").Count & ")" & vbCrLf
+            XML_InfoText = XML_InfoText & "Teil " & i & " = " & XML_TeilListe(i) & " (" & Teile(i - 1).Descendants("pitch").Count & ")" & vbCrLf
         Next
         XML_InfoText = XML_InfoText & XML_TeilListe(XML_MelodieTeilNummer1)
         If XML_MelodieTeilNummer2 > 0 Then XML_InfoText = XML_InfoText & " + " & XML_TeilListe(XML_MelodieTeilNummer2)
-        XML_InfoText = XML_InfoText & vbCrLf & XML_Takte.Count & " (" & XML_Takte(0).Nummer & "-" & XML_Takte(XML_Takte.Count - 1).Nummer & ")" & vbCrLf
-        XML_InfoText = XML_InfoText & XML_Takte(0).Tonart & "  " & XML_Takte(0).Taktart \ 10 & "/" & XML_Takte(0).Taktart Mod 10
+        XML_InfoText = XML_InfoText & vbCrLf & "Takte: " & XML_Takte.Count & " (" & XML_Takte(0).Nummer & "-" & XML_Takte(XML_Takte.Count - 1).Nummer & ")" & vbCrLf
+        XML_InfoText = XML_InfoText & "Tonart: " & XML_Takte(0).Tonart & "   Taktart: " & XML_Takte(0).Taktart \ 10 & "/" & XML_Takte(0).Taktart Mod 10
         For i = 0 To XML_Strophen.Count - 1
-            XML_InfoText = XML_InfoText & vbCrLf & (i + 1) & ". " & XML_Strophen(i)
+            XML_InfoText = XML_InfoText & vbCrLf & "Strophe " & (i + 1) & ": " & XML_Strophen(i)
         Next
         Return True
     End Function
@@ -665,6 +665,18 @@ Module XML_Routinen
         Next
         pNotenBildMax = p
         pNotenBild = p + 1
+
+        ' Ohne Wiederholung folgt ein Takt nicht mehr seinem Vorgänger: Spalte 10 eines
+        ' Taktstrichs bekommt die Nummer vor dem folgenden Takt (TakteNummerieren zählt + 1)
+        If OhneWiederholung Then
+            Dim Striche As New List(Of Integer)
+            For k = 1 To p
+                If NotenBild(k, 4) = 103 And NotenBild(k, 5) = 0 And NotenBild(k, 10) > 0 Then Striche.Add(k)
+            Next
+            For k = 0 To Striche.Count - 2
+                NotenBild(Striche(k), 10) = NotenBild(Striche(k + 1), 10) - 1
+            Next
+        End If
         Return True
     End Function
 

@@ -31,6 +31,8 @@ Friend Module Programm
         Return f
     End Function
 
+    Private Beantworter As System.Windows.Forms.Timer
+
     ''' <summary>
     ''' Beantwortet die nächsten modalen Dialoge: ein Eingabefeld bekommt die nächste Antwort,
     ''' jeder Dialog wird mit OK geschlossen. Die Titel der Dialoge landen in der Liste.
@@ -39,6 +41,9 @@ Friend Module Programm
         Dim Titel As New List(Of String)
         Dim Offen As New Queue(Of String)(Antworten)
         Dim t As New System.Windows.Forms.Timer With {.Interval = 150}
+        ' Der Timer eines früheren Aufrufs (auch aus einem früheren Test) antwortet nicht mehr
+        If Beantworter IsNot Nothing Then Beantworter.Stop()
+        Beantworter = t
         AddHandler t.Tick,
             Sub()
                 For Each d As Form In Application.OpenForms.Cast(Of Form)().ToList()
