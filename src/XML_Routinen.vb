@@ -53,7 +53,7 @@ Module XML_Routinen
         frmZither.ProgressBar1.Visible = True
 
         If Not XML_DateiLesen(XML_PfadUndDateiname) Then
-            XML_DatenBereit = False
+            If XML_Takte.Count = 0 Then XML_DatenBereit = False
             NotenblattZeichnen(ObersteZeile)
             Exit Sub
         End If
@@ -801,7 +801,6 @@ Module XML_Routinen
         Else
             StatusSpeichernUnter = "XML_Auto"
         End If
-        XML_AutomatBetrieb = False
     End Sub
 
     Public Sub XML_DateiInfoSchreiben()
