@@ -212,10 +212,13 @@ Public Class MusicXmlTests
     End Sub
 
     <Fact>
-    Public Sub FalscheDateiWirdGemeldet()
+    Public Sub FalscheDateiWirdGemeldetUndDasStückBleibt()
+        Öffnen(Lied, "1")
+        Dim n = pNotenBildMax
         Dim Dialoge = Öffnen("<score-timewise/>")
         Assert.Contains("XML-Fehler", Dialoge)
-        Assert.False(XML_DatenBereit)
+        Assert.Equal(n, pNotenBildMax)
+        Assert.True(XML_DatenBereit)
     End Sub
 
     <Fact>
