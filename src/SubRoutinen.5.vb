@@ -379,56 +379,526 @@ Partial Module SubRoutinen
     ' Bearbeiten: Notenbild umbauen, Transponieren
 
 
+    ' Lineal: NotenBildMasstab(Eintrag, 1) = fortlaufendes x des abgerollten Stücks in der
+    ' Leseordnung Sort (die TeilNachObenSchieben eben umgestellt hat); ein Rücksprung oder
+    ' Zeilenwechsel zählt 30 wie beim Noten-Bereich. Spalte 2 = 1 für Taktstriche.
     Public Sub MasstabFüllen()
-        Throw New NotImplementedException("Editing")
+        Dim i, k, Abstand As Integer
+
+        For i = 1 To pNotenBildMax
+            k = Sort(i)
+            If i = 1 Then
+                NotenBildMasstab(k, 1) = Math.Max(0, NotenBild(k, 2) - (NotenAnfangX + 10))
+            Else
+                Abstand = NotenBild(k, 2) - NotenBild(Sort(i - 1), 2)
+                If Abstand < 0 Or NotenBild(k, 1) <> NotenBild(Sort(i - 1), 1) Then Abstand = 30
+                NotenBildMasstab(k, 1) = NotenBildMasstab(Sort(i - 1), 1) + Abstand
+            End If
+            If NotenBild(k, 5) = 0 And NotenBild(k, 4) = 103 Then
+                NotenBildMasstab(k, 2) = 1
+            Else
+                NotenBildMasstab(k, 2) = 0
+            End If
+        Next
     End Sub
 
+    ' Zeile und x aus dem Lineal: Zeilenbreite NotenEndeX - NotenAnfangX - 20, Zeilen beginnen
+    ' bei NotenAnfangX + 10, Noten auf das Raster von 10.
     Public Sub PositionenKorrigieren()
-        Throw New NotImplementedException("Editing")
+        Dim i, k, Breite As Integer
+
+        Breite = NotenEndeX - NotenAnfangX - 20
+        For i = 1 To pNotenBildMax
+            k = Sort(i)
+            NotenBild(k, 1) = NotenBildMasstab(k, 1) \ Breite + 1
+            PositionSetzen(k, NotenBildMasstab(k, 1) Mod Breite)
+        Next
     End Sub
 
+    Private Sub PositionSetzen(ByVal k As Integer, ByVal xRel As Integer)
+        Dim x As Integer = NotenAnfangX + 10 + xRel
+        If NotenBild(k, 5) <> 0 Then x = Math.Floor((x + 5) / 10) * 10
+        NotenBild(k, 2) = x
+    End Sub
+
+    ' Zeilenumbrüche auf Taktstriche legen: ein Takt, der nicht mehr in die Zeile passt, beginnt
+    ' die nächste Zeile (nur ein Takt länger als eine Zeile wird geteilt). Mehr als ZeilenMax
+    ' Zeilen: FehlerZusammenschieben.
     Public Sub ZusammenschiebenOptimieren()
-        Throw New NotImplementedException("Editing")
+        Dim i, j, von, Zeile, Anfang, Breite, m As Integer
+
+        Breite = NotenEndeX - NotenAnfangX - 20
+        FehlerZusammenschieben = False
+        Zeile = 1
+        Anfang = 0
+        von = 1
+        For i = 1 To pNotenBildMax
+            If NotenBildMasstab(Sort(i), 2) = 1 Or i = pNotenBildMax Then
+                If NotenBildMasstab(Sort(i), 1) - Anfang > Breite And NotenBildMasstab(Sort(von), 1) > Anfang Then
+                    Zeile += 1
+                    Anfang = NotenBildMasstab(Sort(von), 1)
+                End If
+                For j = von To i
+                    m = NotenBildMasstab(Sort(j), 1) - Anfang
+                    If m > Breite Then
+                        Zeile += 1
+                        Anfang = NotenBildMasstab(Sort(j), 1)
+                        m = 0
+                    End If
+                    NotenBild(Sort(j), 1) = Zeile
+                    PositionSetzen(Sort(j), m)
+                Next
+                von = i + 1
+            End If
+        Next
+        If Zeile > ZeilenMax Then FehlerZusammenschieben = True
     End Sub
 
+    ' Abstände mit ZusammenFaktor strecken/stauchen; der Abstand eines Vorzeichens zu seiner Note bleibt.
     Public Sub Zusammenschieben()
-        Throw New NotImplementedException("Editing")
+        Dim i, k, Vorher As Integer
+        Dim Neu(pNotenBildMax) As Integer
+
+        SortierenNotenBild()
+        MasstabFüllen()
+        For i = 1 To pNotenBildMax
+            k = Sort(i)
+            If i = 1 Then
+                Neu(i) = NotenBildMasstab(k, 1)
+            Else
+                Vorher = Sort(i - 1)
+                If NotenBild(Vorher, 5) = 0 And (NotenBild(Vorher, 4) = -2 Or NotenBild(Vorher, 4) = -1 Or NotenBild(Vorher, 4) = 1) Then
+                    Neu(i) = Neu(i - 1) + NotenBildMasstab(k, 1) - NotenBildMasstab(Vorher, 1)
+                Else
+                    Neu(i) = Neu(i - 1) + CInt((NotenBildMasstab(k, 1) - NotenBildMasstab(Vorher, 1)) * ZusammenFaktor)
+                End If
+            End If
+        Next
+        For i = 1 To pNotenBildMax
+            NotenBildMasstab(Sort(i), 1) = Neu(i)
+        Next
+        PositionenKorrigieren()
+        ZusammenschiebenOptimieren()
+        BearbeitenFertig("BearbeitenZS")
+        If FehlerZusammenschieben = True Then MsgBox(frmZitherSprache.UebersetzenSatz("Zuviele Zeilen"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Notenblatt bearbeiten"))
     End Sub
 
+    ' Gemeinsamer Schluss der Bearbeiten-Punkte: Zustand für "Speichern unter", Notenblatt ab Zeile 1
+    Private Sub BearbeitenFertig(ByVal Status As String)
+        NotenBlattBearbeitenAktiv = True
+        StatusSpeichernUnter = Status
+        NotenBlattErstellenNötig = True
+        DatenGeändert = True
+        If Not frmZither.VScrollBar1.Value = 1 Then
+            frmZither.VScrollBar1.Value = 1
+        Else
+            ObersteZeile = 1
+            NotenblattZeichnen(ObersteZeile)
+        End If
+    End Sub
+
+    ' Lineal hinter den Lesepositionen von..bis um deren Länge zurücknehmen (Lücke schliessen)
+    Private Sub MasstabLückeSchliessen(ByVal von As Integer, ByVal bis As Integer)
+        Dim i, Länge As Integer
+
+        If bis >= pNotenBildMax Then Exit Sub
+        Länge = NotenBildMasstab(Sort(bis + 1), 1) - NotenBildMasstab(Sort(von), 1)
+        For i = bis + 1 To pNotenBildMax
+            NotenBildMasstab(Sort(i), 1) -= Länge
+        Next
+    End Sub
+
+    ' Teil TeilStart (Zeichen 110 + TeilStart bis vor das nächste Teilzeichen 111..114) löschen
     Public Sub TeilLöschen()
-        Throw New NotImplementedException("Editing")
+        Dim i, TeilAnfang, TeilEnde As Integer
+
+        SortierenNotenBild()
+        For i = 1 To pNotenBildMax
+            If TeilAnfang > 0 Then
+                If NotenBild(Sort(i), 4) > 110 And NotenBild(Sort(i), 4) < 115 And NotenBild(Sort(i), 5) = 0 Then
+                    TeilEnde = i - 1
+                    Exit For
+                ElseIf i = pNotenBildMax Then
+                    TeilEnde = i
+                End If
+            End If
+            If NotenBild(Sort(i), 4) = 110 + TeilStart And NotenBild(Sort(i), 5) = 0 And TeilAnfang = 0 Then
+                TeilAnfang = i
+                If i = pNotenBildMax Then TeilEnde = i
+            End If
+        Next
+        If TeilAnfang = 0 Or TeilEnde = 0 Then
+            MsgBox(frmZitherSprache.UebersetzenSatz("Teil fehlt !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Notenblatt bearbeiten"))
+            Exit Sub
+        End If
+
+        MasstabFüllen()
+        MasstabLückeSchliessen(TeilAnfang, TeilEnde)
+        For i = TeilAnfang To TeilEnde
+            NotenBild(Sort(i), 1) = 0
+        Next
+        NotenbildGelöschtesEntfernen()
+        PositionenKorrigieren()
+        ZusammenschiebenOptimieren()
+        BearbeitenFertig("BearbeitenTL")
+        If FehlerZusammenschieben = True Then MsgBox(frmZitherSprache.UebersetzenSatz("Zuviele Zeilen"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Notenblatt bearbeiten"))
     End Sub
 
+    ' Noten der Stimme StimmeNr und ihre Vorzeichen löschen. Modus "n": vom Menü (Zustand und
+    ' Neuzeichnen), sonst nur löschen (ZweitStimmeGenerator).
     Public Sub StimmeLöschen(ByVal StimmeNr As Short, ByVal Modus As String)
-        Throw New NotImplementedException("Editing")
+        Dim i, k As Integer
+
+        SortierenNotenBild()
+        VorzeichenStimmeSetzen()
+        For i = 1 To pNotenBildMax
+            k = Sort(i)
+            If NotenBild(k, 5) <> 0 Then
+                If NotenBild(k, 9) = StimmeNr Then NotenBild(k, 1) = 0
+            ElseIf NotenBild(k, 4) = -2 Or NotenBild(k, 4) = -1 Or NotenBild(k, 4) = 1 Then
+                If NotenBildZeichenStimme(k) = StimmeNr Then NotenBild(k, 1) = 0
+            End If
+        Next
+        NotenbildGelöschtesEntfernen()
+        If Modus = "n" Then BearbeitenFertig("BearbeitenSL" & StimmeNr)
     End Sub
 
+    ' 1. und 2. Stimme tauschen: Stimme (Spalte 9) und Halsrichtung (Spalte 5)
     Public Sub StimmenAustauschen()
-        Throw New NotImplementedException("Editing")
+        Dim i As Integer
+
+        For i = 1 To pNotenBildMax
+            If NotenBild(i, 1) > 0 And NotenBild(i, 5) <> 0 Then
+                NotenBild(i, 9) = 3 - NotenBild(i, 9)
+                NotenBild(i, 5) = 3 - NotenBild(i, 5)
+            End If
+        Next
+        BearbeitenFertig("BearbeitenSA")
     End Sub
 
+    ' Gleich wiederholte Folgen von mindestens KompMinimumTakte Takten: die Wiederholung wird
+    ' gelöscht, die Folge bekommt Wiederholungszeichen (104 am Anfang, 105 am Ende).
     Public Sub Komprimieren()
-        Throw New NotImplementedException("Editing")
+        Dim i, j, n, s, L, von As Integer
+        Dim Gleich As Boolean
+        Dim Gefunden As Boolean = False
+        Dim TaktVon(pNotenBildMax + 1) As Integer
+        Dim TaktBis(pNotenBildMax + 1) As Integer
+        Dim Signatur(pNotenBildMax + 1) As String
+        Dim Neu As New List(Of Integer())
+
+        SortierenNotenBild()
+        n = 0
+        von = 1
+        For i = 1 To pNotenBildMax
+            If (NotenBild(Sort(i), 5) = 0 And NotenBild(Sort(i), 4) = 103) Or i = pNotenBildMax Then
+                n += 1
+                TaktVon(n) = von
+                TaktBis(n) = i
+                Signatur(n) = ""
+                For j = von To i
+                    If Not (NotenBild(Sort(j), 5) = 0 And NotenBild(Sort(j), 4) = 103) Then
+                        Signatur(n) &= NotenBild(Sort(j), 4) & "," & NotenBild(Sort(j), 5) & "," & NotenBild(Sort(j), 6) & "," & NotenBild(Sort(j), 7) & "," & NotenBild(Sort(j), 9) & ";"
+                    End If
+                Next
+                von = i + 1
+            End If
+        Next
+
+        MasstabFüllen()
+        s = 1
+        Do While s <= n
+            Gleich = False
+            For L = (n - s + 1) \ 2 To KompMinimumTakte Step -1
+                Gleich = True
+                For j = 0 To L - 1
+                    If Signatur(s + j) <> Signatur(s + L + j) Or Signatur(s + j) = "" Then Gleich = False : Exit For
+                Next
+                If Gleich Then Exit For
+            Next
+            If Gleich Then
+                Gefunden = True
+                ' Wiederholungszeichen neben dem ersten Eintrag und vor dem Taktstrich am Ende
+                Neu.Add({Sort(TaktVon(s)), 104, -6})
+                Neu.Add({Sort(TaktBis(s + L - 1)), 105, -4})
+                MasstabLückeSchliessen(TaktVon(s + L), TaktBis(s + 2 * L - 1))
+                For i = TaktVon(s + L) To TaktBis(s + 2 * L - 1)
+                    NotenBild(Sort(i), 1) = 0
+                Next
+                s += 2 * L
+            Else
+                s += 1
+            End If
+        Loop
+        If Not Gefunden Then
+            If XML_AutomatBetrieb = False Then MsgBox(frmZitherSprache.UebersetzenSatz("Keine Wiederholungen gefunden !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Notenblatt bearbeiten"))
+            Exit Sub
+        End If
+        For Each z As Integer() In Neu
+            NotenBild(pNotenBild, 1) = NotenBild(z(0), 1)
+            NotenBild(pNotenBild, 2) = NotenBild(z(0), 2) + z(2)
+            NotenBild(pNotenBild, 3) = NotenPosY(10)
+            NotenBild(pNotenBild, 4) = z(1)
+            For j = 5 To 13
+                NotenBild(pNotenBild, j) = 0
+            Next
+            NotenBildMasstab(pNotenBild, 1) = NotenBildMasstab(z(0), 1) + z(2)
+            NotenBildMasstab(pNotenBild, 2) = 0
+            Sort(pNotenBild) = pNotenBild
+            pNotenBildMax = pNotenBild
+            If pNotenBild < SpeicherVoll - 50 Then pNotenBild += 1
+        Next
+        NotenbildGelöschtesEntfernen()
+        SortierenNotenBild()
+        PositionenKorrigieren()
+        ZusammenschiebenOptimieren()
+        BearbeitenFertig("BearbeitenKomp")
+        If FehlerZusammenschieben = True And XML_AutomatBetrieb = False Then MsgBox(frmZitherSprache.UebersetzenSatz("Zuviele Zeilen"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Notenblatt bearbeiten"))
     End Sub
 
+    ' 2. Stimme zur Melodie: je Note der 1. Stimme eine Note darunter (Terz bis Sexte), die zum
+    ' geltenden Akkord passt, ohne Akkord die Terz. Vorhandene 2. Stimme: überschreiben (Ja) oder
+    ' nur dort ergänzen, wo sie fehlt (Nein).
     Public Sub ZweitStimmeGenerator()
-        Throw New NotImplementedException("Editing")
+        Dim i, j, k, d, q, Grundton, Zeile As Integer
+        Dim Moll, Vorhanden, Ergänzen, Passt As Boolean
+
+        SortierenNotenBild()
+        For i = 1 To pNotenBildMax
+            If NotenBild(i, 5) <> 0 And NotenBild(i, 9) = 2 Then Vorhanden = True
+        Next
+        If Vorhanden Then
+            If MsgBox(frmZitherSprache.UebersetzenSatz("2.Stimme überschreiben ?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, frmZitherSprache.UebersetzenWort("Notenblatt bearbeiten")) = MsgBoxResult.Yes Then
+                StimmeLöschen(2, "")
+            Else
+                Ergänzen = True
+            End If
+        End If
+
+        Grundton = -1
+        For i = 1 To pNotenBildMax
+            k = Sort(i)
+            Zeile = NotenBild(k, 1)
+            If NotenBild(k, 5) = 0 Then
+                Select Case NotenBild(k, 4)
+                    Case 65 To 72, 75 To 82
+                        Grundton = AkkordGrundton(NotenBild(k, 4), Tonart(Zeile))
+                        Moll = False
+                    Case 109
+                        Moll = True
+                End Select
+            ElseIf NotenBild(k, 9) = 1 And NotenBild(k, 4) >= 2 And NotenBild(k, 4) <= 32 Then
+                If Ergänzen Then
+                    Passt = False
+                    For j = 1 To pNotenBildMax
+                        If NotenBild(j, 1) = Zeile And NotenBild(j, 2) = NotenBild(k, 2) And NotenBild(j, 5) <> 0 And NotenBild(j, 9) = 2 Then Passt = True
+                    Next
+                    If Passt Then Continue For
+                End If
+                q = NotenBild(k, 7) - 2
+                If Grundton >= 0 Then
+                    For d = 2 To 5
+                        If NotenBild(k, 7) - d < 1 Then Exit For
+                        Select Case (NotenMidi(NotenBild(k, 7) - d) + TonartVersetzung(Tonart(Zeile), NotenBild(k, 7) - d) - Grundton + 120) Mod 12
+                            Case 0, 7, If(Moll, 3, 4)
+                                q = NotenBild(k, 7) - d
+                                Exit For
+                        End Select
+                    Next
+                End If
+                If q < 1 Or pNotenBild >= SpeicherVoll - 50 Then Continue For
+                NotenBild(pNotenBild, 1) = Zeile
+                NotenBild(pNotenBild, 2) = NotenBild(k, 2)
+                NotenBild(pNotenBild, 3) = NotenPosY(q) + 1
+                NotenBild(pNotenBild, 4) = NotenBild(k, 4)
+                NotenBild(pNotenBild, 5) = 2
+                NotenBild(pNotenBild, 6) = NotenMidi(q)
+                NotenBild(pNotenBild, 7) = q
+                NotenBild(pNotenBild, 8) = NotenMidi(q)
+                NotenBild(pNotenBild, 9) = 2
+                For j = 10 To 13
+                    NotenBild(pNotenBild, j) = 0
+                Next
+                Sort(pNotenBild) = pNotenBild
+                pNotenBildMax = pNotenBild
+                pNotenBild += 1
+            End If
+        Next
+        BearbeitenFertig(If(Ergänzen, "StimmeErgänzt", "StimmeÜberschrieben"))
     End Sub
 
+    ' Versetzung (+1 Kreuz, -1 Be, 0) der Notenposition pos in der Tonart (Anzahl # bzw. -b),
+    ' wie VorzeichenFüllen: Kreuze f c g d a e h, Be h e a d g c f.
+    Friend Function TonartVersetzung(ByVal TonartWert As Integer, ByVal pos As Integer) As Integer
+        Dim Stufe As Integer = ((pos + 3) Mod 7 + 7) Mod 7          ' 0 = c ... 6 = h
+        Dim i As Integer
+
+        For i = 0 To Math.Abs(TonartWert) - 1
+            If TonartWert > 0 And "3041526".Substring(i Mod 7, 1) = CStr(Stufe) Then Return 1
+            If TonartWert < 0 And "6251403".Substring(i Mod 7, 1) = CStr(Stufe) Then Return -1
+        Next
+        Return 0
+    End Function
+
+    ' Halbton (0 = C) eines Akkordzeichens: A..H (65..72), K..R (75..82) einen Halbton höher,
+    ' in Be-Tonarten tiefer (wie die Begleitung beim Hören)
+    Friend Function AkkordGrundton(ByVal Code As Integer, ByVal TonartWert As Integer) As Integer
+        Dim Halbton() As Integer = {9, 10, 0, 2, 4, 5, 7, 11}
+        If Code >= 75 Then
+            Return (Halbton(Code - 75) + If(TonartWert < 0, 11, 1)) Mod 12
+        End If
+        Return Halbton(Code - 65)
+    End Function
+
+    ' Akkordzeichen zum Halbton: Buchstabe, sonst der versetzte Buchstabe (Be-Tonart: As, Des, Es,
+    ' Ges; sonst Cis, Dis, Fis, Gis)
+    Friend Function AkkordCode(ByVal Grundton As Integer, ByVal TonartWert As Integer) As Integer
+        Dim Halbton() As Integer = {9, 10, 0, 2, 4, 5, 7, 11}
+        Dim i As Integer
+        For i = 0 To 7
+            If Halbton(i) = Grundton Then Return 65 + i
+        Next
+        For i = 0 To 7
+            If Halbton(i) = (Grundton + If(TonartWert < 0, 1, 11)) Mod 12 Then Return 75 + i
+        Next
+        Return 0
+    End Function
+
+    ' Diatonische Stufen der Transposition (Quinte = 4 Stufen); gleiche Tonart: eine Oktave
+    Private Function TransponierenStufen(ByVal Intervall As Integer) As Integer
+        Dim d As Integer = ((Intervall * 4) Mod 7 + 7) Mod 7
+        If d = 0 Then d = 7
+        If TransponierenHöher = False Then d -= 7
+        Return d
+    End Function
+
+    ' Takte für TransponierenOktave markieren (Takte enden am Taktstrich 103): 1 am ersten Eintrag
+    ' eines Taktes, dessen Noten nach dem Transponieren unter Position 1 fielen und eine Oktave
+    ' höher passen ('8' wird eingefügt); -1 an einem '8' (56), wenn der Takt wieder eine Oktave
+    ' tiefer passt.
     Public Sub OktaveMarkieren()
-        Throw New NotImplementedException("Editing")
+        Dim i, j, von, d, p, Min, Max, Acht As Integer
+
+        Array.Clear(NotenBildOktaveTaktMark, 0, NotenBildOktaveTaktMark.Length)
+        If TransponierenStimme > 0 Then
+            d = TransponierenStufen(0)
+        Else
+            d = TransponierenStufen(TonartNeu(1) - Tonart(1))
+        End If
+        von = 1
+        For i = 1 To pNotenBildMax
+            If (NotenBild(Sort(i), 5) = 0 And NotenBild(Sort(i), 4) = 103) Or i = pNotenBildMax Then
+                Min = 1000
+                Max = -1000
+                Acht = 0
+                For j = von To i
+                    If NotenBild(Sort(j), 5) <> 0 And NotenBild(Sort(j), 4) >= 2 And NotenBild(Sort(j), 4) <= 32 Then
+                        p = NotenBild(Sort(j), 7)
+                        If TransponierenStimme = 0 Or NotenBild(Sort(j), 9) = TransponierenStimme Then p += d
+                        Min = Math.Min(Min, p)
+                        Max = Math.Max(Max, p)
+                    ElseIf NotenBild(Sort(j), 5) = 0 And NotenBild(Sort(j), 4) = 56 And Acht = 0 Then
+                        Acht = Sort(j)
+                    End If
+                Next
+                If Max > -1000 Then
+                    If Acht > 0 Then
+                        If Min - 7 >= 1 Then NotenBildOktaveTaktMark(Acht) = -1
+                    ElseIf Min < 1 And Max + 7 <= NotenPosMax Then
+                        NotenBildOktaveTaktMark(Sort(von)) = 1
+                    End If
+                End If
+                von = i + 1
+            End If
+        Next
     End Sub
 
+    ' Noten und Vorzeichen der Zeile um die Stufen von TonartAlt nach TonartNeu verschieben (nur
+    ' die Stimme TransponierenStimme, wenn > 0). Die Oktave, die TransponierenOktave danach je Takt
+    ' dazugibt, zählt bei der Bereichsprüfung mit; ausserhalb 1..NotenPosMax: "Ausser Bereich".
     Public Sub TransponierenNoten(ByVal Zeile As Integer)
-        Throw New NotImplementedException("Editing")
+        Dim i, k, d, p, Oktave, Wert, Versetzung As Integer
+
+        d = TransponierenStufen(TonartNeu(Zeile) - TonartAlt(Zeile))
+        Oktave = 0
+        For i = 1 To pNotenBildMax
+            k = Sort(i)
+            If NotenBildOktaveTaktMark(k) = 1 Then Oktave = 7
+            If NotenBildOktaveTaktMark(k) = -1 Then Oktave = -7
+            Wert = NotenBild(k, 4)
+            If NotenBild(k, 1) = Zeile And (TransponierenStimme = 0 Or NotenBildStimmeMark(k) = TransponierenStimme) Then
+                If NotenBild(k, 5) <> 0 And Wert >= 2 And Wert <= 32 Then
+                    p = NotenBild(k, 7) + d
+                    If p + Oktave < 1 Or p + Oktave > NotenPosMax Then
+                        p = Math.Min(Math.Max(p + Oktave, 1), NotenPosMax) - Oktave
+                        NotenBildFehler(k) = "Ausser Bereich"
+                        NotenBildFehlerZeile(k) = Zeile
+                        TransponierenMisslungen = True
+                    End If
+                    NotenBild(k, 7) = p
+                    If p >= 0 Then
+                        NotenBild(k, 3) = NotenPosY(p) + 1
+                        NotenBild(k, 6) = NotenMidi(p)
+                    End If
+                ElseIf NotenBild(k, 5) = 0 And (Wert = -2 Or Wert = -1 Or Wert = 1) Then
+                    ' Versetzung gegenüber der Tonart bleibt: fis in C wird cis in G, h in F
+                    Versetzung = If(Wert = -2, 0, Wert) - TonartVersetzung(TonartAlt(Zeile), NotenBild(k, 7))
+                    p = NotenBild(k, 7) + d
+                    p = Math.Min(Math.Max(p + Oktave, 1), NotenPosMax) - Oktave
+                    Versetzung += TonartVersetzung(TonartNeu(Zeile), p)
+                    NotenBild(k, 4) = If(Versetzung > 0, 1, If(Versetzung < 0, -1, -2))
+                    NotenBild(k, 7) = p
+                    If p >= 0 Then
+                        NotenBild(k, 3) = NotenPosY(p)
+                        NotenBild(k, 6) = NotenMidi(p)
+                    End If
+                End If
+            End If
+            If NotenBild(k, 5) = 0 And Wert = 103 Then Oktave = 0
+        Next
     End Sub
 
+    ' Akkordzeichen der Zeile um das Intervall der Tonarten verschieben (Quinte = 7 Halbtöne) und
+    ' in der neuen Tonart schreiben
     Public Sub TransponierenAkkorde(ByVal Zeile As Integer)
-        Throw New NotImplementedException("Editing")
+        Dim i, Halbtöne As Integer
+
+        Halbtöne = (TonartNeu(Zeile) - TonartAlt(Zeile)) * 7
+        For i = 1 To pNotenBildMax
+            If NotenBild(i, 1) = Zeile And NotenBild(i, 5) = 0 Then
+                Select Case NotenBild(i, 4)
+                    Case 65 To 72, 75 To 82
+                        NotenBild(i, 4) = AkkordCode((AkkordGrundton(NotenBild(i, 4), TonartAlt(Zeile)) + Halbtöne + 120) Mod 12, TonartNeu(Zeile))
+                End Select
+            End If
+        Next
     End Sub
 
+    ' Achtel-Takt -> Viertel-Takt: Noten- und Pausenwerte verdoppeln, x/8 wird x/4
     Public Sub TransponierenTakt()
-        Throw New NotImplementedException("Editing")
+        Dim i As Integer
+
+        If Taktart(1) Mod 10 <> 8 Then
+            MsgBox(frmZitherSprache.UebersetzenSatz("Nur ein Achtel-Takt kann in einen Viertel-Takt umgesetzt werden !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Transponier-Fehler"))
+            Exit Sub
+        End If
+        For i = 1 To pNotenBildMax
+            If NotenBild(i, 1) > 0 And ((NotenBild(i, 5) <> 0 And NotenBild(i, 4) > 16 And NotenBild(i, 4) <= 32) Or (NotenBild(i, 5) = 0 And NotenBild(i, 4) = 32)) Then
+                MsgBox(frmZitherSprache.UebersetzenSatz("Halbe und ganze Noten können nicht verdoppelt werden !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Transponier-Fehler"))
+                Exit Sub
+            End If
+        Next
+        For i = 1 To pNotenBildMax
+            If NotenBild(i, 5) <> 0 And NotenBild(i, 4) >= 2 And NotenBild(i, 4) <= 16 Then NotenBild(i, 4) *= 2
+            If NotenBild(i, 5) = 0 And (NotenBild(i, 4) = 2 Or NotenBild(i, 4) = 4 Or NotenBild(i, 4) = 8 Or NotenBild(i, 4) = 16) Then NotenBild(i, 4) *= 2
+        Next
+        For i = 1 To ZeilenMax
+            If Taktart(i) Mod 10 = 8 Then Taktart(i) = Taktart(i) - 4
+        Next
+        TransponierenAktiv = True
+        TransponierenErlaubt = False
+        NotenBlattErstellenNötig = True
+        StatusSpeichernUnter = "TransponierenTakt"
     End Sub
 
     '-----------------------------------------------------------------------------------------

@@ -271,9 +271,105 @@ Module ZitherBlatt
         Throw New NotImplementedException("MusicXML")
     End Sub
 
-    ' Akkorde zur Melodie erzeugen (Tabelle AkkGeniDekoderTabNr)
+    ' Akkorde zur Melodie erzeugen (Tabelle AkkGeniDekoderTabNr): je Takt der Akkord der Tabelle,
+    ' der die meisten Notenwerte der 1. Stimme enthält (erste Note doppelt), als Akkordzeichen
+    ' unter der ersten Note des Taktes (Moll mit 'm'). Vorhandene Akkordzeichen werden ersetzt.
+    ' Tabellen (Stufen ab Grundton der Tonart, Moll negativ): 1 normal I IV V ii vi,
+    ' 2 einfach I IV V, 3 Moll vi ii III I IV (Moll-Tonart der Vorzeichen).
     Public Sub AkkordGenerator()
-        Throw New NotImplementedException("Editing")
+        Dim Tabelle()() As Integer = {New Integer() {}, New Integer() {1, 6, 8, -3, -10},
+                                      New Integer() {1, 6, 8}, New Integer() {-10, -3, 5, 1, 6}}
+        Dim Namen() As String = {"", "C", "Cis", "D", "Es", "E", "F", "Fis", "G", "As", "A", "B", "H"}
+        Dim i, j, k, von, Zeile, Erste, Grundton, Punkte, Beste, BesterWert, Treffer, BesteTreffer As Integer
+        Dim Wert() As Integer
+        Dim Takte As New List(Of Integer())
+
+        For i = 1 To 12
+            AkkordBuchstabenAnzeigeArray(i) = frmZitherSprache.UebersetzenWort(Namen(i))
+        Next
+        SortierenNotenBild()
+        For i = 1 To pNotenBildMax
+            If NotenBild(i, 5) = 0 Then
+                Select Case NotenBild(i, 4)
+                    Case 65 To 72, 75 To 82, 109
+                        NotenBild(i, 1) = 0
+                End Select
+            End If
+        Next
+        NotenbildGelöschtesEntfernen()
+        SortierenNotenBild()
+        VorzeichenLogik()
+        Array.Clear(AkkGeniNotenBildArray, 0, AkkGeniNotenBildArray.Length)
+
+        von = 1
+        For i = 1 To pNotenBildMax
+            If (NotenBild(Sort(i), 5) = 0 And NotenBild(Sort(i), 4) = 103) Or i = pNotenBildMax Then
+                Erste = 0
+                For j = von To i
+                    k = Sort(j)
+                    If NotenBild(k, 5) <> 0 And NotenBild(k, 9) = 1 And NotenBild(k, 4) >= 2 And NotenBild(k, 4) <= 32 Then
+                        If Erste = 0 Then Erste = k
+                    End If
+                Next
+                If Erste > 0 Then
+                    Zeile = NotenBild(Erste, 1)
+                    Beste = 0
+                    BesterWert = 0
+                    BesteTreffer = 0
+                    For Each Stufe As Integer In Tabelle(AkkGeniDekoderTabNr)
+                        Grundton = ((Tonart(Zeile) * 7 + Math.Abs(Stufe) - 1) Mod 12 + 12) Mod 12
+                        Punkte = 0
+                        Treffer = 0
+                        For j = von To i
+                            k = Sort(j)
+                            If NotenBild(k, 5) <> 0 And NotenBild(k, 9) = 1 And NotenBild(k, 4) >= 2 And NotenBild(k, 4) <= 32 Then
+                                Select Case ((NotenBild(k, 8) - Grundton) Mod 12 + 12) Mod 12
+                                    Case 0, 7, If(Stufe < 0, 3, 4)
+                                        Punkte += NotenBild(k, 4) * If(k = Erste, 2, 1)
+                                        Treffer += 1
+                                End Select
+                            End If
+                        Next
+                        If Punkte > BesterWert Then
+                            BesterWert = Punkte
+                            Beste = Stufe
+                            BesteTreffer = Treffer
+                        End If
+                    Next
+                    If Beste <> 0 Then
+                        Grundton = ((Tonart(Zeile) * 7 + Math.Abs(Beste) - 1) Mod 12 + 12) Mod 12
+                        Takte.Add({Erste, AkkordCode(Grundton, Tonart(Zeile)), If(Beste < 0, 109, 0)})
+                        For j = 4 To 8 Step 2
+                            AkkGeniNotenBildArray(Erste, j) = (Grundton + 1) * Math.Sign(Beste)
+                            AkkGeniNotenBildArray(Erste, j + 1) = BesteTreffer
+                        Next
+                    End If
+                End If
+                von = i + 1
+            End If
+        Next
+
+        For Each Takt As Integer() In Takte
+            For j = 1 To 2
+                If Takt(j) = 0 Or pNotenBild >= SpeicherVoll - 50 Then Continue For
+                NotenBild(pNotenBild, 1) = NotenBild(Takt(0), 1)
+                NotenBild(pNotenBild, 2) = NotenBild(Takt(0), 2) + (j - 1) * 8
+                NotenBild(pNotenBild, 3) = NotenPosY(0) + 8
+                NotenBild(pNotenBild, 4) = Takt(j)
+                For k = 5 To 13
+                    NotenBild(pNotenBild, k) = 0
+                Next
+                Sort(pNotenBild) = pNotenBild
+                pNotenBildMax = pNotenBild
+                pNotenBild += 1
+            Next
+        Next
+
+        NotenBlattBearbeitenAktiv = True
+        StatusSpeichernUnter = "AkkEingefügt"
+        NotenBlattErstellenNötig = True
+        DatenGeändert = True
+        NotenblattZeichnen(ObersteZeile)
     End Sub
 #End Region
 
