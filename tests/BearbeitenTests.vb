@@ -181,4 +181,155 @@ Public Class BearbeitenTests
         Assert.Equal(64, CInt(Taktart(1)))
         Assert.Equal("TransponierenTakt", StatusSpeichernUnter)
     End Sub
+
+    ' Stück aus Zeilen mit je vier Takten (vier Viertel und Taktstrich, 130 breit)
+    Private Shared Sub Zeilen(anzahl As Integer)
+        For z = 1 To anzahl
+            For t = 0 To 3
+                Takt(z, 120 + 130 * t, 4, 6, 8, 11)
+            Next
+        Next
+    End Sub
+
+    Private Shared Function ZeilenAnfangIstNote() As Boolean
+        SubRoutinen.SortierenNotenBild()
+        For i = 2 To pNotenBildMax
+            If NotenBild(Sort(i), 1) <> NotenBild(Sort(i - 1), 1) Then
+                If NotenBild(Sort(i), 5) = 0 Or NotenBild(Sort(i - 1), 4) <> 103 Then Return False
+            End If
+        Next
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub ZusammenschiebenBrichtZeilenAmTaktstrich()
+        Zeilen(2)
+        Wählen(f.mnuNotenblattBearbeitenZusammenSchieben50Prozent)
+        SubRoutinen.ZeilenZahlBerechnen()
+        Assert.Equal(1, CInt(ZeilenZahl))                   ' acht Takte zu 65 in einer Zeile
+        Assert.Equal(32, Anzahl(103) * 4)
+        Assert.Equal("BearbeitenZS", StatusSpeichernUnter)
+
+        Wählen(f.mnuNotenblattBearbeitenZusammenSchieben150Prozent)
+        SubRoutinen.ZeilenZahlBerechnen()
+        Assert.Equal(2, CInt(ZeilenZahl))                   ' sechs Takte zu 96 in der ersten Zeile
+        Assert.True(ZeilenAnfangIstNote())
+        Assert.False(FehlerZusammenschieben)
+
+        DialogeBeantworten()
+        pNotenBildMax = 0
+        Zeilen(7)
+        Wählen(f.mnuNotenblattBearbeitenZusammenSchieben150Prozent)
+        Assert.True(FehlerZusammenschieben)                 ' "Zuviele Zeilen"
+    End Sub
+
+    <Fact>
+    Public Sub TeilLöschenUndTeilNachOben()
+        Zeichen(1, 112, 111)
+        Takt(1, 120, 4, 4, 4, 4)
+        Zeichen(1, 252, 112)
+        Takt(1, 260, 9, 9, 9, 9)
+        Zeichen(2, 112, 113)
+        Takt(2, 120, 11, 11, 11, 11)
+        SubRoutinen.NotenBlattRetten()
+        Wählen(f.mnuNotenblattBearbeitenTeilNachOben3)
+        Assert.Equal({11, 4, 9}, {Pos(NotenAnfangX + 20), NotenBild(Sort(8), 7), NotenBild(Sort(14), 7)})
+        Assert.True(ZeilenAnfangIstNote() And NotenBild(Sort(1), 1) = 1)
+
+        SubRoutinen.NotenBlattErstellen()
+        Wählen(f.mnuNotenblattBearbeitenTeilLöschenTeil2)
+        Assert.Equal(0, Anzahl(112))
+        Assert.Equal(12, pNotenBildMax)
+        Assert.Equal({1, 11}, {NotenBild(Sort(8), 1), NotenBild(Sort(8), 7)})   ' Teil 3 rückt nach
+        Assert.Equal("BearbeitenTL", StatusSpeichernUnter)
+
+        DialogeBeantworten()
+        Wählen(f.mnuNotenblattBearbeitenTeilLöschenTeil4)   ' "Teil fehlt !"
+        Assert.Equal(12, pNotenBildMax)
+    End Sub
+
+    <Fact>
+    Public Sub StimmeLöschenUndStimmenAustauschen()
+        Note(1, 120, 9, 8)
+        Zeichen(1, 114, 1, 4)                               ' cis der 2. Stimme
+        Note(1, 120, 4, 8, 2)
+        Note(1, 150, 9, 8)
+        Zeichen(1, 180, 103)
+        SubRoutinen.SortierenNotenBild()
+        Wählen(f.mnuNotenblattBearbeitenStimmeAustauschen)
+        Assert.Equal({2, 2, 1, 1}, {NotenBild(1, 9), NotenBild(1, 5), NotenBild(3, 9), NotenBild(3, 5)})
+        Assert.Equal("BearbeitenSA", StatusSpeichernUnter)
+
+        Wählen(f.mnuNotenblattBearbeitenStimmeLöschenStimme1)
+        Assert.Equal(3, pNotenBildMax)                      ' die alte 2. Stimme geht mit ihrem Vorzeichen
+        Assert.Equal({9, 2, 9, 2, 103}, {NotenBild(1, 7), NotenBild(1, 9), NotenBild(2, 7), NotenBild(2, 9), NotenBild(3, 4)})
+        Assert.Equal("BearbeitenSL1", StatusSpeichernUnter)
+    End Sub
+
+    <Fact>
+    Public Sub KomprimierenSetztWiederholungszeichen()
+        Takt(1, 120, 4, 6, 8, 11)
+        Takt(1, 250, 9, 9, 9, 9)
+        Takt(1, 380, 4, 6, 8, 11)
+        Takt(1, 510, 9, 9, 9, 9)
+        Takt(2, 120, 4, 4, 4, 4)
+        Wählen(f.mnuNotenblattBearbeitenKomprimieren2Takte)
+        Assert.Equal({3, 1, 1, 12}, {Anzahl(103), Anzahl(104), Anzahl(105), pNotenBildMax - 5})
+        SubRoutinen.SortierenNotenBild()
+        Assert.Equal({104, 105, 103}, {NotenBild(Sort(1), 4), NotenBild(Sort(11), 4), NotenBild(Sort(12), 4)})
+        Assert.Equal("BearbeitenKomp", StatusSpeichernUnter)
+    End Sub
+
+    <Fact>
+    Public Sub AkkordeZurMelodie()
+        Takt(1, 120, 4, 6, 8, 11)                           ' c e g c  -> C
+        Takt(1, 250, 8, 10, 12, 8)                          ' g h d g  -> G
+        Takt(1, 380, 7, 9, 11, 9)                           ' f a c a  -> F
+        Zeichen(1, 390, 65)                                 ' alter Akkord wird ersetzt
+        Wählen(f.mnuNotenblattBearbeitenAkkordeEinfügenEinfach)
+        Assert.Equal({67, 71, 70}, {Akkord(120), Akkord(250), Akkord(380)})
+        Assert.Equal(3, Anzahl(65) + Anzahl(67) + Anzahl(70) + Anzahl(71))
+        Assert.Equal("AkkEingefügt", StatusSpeichernUnter)
+
+        pNotenBildMax = 0
+        Takt(1, 120, 2, 4, 6, 9)                            ' a c e a in C -> a-Moll
+        Wählen(f.mnuNotenblattBearbeitenAkkordeEinfügenMoll)
+        Assert.Equal({65, 1}, {Akkord(120), Anzahl(109)})
+    End Sub
+
+    Private Shared Function Akkord(x As Integer) As Integer
+        For i = 1 To pNotenBildMax
+            If NotenBild(i, 5) = 0 And NotenBild(i, 2) = x And NotenBild(i, 4) >= 65 And NotenBild(i, 4) <= 82 Then Return NotenBild(i, 4)
+        Next
+        Return 0
+    End Function
+
+    <Fact>
+    Public Sub ZweiteStimmePasstZumAkkord()
+        Zeichen(1, 120, 67)                                 ' C
+        Note(1, 120, 9, 8)                                  ' a': im C-Akkord die Quarte e' darunter (sonst Terz f')
+        Note(1, 150, 8, 8)                                  ' g': e'
+        Zeichen(1, 180, 103)
+        Wählen(f.mnuNotenblattBearbeiten2StimmeEinfügen)
+        Assert.Equal({6, 6}, {Pos2(120), Pos2(150)})
+        Assert.Equal("StimmeÜberschrieben", StatusSpeichernUnter)
+    End Sub
+
+    Private Shared Function Pos2(x As Integer) As Integer
+        For i = 1 To pNotenBildMax
+            If NotenBild(i, 5) = 2 And NotenBild(i, 9) = 2 And NotenBild(i, 2) = x Then Return NotenBild(i, 7)
+        Next
+        Return 0
+    End Function
+
+    <Fact>
+    Public Sub LeertaktNachDemTaktstrich()
+        Takt(1, 120, 4, 6, 8, 11)
+        Takt(1, 250, 9, 9, 9, 9)
+        SubRoutinen.SortierenNotenBild()
+        SubRoutinen.LeerTaktEinfügen(5)                     ' Klick auf den ersten Taktstrich
+        Assert.Equal(3, Anzahl(103))
+        Assert.Equal(250 + LeerTaktlänge, NotenBild(6, 2))
+        Assert.Equal("Leertakt", StatusSpeichernUnter)
+    End Sub
 End Class
