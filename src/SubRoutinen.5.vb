@@ -618,9 +618,13 @@ Partial Module SubRoutinen
             Next
             If Gleich Then
                 Gefunden = True
-                ' Wiederholungszeichen neben dem ersten Eintrag und vor dem Taktstrich am Ende
-                Neu.Add({Sort(TaktVon(s)), 104, -6})
-                Neu.Add({Sort(TaktBis(s + L - 1)), 105, -4})
+                ' Wiederholungszeichen vor dem ersten Eintrag (der dafür 14 weiter rechts steht)
+                ' und vor dem Taktstrich am Ende
+                For i = TaktVon(s) To pNotenBildMax
+                    NotenBildMasstab(Sort(i), 1) += 14
+                Next
+                Neu.Add({Sort(TaktVon(s)), 104, -6, -12})
+                Neu.Add({Sort(TaktBis(s + L - 1)), 105, -4, -4})
                 MasstabLückeSchliessen(TaktVon(s + L), TaktBis(s + 2 * L - 1))
                 For i = TaktVon(s + L) To TaktBis(s + 2 * L - 1)
                     NotenBild(Sort(i), 1) = 0
@@ -642,7 +646,7 @@ Partial Module SubRoutinen
             For j = 5 To 13
                 NotenBild(pNotenBild, j) = 0
             Next
-            NotenBildMasstab(pNotenBild, 1) = NotenBildMasstab(z(0), 1) + z(2)
+            NotenBildMasstab(pNotenBild, 1) = NotenBildMasstab(z(0), 1) + z(3)
             NotenBildMasstab(pNotenBild, 2) = 0
             Sort(pNotenBild) = pNotenBild
             pNotenBildMax = pNotenBild

@@ -275,10 +275,10 @@ Module ZitherBlatt
     ' der die meisten Notenwerte der 1. Stimme enthält (erste Note doppelt), als Akkordzeichen
     ' unter der ersten Note des Taktes (Moll mit 'm'). Vorhandene Akkordzeichen werden ersetzt.
     ' Tabellen (Stufen ab Grundton der Tonart, Moll negativ): 1 normal I IV V ii vi,
-    ' 2 einfach I IV V, 3 Moll vi ii III I IV (Moll-Tonart der Vorzeichen).
+    ' 2 einfach (ohne Moll) I IV V, 3 nur Moll vi ii iii.
     Public Sub AkkordGenerator()
         Dim Tabelle()() As Integer = {New Integer() {}, New Integer() {1, 6, 8, -3, -10},
-                                      New Integer() {1, 6, 8}, New Integer() {-10, -3, 5, 1, 6}}
+                                      New Integer() {1, 6, 8}, New Integer() {-10, -3, -5}}
         Dim Namen() As String = {"", "C", "Cis", "D", "Es", "E", "F", "Fis", "G", "As", "A", "B", "H"}
         Dim i, j, k, von, Zeile, Erste, Grundton, Punkte, Beste, BesterWert, Treffer, BesteTreffer As Integer
         Dim Wert() As Integer
