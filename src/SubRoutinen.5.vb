@@ -425,23 +425,26 @@ Partial Module SubRoutinen
     ' die nächste Zeile (nur ein Takt länger als eine Zeile wird geteilt). Mehr als ZeilenMax
     ' Zeilen: FehlerZusammenschieben.
     Public Sub ZusammenschiebenOptimieren()
-        Dim i, j, von, Zeile, Anfang, Breite, m As Integer
+        Dim i, j, von, Zeile, ZeileVon, Anfang, Breite, m As Integer
 
         Breite = NotenEndeX - NotenAnfangX - 20
         FehlerZusammenschieben = False
         Zeile = 1
+        ZeileVon = 1                                ' Leseposition des ersten Eintrags der Zeile
         Anfang = 0
         von = 1
         For i = 1 To pNotenBildMax
             If NotenBildMasstab(Sort(i), 2) = 1 Or i = pNotenBildMax Then
-                If NotenBildMasstab(Sort(i), 1) - Anfang > Breite And NotenBildMasstab(Sort(von), 1) > Anfang Then
+                If NotenBildMasstab(Sort(i), 1) - Anfang > Breite And von > ZeileVon Then
                     Zeile += 1
+                    ZeileVon = von
                     Anfang = NotenBildMasstab(Sort(von), 1)
                 End If
                 For j = von To i
                     m = NotenBildMasstab(Sort(j), 1) - Anfang
                     If m > Breite Then
                         Zeile += 1
+                        ZeileVon = j
                         Anfang = NotenBildMasstab(Sort(j), 1)
                         m = 0
                     End If
