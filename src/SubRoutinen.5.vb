@@ -446,40 +446,242 @@ Partial Module SubRoutinen
         StatusMidiHören = False
     End Sub
 
+    ' Länge einer Note oder Pause in ZeitTakten wie MidiArrayFüllen: Wert × FaktorStrich der Taktart,
+    ' Triolen mit ihrer Länge aus NotenBildTriolen
+    Private Function MidiNotenLänge(ByVal eintrag As Integer) As Integer
+        Dim zt As Integer
+        If TaktartOffen = True Then zt = NotenBildTaktOffen(eintrag) Else zt = Taktart(NotenBild(eintrag, 1))
+        Select Case zt
+            Case 24, 38, 68, 98
+                If NotenBildTriolen(eintrag, 1) > 0 Then Return NotenBildTriolen(eintrag, 3)
+                Return NotenBild(eintrag, 4) * 2
+            Case Else
+                If NotenBildTriolen(eintrag, 1) > 0 Then Return NotenBildTriolen(eintrag, 2)
+                Return NotenBild(eintrag, 4)
+        End Select
+    End Function
+
+    ' Eine Triole (Zeichen 51) gilt für die drei aufeinander folgenden Noten einer Stimme in ihrer Zeile,
+    ' über deren Mitte sie steht. Spalte 1 = Platz in der Triole, 2 / 3 = klingende Länge bei FaktorStrich
+    ' 1 / 2 (zwei Drittel, auf ganze ZeitTakte so gerundet, dass die Triole genau aufgeht)
     Public Sub TrioleMarkieren()
-        Throw New NotImplementedException("Listening")
+        Dim k, j, s, i, eintrag, abstand, bestAbstand, summe As Integer
+        Dim noten As New List(Of Integer)
+        Dim gruppe() As Integer = Nothing
+
+        Array.Clear(NotenBildTriolen, 0, NotenBildTriolen.Length)
+        For k = 1 To pNotenBildMax
+            eintrag = Sort(k)
+            If NotenBild(eintrag, 4) <> 51 Or NotenBild(eintrag, 5) <> 0 Or NotenBild(eintrag, 1) < 1 Then Continue For
+            bestAbstand = Integer.MaxValue
+            For s = 1 To 2
+                noten.Clear()
+                For j = 1 To pNotenBildMax
+                    If NotenBild(Sort(j), 1) = NotenBild(eintrag, 1) And NotenBild(Sort(j), 5) <> 0 And NotenBild(Sort(j), 9) = s Then
+                        If NotenBild(Sort(j), 4) > 1 And NotenBild(Sort(j), 4) < 33 Then noten.Add(Sort(j))
+                    End If
+                Next
+                For j = 0 To noten.Count - 3
+                    abstand = Math.Abs(2 * NotenBild(eintrag, 2) - NotenBild(noten(j), 2) - NotenBild(noten(j + 2), 2))
+                    If abstand < bestAbstand Then
+                        bestAbstand = abstand
+                        gruppe = {noten(j), noten(j + 1), noten(j + 2)}
+                    End If
+                Next
+            Next
+            If bestAbstand = Integer.MaxValue Then Continue For
+            summe = 0
+            For i = 0 To 2
+                NotenBildTriolen(gruppe(i), 1) = CShort(i + 1)
+                NotenBildTriolen(gruppe(i), 2) = CShort(Math.Floor((summe + NotenBild(gruppe(i), 4)) * 2 / 3) - Math.Floor(summe * 2 / 3))
+                NotenBildTriolen(gruppe(i), 3) = CShort(Math.Floor((summe + NotenBild(gruppe(i), 4)) * 4 / 3) - Math.Floor(summe * 4 / 3))
+                summe = summe + NotenBild(gruppe(i), 4)
+            Next
+        Next
     End Sub
 
+    ' Anfangszeit (ZeitTakte) jedes Eintrags. Jede Stimme hat ihre Uhr; Noten einer Stimme am gleichen
+    ' x klingen zusammen; Pausen zählen für die 1. Stimme (für die 2. wenn ihr zugeordnet); an Taktstrich
+    ' und Wiederholungszeichen gehen beide Uhren auf das Taktende. Ein Zeichen bekommt die Zeit der
+    ' 1. Stimme an seiner Stelle, über einer Note (bis 5 rechts davon) deren Anfang.
     Public Sub ZeitTaktBerechnen()
-        Throw New NotImplementedException("Listening")
+        Dim k, eintrag, s, wert As Integer
+        Dim uhr(2), letzteZeile(2), letzteX(2), letzterStart(2) As Integer
+        Dim gleicheStelle As Boolean
+
+        Array.Clear(ZeitTaktArray, 0, ZeitTaktArray.Length)
+        For k = 1 To pNotenBildMax
+            eintrag = Sort(k)
+            If NotenBild(eintrag, 1) < 1 Then Continue For
+            wert = NotenBild(eintrag, 4)
+            If wert > 1 And wert < 33 Then
+                s = 1
+                If NotenBild(eintrag, 9) = 2 Or (NotenBild(eintrag, 5) = 0 And NotenBildZeichenStimme(eintrag) = 2) Then s = 2
+                If NotenBild(eintrag, 5) <> 0 And NotenBild(eintrag, 1) = letzteZeile(s) And NotenBild(eintrag, 2) = letzteX(s) Then
+                    ZeitTaktArray(eintrag) = letzterStart(s)
+                Else
+                    ZeitTaktArray(eintrag) = uhr(s)
+                End If
+                letzteZeile(s) = NotenBild(eintrag, 1)
+                letzteX(s) = NotenBild(eintrag, 2)
+                letzterStart(s) = ZeitTaktArray(eintrag)
+                uhr(s) = ZeitTaktArray(eintrag) + MidiNotenLänge(eintrag)
+            Else
+                gleicheStelle = NotenBild(eintrag, 1) = letzteZeile(1) And Math.Abs(NotenBild(eintrag, 2) - letzteX(1)) <= 5
+                If gleicheStelle And wert <> 103 And wert <> 105 Then
+                    ZeitTaktArray(eintrag) = letzterStart(1)
+                Else
+                    ZeitTaktArray(eintrag) = uhr(1)
+                End If
+                If wert >= 103 And wert <= 105 Then
+                    uhr(1) = Math.Max(uhr(1), uhr(2))
+                    uhr(2) = uhr(1)
+                End If
+            End If
+        Next
     End Sub
 
+    ' Mehrere Akkorde über einer Note der Stimme: ein Akkord-, Moll-, Begleit- oder Lautstärke-Zeichen,
+    ' das zwischen zwei Noten steht, bekommt die Zeit nach seinem x, auf ganze Schläge (8) gerundet
     Public Sub ZeitTaktMehrfachAkkorde(ByVal StimmeNr As Short)
-        Throw New NotImplementedException("Listening")
+        Dim k, j, eintrag, a, b As Integer
+
+        For k = 1 To pNotenBildMax
+            eintrag = Sort(k)
+            If NotenBild(eintrag, 5) <> 0 Or NotenBild(eintrag, 1) < 1 Then Continue For
+            Select Case NotenBild(eintrag, 4)
+                Case 65 To 72, 75 To 82, 106, 107, 109, 116 To 118
+                    a = 0
+                    b = 0
+                    For j = 1 To pNotenBildMax
+                        If NotenBild(Sort(j), 1) = NotenBild(eintrag, 1) And NotenBild(Sort(j), 5) <> 0 And NotenBild(Sort(j), 9) = StimmeNr And NotenBild(Sort(j), 4) > 1 And NotenBild(Sort(j), 4) < 33 Then
+                            If NotenBild(Sort(j), 2) <= NotenBild(eintrag, 2) Then a = Sort(j)
+                            If NotenBild(Sort(j), 2) > NotenBild(eintrag, 2) And b = 0 Then b = Sort(j)
+                        End If
+                    Next
+                    If a = 0 Or b = 0 Then Continue For
+                    If NotenBild(eintrag, 2) - NotenBild(a, 2) <= 5 Or NotenBild(b, 2) - NotenBild(eintrag, 2) <= 5 Then Continue For
+                    ZeitTaktArray(eintrag) = ZeitTaktArray(a) + CInt((NotenBild(eintrag, 2) - NotenBild(a, 2)) / (NotenBild(b, 2) - NotenBild(a, 2)) * (ZeitTaktArray(b) - ZeitTaktArray(a)) / 8) * 8
+            End Select
+        Next
     End Sub
 
+    ' Noten der 2. Stimme am gleichen Platz (Zeile, x) wie eine Note der 1. Stimme übernehmen deren Zeit;
+    ' die folgenden Noten der 2. Stimme rücken um den gleichen Betrag mit
     Public Sub ZeitTaktMehrfachAkkordeUebernehmen()
-        Throw New NotImplementedException("Listening")
+        Dim k, j, eintrag, versatz As Integer
+
+        versatz = 0
+        For k = 1 To pNotenBildMax
+            eintrag = Sort(k)
+            If NotenBild(eintrag, 5) = 0 Or NotenBild(eintrag, 9) <> 2 Or NotenBild(eintrag, 1) < 1 Then Continue For
+            For j = 1 To pNotenBildMax
+                If NotenBild(Sort(j), 1) = NotenBild(eintrag, 1) And NotenBild(Sort(j), 2) = NotenBild(eintrag, 2) And NotenBild(Sort(j), 5) <> 0 And NotenBild(Sort(j), 9) = 1 Then
+                    versatz = ZeitTaktArray(Sort(j)) - ZeitTaktArray(eintrag)
+                    Exit For
+                End If
+            Next
+            ZeitTaktArray(eintrag) = ZeitTaktArray(eintrag) + versatz
+        Next
     End Sub
 
+    ' Takte mit dem Oktavzeichen (56) sind eine Oktave höher geschrieben als sie klingen: Spalte 8 - 12
     Public Sub OktaveMidiKorrigieren()
-        Throw New NotImplementedException("Listening")
+        Dim k, j, von As Integer
+        Dim oktave As Boolean
+
+        von = 1
+        For k = 1 To pNotenBildMax
+            If NotenBild(Sort(k), 4) = 56 And NotenBild(Sort(k), 5) = 0 Then oktave = True
+            If (NotenBild(Sort(k), 4) = 103 And NotenBild(Sort(k), 5) = 0) Or k = pNotenBildMax Then
+                If oktave Then
+                    For j = von To k
+                        If NotenBild(Sort(j), 5) <> 0 And NotenBild(Sort(j), 4) > 1 And NotenBild(Sort(j), 4) < 33 Then NotenBild(Sort(j), 8) -= 12
+                    Next
+                End If
+                oktave = False
+                von = k + 1
+            End If
+        Next
     End Sub
 
+    ' Bögen (101 oben, 102 unten) zwischen zwei gleich hohen Noten einer Stimme sind Haltebögen:
+    ' "bba" Anfang, "bbea" Ende und Anfang, "bbe" Ende. Eine Fermate (119) gilt für die nächste Note ihrer Zeile.
     Public Sub BindebogenMarkieren()
-        Throw New NotImplementedException("Listening")
+        Dim k, j, s, eintrag, vor, nach, nächste As Integer
+
+        For k = 0 To SpeicherVoll
+            NotenBildBindebogen(k) = ""
+        Next
+        Array.Clear(NotenBildFermate, 0, NotenBildFermate.Length)
+        For k = 1 To pNotenBildMax
+            eintrag = Sort(k)
+            If NotenBild(eintrag, 5) <> 0 Or NotenBild(eintrag, 1) < 1 Then Continue For
+            Select Case NotenBild(eintrag, 4)
+                Case 101, 102
+                    For s = 1 To 2
+                        vor = 0
+                        nach = 0
+                        For j = k - 1 To 1 Step -1
+                            If NotenBild(Sort(j), 5) <> 0 And NotenBild(Sort(j), 9) = s And NotenBild(Sort(j), 1) > 0 Then vor = Sort(j) : Exit For
+                        Next
+                        For j = k + 1 To pNotenBildMax
+                            If NotenBild(Sort(j), 5) <> 0 And NotenBild(Sort(j), 9) = s And NotenBild(Sort(j), 1) > 0 Then nach = Sort(j) : Exit For
+                        Next
+                        If vor > 0 And nach > 0 Then
+                            If NotenBild(vor, 8) = NotenBild(nach, 8) Then
+                                If NotenBildBindebogen(vor) = "bbe" Then NotenBildBindebogen(vor) = "bbea" Else NotenBildBindebogen(vor) = "bba"
+                                If NotenBildBindebogen(nach) = "bba" Then NotenBildBindebogen(nach) = "bbea" Else NotenBildBindebogen(nach) = "bbe"
+                            End If
+                        End If
+                    Next
+                Case 119
+                    nächste = 0
+                    For j = 1 To pNotenBildMax
+                        If NotenBild(Sort(j), 1) = NotenBild(eintrag, 1) And NotenBild(Sort(j), 5) <> 0 Then
+                            If nächste = 0 OrElse Math.Abs(NotenBild(Sort(j), 2) - NotenBild(eintrag, 2)) < Math.Abs(NotenBild(nächste, 2) - NotenBild(eintrag, 2)) Then nächste = Sort(j)
+                        End If
+                    Next
+                    If nächste > 0 Then NotenBildFermate(nächste) = 119
+            End Select
+        Next
     End Sub
 
+    ' Erster Schluss (121): die letzte Note oder Pause der 1. Stimme vor dem Zeichen wird markiert und
+    ' bekommt den Platz in Sort des folgenden zweiten Schlusses (122), zu dem beim zweiten Durchgang
+    ' gesprungen wird
     Public Sub SchlussMarkieren()
-        Throw New NotImplementedException("Listening")
+        Dim k, j, ziel, eintrag As Integer
+
+        Array.Clear(NotenBildSchluss, 0, NotenBildSchluss.Length)
+        Array.Clear(NotenBildSchlussSprung, 0, NotenBildSchlussSprung.Length)
+        For k = 1 To pNotenBildMax
+            eintrag = Sort(k)
+            If NotenBild(eintrag, 4) <> 121 Or NotenBild(eintrag, 5) <> 0 Or NotenBild(eintrag, 1) < 1 Then Continue For
+            ziel = 0
+            For j = k + 1 To pNotenBildMax
+                If NotenBild(Sort(j), 4) = 122 And NotenBild(Sort(j), 5) = 0 Then ziel = j : Exit For
+            Next
+            If ziel = 0 Then Continue For
+            For j = k - 1 To 1 Step -1
+                If NotenBild(Sort(j), 4) > 1 And NotenBild(Sort(j), 4) < 33 And NotenBild(Sort(j), 9) <> 2 And NotenBild(Sort(j), 1) > 0 Then
+                    If NotenBild(Sort(j), 1) < NotenBild(eintrag, 1) Or NotenBild(Sort(j), 2) < NotenBild(eintrag, 2) - 5 Then
+                        NotenBildSchluss(Sort(j)) = 121
+                        NotenBildSchlussSprung(Sort(j)) = ziel
+                        Exit For
+                    End If
+                End If
+            Next
+        Next
     End Sub
 
+    ' Die Wiederholungszeichen (104/105) lesen MidiArrayFüllen und MidiBegleitung selbst aus NotenBild;
+    ' vorzumerken ist dafür nichts.
     Public Sub WiederholZeichenMarkieren()
-        Throw New NotImplementedException("Listening")
     End Sub
 
+    ' Die Akkorde liest MidiBegleitung selbst aus NotenBild (65-72, 75-82, 109); abzulegen ist nichts.
     Public Sub AkkordeAblegen()
-        Throw New NotImplementedException("Listening")
     End Sub
 
     '-----------------------------------------------------------------------------------------

@@ -1638,9 +1638,10 @@ Module SubroutinenMidi
         Dim KZT, ZTN As Integer
         Dim FaktorBlatt As Single = 1
 
-        ReDim MteFa(30, 2)
+        ' Slot 31 holds the upper bound after at most 30 fermata times.
+        ReDim MteFa(31, 2)
 
-        For i = 0 To 30
+        For i = 0 To 31
             MteFa(i, 1) = -1
         Next i
         ZTN = -1
@@ -1713,7 +1714,7 @@ Module SubroutinenMidi
                         ' it moves as far as the row before.
                         If Math.Abs(Noten(k, 2) - Noten(k - 1, 2)) > 1 Then
                             For i = k To pNotenMax
-                                If Math.Abs(Noten(k, 2) - Noten(k - 1, 2)) > 1 Then Exit For
+                                If Math.Abs(Noten(i, 2) - Noten(i - 1, 2)) > 1 Then Exit For
                             Next i
                             If k = i Then
                                 y = MteFa(c, 2)

@@ -258,7 +258,9 @@ Module ZitherBlatt
 
     ' NotenBildBegleitungStop für die Akkorde der Begleitung setzen
     Public Sub BegleitungStoppen(ByVal modus As Short)
-        Throw New NotImplementedException("Listening")
+        ' Das Notenblatt hat kein Zeichen für einen Halt der Begleitung: kein Akkord stoppt, jeder
+        ' wiederholt sich bis zum nächsten Akkord
+        Array.Clear(NotenBildBegleitungStop, 0, NotenBildBegleitungStop.Length)
     End Sub
 
     ' Vorzeichen in Takten und Zeilen prüfen (korrigieren = True: auch berichtigen)
