@@ -1,6 +1,17 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class frmZither
     Inherits System.Windows.Forms.Form
 
+    'Das Formular überschreibt den Löschvorgang, um die Komponentenliste (auch die Timer) zu bereinigen.
+    <System.Diagnostics.DebuggerNonUserCode()> Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
     'Wird vom Windows Form-Designer benötigt.
     Private components As System.ComponentModel.IContainer
     Public ToolTip1 As System.Windows.Forms.ToolTip

@@ -100,7 +100,7 @@ Public Class HoerenTests
         Eintrag(1, 150, 8, 5, 1)
         Eintrag(1, 190, 8, 6, 1)
         Eintrag(1, 220, 103)
-        Dim ereignisse = Hören(CType(CallByName(f, menü, CallType.Get), ToolStripMenuItem))
+        Dim ereignisse = Hören(CType(GetType(frmZither).GetProperty(menü, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), ToolStripMenuItem))
 
         Assert.Equal(434464, Tempo)
         Assert.Equal({25, 25}, Programme)
@@ -108,7 +108,7 @@ Public Class HoerenTests
         Assert.Equal({$"0:{NotenMidi(4) + 12}:95", $"96:{NotenMidi(5) + 12}:95", $"192:{NotenMidi(6) + 12}:95"}, melodie)
         ' Begleitung (Kanal 1, hörbar): je Schlag Anzahl Töne; Bass = c, Akkord = c e g
         Dim hörbar = ereignisse.Where(Function(e) e(1) = 1 And e(3) > 0).ToList()
-        Dim schläge = hörbar.GroupBy(Function(e) e(0) \ 96 * 96).Select(Function(g) $"{g.Key}:{g.Count()}")
+        Dim schläge = hörbar.GroupBy(Function(e) (e(0) \ 96) * 96).Select(Function(g) $"{g.Key}:{g.Count()}")
         Assert.Equal(begleitung, String.Join(" ", schläge))
         For Each e In hörbar
             Assert.Contains(e(2) Mod 12, {0, 4, 7})
@@ -148,10 +148,10 @@ Public Class HoerenTests
         f.mnuHörenWiederholungenZehn.PerformClick()
         Dim ereignisse = Hören(f.mnuHörenOhneAkkorde)
 
-        ' Jede Fermate verlängert ihre Note auf 15 ZeitTakte, 33 Fermaten in 11 Durchgängen
+        ' Jede Fermate verlängert ihre Note von 8 auf 15 ZeitTakte und schiebt das Folgende um 8; 33 Fermaten in 11 Durchgängen
         Dim melodie = ereignisse.Where(Function(e) e(1) = 0).Select(Function(e) e(0)).ToList()
         Assert.Equal(44, melodie.Count)
-        Assert.Equal({0, 180, 360, 540}, melodie.Take(4))
+        Assert.Equal({0, 192, 384, 576}, melodie.Take(4))
         Assert.Equal(15, Noten(1, 4))
     End Sub
 
@@ -165,27 +165,30 @@ Public Class HoerenTests
         Eintrag(1, 120, 67)
         Eintrag(2, 120, 8, 2, 2)                ' 2. Stimme am Platz einer Note der 1. Stimme
         MidiTempo = 2
+        f.chkCursor.Checked = True
         f.mnuHörenStartVerzögerung2Sekunden.PerformClick()
+        Warten(700)                             ' Vorschläge gibt es erst mit Start-Verzögerung
         f.mnuHörenVorschlägeDrei.PerformClick()
         Hören(f.mnuHörenAkkordeNormal)
 
-        ' Cursor-Tabelle: je Note der 1. Stimme Zeile, x, Weg, Zeit, Dauer; zuletzt das Ende
-        Assert.True(frmZitherStartZeit.Visible)
+        Assert.True(Formulare.frmZitherStartZeit.Visible)
         Assert.Equal(ZeitTaktArray(4), ZeitTaktArray(pNotenBildMax))
-        Assert.Equal(11, pCursorPosMax)
-        Assert.Equal({1, 120, 80, 0, 8}, Enumerable.Range(1, 5).Select(Function(s) CursorPosArray(1, s)))
-        Assert.Equal({5, 200, 16, 0, 8}, Enumerable.Range(1, 5).Select(Function(s) CursorPosArray(10, s)))
 
         Dim Ende = DateTime.Now.AddSeconds(4)
         Do Until f.Player.playState = WMPLib.WMPPlayState.wmppsPlaying Or DateTime.Now > Ende
             Warten(20)
         Loop
-        Assert.False(frmZitherStartZeit.Visible)
         Assert.True(f.gbxPlayer.Visible)
+        ' Cursor-Tabelle: je Note der 1. Stimme Zeile, x, Weg, Zeit, Dauer; zuletzt das Ende.
+        ' Drei Vorschläge je 16 (+1 ohne Auftakt) vor der ersten Note
+        Assert.Equal(11, pCursorPosMax)
+        Assert.Equal({1, 120, 80, 49, 8}, Enumerable.Range(1, 5).Select(Function(s) CursorPosArray(1, s)))
+        Assert.Equal({5, 200, 16, 121, 8}, Enumerable.Range(1, 5).Select(Function(s) CursorPosArray(10, s)))
         Do Until ZeileNeu >= 3 Or DateTime.Now > Ende.AddSeconds(3)
             Warten(20)
         Loop
         Assert.True(AbspielenLäuft)
+        Assert.False(Formulare.frmZitherStartZeit.Visible)
         Assert.True(f.lblCursor.Visible)
         Assert.Equal(ZeileNeu - 1, f.VScrollBar1.Value)
         Do Until f.Player.playState = WMPLib.WMPPlayState.wmppsStopped Or DateTime.Now > Ende.AddSeconds(6)
