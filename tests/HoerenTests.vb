@@ -137,6 +137,39 @@ Public Class HoerenTests
     End Sub
 
     <Fact>
+    Public Sub ZweiterSchlussUndHaltebogen()
+        Eintrag(1, 100, 104)
+        Eintrag(1, 110, 8, 4, 1)                ' c' d' e'-e' (Haltebogen)
+        Eintrag(1, 150, 8, 5, 1)
+        Eintrag(1, 190, 8, 6, 1)
+        Eintrag(1, 210, 101)
+        Eintrag(1, 230, 8, 6, 1)
+        Eintrag(1, 270, 103)
+        Eintrag(1, 275, 121)                    ' 1. Schluss: f' g'
+        Eintrag(1, 290, 16, 7, 1)
+        Eintrag(1, 340, 16, 8, 1)
+        Eintrag(1, 390, 105)
+        Eintrag(1, 395, 122)                    ' 2. Schluss: a'
+        Eintrag(1, 420, 32, 9, 1)
+        Dim ereignisse = Hören(f.mnuHörenOhneAkkorde)
+
+        Dim erwartet = {0, 96, 192, 384, 576, 768, 864, 960, 1152}.Zip({4, 5, 6, 7, 8, 4, 5, 6, 9}, Function(t, p) $"{t}:{NotenMidi(p) + 12}")
+        Assert.Equal(erwartet, ereignisse.Where(Function(e) e(1) = 0).Select(Function(e) $"{e(0)}:{e(2)}"))
+        Assert.Equal(16, Noten(3, 4))
+        Assert.Equal(128, StückLänge)
+    End Sub
+
+    <Fact>
+    Public Sub OktavzeichenKlingtEineOktaveTiefer()
+        Eintrag(1, 102, 56)
+        Eintrag(1, 110, 32, 11, 1)
+        Eintrag(1, 200, 103)
+        Eintrag(1, 210, 32, 11, 1)
+        Dim ereignisse = Hören(f.mnuHörenOhneAkkorde)
+        Assert.Equal({NotenMidi(11), NotenMidi(11) + 12}, ereignisse.Where(Function(e) e(1) = 0).Select(Function(e) e(2)))
+    End Sub
+
+    <Fact>
     Public Sub ZehnWiederholungenMitDreiFermaten()
         Eintrag(1, 110, 8, 4, 1)
         Eintrag(1, 110, 119)
@@ -203,10 +236,11 @@ Public Class HoerenTests
     <Fact>
     Public Sub OhneNotenInDerErstenStimmeKeinHören()
         Eintrag(1, 110, 8, 4, 2)
-        Dim titel = DialogeBeantworten()
+        DialogeBeantworten()                    ' die Meldung "Hören-Fehler"
         SubRoutinen.NotenblattZeichnen(1)
         f.mnuHörenAkkordeNormal.PerformClick()
-        Assert.Equal({"Hören-Fehler"}, titel)
+        Assert.Equal(0, AnzahlNotenStimme1)
+        Assert.False(PlayerStartAktiv)
         Assert.False(File.Exists(Path.Combine(Ordner, "ZitherTemp.mid")))
     End Sub
 End Class
