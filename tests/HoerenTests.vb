@@ -31,7 +31,7 @@ Public Class HoerenTests
     End Sub
 
     ' Note (Stimme 1/2) an Notenposition oder Zeichen (Stimme 0) wie sie die Maus anlegt
-    Private Shared Function Eintrag(zeile As Integer, x As Integer, wert As Integer, Optional pos As Integer = 0, Optional stimme As Integer = 0) As Integer
+    Private Shared Sub Eintrag(zeile As Integer, x As Integer, wert As Integer, Optional pos As Integer = 0, Optional stimme As Integer = 0)
         pNotenBildMax += 1
         Dim i = pNotenBildMax
         For j = 1 To 13
@@ -44,8 +44,7 @@ Public Class HoerenTests
             NotenBild(i, 6) = NotenMidi(pos) : NotenBild(i, 8) = NotenMidi(pos) : NotenBild(i, 9) = stimme
         End If
         Sort(i) = i
-        Return i
-    End Function
+    End Sub
 
     ' Hören über den Menüpunkt; gibt die Ereignisse der geschriebenen MIDI-Datei zurück
     Private Function Hören(menü As ToolStripMenuItem) As List(Of Integer())
