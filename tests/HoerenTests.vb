@@ -196,13 +196,16 @@ Public Class HoerenTests
         Next
         Eintrag(1, 120, 67)
         Eintrag(2, 120, 8, 2, 2)                ' 2. Stimme am Platz einer Note der 1. Stimme
-        MidiTempo = 2
+        For i = 1 To 4
+            f.mnuHörenTempoSchneller.PerformClick()     ' 6 -> 2, das schnellste
+        Next
         f.chkCursor.Checked = True
         f.mnuHörenStartVerzögerung2Sekunden.PerformClick()
         Warten(700)                             ' Vorschläge gibt es erst mit Start-Verzögerung
         f.mnuHörenVorschlägeDrei.PerformClick()
         Hören(f.mnuHörenAkkordeNormal)
 
+        Assert.Equal(2 * 65536 + 41248, Tempo)
         Assert.True(Formulare.frmZitherStartZeit.Visible)
         Assert.Equal(ZeitTaktArray(4), ZeitTaktArray(pNotenBildMax))
 
