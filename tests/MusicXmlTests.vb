@@ -149,6 +149,18 @@ Public Class MusicXmlTests
     End Sub
 
     <Fact>
+    Public Sub AutomatischVerarbeitenSchreibtAusUndKomprimiertOhneMeldung()
+        Öffnen(Lied, "1")
+        Dim Dialoge = DialogeBeantworten()
+        f.mnuNotenblattBearbeitenXMLAutoVerarbeiten.PerformClick()
+
+        Assert.Equal("XML-Datei+XML_Auto", StatusSpeichernUnter)
+        Assert.Equal(8, Einträge(103).Count)
+        Assert.Empty(Einträge().Where(Function(e) NotenBild(e, 5) = 0 And {121, 122}.Contains(NotenBild(e, 4))))
+        Assert.Empty(Dialoge)
+    End Sub
+
+    <Fact>
     Public Sub OhneWiederholungWirdAbgebrochen()
         Öffnen(Lied.Replace("repeat", "x"), "1")
         Dim vorher = pNotenBildMax
