@@ -487,7 +487,7 @@ Partial Module SubRoutinen
     End Sub
 
     ' Gemeinsamer Schluss der Bearbeiten-Punkte: Zustand für "Speichern unter", Notenblatt ab Zeile 1
-    Private Sub BearbeitenFertig(ByVal Status As String)
+    Friend Sub BearbeitenFertig(ByVal Status As String)
         NotenBlattBearbeitenAktiv = True
         StatusSpeichernUnter = Status
         NotenBlattErstellenNötig = True

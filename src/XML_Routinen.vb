@@ -682,20 +682,8 @@ Module XML_Routinen
 
     ' Nach einer Bearbeitung: Status, Merker und Notenblatt neu zeichnen
     Private Sub XML_Bearbeitet(ByVal Status As String)
-        If StatusSpeichernUnter.StartsWith("XML-Datei") Then
-            StatusSpeichernUnter = "XML-Datei+" & Status
-        Else
-            StatusSpeichernUnter = Status
-        End If
-        NotenBlattBearbeitenAktiv = True
-        NotenBlattErstellenNötig = True
-        DatenGeändert = True
-        If Not frmZither.VScrollBar1.Value = 1 Then
-            frmZither.VScrollBar1.Value = 1
-        Else
-            ObersteZeile = 1
-            NotenblattZeichnen(ObersteZeile)
-        End If
+        If StatusSpeichernUnter.StartsWith("XML-Datei") Then Status = "XML-Datei+" & Status
+        SubRoutinen.BearbeitenFertig(Status)
     End Sub
 
     Public Sub XML_NotenRastern()
