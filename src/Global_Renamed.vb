@@ -104,12 +104,19 @@ Module Global_Renamed
     Public InstrumentNummerSave As Short
     Public InstrumentNummerDefault As Short
     Public GeleseneInstrumentNummer As Short
-    Public InstrumentNummerVorhanden(10) As Short               ' 1 = vorhanden
-    Public InstrumentNameZeile1(10) As String
-    Public InstrumentNameZeile2(10) As String
-    Public Bereich1EndeSaite(10) As Short
-    Public Bereich2EndeSaite(10) As Short
-    Public AnzahlAkkorde(10) As Single
+    ' Eingebaut sind Platz 1 und 2 (nicht löschbar); Töne wie NotenBild Spalte 8 (36 = c')
+    Public InstrumentNummerVorhanden() As Short = {0, 1, 1, 0, 0, 0, 0, 0, 0, 0, 0}   ' 1 = vorhanden
+    Public InstrumentNameZeile1() As String = {"", "Akkordzither", "Tischharfe", "", "", "", "", "", "", "", ""}
+    Public InstrumentNameZeile2() As String = {"", "6 Akkorde", "37 Saiten", "", "", "", "", "", "", "", ""}
+    Public Bereich1EndeSaite() As Short = {0, 30, 37, 0, 0, 0, 0, 0, 0, 0, 0}           ' letzte Melodie-Saite
+    Public Bereich2EndeSaite(10) As Short                                                ' letzte Saite des 2. Bereichs (0 = keiner)
+    Public AnzahlAkkorde() As Single = {0, 6, 0, 0, 0, 0, 0, 0, 0, 0, 0}
+    Public InstrumentSaitenAbstand() As Single = {0, 6, 7, 0, 0, 0, 0, 0, 0, 0, 0}      ' mm von Saite zu Saite
+    ' Ton je Melodie-Saite (Index 1..) je Instrument; ZitherTöne ist die Tabelle des gewählten
+    Public InstrumentTöne()() As Short = {Nothing, _
+        New Short() {0, 31, 32, 33, 34, 35, 36, 37, 38, 39, 40, 41, 42, 43, 44, 45, 46, 47, 48, 49, 50, 51, 52, 53, 54, 55, 56, 57, 58, 59, 60}, _
+        New Short() {0, 24, 25, 26, 27, 28, 29, 30, 31, 32, 33, 34, 35, 36, 37, 38, 39, 40, 41, 42, 43, 44, 45, 46, 47, 48, 49, 50, 51, 52, 53, 54, 55, 56, 57, 58, 59, 60}, _
+        Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing}
     Public InstrumentDateiNameOhneExt As String
     Public InstrumentDateiPrüfFehler As Boolean
     Public InstrumentEingabeAktiv As Boolean
@@ -466,6 +473,17 @@ Module Global_Renamed
 
     '----- Instrument und Rasterblatt -----
     Public ZitherTöne(54) As Short                  'Ton je Saite
+    Public SaitenAnzahl As Short                    'Melodie-Saiten des gewählten Instruments
+    Public SaitenAbstand As Single                  'mm
+    Public ZBBlattBreite As Single                  'Zitherblatt (mm), quer vertauscht
+    Public ZBBlattHöhe As Single
+    Public ZitherAbschneidDreieck As Short = 6      'Abschneid-Dreieck für 5 oder 6 Akkorde
+    Public AbschneidX(3) As Single                  'Abschneid-Linie, 1..3, mm ab linker oberer Blattecke
+    Public AbschneidY(3) As Single
+    Public SaitenBezeichnungEin As Short = 1
+    Public KursivFettMarkieren As Short
+    Public TeilBezeichnungArt As Short              '0 = 1234, 1 = ABCD
+    Public TeilBezeichnungMarkiert As Short         '1 = Teil-Nummer umrahmt
     Public ZweiBereiche As Boolean
     Public ZitherMasseOffen As Boolean
     Public RasterArrayXa(54) As Single              'mm; Eintrag 0 = Titel

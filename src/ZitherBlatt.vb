@@ -6,15 +6,346 @@
 Module ZitherBlatt
 
 #Region "Zitherblatt anordnen und zeichnen"
+    ' ----- BlattDaten(p, Spalte): eine Zeile je Element, p = pBlattDatenMin..pBlattDatenMax -----
+    '  1 Art: 1 Note, 2 Pause, 3 Akkord, 4 Taktstrich, 5 Wiederholung Anfang, 6 Wiederholung Ende,
+    '         7 Teil, 8 Schluss-Linie, 9 Akkord-Schlag (Akkord wiederholt); 0 = leer
+    '  2 x (mm ab linkem Blattrand): Note auf ihrer Saite, Pause bei der Note davor,
+    '    Akkord und Schlag bei der Note danach; Linien 0
+    '  3 Saite der Note (sonst 0)
+    '  4 Notenwert (2..32) bei Note und Pause, Akkord-Code (65..82), Teil-Nummer 1..4
+    '  5 Stimme (ZitherStimme)
+    '  6 y (mm über dem unteren Blattrand): die Stimme beginnt bei ZBUntererRand und läuft nach oben
+    '  7 Note: Durchmesser (mm); Akkord und Schlag: 1 = Moll
+    '  8 Zeile in NotenBild
+    '  9 Note: Ton der Saite (wie NotenBild Spalte 8); Akkord und Schlag: Ziffer am Instrument (0 = keine)
+    ' 10 Block: 1 ab Zeile 1, 2 ab pBlattDatenMitte + 2
+    ' Die Referenz-Saite trägt den tiefsten Ton des Blatts (BezugTon); alle Töne werden um
+    ' ZitherTöne(ReferenzSaite) - BezugTon verschoben.
+    Private BezugTon As Integer
+    Private ErsterBlockTöne As New List(Of Integer)
+    Private GrafikLäuft As Boolean
+    ' Grundton (Halbton über c) der Akkord-Codes 65..72 = A, B, C, D, E, F, G, H
+    Private ReadOnly AkkordGrundton() As Integer = {9, 10, 0, 2, 4, 5, 7, 11}
+    ' Akkord-Ziffern am Instrument: Grundton je Ziffer 1.. (Quintenzirkel ab C)
+    Private ReadOnly AkkordReihe() As Integer = {0, 7, 5, 2, 9, 4, 11, 6, 1}
+
     ' Stimme ZitherStimme im Durchgang ZitherBlattDurchgang in BlattDaten(pBlattDatenMin..) anordnen
+    ' Durchgang 1 wählt die Referenz-Saite (und prüft den Tonumfang), beide Durchgänge legen die Zeilen an.
     Public Sub ZitherBlattZeichnen()
-        Throw New NotImplementedException("Zither sheet")
+        Dim k, i, p, block, saite, ton, wert, dauer As Integer
+        Dim töne As New List(Of Integer)
+        Dim alle As List(Of Integer)
+        Dim y, yStart, abstand, höhe, taktPos As Single
+        Dim letzteNoteX, letzteNoteZeile As Integer
+        Dim letzteNoteY As Single
+        Dim akkordAktuell, akkordMoll As Integer
+        Dim schlagY As Single = -1
+        Dim akkordY As Single = -1
+        Dim verschiebungAlt As Integer
+
+        Abbruch = False
+        If ZitherBlattDurchgang = 1 Then
+            KonstantenZitherBlatt()
+            AbschneidMasseBerechnen()
+        End If
+        block = If(pBlattDatenMin > 1, 2, 1)
+
+        For k = 1 To pNotenBildMax
+            i = Sort(k)
+            If NotenBild(i, 1) > 0 And NotenBild(i, 5) <> 0 And NotenBild(i, 9) = ZitherStimme Then töne.Add(NotenBild(i, 8))
+        Next
+        If töne.Count = 0 Then
+            MsgBox(frmZitherSprache.UebersetzenSatz("Die Stimme hat keine Noten !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Zitherblatt-Meldung"))
+            Abbruch = True
+            Exit Sub
+        End If
+
+        ' ----- Durchgang 1: Referenz-Saite wählen -----
+        If ZitherBlattDurchgang = 1 Then
+            verschiebungAlt = ZitherTöne(ReferenzSaite) - BezugTon
+            If block = 1 Then
+                ErsterBlockTöne = töne
+                alle = töne
+                If Not ZitherBlattDurchgang56Aktiv Then BezugTon = töne.Min()
+            Else
+                alle = New List(Of Integer)(ErsterBlockTöne)
+                alle.AddRange(töne)
+                BezugTon = Math.Min(BezugTon, töne.Min())
+            End If
+            saite = 0
+            If ReferenzSaiteWahl > 0 Then
+                If Passt(alle, ReferenzSaiteWahl) Then saite = ReferenzSaiteWahl
+            End If
+            ' Automatisch, oder die gewählte Saite passt nicht: dann wird die gefundene gewählt
+            ' (der Aufrufer zeichnet bei einer anderen Wahl beide Blöcke neu)
+            If saite = 0 And Not ZitherBlattDurchgang56Aktiv Then
+                saite = SaiteWählen(alle)
+                If saite > 0 And ReferenzSaiteWahl > 0 Then ReferenzSaiteWahl = saite
+            End If
+            If saite = 0 Then
+                MsgBox(frmZitherSprache.UebersetzenSatz("Die Stimme passt nicht auf das Instrument !") & vbNewLine & _
+                       NotenName(alle.Min(), 4) & " ... " & NotenName(alle.Max(), 4) & "  -->  " & _
+                       InstrumentNameZeile1(InstrumentNummer) & " " & InstrumentNameZeile2(InstrumentNummer) & ": " & _
+                       NotenName(ZitherTöne(1), 4) & " ... " & NotenName(ZitherTöne(SaitenAnzahl), 4), _
+                       MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Zitherblatt-Meldung"))
+                Abbruch = True
+                Exit Sub
+            End If
+            ReferenzSaite = saite
+            ReferenzSaiteBerechnet = saite
+            ' Tiefere Töne im zweiten Block verschieben auch den schon angelegten ersten Block
+            If block = 2 And ZitherTöne(saite) - BezugTon <> verschiebungAlt Then
+                For p = 1 To pBlattDatenMin - 2
+                    If BlattDaten(p, 1) = 1 Then
+                        ton = BlattDaten(p, 9) - verschiebungAlt + ZitherTöne(saite) - BezugTon
+                        BlattDaten(p, 3) = SaiteVonTon(ton)
+                        BlattDaten(p, 2) = SaiteX(BlattDaten(p, 3))
+                        BlattDaten(p, 9) = ton
+                    End If
+                Next
+                AnhängselSetzen(1, pBlattDatenMin - 2)
+            End If
+        End If
+
+        ' ----- Zeilen anlegen -----
+        If ZitherStimme = 2 Then
+            abstand = ZBNotenAbstand2
+            höhe = ZBNotenHöhe2
+        Else
+            abstand = ZBNotenAbstand1
+            höhe = ZBNotenHöhe1
+        End If
+        yStart = ZBUntererRand
+        ' Stimme1 + Stimme2: die zweite Stimme folgt nach der ersten; sonst laufen beide Blöcke nebeneinander
+        If block = 2 And ZitherBeideStimmen = "ja" Then
+            yStart = BlattDaten(pBlattDatenMin - 2, 6) + AbstandStimme1Stimme2
+            BeideStimmenyMitte = yStart
+        End If
+        For p = Math.Max(1, pBlattDatenMin - 1) To Math.Min(UBound(BlattDaten, 1), pBlattDatenMin + 2 * pNotenBildMax + 3)
+            For k = 1 To 10
+                BlattDaten(p, k) = 0
+            Next
+        Next
+
+        p = pBlattDatenMin - 1
+        y = yStart
+        taktPos = 0
+        schlagY = y
+        letzteNoteZeile = -1
+        For k = 1 To pNotenBildMax
+            i = Sort(k)
+            If NotenBild(i, 1) < 1 Then Continue For
+            wert = NotenBild(i, 4)
+            If NotenBild(i, 5) <> 0 Or (wert >= 2 And wert <= 32) Then
+                ' Note oder Pause (Pausen gelten für beide Stimmen)
+                If NotenBild(i, 5) <> 0 And NotenBild(i, 9) <> ZitherStimme Then Continue For
+                dauer = wert
+                If NotenBildTriolen(i, 1) > 0 Then dauer = NotenBildTriolen(i, 2)
+                ' Akkord-Schlag: auf Schlag 1 (und 3) wird der laufende Akkord wiederholt
+                If schlagY = y And akkordAktuell > 0 And akkordY <> y Then
+                    If NotenBild(i, 5) <> 0 Or AkkordBeiPausen = 1 Then
+                        p = p + 1
+                        ZeileSetzen(p, 9, 0, akkordAktuell, y, akkordMoll, i, block)
+                    End If
+                End If
+                p = p + 1
+                If NotenBild(i, 5) <> 0 Then
+                    ton = NotenBild(i, 8) + ZitherTöne(ReferenzSaite) - BezugTon
+                    saite = SaiteVonTon(ton)
+                    ZeileSetzen(p, 1, saite, wert, y, höhe, i, block)
+                    BlattDaten(p, 9) = ton
+                    letzteNoteY = y
+                    letzteNoteX = NotenBild(i, 2)
+                    letzteNoteZeile = NotenBild(i, 1)
+                Else
+                    ZeileSetzen(p, 2, 0, wert, y, 0, i, block)
+                End If
+                y = y + abstand * dauer / 8
+                taktPos = taktPos + dauer
+                If SchlagWahl = 3 And Taktart(NotenBild(i, 1)) = 44 And taktPos = 16 Then schlagY = y
+            Else
+                Select Case wert
+                    Case 65 To 72, 75 To 82
+                        ' Akkord: bei der Note, unter der er steht (gleiche Zeile, höchstens ein Raster weiter)
+                        akkordY = y
+                        If NotenBild(i, 1) = letzteNoteZeile And NotenBild(i, 2) - letzteNoteX <= xRaster Then akkordY = letzteNoteY
+                        akkordMoll = 0
+                        If k > 1 Then If NotenBild(Sort(k - 1), 4) = 109 And NotenBild(Sort(k - 1), 5) = 0 And NotenBild(Sort(k - 1), 1) = NotenBild(i, 1) And Math.Abs(NotenBild(Sort(k - 1), 2) - NotenBild(i, 2)) <= 2 * xRaster Then akkordMoll = 1
+                        If k < pNotenBildMax Then If NotenBild(Sort(k + 1), 4) = 109 And NotenBild(Sort(k + 1), 5) = 0 And NotenBild(Sort(k + 1), 1) = NotenBild(i, 1) And Math.Abs(NotenBild(Sort(k + 1), 2) - NotenBild(i, 2)) <= 2 * xRaster Then akkordMoll = 1
+                        akkordAktuell = wert
+                        p = p + 1
+                        ZeileSetzen(p, 3, 0, wert, akkordY, akkordMoll, i, block)
+                    Case 103
+                        p = p + 1
+                        ZeileSetzen(p, 4, 0, 0, y, 0, i, block)
+                        taktPos = 0
+                        If SchlagWahl = 1 Or SchlagWahl = 3 Then schlagY = y
+                    Case 104, 105
+                        p = p + 1
+                        ZeileSetzen(p, wert - 99, 0, 0, y, 0, i, block)
+                    Case 111 To 114
+                        p = p + 1
+                        ZeileSetzen(p, 7, 0, wert - 110, y, 0, i, block)
+                End Select
+            End If
+        Next
+        p = p + 1
+        ZeileSetzen(p, 8, 0, 0, y, 0, 0, block)
+        pBlattDatenMax = p
+
+        ' Akkorde auf einer Pause nur mit "Akkorde bei Pausen"
+        If AkkordBeiPausen = 0 Then
+            For p = pBlattDatenMin To pBlattDatenMax
+                If BlattDaten(p, 1) = 3 Then
+                    For k = p + 1 To pBlattDatenMax
+                        If BlattDaten(k, 1) = 1 Or BlattDaten(k, 1) = 2 Then
+                            If BlattDaten(k, 1) = 2 And BlattDaten(k, 6) = BlattDaten(p, 6) Then BlattDaten(p, 1) = 0
+                            Exit For
+                        End If
+                    Next
+                End If
+            Next
+        End If
+        AnhängselSetzen(pBlattDatenMin, pBlattDatenMax)
+
+        TitelTexteSetzen()
     End Sub
 
-    ' BlattDaten auf panNotenblatt zeichnen (neu = True: auch Textfelder und Bild neu setzen)
-    Public Sub ZitherGrafikZeichnen(ByVal neu As Boolean)
-        Throw New NotImplementedException("Zither sheet")
+    Private Sub ZeileSetzen(ByVal p As Integer, ByVal art As Integer, ByVal saite As Integer, ByVal wert As Integer, _
+                            ByVal y As Single, ByVal spalte7 As Single, ByVal eintrag As Integer, ByVal block As Integer)
+        BlattDaten(p, 1) = art
+        BlattDaten(p, 2) = If(saite > 0, SaiteX(saite), 0)
+        BlattDaten(p, 3) = saite
+        BlattDaten(p, 4) = wert
+        BlattDaten(p, 5) = ZitherStimme
+        BlattDaten(p, 6) = y
+        BlattDaten(p, 7) = spalte7
+        BlattDaten(p, 8) = eintrag
+        BlattDaten(p, 9) = If(art = 3 Or art = 9, AkkordZiffer(wert), 0)
+        BlattDaten(p, 10) = block
     End Sub
+
+    ' Pausen an die Saite der Note davor, Akkorde an die der Note danach
+    Private Sub AnhängselSetzen(ByVal pMin As Integer, ByVal pMax As Integer)
+        Dim p, q As Integer
+        Dim x As Single
+        For p = pMin To pMax
+            Select Case BlattDaten(p, 1)
+                Case 2
+                    x = 0
+                    For q = p - 1 To pMin Step -1
+                        If BlattDaten(q, 1) = 1 Then x = BlattDaten(q, 2) : Exit For
+                    Next
+                    If x = 0 Then x = SaiteX(1)
+                    BlattDaten(p, 2) = x
+                Case 3, 9
+                    x = 0
+                    For q = p + 1 To pMax
+                        If BlattDaten(q, 1) = 1 Then x = BlattDaten(q, 2) : Exit For
+                    Next
+                    If x = 0 Then
+                        For q = p - 1 To pMin Step -1
+                            If BlattDaten(q, 1) = 1 Then x = BlattDaten(q, 2) : Exit For
+                        Next
+                    End If
+                    BlattDaten(p, 2) = x
+            End Select
+        Next
+    End Sub
+
+    ' x (mm) einer Saite
+    Public Function SaiteX(ByVal saite As Single) As Single
+        Return ZBLinkerRand + (saite - 1) * SaitenAbstand
+    End Function
+
+    ' Melodie-Saite mit diesem Ton (0 = keine)
+    Private Function SaiteVonTon(ByVal ton As Integer) As Integer
+        Dim k As Integer
+        For k = 1 To SaitenAnzahl
+            If ZitherTöne(k) = ton Then Return k
+        Next
+        Return 0
+    End Function
+
+    ' Liegen alle Töne auf Saiten, wenn der tiefste Ton (BezugTon) auf Saite saite liegt?
+    Private Function Passt(ByVal töne As List(Of Integer), ByVal saite As Integer) As Boolean
+        If saite < 1 Or saite > SaitenAnzahl Then Return False
+        For Each ton As Integer In töne
+            If SaiteVonTon(ton + ZitherTöne(saite) - BezugTon) = 0 Then Return False
+        Next
+        Return True
+    End Function
+
+    ' Automatische Referenz-Saite (1..9): die mit der kleinsten Verschiebung, auf die alles passt
+    Private Function SaiteWählen(ByVal töne As List(Of Integer)) As Integer
+        Dim k, beste As Integer
+        Dim besteVerschiebung As Integer = Integer.MaxValue
+        For k = 1 To Math.Min(9, SaitenAnzahl)
+            If Passt(töne, k) And Math.Abs(ZitherTöne(k) - BezugTon) < besteVerschiebung Then
+                beste = k
+                besteVerschiebung = Math.Abs(ZitherTöne(k) - BezugTon)
+            End If
+        Next
+        Return beste
+    End Function
+
+    ' Ziffer des Akkords am Instrument (Dur und Moll gleich), 0 = nicht vorhanden
+    Private Function AkkordZiffer(ByVal code As Integer) As Integer
+        Dim n As Integer
+        Dim grund As Integer = AkkordGrundtonVon(code)
+        For n = 0 To Math.Min(CInt(Math.Floor(AnzahlAkkorde(InstrumentNummer))), AkkordReihe.Length) - 1
+            If AkkordReihe(n) = grund Then Return n + 1
+        Next
+        Return 0
+    End Function
+
+    ' Halbton über c des Akkord-Codes; 75..82 einen Halbton verschoben (in b-Tonarten tiefer)
+    Private Function AkkordGrundtonVon(ByVal code As Integer) As Integer
+        If code >= 75 Then
+            If Tonart(1) < 0 Then Return (AkkordGrundton(code - 75) + 11) Mod 12
+            Return (AkkordGrundton(code - 75) + 1) Mod 12
+        End If
+        Return AkkordGrundton(code - 65)
+    End Function
+
+    ' Akkord-Text nach AkkordWahl: 1 Ziffern für Dur, 2 Buchstaben, 3 Ziffern immer, 4 Buchstaben neu (international)
+    Public Function AkkordText(ByVal code As Integer, ByVal moll As Boolean, ByVal ziffer As Integer) As String
+        Dim deutsch() As String = {"C", "Cis", "D", "Es", "E", "F", "Fis", "G", "As", "A", "B", "H"}
+        Dim neu() As String = {"C", "C#", "D", "Eb", "E", "F", "F#", "G", "Ab", "A", "Bb", "B"}
+        Dim grund As Integer = AkkordGrundtonVon(code)
+        Dim s As String
+        If ziffer > 0 And (AkkordWahl = 3 Or (AkkordWahl = 1 And Not moll)) Then
+            s = CStr(ziffer)
+            If moll Then s = s & If(AkkordMollX = 1, "x", "m")
+            Return s
+        End If
+        If AkkordWahl = 4 Then
+            s = neu(grund)
+            If moll Then s = s & If(AkkordMollX = 1, "x", "m")
+        Else
+            s = deutsch(grund)
+            If Tonart(1) < 0 And grund = 1 Then s = "Des"
+            If Tonart(1) < 0 And grund = 6 Then s = "Ges"
+            If Tonart(1) >= 0 And grund = 3 Then s = "Dis"
+            If Tonart(1) >= 0 And grund = 8 Then s = "Gis"
+            If moll Then s = If(AkkordMollX = 1, s & "x", LCase(s))
+        End If
+        Return s
+    End Function
+
+    ' Tonart, Taktart und Akkord-Anzeige für den Titel
+    Private Sub TitelTexteSetzen()
+        Dim dur() As String = {"As-Dur", "Es-Dur", "B-Dur", "F-Dur", "C-Dur", "G-Dur", "D-Dur", "A-Dur", "E-Dur"}
+        Dim art() As String = {"keine Akkorde", "Akkord-Ziffern (Dur)", "Akkord-Buchstaben", "Akkord-Ziffern", "Akkord-Buchstaben neu"}
+        If Tonart(1) >= -4 And Tonart(1) <= 4 Then TonartText = frmZitherSprache.UebersetzenWort(dur(Tonart(1) + 4))
+        If Taktart(1) = 11 Then
+            TaktartText = frmZitherSprache.UebersetzenWort("Offen")
+        Else
+            TaktartText = CStr(Taktart(1) \ 10) & "/" & CStr(Taktart(1) Mod 10)
+        End If
+        If AkkordWahl >= 0 And AkkordWahl <= 4 Then AkkordeUmschaltText = frmZitherSprache.UebersetzenWort(art(AkkordWahl))
+    End Sub
+
 
     ' Globale Werte in die Steuerelemente von gbxZitherblatt übertragen
     ' (Umkehrung der Handler in frmZither.8/9/11/12; nur bei ZitherBlattAktiv = False aufrufen,
@@ -99,29 +430,343 @@ Module ZitherBlatt
         Return wert
     End Function
 
-    ' Konstanten des Zitherblatts (Papiermasse, Massstab, Scroll-Werte, Textfeld-Minimum ...)
+    ' Bildschirm: x (mm) -> Pixel; y (mm über dem unteren Blattrand) -> Pixel
+    Private Function SX(ByVal x As Single) As Single
+        Return x * PixelProMillimeter + xOffset
+    End Function
+    Private Function SY(ByVal y As Single) As Single
+        Return (ZBBlattHöhe - y) * PixelProMillimeter - yOffset
+    End Function
+
+    ' Schrift mit Höhe in mm
+    Private Function SchriftMm(ByVal mm As Single, Optional ByVal stil As FontStyle = FontStyle.Regular) As Font
+        Return New Font("Arial", Math.Max(1, mm * PixelProMillimeter), stil, GraphicsUnit.Pixel)
+    End Function
+
+    ' Bereich der Scroll-Balken für ein Blatt von breite x höhe mm (Wert 2 bzw. GrafikHScrollNull = ohne Verschiebung)
+    Private Sub BalkenSetzen(ByVal breite As Single, ByVal höhe As Single)
+        Dim n As Integer
+        With frmZither
+            n = 2 + CInt(Math.Ceiling((höhe * PixelProMillimeter - .panNotenblatt.Height) / GrafikScrollInkrement))
+            .VScrollBar1.Maximum = Math.Max(n, 3)
+            n = GrafikHScrollNull + CInt(Math.Ceiling((breite * PixelProMillimeter - .panNotenblatt.Width) / GrafikScrollInkrement))
+            .HScrollBar1.Maximum = Math.Max(n, GrafikHScrollNull + 1)
+        End With
+    End Sub
+
+    ' BlattDaten auf panNotenblatt zeichnen (neu = True: auch Scroll-Balken, Textfelder und Bild neu setzen)
+    Public Sub ZitherGrafikZeichnen(ByVal neu As Boolean)
+        Dim g As Graphics
+        Dim p, q, k, n As Integer
+        Dim x, y, d, x1, y1, yMin, yMax, breite As Single
+        Dim farbe As Color
+        Dim farben() As Color = {Color.Black, Color.Red, Color.Green}
+        Dim pMax As Integer = pBlattDatenMax
+        Dim strich As Single = Math.Max(1, ZitherLinienBreite * PixelProMillimeter)
+        Dim s As String
+        Dim fmt As New StringFormat()
+
+        If GrafikLäuft Then Exit Sub
+        GrafikLäuft = True
+        ' Aus einer anderen Ansicht: das Blatt zeigt unten den Anfang der Stimme
+        Dim ansichtNeu As Boolean = NotenBlattAktiv Or RasterBlattAktiv
+        NotenBlattAktiv = False
+        RasterBlattAktiv = False
+        StatusStückBearbeiten = False
+        breite = ZBBlattBreite
+        If ZweiBlätter Then breite = TrennLinieX + ZBBlattBreite
+        If neu Then BalkenSetzen(breite, ZBBlattHöhe)
+        If neu And ansichtNeu Then
+            frmZither.VScrollBar1.Value = frmZither.VScrollBar1.Maximum
+            yOffset = (frmZither.VScrollBar1.Value - 2) * GrafikScrollInkrement - yOffsetQuer
+        End If
+
+        g = frmZither.panNotenblatt.CreateGraphics()
+        g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        g.Clear(Color.LightGray)
+
+        ' ----- Papier (zwei Blätter: das zweite beginnt an der Trennlinie) -----
+        g.FillRectangle(Brushes.White, SX(0), SY(ZBBlattHöhe), ZBBlattBreite * PixelProMillimeter, ZBBlattHöhe * PixelProMillimeter)
+        g.DrawRectangle(Pens.DimGray, SX(0), SY(ZBBlattHöhe), ZBBlattBreite * PixelProMillimeter, ZBBlattHöhe * PixelProMillimeter)
+        If ZweiBlätter Then
+            g.FillRectangle(Brushes.White, SX(TrennLinieX), SY(ZBBlattHöhe), ZBBlattBreite * PixelProMillimeter, ZBBlattHöhe * PixelProMillimeter)
+            g.DrawRectangle(Pens.DimGray, SX(TrennLinieX), SY(ZBBlattHöhe), ZBBlattBreite * PixelProMillimeter, ZBBlattHöhe * PixelProMillimeter)
+            g.DrawLine(New Pen(TrennlinienFarbe, 1), SX(TrennLinieX), SY(ZBBlattHöhe), SX(TrennLinieX), SY(0))
+            frmZither.lblTrennLinie.Left = frmZither.panNotenblatt.Left + CInt(SX(TrennLinieX)) - frmZither.lblTrennLinie.Width \ 2
+        End If
+
+        ' ----- Saitenjustierung: Marken oben und unten an jeder Saite, die Referenz-Saite länger -----
+        For k = 1 To SaitenAnzahl
+            x = SaiteX(k)
+            d = If(k = ReferenzSaite, 8, 4)
+            g.DrawLine(If(k = ReferenzSaite, Pens.Red, Pens.Gray), SX(x), SY(ZBBlattHöhe), SX(x), SY(ZBBlattHöhe - d))
+            g.DrawLine(If(k = ReferenzSaite, Pens.Red, Pens.Gray), SX(x), SY(0), SX(x), SY(d))
+            If SaitenBezeichnungEin = 1 Then
+                If Sprache = "D" Then s = NotenName(ZitherTöne(k), 4) Else s = NotenName(ZitherTöne(k), 5)
+                fmt.Alignment = StringAlignment.Center
+                g.DrawString(s, SchriftMm(2), Brushes.DimGray, SX(x), SY(ZBBlattHöhe - d - 0.5), fmt)
+            End If
+        Next
+        ' Dreiecksposition: Dreieck am linken Rand auf der Höhe des Anfangs (unterer Rand)
+        g.FillPolygon(Brushes.Black, New PointF() {New PointF(SX(0), SY(ZBUntererRand + 2)), New PointF(SX(0), SY(ZBUntererRand - 2)), New PointF(SX(3), SY(ZBUntererRand))})
+        ' Abschneid-Dreieck bei den Akkord-Saiten
+        If AnzahlAkkorde(InstrumentNummer) > 0 Then
+            Dim penSchnitt As New Pen(Color.DimGray, 1) With {.DashStyle = Drawing2D.DashStyle.Dash}
+            For k = 1 To 2
+                g.DrawLine(penSchnitt, SX(AbschneidX(k)), SY(ZBBlattHöhe - AbschneidY(k)), SX(AbschneidX(k + 1)), SY(ZBBlattHöhe - AbschneidY(k + 1)))
+            Next
+        End If
+
+        ' Breite der Noten über alle Saiten eines Blocks (für Linien quer)
+        Dim xLinks As Single = SaiteX(1) - 3
+        Dim xRechts As Single = SaiteX(SaitenAnzahl) + 3
+        If ZitherBeideStimmen = "ja" And pBlattDatenMitte > 0 And pBlattDatenMax > pBlattDatenMitte Then
+            Dim penMitte As New Pen(Color.Gray, 1) With {.DashStyle = Drawing2D.DashStyle.DashDot}
+            g.DrawLine(penMitte, SX(xLinks), SY(BeideStimmenyMitte - AbstandStimme1Stimme2 / 2), SX(xRechts), SY(BeideStimmenyMitte - AbstandStimme1Stimme2 / 2))
+        End If
+
+        ' ----- Linien quer: Takt-Markierung, Wiederholung, Teil, Schluss -----
+        Dim wiederholAnfangY As Single = -1
+        For p = 1 To pMax
+            y = BlattDaten(p, 6)
+            Select Case BlattDaten(p, 1)
+                Case 4
+                    If ZitherMarkierungAktiv > 0 Then
+                        g.DrawLine(New Pen(If(ZitherMarkierungAktiv = 2, Color.DarkGray, Color.Gainsboro), If(ZitherMarkierungAktiv = 2, 2, 1)), SX(xLinks), SY(y), SX(xRechts), SY(y))
+                    End If
+                Case 5, 6
+                    If BlattDaten(p, 1) = 5 Then wiederholAnfangY = y
+                    If ZitherWiederholLinieAktiv <> 0 Then
+                        Dim penW As New Pen(Color.DarkGreen, strich) With {.DashStyle = Drawing2D.DashStyle.Dash}
+                        g.DrawLine(penW, SX(xLinks), SY(y), SX(xRechts), SY(y))
+                        y1 = If(BlattDaten(p, 1) = 5, y + 1.5, y - 1.5)
+                        g.FillEllipse(Brushes.DarkGreen, SX(xLinks) - 2, SY(y1) - 2, 4, 4)
+                        g.FillEllipse(Brushes.DarkGreen, SX(xRechts) - 2, SY(y1) - 2, 4, 4)
+                    End If
+                    ' Pfeil am linken Rand zurück zum Anfang der Wiederholung
+                    If BlattDaten(p, 1) = 6 And PfeileEin <> 0 Then
+                        y1 = If(wiederholAnfangY >= 0, wiederholAnfangY, BlattDaten(1, 6))
+                        PfeilZeichnen(g, New Pen(Color.DarkGreen, strich), xLinks - 2, y, xLinks - 2, y1)
+                    End If
+                Case 7
+                    If ZitherTeilLinieAktiv <> 0 Then
+                        g.DrawLine(New Pen(Color.SteelBlue, strich), SX(xLinks), SY(y), SX(xRechts), SY(y))
+                    End If
+                    s = If(TeilBezeichnungArt = 1, Chr(64 + CInt(BlattDaten(p, 4))), CStr(BlattDaten(p, 4)))
+                    g.DrawString(s, SchriftMm(4, FontStyle.Bold), Brushes.SteelBlue, SX(xRechts + 1), SY(y + 2))
+                    If TeilBezeichnungMarkiert = 1 Then g.DrawRectangle(New Pen(Color.SteelBlue, 1), SX(xRechts + 0.5), SY(y + 2.5), 5.0F * PixelProMillimeter, 5.5F * PixelProMillimeter)
+                Case 8
+                    Dim penS As New Pen(Color.Black, strich * 2)
+                    If ZitherSchlussLinienArt <> 0 Then penS.DashStyle = Drawing2D.DashStyle.Dash
+                    g.DrawLine(penS, SX(xLinks), SY(y), SX(xRechts), SY(y))
+            End Select
+        Next
+
+        ' ----- Verbindungslinien der Noten eines Blocks -----
+        q = 0
+        n = 0
+        For p = 1 To pMax
+            If BlattDaten(p, 1) = 0 And p > 1 Then If BlattDaten(p - 1, 1) = 0 Or p = pBlattDatenMitte + 1 Then q = 0
+            If BlattDaten(p, 1) = 8 Then q = 0
+            If BlattDaten(p, 1) <> 1 Then Continue For
+            If q > 0 Then
+                If (AbwechselndeNotenFarbenAktiv And 2) <> 0 Then
+                    farbe = Color.Black
+                Else
+                    farbe = If(BlattDaten(p, 5) = 2, FarbeZweiteStimme, Color.DimGray)
+                End If
+                g.DrawLine(New Pen(farbe, strich), SX(BlattDaten(q, 2)), SY(BlattDaten(q, 6)), SX(BlattDaten(p, 2)), SY(BlattDaten(p, 6)))
+            ElseIf PfeileEin <> 0 Then
+                ' Anfang des Blocks: Pfeil von unten zur ersten Note
+                PfeilZeichnen(g, New Pen(Color.DimGray, strich), BlattDaten(p, 2), BlattDaten(p, 6) - 8, BlattDaten(p, 2), BlattDaten(p, 6) - BlattDaten(p, 7) / 2 - 0.3)
+            End If
+            q = p
+        Next
+
+        ' ----- Noten, Pausen, Akkorde -----
+        fmt.Alignment = StringAlignment.Far
+        fmt.LineAlignment = StringAlignment.Center
+        For p = 1 To pMax
+            x = BlattDaten(p, 2)
+            y = BlattDaten(p, 6)
+            Select Case BlattDaten(p, 1)
+                Case 1
+                    d = BlattDaten(p, 7)
+                    farbe = If(BlattDaten(p, 5) = 2, FarbeZweiteStimme, FarbeErsteStimme)
+                    If (AbwechselndeNotenFarbenAktiv And 1) <> 0 Then
+                        farbe = farben(n Mod 3)
+                        n = n + 1
+                    End If
+                    x1 = SX(x - d / 2)
+                    y1 = SY(y + d / 2)
+                    ' Halbe und Ganze hohl, kürzere gefüllt; punktiert mit Punkt rechts
+                    If BlattDaten(p, 4) >= 16 Then
+                        g.FillEllipse(Brushes.White, x1, y1, d * PixelProMillimeter, d * PixelProMillimeter)
+                        g.DrawEllipse(New Pen(farbe, Math.Max(1, d * PixelProMillimeter / 6)), x1, y1, d * PixelProMillimeter, d * PixelProMillimeter)
+                    Else
+                        g.FillEllipse(New SolidBrush(farbe), x1, y1, d * PixelProMillimeter, d * PixelProMillimeter)
+                    End If
+                    Select Case BlattDaten(p, 4)
+                        Case 3, 6, 12, 24
+                            g.FillEllipse(New SolidBrush(farbe), SX(x + d / 2 + 0.5), SY(y + 0.4), 0.8F * PixelProMillimeter, 0.8F * PixelProMillimeter)
+                    End Select
+                Case 2
+                    ' Pause: kurzer Balken neben der Saite
+                    g.FillRectangle(Brushes.DimGray, SX(x + 1), SY(y + 0.5), 3 * PixelProMillimeter, PixelProMillimeter)
+                Case 3, 9
+                    If AkkordWahl > 0 Then
+                        s = AkkordText(CInt(BlattDaten(p, 4)), BlattDaten(p, 7) = 1, CInt(BlattDaten(p, 9)))
+                        d = 2.5F + 0.4F * (AkkordGrösser + AkkordGrösserKorr)
+                        If BlattDaten(p, 1) = 9 Then d = d * 0.7F
+                        g.DrawString(s, SchriftMm(d, If(BlattDaten(p, 1) = 3, FontStyle.Bold, FontStyle.Regular)), Brushes.DarkRed, SX(x - 2.5F), SY(y), fmt)
+                    End If
+            End Select
+        Next
+        g.Dispose()
+
+        If neu Then
+            ' Textfelder und Bild mit dem Blatt verschieben
+            Dim stimmeSave As Short = TextStimme
+            Dim feldSave As Short = TextFeldNummer
+            For TextStimme = 1 To 2
+                For TextFeldNummer = 1 To 3
+                    If TextFeldBelegt(TextStimme, TextFeldNummer) = 1 Then TextFeldSetzen()
+                Next
+            Next
+            TextStimme = stimmeSave
+            TextFeldNummer = feldSave
+            BildFeldSetzen()
+        End If
+        GrafikLäuft = False
+    End Sub
+
+    ' Pfeil von (x1, y1) nach (x2, y2), in mm
+    Private Sub PfeilZeichnen(ByVal g As Graphics, ByVal stift As Pen, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
+        stift.CustomEndCap = New Drawing2D.AdjustableArrowCap(3, 4)
+        g.DrawLine(stift, SX(x1), SY(y1), SX(x2), SY(y2))
+    End Sub
+
+    ' Konstanten des Zitherblatts: Saiten des gewählten Instruments, Blattgrösse, Trennlinie
     Public Sub KonstantenZitherBlatt()
-        Throw New NotImplementedException("Zither sheet")
+        Dim k, n As Integer
+
+        Array.Clear(ZitherTöne, 0, ZitherTöne.Length)
+        SaitenAnzahl = Math.Max(Bereich1EndeSaite(InstrumentNummer), Bereich2EndeSaite(InstrumentNummer))
+        ZweiBereiche = Bereich2EndeSaite(InstrumentNummer) > 0
+        If InstrumentTöne(InstrumentNummer) IsNot Nothing Then
+            For k = 1 To Math.Min(SaitenAnzahl, UBound(InstrumentTöne(InstrumentNummer)))
+                ZitherTöne(k) = InstrumentTöne(InstrumentNummer)(k)
+            Next
+        End If
+        SaitenAbstand = InstrumentSaitenAbstand(InstrumentNummer)
+
+        ' Blatt wie das Papier des Druckers (ohne Drucker A4), quer mit vertauschten Seiten
+        ZBBlattBreite = Math.Min(PapierBreite, PapierHöhe)
+        ZBBlattHöhe = Math.Max(PapierBreite, PapierHöhe)
+        If ZeichnenQuer Then
+            ZBBlattBreite = Math.Max(PapierBreite, PapierHöhe)
+            ZBBlattHöhe = Math.Min(PapierBreite, PapierHöhe)
+        End If
+        yOffsetQuer = 0
+
+        ' Reichen die Saiten über das Blatt hinaus, braucht es zwei Blätter; die Trennlinie liegt
+        ' zwischen zwei Saiten (eine eigene Lage aus der Datei bleibt, wenn sie auf dem ersten Blatt liegt)
+        ZweiBlätter = SaiteX(SaitenAnzahl) + SaitenAbstand > ZBBlattBreite
+        If ZweiBlätter And (TrennLinieX <= ZBLinkerRand Or TrennLinieX > ZBBlattBreite) Then
+            n = CInt(Math.Floor((ZBBlattBreite - SaitenAbstand - ZBLinkerRand) / SaitenAbstand))
+            TrennLinieX = ZBLinkerRand + (n + 0.5F) * SaitenAbstand
+        End If
     End Sub
 
-    ' Abschneidmasse (Abschneid-Dreieck und Randlinien) berechnen
+    ' Abschneid-Linie in der linken oberen Ecke bei den Akkord-Saiten (mm ab linker oberer Blattecke):
+    ' vom linken Rand schräg hinauf bis vor die erste Melodie-Saite, dann senkrecht zum oberen Rand.
+    ' Die Höhe richtet sich nach dem Abschneid-Dreieck für 5 oder 6 Akkorde.
     Public Sub AbschneidMasseBerechnen()
-        Throw New NotImplementedException("Zither sheet")
+        Dim breite As Single = ZBLinkerRand - 2
+        AbschneidX(1) = 0
+        AbschneidY(1) = ZitherAbschneidDreieck * 12
+        AbschneidX(2) = breite
+        AbschneidY(2) = 10
+        AbschneidX(3) = breite
+        AbschneidY(3) = 0
     End Sub
 
-    ' RasterArrayXa/Xe/Y/Text (0..54) füllen
+    ' RasterArrayXa/Xe/Y/Text (0..54) füllen: eine Linie je Saite ab ReferenzSaite (Zeile 1),
+    ' Abstand wie die Saiten, Hochformat; 52..54 die Abschneid-Linie
     Public Sub RasterBlattRechnen()
-        Throw New NotImplementedException("Zither sheet")
+        Dim n, saite As Integer
+        Dim breite As Single = Math.Min(PapierBreite, PapierHöhe)
+        Dim höhe As Single = Math.Max(PapierBreite, PapierHöhe)
+
+        Array.Clear(RasterArrayXa, 0, RasterArrayXa.Length)
+        Array.Clear(RasterArrayXe, 0, RasterArrayXe.Length)
+        Array.Clear(RasterArrayY, 0, RasterArrayY.Length)
+        For n = 0 To UBound(RasterArrayText)
+            RasterArrayText(n) = ""
+        Next
+        RasterArrayText(0) = frmZitherSprache.UebersetzenWort("Raster-Blatt") & "  *  " & InstrumentNameZeile1(InstrumentNummer) & " " & InstrumentNameZeile2(InstrumentNummer)
+        RasterArrayXa(0) = ZBLinkerRand + 10
+        RasterArrayY(0) = 10
+        For n = 1 To 50
+            saite = ReferenzSaite + n - 1
+            If saite > SaitenAnzahl Then Exit For
+            If 25 + (n - 1) * SaitenAbstand > höhe - 10 Then Exit For
+            RasterArrayXa(n) = ZBLinkerRand + 10
+            RasterArrayXe(n) = breite - 10
+            RasterArrayY(n) = 25 + (n - 1) * SaitenAbstand
+            If Sprache = "D" Then RasterArrayText(n) = NotenName(ZitherTöne(saite), 4) Else RasterArrayText(n) = NotenName(ZitherTöne(saite), 5)
+        Next
+        If AnzahlAkkorde(InstrumentNummer) > 0 Then
+            For n = 1 To 3
+                RasterArrayXa(51 + n) = AbschneidX(n)
+                RasterArrayY(51 + n) = AbschneidY(n)
+            Next
+        End If
     End Sub
 
-    ' Raster-Blatt auf panNotenblatt zeichnen
+    ' Raster-Blatt auf panNotenblatt zeichnen (wie PrintRasterblatt_PrintPage, farbig)
     Public Sub RasterBlattZeichnen()
-        Throw New NotImplementedException("Zither sheet")
+        Dim g As Graphics
+        Dim n As Integer
+        Dim f As Single = PixelProMillimeter
+        Dim breite As Single = Math.Min(PapierBreite, PapierHöhe)
+        Dim höhe As Single = Math.Max(PapierBreite, PapierHöhe)
+        Dim fett As Font = SchriftMm(4, FontStyle.Bold)
+        Dim normal As Font = SchriftMm(4)
+
+        If GrafikLäuft Then Exit Sub
+        GrafikLäuft = True
+        BalkenSetzen(breite, höhe)
+        g = frmZither.panNotenblatt.CreateGraphics()
+        g.Clear(Color.LightGray)
+        g.FillRectangle(Brushes.White, xOffset, -yOffset, breite * f, höhe * f)
+        g.DrawRectangle(Pens.DimGray, xOffset, -yOffset, breite * f, höhe * f)
+        g.DrawString(RasterArrayText(0), fett, Brushes.Black, RasterArrayXa(0) * f + xOffset, RasterArrayY(0) * f - yOffset)
+        n = 1
+        Do While RasterArrayY(n) > 0
+            If n = 1 Then
+                g.DrawString(RasterArrayText(n), fett, Brushes.Black, (RasterArrayXa(n) - 8) * f + xOffset, (RasterArrayY(n) - 2.5F) * f - yOffset)
+                g.DrawString(RasterArrayText(n), fett, Brushes.Black, (RasterArrayXe(n) - 4) * f + xOffset, (RasterArrayY(n) - 2.5F) * f - yOffset)
+                g.DrawLine(New Pen(Color.Red, Math.Max(1, 0.4F * f)), RasterArrayXa(n) * f + xOffset, RasterArrayY(n) * f - yOffset, (RasterArrayXe(n) - 5) * f + xOffset, RasterArrayY(n) * f - yOffset)
+            Else
+                g.DrawString(RasterArrayText(n), normal, Brushes.Black, (RasterArrayXa(n) - 8) * f + xOffset, (RasterArrayY(n) - 2.5F) * f - yOffset)
+                g.DrawLine(New Pen(Color.Green, Math.Max(1, 0.3F * f)), RasterArrayXa(n) * f + xOffset, RasterArrayY(n) * f - yOffset, RasterArrayXe(n) * f + xOffset, RasterArrayY(n) * f - yOffset)
+            End If
+            n = n + 1
+        Loop
+        For n = 52 To 53
+            g.DrawLine(New Pen(Color.Black, Math.Max(2, 0.6F * f)), RasterArrayXa(n) * f + xOffset, RasterArrayY(n) * f - yOffset, RasterArrayXa(n + 1) * f + xOffset, RasterArrayY(n + 1) * f - yOffset)
+        Next
+        g.Dispose()
+        GrafikLäuft = False
     End Sub
 
-    ' Mausrad im Zitherblatt / Rasterblatt: VScrollBar1 verschieben
+    ' Mausrad im Zitherblatt / Rasterblatt: VScrollBar1 um einen Schritt verschieben
     Public Sub ZitherBlattRadBehandeln(ByVal e As MouseEventArgs)
-        Throw New NotImplementedException("Zither sheet")
+        With frmZither.VScrollBar1
+            If e.Delta > 0 And .Value > .Minimum Then .Value = .Value - 1
+            If e.Delta < 0 And .Value < .Maximum Then .Value = .Value + 1
+        End With
     End Sub
 
     ' Klick auf das Blatt bei aktiver Trennlinien-Bearbeitung (Blatt 1 // Blatt 2)

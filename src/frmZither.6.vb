@@ -23,6 +23,8 @@ Partial Friend Class frmZither
     ' das Notenblatt wird neu gezeichnet, wenn das Panel neu gemalt wird.
     Private Sub panNotenblatt_Paint(sender As Object, e As PaintEventArgs) Handles panNotenblatt.Paint
         If NotenBlattAktiv And AufstartFertig Then NotenblattZeichnen(ObersteZeile)
+        If ZitherBlattAktiv Then ZitherGrafikZeichnen(False)
+        If RasterBlattAktiv Then RasterBlattZeichnen()
     End Sub
 
     Private Sub panNotenblatt_MouseClick(sender As Object, e As MouseEventArgs) Handles panNotenblatt.MouseClick
