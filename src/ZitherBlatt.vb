@@ -32,7 +32,7 @@ Module ZitherBlatt
     ' Stimme ZitherStimme im Durchgang ZitherBlattDurchgang in BlattDaten(pBlattDatenMin..) anordnen
     ' Durchgang 1 wählt die Referenz-Saite (und prüft den Tonumfang), beide Durchgänge legen die Zeilen an.
     Public Sub ZitherBlattZeichnen()
-        Dim k, i, p, block, saite, ton, wert, dauer As Integer
+        Dim k, i, p, q, block, saite, ton, wert, dauer As Integer
         Dim töne As New List(Of Integer)
         Dim alle As List(Of Integer)
         Dim y, yStart, abstand, höhe, taktPos As Single
@@ -169,9 +169,11 @@ Module ZitherBlatt
                         ' Akkord: bei der Note, unter der er steht (gleiche Zeile, höchstens ein Raster weiter)
                         akkordY = y
                         If NotenBild(i, 1) = letzteNoteZeile And NotenBild(i, 2) - letzteNoteX <= xRaster Then akkordY = letzteNoteY
+                        ' Moll-Zeichen (109) neben dem Akkord in derselben Zeile
                         akkordMoll = 0
-                        If k > 1 Then If NotenBild(Sort(k - 1), 4) = 109 And NotenBild(Sort(k - 1), 5) = 0 And NotenBild(Sort(k - 1), 1) = NotenBild(i, 1) And Math.Abs(NotenBild(Sort(k - 1), 2) - NotenBild(i, 2)) <= 2 * xRaster Then akkordMoll = 1
-                        If k < pNotenBildMax Then If NotenBild(Sort(k + 1), 4) = 109 And NotenBild(Sort(k + 1), 5) = 0 And NotenBild(Sort(k + 1), 1) = NotenBild(i, 1) And Math.Abs(NotenBild(Sort(k + 1), 2) - NotenBild(i, 2)) <= 2 * xRaster Then akkordMoll = 1
+                        For q = Math.Max(1, k - 4) To Math.Min(pNotenBildMax, k + 4)
+                            If NotenBild(Sort(q), 4) = 109 And NotenBild(Sort(q), 5) = 0 And NotenBild(Sort(q), 1) = NotenBild(i, 1) And Math.Abs(NotenBild(Sort(q), 2) - NotenBild(i, 2)) <= 2 * xRaster Then akkordMoll = 1
+                        Next
                         akkordAktuell = wert
                         p = p + 1
                         ZeileSetzen(p, 3, 0, wert, akkordY, akkordMoll, i, block)
@@ -616,7 +618,7 @@ Module ZitherBlatt
                 Case 3, 9
                     If AkkordWahl > 0 Then
                         s = AkkordText(CInt(BlattDaten(p, 4)), BlattDaten(p, 7) = 1, CInt(BlattDaten(p, 9)))
-                        d = 2.5F + 0.4F * (AkkordGrösser + AkkordGrösserKorr)
+                        d = 3 + 0.4F * (AkkordGrösser + AkkordGrösserKorr)
                         If BlattDaten(p, 1) = 9 Then d = d * 0.7F
                         g.DrawString(s, SchriftMm(d, If(BlattDaten(p, 1) = 3, FontStyle.Bold, FontStyle.Regular)), Brushes.DarkRed, SX(x - 2.5F), SY(y), fmt)
                     End If
