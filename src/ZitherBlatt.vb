@@ -78,9 +78,13 @@ Module ZitherBlatt
             End If
             ' Automatisch, oder die gewählte Saite passt nicht: dann wird die gefundene gewählt
             ' (der Aufrufer zeichnet bei einer anderen Wahl beide Blöcke neu)
+            If saite = 0 And ZitherBlattDurchgang56Aktiv And ReferenzSaiteWahl = 0 Then
+                If Passt(alle, ReferenzSaite) Then saite = ReferenzSaite
+            End If
             If saite = 0 And Not ZitherBlattDurchgang56Aktiv Then
                 saite = SaiteWählen(alle)
-                If saite > 0 And ReferenzSaiteWahl > 0 Then ReferenzSaiteWahl = saite
+                ' Wahl nur 1..9 (hscReferenzSaite), sonst wieder automatisch
+                If saite > 0 And ReferenzSaiteWahl > 0 Then ReferenzSaiteWahl = If(saite <= 9, saite, 0)
             End If
             If saite = 0 Then
                 MsgBox(frmZitherSprache.UebersetzenSatz("Die Stimme passt nicht auf das Instrument !") & vbNewLine & _
@@ -278,11 +282,11 @@ Module ZitherBlatt
         Return True
     End Function
 
-    ' Automatische Referenz-Saite (1..9): die mit der kleinsten Verschiebung, auf die alles passt
+    ' Automatische Referenz-Saite: die mit der kleinsten Verschiebung, auf die alles passt
     Private Function SaiteWählen(ByVal töne As List(Of Integer)) As Integer
         Dim k, beste As Integer
         Dim besteVerschiebung As Integer = Integer.MaxValue
-        For k = 1 To Math.Min(9, SaitenAnzahl)
+        For k = 1 To SaitenAnzahl
             If Passt(töne, k) And Math.Abs(ZitherTöne(k) - BezugTon) < besteVerschiebung Then
                 beste = k
                 besteVerschiebung = Math.Abs(ZitherTöne(k) - BezugTon)
@@ -699,6 +703,15 @@ Module ZitherBlatt
         Dim n, saite As Integer
         Dim breite As Single = Math.Min(PapierBreite, PapierHöhe)
         Dim höhe As Single = Math.Max(PapierBreite, PapierHöhe)
+
+        ' Das Raster-Blatt beginnt oben links
+        With frmZither
+            If .VScrollBar1.Maximum < 2 Then .VScrollBar1.Maximum = 2
+            .VScrollBar1.Value = 2
+            .HScrollBar1.Value = GrafikHScrollNull
+        End With
+        xOffset = 0
+        yOffset = 0
 
         Array.Clear(RasterArrayXa, 0, RasterArrayXa.Length)
         Array.Clear(RasterArrayXe, 0, RasterArrayXe.Length)

@@ -14,6 +14,8 @@ Public Class ZitherblattTests
         ReferenzSaiteWahl = 0
         ZitherBeideStimmen = "nein"
         ZitherBeideStimmenDatei = "nein"
+        TiefHoch1Aktiv = False
+        TiefHoch2Aktiv = False
         ZeichnenQuer = False
         TrennLinieX = 0
     End Sub
@@ -47,19 +49,20 @@ Public Class ZitherblattTests
     End Sub
 
     ' Zweistimmiges Stück in C, 4/4, Akkord C: Stimme 1 c' d' e' f' | g' (halbe) mit Akkord G,
-    ' Stimme 2 f g g a | h
+    ' Stimme 2 g a a h | c'
     Private Shared Sub StückZweistimmig()
         SubRoutinen.NotenBlattInit()
         Tonart(1) = 0 : Taktart(1) = 44
         Zeichen(120, 67)
-        Note(120, 8, 4, 1) : Note(120, 8, 0, 2)
-        Note(160, 8, 5, 1) : Note(160, 8, 1, 2)
-        Note(200, 8, 6, 1) : Note(200, 8, 1, 2)
-        Note(240, 8, 7, 1) : Note(240, 8, 2, 2)
+        Note(120, 8, 4, 1) : Note(120, 8, 1, 2)
+        Note(160, 8, 5, 1) : Note(160, 8, 2, 2)
+        Note(200, 8, 6, 1) : Note(200, 8, 2, 2)
+        Note(240, 8, 7, 1) : Note(240, 8, 3, 2)
         Zeichen(270, 103, 0)
         Zeichen(300, 71)
-        Note(300, 16, 8, 1) : Note(300, 16, 3, 2)
+        Note(300, 16, 8, 1) : Note(300, 16, 4, 2)
         ZeilenZahl = 1
+        pNotenBild = pNotenBildMax + 1
         SubRoutinen.NotenBlattRetten()
         ObersteZeile = 1
         SubRoutinen.NotenblattZeichnen(ObersteZeile)
@@ -103,9 +106,9 @@ Public Class ZitherblattTests
     Public Sub ZweiteStimmeLiegtAufIhrenSaiten()
         StückZweistimmig()
         Menü(f.mnuZitherBlattZweiteStimme)
-        ' tiefster Ton f (29) liegt unter der ersten Saite (g): zwei Halbtöne höher auf Saite 1
+        ' tiefster Ton g (31) liegt auf der ersten Saite
         Assert.Equal(1, ReferenzSaite)
-        Assert.Equal({"1@15.0", "3@18.0", "3@21.0", "5@24.0", "7@27.0"}, Noten(1, pBlattDatenMax))
+        Assert.Equal({"1@15.0", "3@18.0", "3@21.0", "5@24.0", "6@27.0"}, Noten(1, pBlattDatenMax))
         Assert.All(Enumerable.Range(1, pBlattDatenMax), Sub(p) Assert.True(BlattDaten(p, 5) = 2))
     End Sub
 
@@ -114,7 +117,7 @@ Public Class ZitherblattTests
         StückZweistimmig()
         Menü(f.mnuZitherBlattBeideStimmen)
         Assert.Equal("ja", ZitherBeideStimmen)
-        ' dieselbe Verschiebung für beide Stimmen: f (29) auf Saite 1, c' also nicht mehr auf Saite 6
+        ' eine Verschiebung für beide Stimmen: g (31) auf Saite 1, c' auf Saite 6
         Dim erste = Noten(1, pBlattDatenMitte)
         Dim zweite = Noten(pBlattDatenMitte + 2, pBlattDatenMax)
         Assert.Equal(5, erste.Count)
@@ -122,7 +125,7 @@ Public Class ZitherblattTests
         Assert.Equal(0.0F, BlattDaten(pBlattDatenMitte + 1, 1))
         Assert.Equal(BlattDaten(pBlattDatenMitte, 6) + AbstandStimme1Stimme2, BeideStimmenyMitte)
         Assert.Equal(BeideStimmenyMitte, BlattDaten(pBlattDatenMitte + 3, 6))
-        Assert.Equal(8.0F, BlattDaten(2, 3))
+        Assert.Equal(6.0F, BlattDaten(2, 3))
         Assert.Equal(1.0F, BlattDaten(pBlattDatenMitte + 3, 3))
     End Sub
 
@@ -133,7 +136,83 @@ Public Class ZitherblattTests
         Assert.Equal("zwei", ZitherBeideStimmen)
         Dim erste = Noten(1, pBlattDatenMitte)
         Dim zweite = Noten(pBlattDatenMitte + 2, pBlattDatenMax)
-        Assert.Equal({"8@15.0", "10@18.0", "12@21.0", "13@24.0", "15@27.0"}, erste)
-        Assert.Equal({"1@15.0", "3@18.0", "3@21.0", "5@24.0", "7@27.0"}, zweite)
+        Assert.Equal({"6@15.0", "8@18.0", "10@21.0", "11@24.0", "13@27.0"}, erste)
+        Assert.Equal({"1@15.0", "3@18.0", "3@21.0", "5@24.0", "6@27.0"}, zweite)
+    End Sub
+    <Fact>
+    Public Sub TiefHochLegtDieVersetzteStimmeDaneben()
+        StückZweistimmig()
+        Menü(f.mnuZitherBlattStimme1TiefHoch)
+        Assert.False(Abbruch)
+        Assert.Equal("tiefhoch1", ZitherBeideStimmen)
+        ' zweiter Block ab pBlattDatenMitte + 2, zur selben Zeit (ab dem unteren Rand), dieselbe Stimme
+        Assert.Equal(5, Noten(1, pBlattDatenMitte).Count)
+        Assert.Equal(5, Noten(pBlattDatenMitte + 2, pBlattDatenMax).Count)
+        Assert.Equal(15.0F, BlattDaten(pBlattDatenMitte + 3, 6))
+        Assert.Equal(2.0F, BlattDaten(pBlattDatenMax, 10))
+        Assert.Equal(1.0F, BlattDaten(pBlattDatenMax, 5))
+    End Sub
+
+    <Fact>
+    Public Sub RasterZeigtJedeSaiteAbDerReferenzSaite()
+        StückZweistimmig()
+        Menü(f.mnuZitherBlattRaster)
+        Assert.True(RasterBlattAktiv)
+        ' Akkordzither: 30 Melodie-Saiten g .. c''', Abstand 6 mm, danach Y = 0 als Ende
+        Assert.Equal({"g", "as"}, {RasterArrayText(1), RasterArrayText(2)})
+        Assert.Equal("c'''", RasterArrayText(30))
+        Assert.Equal(6.0F, RasterArrayY(2) - RasterArrayY(1))
+        Assert.Equal(0.0F, RasterArrayY(31))
+        ' Abschneid-Linie vom linken Rand zum oberen Rand
+        Assert.Equal(0.0F, RasterArrayXa(52))
+        Assert.Equal(0.0F, RasterArrayY(54))
+    End Sub
+
+    <Fact>
+    Public Sub GewählteReferenzSaiteTrägtDenTiefstenTon()
+        StückZweistimmig()
+        ReferenzSaiteWahl = 2
+        Menü(f.mnuZitherBlattErsteStimme)
+        ' c' liegt auf Saite 2 (as): alles vier Halbtöne tiefer
+        Assert.Equal(2, ReferenzSaite)
+        Assert.Equal({"2@15.0", "4@18.0", "6@21.0", "7@24.0", "9@27.0"}, Noten(1, pBlattDatenMax))
+        Assert.Equal(32.0F, BlattDaten(2, 9))
+    End Sub
+
+    <Fact>
+    Public Sub StimmeZuWeitFürDasInstrumentWirdAbgebrochen()
+        SubRoutinen.NotenBlattInit()
+        Note(120, 8, 1, 1) : Note(160, 8, 21, 1)       ' g .. f''' : fast drei Oktaven
+        Note(200, 8, 4, 2) : Note(240, 8, 5, 2)
+        ZeilenZahl = 1
+        pNotenBild = pNotenBildMax + 1
+        SubRoutinen.NotenBlattRetten()
+        SubRoutinen.NotenblattZeichnen(ObersteZeile)
+        Dim Titel = DialogeBeantworten()
+        Menü(f.mnuZitherBlattErsteStimme)
+        Assert.True(Abbruch)
+        Assert.False(ZitherBlattAktiv)
+        Assert.Equal({"Zitherblatt-Meldung"}, Titel)
+        ' auf der Tischharfe (c .. c''') passt sie, fünf Halbtöne tiefer
+        InstrumentNummer = 2
+        Menü(f.mnuZitherBlattErsteStimme)
+        Assert.False(Abbruch)
+        Assert.Equal({"3@15.0", "37@18.0"}, Noten(1, pBlattDatenMax))
+    End Sub
+
+    <Fact>
+    Public Sub BreitesInstrumentBrauchtZweiBlätter()
+        StückZweistimmig()
+        InstrumentNummer = 2
+        Menü(f.mnuZitherBlattErsteStimme)
+        ' 37 Saiten zu 7 mm ab 10 mm reichen über 210 mm: Trennlinie zwischen Saite 28 und 29
+        Assert.True(ZweiBlätter)
+        Assert.Equal(202.5F, TrennLinieX)
+        Assert.True(SaiteX(28) < TrennLinieX And TrennLinieX < SaiteX(29))
+        ' quer (297 mm) passt alles auf ein Blatt
+        ZeichnenQuer = True
+        Menü(f.mnuZitherBlattErsteStimme)
+        Assert.False(ZweiBlätter)
+        Assert.True(ZBBlattBreite > ZBBlattHöhe)
     End Sub
 End Class
