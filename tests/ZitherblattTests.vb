@@ -215,4 +215,30 @@ Public Class ZitherblattTests
         Assert.False(ZweiBlätter)
         Assert.True(ZBBlattBreite > ZBBlattHöhe)
     End Sub
+
+    <Fact>
+    Public Sub RadUndBalkenVerschiebenDasBlatt()
+        StückZweistimmig()
+        Menü(f.mnuZitherBlattErsteStimme)
+        Dim Wert = f.VScrollBar1.Value
+        Dim y = yOffset
+        GetType(Control).GetMethod("OnMouseWheel", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.panNotenblatt, {New MouseEventArgs(MouseButtons.None, 0, 100, 100, 120)})
+        Assert.Equal(Wert - 1, f.VScrollBar1.Value)
+        Assert.Equal(y - GrafikScrollInkrement, yOffset)
+        f.HScrollBar1.Value = GrafikHScrollNull + 2
+        Assert.Equal(-2 * GrafikScrollInkrement, xOffset)
+    End Sub
+
+    <Fact>
+    Public Sub LinkerRandAusDenEinstellungenGiltFürsNächsteBlatt()
+        StückZweistimmig()
+        Menü(f.mnuZitherBlattErsteStimme)
+        DialogeBeantworten("25")
+        f.mnuEinstellungenZitherblattLinkerRand.PerformClick()
+        Assert.Equal(25S, ZitherBlattLinkerRand)
+        Assert.Equal("25", f.lblLinkerRand.Text)
+        Menü(f.mnuZitherBlattErsteStimme)
+        ' c' auf Saite 6: 25 mm + 5 Saitenabstände zu 6 mm
+        Assert.Equal(55.0F, BlattDaten(2, 2))
+    End Sub
 End Class
