@@ -436,17 +436,29 @@ Module ZitherBlatt
         Return wert
     End Function
 
-    ' Bildschirm: x (mm) -> Pixel; y (mm über dem unteren Blattrand) -> Pixel
+    ' Massstab der Zeichnung: Einheiten von g je mm, Verschiebung in Einheiten, dünnste Linie
+    ' (Bildschirm: PixelProMillimeter, xOffset/-yOffset, 1 Pixel; Drucker in mm: 1, Rand, 0)
+    Private mmFaktor As Single
+    Private x0, y0 As Single
+    Private minStrich As Single
+
+    ' x (mm ab linkem Blattrand) und y (mm über dem unteren Blattrand) -> Einheiten von g
     Private Function SX(ByVal x As Single) As Single
-        Return x * PixelProMillimeter + xOffset
+        Return x * mmFaktor + x0
     End Function
     Private Function SY(ByVal y As Single) As Single
-        Return (ZBBlattHöhe - y) * PixelProMillimeter - yOffset
+        Return (ZBBlattHöhe - y) * mmFaktor + y0
     End Function
 
-    ' Schrift mit Höhe in mm
+    ' Stift mit Breite in mm
+    Private Function StiftMm(ByVal farbe As Color, ByVal mm As Single) As Pen
+        Return New Pen(farbe, Math.Max(minStrich, mm * mmFaktor))
+    End Function
+
+    ' Schrift mit Höhe in mm (Bildschirm in Pixel, Drucker in mm)
+    Private schriftEinheit As GraphicsUnit = GraphicsUnit.Pixel
     Private Function SchriftMm(ByVal mm As Single, Optional ByVal stil As FontStyle = FontStyle.Regular) As Font
-        Return New Font("Arial", Math.Max(1, mm * PixelProMillimeter), stil, GraphicsUnit.Pixel)
+        Return New Font("Arial", mm * mmFaktor, stil, schriftEinheit)
     End Function
 
     ' Bereich der Scroll-Balken für ein Blatt von breite x höhe mm (Wert 2 bzw. GrafikHScrollNull = ohne Verschiebung)
@@ -463,14 +475,7 @@ Module ZitherBlatt
     ' BlattDaten auf panNotenblatt zeichnen (neu = True: auch Scroll-Balken, Textfelder und Bild neu setzen)
     Public Sub ZitherGrafikZeichnen(ByVal neu As Boolean)
         Dim g As Graphics
-        Dim p, q, k, n As Integer
-        Dim x, y, d, x1, y1, yMin, yMax, breite As Single
-        Dim farbe As Color
-        Dim farben() As Color = {Color.Black, Color.Red, Color.Green}
-        Dim pMax As Integer = pBlattDatenMax
-        Dim strich As Single = Math.Max(1, ZitherLinienBreite * PixelProMillimeter)
-        Dim s As String
-        Dim fmt As New StringFormat()
+        Dim breite As Single
 
         If GrafikLäuft Then Exit Sub
         GrafikLäuft = True
@@ -490,23 +495,67 @@ Module ZitherBlatt
         g = frmZither.panNotenblatt.CreateGraphics()
         g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
         g.Clear(Color.LightGray)
+        mmFaktor = PixelProMillimeter
+        x0 = xOffset
+        y0 = -yOffset
+        minStrich = 1
 
         ' ----- Papier (zwei Blätter: das zweite beginnt an der Trennlinie) -----
-        g.FillRectangle(Brushes.White, SX(0), SY(ZBBlattHöhe), ZBBlattBreite * PixelProMillimeter, ZBBlattHöhe * PixelProMillimeter)
-        g.DrawRectangle(Pens.DimGray, SX(0), SY(ZBBlattHöhe), ZBBlattBreite * PixelProMillimeter, ZBBlattHöhe * PixelProMillimeter)
+        g.FillRectangle(Brushes.White, SX(0), SY(ZBBlattHöhe), ZBBlattBreite * mmFaktor, ZBBlattHöhe * mmFaktor)
+        g.DrawRectangle(Pens.DimGray, SX(0), SY(ZBBlattHöhe), ZBBlattBreite * mmFaktor, ZBBlattHöhe * mmFaktor)
         If ZweiBlätter Then
-            g.FillRectangle(Brushes.White, SX(TrennLinieX), SY(ZBBlattHöhe), ZBBlattBreite * PixelProMillimeter, ZBBlattHöhe * PixelProMillimeter)
-            g.DrawRectangle(Pens.DimGray, SX(TrennLinieX), SY(ZBBlattHöhe), ZBBlattBreite * PixelProMillimeter, ZBBlattHöhe * PixelProMillimeter)
+            g.FillRectangle(Brushes.White, SX(TrennLinieX), SY(ZBBlattHöhe), ZBBlattBreite * mmFaktor, ZBBlattHöhe * mmFaktor)
+            g.DrawRectangle(Pens.DimGray, SX(TrennLinieX), SY(ZBBlattHöhe), ZBBlattBreite * mmFaktor, ZBBlattHöhe * mmFaktor)
             g.DrawLine(New Pen(TrennlinienFarbe, 1), SX(TrennLinieX), SY(ZBBlattHöhe), SX(TrennLinieX), SY(0))
             frmZither.lblTrennLinie.Left = frmZither.panNotenblatt.Left + CInt(SX(TrennLinieX)) - frmZither.lblTrennLinie.Width \ 2
         End If
+        ZitherBlattMalen(g)
+        g.Dispose()
 
+        If neu Then
+            ' Textfelder und Bild mit dem Blatt verschieben
+            Dim stimmeSave As Short = TextStimme
+            Dim feldSave As Short = TextFeldNummer
+            For TextStimme = 1 To 2
+                For TextFeldNummer = 1 To 3
+                    If TextFeldBelegt(TextStimme, TextFeldNummer) = 1 Then TextFeldSetzen()
+                Next
+            Next
+            TextStimme = stimmeSave
+            TextFeldNummer = feldSave
+            BildFeldSetzen()
+        End If
+        GrafikLäuft = False
+    End Sub
+
+    ' Inhalt des Zitherblatts (BlattDaten, Marken, Linien) auf g zeichnen, für Bildschirm und Drucker:
+    ' faktor = Einheiten von g je mm, dx/dy = Lage der linken oberen Blattecke in Einheiten,
+    ' dünnste Linie in Einheiten (Drucker in mm: ZitherBlattMalen(e.Graphics, 1, -TrennLinieX, 0, 0) für Blatt 2)
+    Public Sub ZitherBlattMalen(ByVal g As Graphics, ByVal faktor As Single, ByVal dx As Single, ByVal dy As Single, ByVal dünnsteLinie As Single)
+        mmFaktor = faktor
+        x0 = dx
+        y0 = dy
+        minStrich = dünnsteLinie
+        If g.PageUnit = GraphicsUnit.Millimeter Then schriftEinheit = GraphicsUnit.Millimeter
+        ZitherBlattMalen(g)
+        schriftEinheit = GraphicsUnit.Pixel
+    End Sub
+
+    Private Sub ZitherBlattMalen(ByVal g As Graphics)
+        Dim p, q, k, n As Integer
+        Dim x, y, d, x1, y1 As Single
+        Dim farbe As Color
+        Dim farben() As Color = {Color.Black, Color.Red, Color.Green}
+        Dim pMax As Integer = pBlattDatenMax
+        Dim strich As Single = ZitherLinienBreite
+        Dim s As String
+        Dim fmt As New StringFormat()
         ' ----- Saitenjustierung: Marken oben und unten an jeder Saite, die Referenz-Saite länger -----
         For k = 1 To SaitenAnzahl
             x = SaiteX(k)
             d = If(k = ReferenzSaite, 8, 4)
-            g.DrawLine(If(k = ReferenzSaite, Pens.Red, Pens.Gray), SX(x), SY(ZBBlattHöhe), SX(x), SY(ZBBlattHöhe - d))
-            g.DrawLine(If(k = ReferenzSaite, Pens.Red, Pens.Gray), SX(x), SY(0), SX(x), SY(d))
+            g.DrawLine(StiftMm(If(k = ReferenzSaite, Color.Red, Color.Gray), 0.2), SX(x), SY(ZBBlattHöhe), SX(x), SY(ZBBlattHöhe - d))
+            g.DrawLine(StiftMm(If(k = ReferenzSaite, Color.Red, Color.Gray), 0.2), SX(x), SY(0), SX(x), SY(d))
             If SaitenBezeichnungEin = 1 Then
                 If Sprache = "D" Then s = NotenName(ZitherTöne(k), 4) Else s = NotenName(ZitherTöne(k), 5)
                 fmt.Alignment = StringAlignment.Center
@@ -517,7 +566,8 @@ Module ZitherBlatt
         g.FillPolygon(Brushes.Black, New PointF() {New PointF(SX(0), SY(ZBUntererRand + 2)), New PointF(SX(0), SY(ZBUntererRand - 2)), New PointF(SX(3), SY(ZBUntererRand))})
         ' Abschneid-Dreieck bei den Akkord-Saiten
         If AnzahlAkkorde(InstrumentNummer) > 0 Then
-            Dim penSchnitt As New Pen(Color.DimGray, 1) With {.DashStyle = Drawing2D.DashStyle.Dash}
+            Dim penSchnitt As Pen = StiftMm(Color.DimGray, 0.3)
+            penSchnitt.DashStyle = Drawing2D.DashStyle.Dash
             For k = 1 To 2
                 g.DrawLine(penSchnitt, SX(AbschneidX(k)), SY(ZBBlattHöhe - AbschneidY(k)), SX(AbschneidX(k + 1)), SY(ZBBlattHöhe - AbschneidY(k + 1)))
             Next
@@ -527,7 +577,8 @@ Module ZitherBlatt
         Dim xLinks As Single = SaiteX(1) - 3
         Dim xRechts As Single = SaiteX(SaitenAnzahl) + 3
         If ZitherBeideStimmen = "ja" And pBlattDatenMitte > 0 And pBlattDatenMax > pBlattDatenMitte Then
-            Dim penMitte As New Pen(Color.Gray, 1) With {.DashStyle = Drawing2D.DashStyle.DashDot}
+            Dim penMitte As Pen = StiftMm(Color.Gray, 0.3)
+            penMitte.DashStyle = Drawing2D.DashStyle.DashDot
             g.DrawLine(penMitte, SX(xLinks), SY(BeideStimmenyMitte - AbstandStimme1Stimme2 / 2), SX(xRechts), SY(BeideStimmenyMitte - AbstandStimme1Stimme2 / 2))
         End If
 
@@ -538,31 +589,32 @@ Module ZitherBlatt
             Select Case BlattDaten(p, 1)
                 Case 4
                     If ZitherMarkierungAktiv > 0 Then
-                        g.DrawLine(New Pen(If(ZitherMarkierungAktiv = 2, Color.DarkGray, Color.Gainsboro), If(ZitherMarkierungAktiv = 2, 2, 1)), SX(xLinks), SY(y), SX(xRechts), SY(y))
+                        g.DrawLine(StiftMm(If(ZitherMarkierungAktiv = 2, Color.DarkGray, Color.Gainsboro), If(ZitherMarkierungAktiv = 2, 0.5F, 0.2F)), SX(xLinks), SY(y), SX(xRechts), SY(y))
                     End If
                 Case 5, 6
                     If BlattDaten(p, 1) = 5 Then wiederholAnfangY = y
                     If ZitherWiederholLinieAktiv <> 0 Then
-                        Dim penW As New Pen(Color.DarkGreen, strich) With {.DashStyle = Drawing2D.DashStyle.Dash}
+                        Dim penW As Pen = StiftMm(Color.DarkGreen, strich)
+                        penW.DashStyle = Drawing2D.DashStyle.Dash
                         g.DrawLine(penW, SX(xLinks), SY(y), SX(xRechts), SY(y))
                         y1 = If(BlattDaten(p, 1) = 5, y + 1.5, y - 1.5)
-                        g.FillEllipse(Brushes.DarkGreen, SX(xLinks) - 2, SY(y1) - 2, 4, 4)
-                        g.FillEllipse(Brushes.DarkGreen, SX(xRechts) - 2, SY(y1) - 2, 4, 4)
+                        g.FillEllipse(Brushes.DarkGreen, SX(xLinks - 0.5F), SY(y1 + 0.5F), mmFaktor, mmFaktor)
+                        g.FillEllipse(Brushes.DarkGreen, SX(xRechts - 0.5F), SY(y1 + 0.5F), mmFaktor, mmFaktor)
                     End If
                     ' Pfeil am linken Rand zurück zum Anfang der Wiederholung
                     If BlattDaten(p, 1) = 6 And PfeileEin <> 0 Then
                         y1 = If(wiederholAnfangY >= 0, wiederholAnfangY, BlattDaten(1, 6))
-                        PfeilZeichnen(g, New Pen(Color.DarkGreen, strich), xLinks - 2, y, xLinks - 2, y1)
+                        PfeilZeichnen(g, StiftMm(Color.DarkGreen, strich), xLinks - 2, y, xLinks - 2, y1)
                     End If
                 Case 7
                     If ZitherTeilLinieAktiv <> 0 Then
-                        g.DrawLine(New Pen(Color.SteelBlue, strich), SX(xLinks), SY(y), SX(xRechts), SY(y))
+                        g.DrawLine(StiftMm(Color.SteelBlue, strich), SX(xLinks), SY(y), SX(xRechts), SY(y))
                     End If
                     s = If(TeilBezeichnungArt = 1, Chr(64 + CInt(BlattDaten(p, 4))), CStr(BlattDaten(p, 4)))
                     g.DrawString(s, SchriftMm(4, FontStyle.Bold), Brushes.SteelBlue, SX(xRechts + 1), SY(y + 2))
-                    If TeilBezeichnungMarkiert = 1 Then g.DrawRectangle(New Pen(Color.SteelBlue, 1), SX(xRechts + 0.5), SY(y + 2.5), 5.0F * PixelProMillimeter, 5.5F * PixelProMillimeter)
+                    If TeilBezeichnungMarkiert = 1 Then g.DrawRectangle(StiftMm(Color.SteelBlue, 0.2), SX(xRechts + 0.5F), SY(y + 2.5F), 5.0F * mmFaktor, 5.5F * mmFaktor)
                 Case 8
-                    Dim penS As New Pen(Color.Black, strich * 2)
+                    Dim penS As Pen = StiftMm(Color.Black, strich * 2)
                     If ZitherSchlussLinienArt <> 0 Then penS.DashStyle = Drawing2D.DashStyle.Dash
                     g.DrawLine(penS, SX(xLinks), SY(y), SX(xRechts), SY(y))
             End Select
@@ -581,10 +633,10 @@ Module ZitherBlatt
                 Else
                     farbe = If(BlattDaten(p, 5) = 2, FarbeZweiteStimme, Color.DimGray)
                 End If
-                g.DrawLine(New Pen(farbe, strich), SX(BlattDaten(q, 2)), SY(BlattDaten(q, 6)), SX(BlattDaten(p, 2)), SY(BlattDaten(p, 6)))
+                g.DrawLine(StiftMm(farbe, strich), SX(BlattDaten(q, 2)), SY(BlattDaten(q, 6)), SX(BlattDaten(p, 2)), SY(BlattDaten(p, 6)))
             ElseIf PfeileEin <> 0 Then
                 ' Anfang des Blocks: Pfeil von unten zur ersten Note
-                PfeilZeichnen(g, New Pen(Color.DimGray, strich), BlattDaten(p, 2), BlattDaten(p, 6) - 8, BlattDaten(p, 2), BlattDaten(p, 6) - BlattDaten(p, 7) / 2 - 0.3)
+                PfeilZeichnen(g, StiftMm(Color.DimGray, strich), BlattDaten(p, 2), BlattDaten(p, 6) - 8, BlattDaten(p, 2), BlattDaten(p, 6) - BlattDaten(p, 7) / 2 - 0.3)
             End If
             q = p
         Next
@@ -607,18 +659,18 @@ Module ZitherBlatt
                     y1 = SY(y + d / 2)
                     ' Halbe und Ganze hohl, kürzere gefüllt; punktiert mit Punkt rechts
                     If BlattDaten(p, 4) >= 16 Then
-                        g.FillEllipse(Brushes.White, x1, y1, d * PixelProMillimeter, d * PixelProMillimeter)
-                        g.DrawEllipse(New Pen(farbe, Math.Max(1, d * PixelProMillimeter / 6)), x1, y1, d * PixelProMillimeter, d * PixelProMillimeter)
+                        g.FillEllipse(Brushes.White, x1, y1, d * mmFaktor, d * mmFaktor)
+                        g.DrawEllipse(StiftMm(farbe, d / 6), x1, y1, d * mmFaktor, d * mmFaktor)
                     Else
-                        g.FillEllipse(New SolidBrush(farbe), x1, y1, d * PixelProMillimeter, d * PixelProMillimeter)
+                        g.FillEllipse(New SolidBrush(farbe), x1, y1, d * mmFaktor, d * mmFaktor)
                     End If
                     Select Case BlattDaten(p, 4)
                         Case 3, 6, 12, 24
-                            g.FillEllipse(New SolidBrush(farbe), SX(x + d / 2 + 0.5), SY(y + 0.4), 0.8F * PixelProMillimeter, 0.8F * PixelProMillimeter)
+                            g.FillEllipse(New SolidBrush(farbe), SX(x + d / 2 + 0.5), SY(y + 0.4), 0.8F * mmFaktor, 0.8F * mmFaktor)
                     End Select
                 Case 2
                     ' Pause: kurzer Balken neben der Saite
-                    g.FillRectangle(Brushes.DimGray, SX(x + 1), SY(y + 0.5), 3 * PixelProMillimeter, PixelProMillimeter)
+                    g.FillRectangle(Brushes.DimGray, SX(x + 1), SY(y + 0.5), 3 * mmFaktor, mmFaktor)
                 Case 3, 9
                     If AkkordWahl > 0 Then
                         s = AkkordText(CInt(BlattDaten(p, 4)), BlattDaten(p, 7) = 1, CInt(BlattDaten(p, 9)))
@@ -628,22 +680,6 @@ Module ZitherBlatt
                     End If
             End Select
         Next
-        g.Dispose()
-
-        If neu Then
-            ' Textfelder und Bild mit dem Blatt verschieben
-            Dim stimmeSave As Short = TextStimme
-            Dim feldSave As Short = TextFeldNummer
-            For TextStimme = 1 To 2
-                For TextFeldNummer = 1 To 3
-                    If TextFeldBelegt(TextStimme, TextFeldNummer) = 1 Then TextFeldSetzen()
-                Next
-            Next
-            TextStimme = stimmeSave
-            TextFeldNummer = feldSave
-            BildFeldSetzen()
-        End If
-        GrafikLäuft = False
     End Sub
 
     ' Pfeil von (x1, y1) nach (x2, y2), in mm
@@ -746,11 +782,13 @@ Module ZitherBlatt
         Dim f As Single = PixelProMillimeter
         Dim breite As Single = Math.Min(PapierBreite, PapierHöhe)
         Dim höhe As Single = Math.Max(PapierBreite, PapierHöhe)
-        Dim fett As Font = SchriftMm(4, FontStyle.Bold)
-        Dim normal As Font = SchriftMm(4)
+        Dim fett, normal As Font
 
         If GrafikLäuft Then Exit Sub
         GrafikLäuft = True
+        mmFaktor = f
+        fett = SchriftMm(4, FontStyle.Bold)
+        normal = SchriftMm(4)
         BalkenSetzen(breite, höhe)
         g = frmZither.panNotenblatt.CreateGraphics()
         g.Clear(Color.LightGray)
