@@ -436,13 +436,13 @@ Module ZitherBlatt
         Return wert
     End Function
 
-    ' Massstab der Zeichnung: Einheiten von g je mm, Verschiebung in Einheiten, dünnste Linie
-    ' (Bildschirm: PixelProMillimeter, xOffset/-yOffset, 1 Pixel; Drucker in mm: 1, Rand, 0)
+    ' Massstab der Zeichnung: Pixel je mm, Verschiebung in Pixel, dünnste Linie
+    ' (Bildschirm: PixelProMillimeter, xOffset/-yOffset, 1 Pixel)
     Private mmFaktor As Single
     Private x0, y0 As Single
     Private minStrich As Single
 
-    ' x (mm ab linkem Blattrand) und y (mm über dem unteren Blattrand) -> Einheiten von g
+    ' x (mm ab linkem Blattrand) und y (mm über dem unteren Blattrand) -> Pixel
     Private Function SX(ByVal x As Single) As Single
         Return x * mmFaktor + x0
     End Function
@@ -455,10 +455,9 @@ Module ZitherBlatt
         Return New Pen(farbe, Math.Max(minStrich, mm * mmFaktor))
     End Function
 
-    ' Schrift mit Höhe in mm (Bildschirm in Pixel, Drucker in mm)
-    Private schriftEinheit As GraphicsUnit = GraphicsUnit.Pixel
+    ' Schrift mit Höhe in mm
     Private Function SchriftMm(ByVal mm As Single, Optional ByVal stil As FontStyle = FontStyle.Regular) As Font
-        Return New Font("Arial", mm * mmFaktor, stil, schriftEinheit)
+        Return New Font("Arial", mm * mmFaktor, stil, GraphicsUnit.Pixel)
     End Function
 
     ' Bereich der Scroll-Balken für ein Blatt von breite x höhe mm (Wert 2 bzw. GrafikHScrollNull = ohne Verschiebung)
@@ -529,16 +528,15 @@ Module ZitherBlatt
     End Sub
 
     ' Inhalt des Zitherblatts (BlattDaten, Marken, Linien) auf g zeichnen, für Bildschirm und Drucker:
-    ' faktor = Einheiten von g je mm, dx/dy = Lage der linken oberen Blattecke in Einheiten,
-    ' dünnste Linie in Einheiten (Drucker in mm: ZitherBlattMalen(e.Graphics, 1, -TrennLinieX, 0, 0) für Blatt 2)
+    ' faktor = Pixel von g je mm, dx/dy = Lage der linken oberen Blattecke in Pixel, dünnste Linie
+    ' in Pixel. g in Pixel (PageUnit = Pixel), denn libgdiplus setzt Text auf Millimeter-Seiten falsch;
+    ' Drucker z.B. ZitherBlattMalen(e.Graphics, e.Graphics.DpiX / 25.4, -TrennLinieX * faktor, 0, 0) für Blatt 2
     Public Sub ZitherBlattMalen(ByVal g As Graphics, ByVal faktor As Single, ByVal dx As Single, ByVal dy As Single, ByVal dünnsteLinie As Single)
         mmFaktor = faktor
         x0 = dx
         y0 = dy
         minStrich = dünnsteLinie
-        If g.PageUnit = GraphicsUnit.Millimeter Then schriftEinheit = GraphicsUnit.Millimeter
         ZitherBlattMalen(g)
-        schriftEinheit = GraphicsUnit.Pixel
     End Sub
 
     Private Sub ZitherBlattMalen(ByVal g As Graphics)
