@@ -240,4 +240,27 @@ Public Class ZitherblattTests
         ' c' auf Saite 6: 25 mm + 5 Saitenabstände zu 6 mm
         Assert.Equal(55.0F, BlattDaten(2, 2))
     End Sub
+
+    <Fact>
+    Public Sub AkkordWirdAufSchlagEinsWiederholtUndBeiPausenWeggelassen()
+        SubRoutinen.NotenBlattInit()
+        Zeichen(120, 67) : Note(120, 8, 4, 1) : Note(160, 8, 5, 1) : Note(200, 16, 6, 1)
+        Zeichen(230, 103)
+        Note(250, 16, 7, 1)                             ' Takt ohne Akkord: C auf Schlag 1 wiederholt
+        Zeichen(290, 71) : Zeichen(290, 16)             ' Akkord G auf einer Pause
+        Note(330, 16, 8, 1) : Note(370, 8, 9, 2)
+        ZeilenZahl = 1
+        pNotenBild = pNotenBildMax + 1
+        SubRoutinen.NotenBlattRetten()
+        SubRoutinen.NotenblattZeichnen(ObersteZeile)
+        SchlagWahl = 1
+        AkkordBeiPausen = 0
+        Menü(f.mnuZitherBlattErsteStimme)
+        Dim Akkorde = Enumerable.Range(1, pBlattDatenMax).Where(Function(p) BlattDaten(p, 1) = 3 Or BlattDaten(p, 1) = 9) _
+                      .Select(Function(p) BlattDaten(p, 1) & ":" & BlattDaten(p, 4) & "@" & BlattDaten(p, 6)).ToList()
+        Assert.Equal({"3:67@15", "9:67@27"}, Akkorde)
+        AkkordBeiPausen = 2
+        Menü(f.mnuZitherBlattErsteStimme)
+        Assert.Equal(1, Enumerable.Range(1, pBlattDatenMax).Count(Function(p) BlattDaten(p, 1) = 3 And BlattDaten(p, 4) = 71))
+    End Sub
 End Class
