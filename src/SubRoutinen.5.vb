@@ -774,7 +774,7 @@ Partial Module SubRoutinen
     ' Diatonische Stufen der Transposition (Quinte = 4 Stufen); gleiche Tonart: eine Oktave
     Private Function TransponierenStufen(ByVal Intervall As Integer) As Integer
         Dim d As Integer = ((Intervall * 4) Mod 7 + 7) Mod 7
-        If d = 0 Then d = 7
+        If d = 0 And TransponierenHöher Then d = 7
         If TransponierenHöher = False Then d -= 7
         Return d
     End Function

@@ -49,6 +49,9 @@ Module ZitherBlatt
             AbschneidMasseBerechnen()
         End If
         block = If(pBlattDatenMin > 1, 2, 1)
+        ' Klingende Tonhöhe: Vorzeichen und die '8' (eine Oktave tiefer) wie beim Hören
+        VorzeichenLogik()
+        OktaveMidiKorrigieren()
 
         For k = 1 To pNotenBildMax
             i = Sort(k)

@@ -151,6 +151,9 @@ Public Class ZitherblattTests
         Assert.Equal(15.0F, BlattDaten(pBlattDatenMitte + 3, 6))
         Assert.Equal(2.0F, BlattDaten(pBlattDatenMax, 10))
         Assert.Equal(1.0F, BlattDaten(pBlattDatenMax, 5))
+        ' der zweite Block klingt eine Oktave tiefer (die '8' im Notenblatt)
+        Dim Töne = Function(a As Integer, b As Integer) Enumerable.Range(a, b - a + 1).Where(Function(p) BlattDaten(p, 1) = 1).Select(Function(p) CInt(BlattDaten(p, 9))).ToArray()
+        Assert.Equal(Töne(1, pBlattDatenMitte).Select(Function(t) t - 12).ToArray(), Töne(pBlattDatenMitte + 2, pBlattDatenMax))
     End Sub
 
     <Fact>
