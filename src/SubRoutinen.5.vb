@@ -138,6 +138,7 @@ Partial Module SubRoutinen
         PersoEinstellungenAktiv = False
         EinstellungVonPersonName = ""
         AkkordGrösserKorr = 0
+        ZitherBlatt.InstrumenteLesen()
 
         If Not System.IO.File.Exists(ZitherEinstellungen) Then
             NeuInstallation = True
@@ -371,8 +372,15 @@ Partial Module SubRoutinen
     End Sub
 
     ' Instrument programmieren abbrechen
+    ' (das vor dem Programmieren gerettete Notenblatt kommt zurück)
     Public Sub NotenBlattZurückStellen()
-        Throw New NotImplementedException("Instruments")
+        If ZitherMasseOffen Then frmZitherMasse.Close()
+        NotenBlattErstellen()
+        ProgrammierNotenBlattAktiv = False
+        InstrumentEingabeAktiv = False
+        frmZither.lblTitel.Text = StückName
+        ObersteZeile = 1
+        NotenblattZeichnen(ObersteZeile)
     End Sub
 
     '-----------------------------------------------------------------------------------------

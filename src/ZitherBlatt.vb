@@ -1126,29 +1126,275 @@ Module ZitherBlatt
         End If
     End Sub
 
+    ' ----- Instrument-Datei (Text, eine Angabe je Zeile) -----
+    '   ZitherInstrumentDatei-3
+    '   Name1=...              Name2=...
+    '   Bereich1EndeSaite=n    letzte Melodie-Saite des 1. Bereichs
+    '   Bereich2EndeSaite=n    letzte Saite des 2. Bereichs (0 = keiner)
+    '   Akkorde=n              Anzahl Akkorde
+    '   Saitenabstand=mm
+    '   Saiten=t1 t2 ...       Ton je Saite 1.. (wie NotenBild Spalte 8, 36 = c')
+    ' Eingelesene Instrumente (Platz 3..9) liegen als ZitherInstrument<n>.txt neben
+    ' ZitherEinstellungen und werden beim Start wieder gelesen.
+    Private Const InstrumentDateiKopf As String = "ZitherInstrumentDatei-3"
+
+    ' Angaben der Datei (Schlüssel -> Wert); Nothing, wenn sie nicht lesbar ist oder der Kopf fehlt
+    Private Function InstrumentDateiWerte(ByVal datei As String) As Dictionary(Of String, String)
+        Dim zeilen() As String
+        Dim werte As New Dictionary(Of String, String)
+        Try
+            zeilen = System.IO.File.ReadAllLines(datei)
+        Catch ex As Exception
+            Return Nothing
+        End Try
+        If zeilen.Length = 0 OrElse zeilen(0).Trim() <> InstrumentDateiKopf Then Return Nothing
+        For Each z As String In zeilen
+            If z.Contains("=") Then werte(z.Substring(0, z.IndexOf("=")).Trim()) = z.Substring(z.IndexOf("=") + 1).Trim()
+        Next
+        Return werte
+    End Function
+
+    ' Fehlertext der Datei, "" wenn sie in Ordnung ist
+    Private Function InstrumentDateiFehler(ByVal datei As String) As String
+        Dim werte As Dictionary(Of String, String) = InstrumentDateiWerte(datei)
+        Dim zahl As Double
+        Dim b1, b2, k, ganz As Integer
+        Dim töne() As String
+        If werte Is Nothing Then Return frmZitherSprache.UebersetzenSatz("Keine Instrument-Datei !")
+        For Each schlüssel As String In {"Name1", "Name2", "Bereich1EndeSaite", "Bereich2EndeSaite", "Akkorde", "Saitenabstand", "Saiten"}
+            If Not werte.ContainsKey(schlüssel) OrElse werte(schlüssel) = "" Then Return frmZitherSprache.UebersetzenSatz("Angabe fehlt:") & " " & schlüssel
+            If schlüssel <> "Name1" And schlüssel <> "Name2" And schlüssel <> "Saiten" Then
+                If Not Double.TryParse(werte(schlüssel), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, zahl) Then Return frmZitherSprache.UebersetzenSatz("Falsche Zahl:") & " " & schlüssel
+            End If
+        Next
+        b1 = CInt(Val(werte("Bereich1EndeSaite")))
+        b2 = CInt(Val(werte("Bereich2EndeSaite")))
+        töne = werte("Saiten").Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+        If b1 < 2 Or (b2 <> 0 And b2 <= b1) Or Math.Max(b1, b2) > UBound(ZitherTöne) Then Return frmZitherSprache.UebersetzenSatz("Falsche Bereiche der Saiten !")
+        If töne.Length <> Math.Max(b1, b2) Then Return frmZitherSprache.UebersetzenSatz("Anzahl Saiten passt nicht zu den Bereichen !")
+        For k = 0 To töne.Length - 1
+            If Not Integer.TryParse(töne(k), ganz) Then Return frmZitherSprache.UebersetzenSatz("Falsche Zahl:") & " Saiten " & (k + 1)
+            ' Jeder Bereich steigt von Saite zu Saite
+            If k > 0 And k <> b1 AndAlso Val(töne(k)) <= Val(töne(k - 1)) Then Return frmZitherSprache.UebersetzenSatz("Die Saiten steigen nicht an:") & " " & (k + 1)
+        Next
+        If Val(werte("Akkorde")) < 0 Or Val(werte("Akkorde")) > 9 Or Val(werte("Saitenabstand")) <= 0 Then Return frmZitherSprache.UebersetzenSatz("Falsche Akkorde oder Saitenabstand !")
+        Return ""
+    End Function
+
+    ' Geprüfte Datei in Platz n lesen
+    Private Sub InstrumentInPlatz(ByVal datei As String, ByVal n As Short)
+        Dim werte As Dictionary(Of String, String) = InstrumentDateiWerte(datei)
+        Dim töne() As String = werte("Saiten").Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+        Dim k As Integer
+        InstrumentNameZeile1(n) = werte("Name1")
+        InstrumentNameZeile2(n) = werte("Name2")
+        Bereich1EndeSaite(n) = CShort(Val(werte("Bereich1EndeSaite")))
+        Bereich2EndeSaite(n) = CShort(Val(werte("Bereich2EndeSaite")))
+        AnzahlAkkorde(n) = CSng(Val(werte("Akkorde")))
+        InstrumentSaitenAbstand(n) = CSng(Val(werte("Saitenabstand")))
+        InstrumentTöne(n) = New Short(töne.Length) {}
+        For k = 1 To töne.Length
+            InstrumentTöne(n)(k) = CShort(töne(k - 1))
+        Next
+        InstrumentNummerVorhanden(n) = 1
+    End Sub
+
+    ' Datei, in der Platz n für den nächsten Start bleibt
+    Private Function InstrumentPlatzDatei(ByVal n As Short) As String
+        Return Left(ZitherEinstellungen, InStrRev(ZitherEinstellungen, "\")) & "ZitherInstrument" & n & ".txt"
+    End Function
+
+    ' Beim Start: die eingelesenen Instrumente (Platz 3..9) wieder lesen
+    Public Sub InstrumenteLesen()
+        Dim n As Short
+        For n = 3 To 9
+            InstrumentNummerVorhanden(n) = 0
+            If System.IO.File.Exists(InstrumentPlatzDatei(n)) Then
+                If InstrumentDateiFehler(InstrumentPlatzDatei(n)) = "" Then InstrumentInPlatz(InstrumentPlatzDatei(n), n)
+            End If
+        Next
+    End Sub
+
     ' Instrument-Datei PfadUndInstrumentDateiName prüfen (setzt InstrumentDateiPrüfFehler)
     Public Sub InstrumentDateiPrüfen()
-        Throw New NotImplementedException("Instruments")
+        Dim fehler As String = InstrumentDateiFehler(PfadUndInstrumentDateiName)
+        If fehler <> "" Then
+            InstrumentDateiPrüfFehler = True
+            MsgBox(PfadUndInstrumentDateiName & vbNewLine & fehler, MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenSatz("Instrument-Datei fehlerhaft"))
+        End If
     End Sub
 
-    ' Instrument-Datei PfadUndInstrumentDateiName in einen Platz 1..9 einlesen
+    ' Instrument-Datei PfadUndInstrumentDateiName in den ersten freien Platz 3..9 einlesen
     Public Sub InstrumentDateiLesen()
-        Throw New NotImplementedException("Instruments")
+        Dim n As Short
+        For n = 3 To 9
+            If InstrumentNummerVorhanden(n) = 0 Then Exit For
+        Next
+        If n > 9 Then
+            MsgBox(frmZitherSprache.UebersetzenSatz("Kein freier Platz: zuerst ein Instrument löschen !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Instrument"))
+            Exit Sub
+        End If
+        InstrumentInPlatz(PfadUndInstrumentDateiName, n)
+        System.IO.File.Copy(PfadUndInstrumentDateiName, InstrumentPlatzDatei(n), True)
+        GeleseneInstrumentNummer = n
+        InstrumentDateiNameOhneExt = System.IO.Path.GetFileNameWithoutExtension(PfadUndInstrumentDateiName.Replace("\", "/"))
+        InstrumentMaximumBerechnen()
+        MsgBox("Nr." & n & ": " & InstrumentNameZeile1(n) & ", " & InstrumentNameZeile2(n), MsgBoxStyle.Information, frmZitherSprache.UebersetzenSatz("Instrument eingelesen"))
     End Sub
 
-    ' Programmiertes Instrument (Nr. 10) nach PfadUndInstrumentDateiName schreiben
+    ' Programmier-Notenblatt lesen (Nr. 10) und nach PfadUndInstrumentDateiName schreiben
     Public Sub InstrumentDateiAusgabe()
-        Throw New NotImplementedException("Instruments")
+        Dim töne As New List(Of Short)
+        Dim zeilen As New List(Of String)
+        Dim b1 As Integer = 0
+        Dim akkorde As Integer = 0
+        Dim oktave As Boolean
+        Dim i As Integer
+
+        ' Saiten: Noten der Zeilen 1 und 2 in Leseordnung; ein Takt mit "8" klingt eine Oktave
+        ' tiefer, "Teil 2" beginnt den 2. Bereich. Akkorde: die Akkord-Zeichen in Zeile 3.
+        VorzeichenLogik()
+        For Each i In Enumerable.Range(1, pNotenBildMax).OrderBy(Function(e) NotenBild(e, 1) * 10000 + NotenBild(e, 2))
+            If NotenBild(i, 1) = 3 And NotenBild(i, 5) = 0 Then
+                If (NotenBild(i, 4) >= 65 And NotenBild(i, 4) <= 72) Or (NotenBild(i, 4) >= 75 And NotenBild(i, 4) <= 82) Then akkorde += 1
+            End If
+            If NotenBild(i, 1) < 1 Or NotenBild(i, 1) > 2 Then Continue For
+            If NotenBild(i, 5) <> 0 Then
+                töne.Add(CShort(NotenBild(i, 8) - If(oktave, 12, 0)))
+            ElseIf NotenBild(i, 4) = 56 Then
+                oktave = True
+            ElseIf NotenBild(i, 4) = 103 Then
+                oktave = False
+            ElseIf NotenBild(i, 4) = 112 Then
+                b1 = töne.Count
+            End If
+        Next
+        If töne.Count < 2 Or b1 = 1 Or b1 >= töne.Count Then b1 = 0
+        If töne.Count < 2 Or töne.Count > UBound(ZitherTöne) Then
+            MsgBox(frmZitherSprache.UebersetzenSatz("Zu wenige oder zu viele Saiten !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Instrument"))
+            Exit Sub
+        End If
+
+        InstrumentTöne(10) = New Short(töne.Count) {}
+        töne.CopyTo(InstrumentTöne(10), 1)
+        Bereich1EndeSaite(10) = CShort(If(b1 > 0, b1, töne.Count))
+        Bereich2EndeSaite(10) = CShort(If(b1 > 0, töne.Count, 0))
+        AnzahlAkkorde(10) = akkorde
+        ZweiBereiche = b1 > 0
+
+        zeilen.Add(InstrumentDateiKopf)
+        zeilen.Add("Name1=" & InstrumentNameZeile1(10))
+        zeilen.Add("Name2=" & InstrumentNameZeile2(10))
+        zeilen.Add("Bereich1EndeSaite=" & Bereich1EndeSaite(10))
+        zeilen.Add("Bereich2EndeSaite=" & Bereich2EndeSaite(10))
+        zeilen.Add("Akkorde=" & AnzahlAkkorde(10))
+        zeilen.Add("Saitenabstand=" & InstrumentSaitenAbstand(10).ToString(Globalization.CultureInfo.InvariantCulture))
+        zeilen.Add("Saiten=" & String.Join(" ", töne))
+        Try
+            System.IO.File.WriteAllLines(PfadUndInstrumentDateiName, zeilen)
+        Catch ex As Exception
+            MsgBox(frmZitherSprache.UebersetzenSatz("Datei konnte nicht gespeichert werden !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Instrument"))
+        End Try
+        NotenblattZeichnen(ObersteZeile)
     End Sub
 
     ' Instrument Nummer (3..9) löschen
     Public Sub InstrumentLöschen(ByVal nummer As Short)
-        Throw New NotImplementedException("Instruments")
+        If nummer < 3 Or nummer > 9 Then Exit Sub
+        InstrumentNummerVorhanden(nummer) = 0
+        InstrumentNameZeile1(nummer) = ""
+        InstrumentNameZeile2(nummer) = ""
+        InstrumentTöne(nummer) = Nothing
+        If System.IO.File.Exists(InstrumentPlatzDatei(nummer)) Then System.IO.File.Delete(InstrumentPlatzDatei(nummer))
+        If InstrumentNummerDefault = nummer Then InstrumentNummerDefault = 1
+        If InstrumentNummer = nummer Then InstrumentNummer = InstrumentNummerDefault
+        If GeleseneInstrumentNummer = nummer Then GeleseneInstrumentNummer = 0
+        InstrumentMaximumBerechnen()
     End Sub
 
-    ' Programmier-Notenblatt für ein neues Instrument aufbauen
+    ' Eintrag des Programmier-Notenblatts: Note (stimme 1) oder Zeichen (stimme 0) an Lage pos
+    Private Sub ProgrammierEintrag(ByVal zeile As Integer, ByVal x As Integer, ByVal wert As Integer, ByVal y As Integer, ByVal pos As Integer, ByVal stimme As Integer)
+        pNotenBildMax += 1
+        NotenBild(pNotenBildMax, 1) = zeile
+        NotenBild(pNotenBildMax, 2) = x
+        NotenBild(pNotenBildMax, 3) = y
+        NotenBild(pNotenBildMax, 4) = wert
+        NotenBild(pNotenBildMax, 5) = stimme
+        NotenBild(pNotenBildMax, 7) = pos
+        If stimme > 0 Then NotenBild(pNotenBildMax, 6) = NotenMidi(pos)
+        NotenBild(pNotenBildMax, 8) = NotenBild(pNotenBildMax, 6)
+        NotenBild(pNotenBildMax, 9) = stimme
+        Sort(pNotenBildMax) = pNotenBildMax
+    End Sub
+
+    ' Programmier-Notenblatt für ein neues Instrument aufbauen: das gelesene Instrument
+    ' (GeleseneInstrumentNummer) wird Nr. 10; je Saite eine Viertelnote in Zeile 1 und 2,
+    ' Töne unter g in einem Takt mit "8", "Teil 2" vor dem 2. Bereich, die Akkorde in Zeile 3.
     Public Sub ZitherInstrumentProgrammieren()
-        Throw New NotImplementedException("Instruments")
+        Dim q As Short = GeleseneInstrumentNummer
+        Dim k, zeile, x, ton, pos, oktave, a As Integer
+        Dim s As String
+
+        InstrumentNameZeile1(10) = InstrumentNameZeile1(q)
+        InstrumentNameZeile2(10) = InstrumentNameZeile2(q)
+        Bereich1EndeSaite(10) = Bereich1EndeSaite(q)
+        Bereich2EndeSaite(10) = Bereich2EndeSaite(q)
+        AnzahlAkkorde(10) = AnzahlAkkorde(q)
+        InstrumentSaitenAbstand(10) = InstrumentSaitenAbstand(q)
+        InstrumentTöne(10) = CType(InstrumentTöne(q).Clone(), Short())
+        s = InputBox(frmZitherSprache.UebersetzenSatz("Name des Instruments (Zeile 1):"), frmZitherSprache.UebersetzenSatz("Instrument programmieren"), InstrumentNameZeile1(10))
+        If s <> "" Then InstrumentNameZeile1(10) = s
+        s = InputBox(frmZitherSprache.UebersetzenSatz("Name des Instruments (Zeile 2):"), frmZitherSprache.UebersetzenSatz("Instrument programmieren"), InstrumentNameZeile2(10))
+        If s <> "" Then InstrumentNameZeile2(10) = s
+
+        NotenBlattRetten()
+        NotenBlattInit()
+        pNotenBildMax = 0
+        zeile = 1
+        x = NotenAnfangX
+        oktave = 0
+        ' Tiefe Saiten eine Oktave höher geschrieben, in einem Takt mit "8"
+        If InstrumentTöne(10)(1) < NotenMidi(1) Then
+            oktave = 12
+            ProgrammierEintrag(zeile, x - 10, 56, NotenPosY(0), 0, 0)
+        End If
+        For k = 1 To Math.Max(Bereich1EndeSaite(10), Bereich2EndeSaite(10))
+            If x > NotenEndeX Then
+                zeile = 2
+                x = NotenAnfangX
+            End If
+            ton = InstrumentTöne(10)(k)
+            If oktave > 0 And ton >= NotenMidi(1) Then
+                oktave = 0
+                ProgrammierEintrag(zeile, x - 10, 103, NotenPosY(10), 0, 0)
+                x += 10
+            End If
+            If k = Bereich1EndeSaite(10) + 1 Then ProgrammierEintrag(zeile, x - 5, 112, -NotenPosY(0) - 6, 0, 0)
+            ton += oktave
+            pos = Array.FindLastIndex(NotenMidi, Function(m) m <= ton)
+            If NotenMidi(pos) < ton Then ProgrammierEintrag(zeile, x - 8, 1, NotenPosY(pos), pos, 0)
+            ProgrammierEintrag(zeile, x, 8, NotenPosY(pos) + 1, pos, 1)
+            x += 20
+        Next
+        ' Akkorde von rechts nach links, Grundton nach der Ziffer am Instrument
+        For k = 1 To CInt(Math.Floor(AnzahlAkkorde(10)))
+            a = Array.IndexOf(AkkordGrundton, AkkordReihe(k - 1))
+            ProgrammierEintrag(3, 600 - 20 * k, If(a >= 0, 65 + a, 75 + Array.IndexOf(AkkordGrundton, AkkordReihe(k - 1) - 1)), NotenPosY(0) + 8, 0, 0)
+        Next
+        pNotenBild = pNotenBildMax + 1
+
+        ZitherBlattAktiv = False
+        RasterBlattAktiv = False
+        frmZither.gbxZitherblatt.Visible = False
+        ProgrammierNotenBlattAktiv = True
+        InstrumentEingabeAktiv = True
+        StatusStückBearbeiten = True
+        StatusSpeichernUnter = "Instrument"
+        ZweiBereiche = Bereich2EndeSaite(10) > 0
+        frmZither.lblTitel.Text = frmZitherSprache.UebersetzenWort("Instrument") & ": " & InstrumentNameZeile1(10) & ", " & InstrumentNameZeile2(10)
+        frmZither.gbxQuelle.Visible = True
+        ObersteZeile = 1
+        NotenblattZeichnen(ObersteZeile)
     End Sub
 #End Region
 

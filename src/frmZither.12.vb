@@ -294,6 +294,12 @@ Partial Friend Class frmZither
         ListBox1.Items.Add(" --> " & frmZitherSprache.UebersetzenWort("Abbrechen"))
         ListBox1.Visible = True
     End Sub
+    ' Einstellungen -> Standard-Instrument: dieselbe Liste, ListBox1_Click setzt den Standard
+    Private Sub mnuEinstellungenInstrument_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenInstrument.Click
+        mnuNeuesInstrumentListe_Click(sender, e)
+        ListBox1.Items(0) = frmZitherSprache.UebersetzenSatz("Standard-Instrument anklicken !")
+        InstrumentEinstellungAktiv = True
+    End Sub
     Private Sub mnuNeuesInstrumentProgrammieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNeuesInstrumentProgrammieren.Click
         Dim nb As MsgBoxResult
         ' The dimensions window is closed first and playback stopped before the sheet is replaced.

@@ -18,21 +18,47 @@
     'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.lblMasse = New System.Windows.Forms.Label()
+        Me.nudSaitenAbstand = New System.Windows.Forms.NumericUpDown()
+        Me.cmdOK = New System.Windows.Forms.Button()
+        CType(Me.nudSaitenAbstand, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'lblMasse
         '
         Me.lblMasse.Location = New System.Drawing.Point(15, 15)
         Me.lblMasse.Name = "lblMasse"
-        Me.lblMasse.Size = New System.Drawing.Size(370, 40)
+        Me.lblMasse.Size = New System.Drawing.Size(250, 40)
         Me.lblMasse.TabIndex = 0
-        Me.lblMasse.Text = "Masse vom Instrument (Saitenabstand, Längen, Abschneid-Dreieck) in mm"
+        Me.lblMasse.Text = "Saitenabstand des Instruments in mm"
+        '
+        'nudSaitenAbstand
+        '
+        Me.nudSaitenAbstand.DecimalPlaces = 1
+        Me.nudSaitenAbstand.Increment = New Decimal(New Integer() {1, 0, 0, 65536})
+        Me.nudSaitenAbstand.Location = New System.Drawing.Point(270, 15)
+        Me.nudSaitenAbstand.Maximum = New Decimal(New Integer() {20, 0, 0, 0})
+        Me.nudSaitenAbstand.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.nudSaitenAbstand.Name = "nudSaitenAbstand"
+        Me.nudSaitenAbstand.Size = New System.Drawing.Size(60, 22)
+        Me.nudSaitenAbstand.TabIndex = 1
+        Me.nudSaitenAbstand.Value = New Decimal(New Integer() {6, 0, 0, 0})
+        '
+        'cmdOK
+        '
+        Me.cmdOK.Location = New System.Drawing.Point(340, 14)
+        Me.cmdOK.Name = "cmdOK"
+        Me.cmdOK.Size = New System.Drawing.Size(50, 25)
+        Me.cmdOK.TabIndex = 2
+        Me.cmdOK.Text = "OK"
         '
         'frmZitherMasse
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 15.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(400, 70)
+        Me.AcceptButton = Me.cmdOK
+        Me.Controls.Add(Me.cmdOK)
+        Me.Controls.Add(Me.nudSaitenAbstand)
         Me.Controls.Add(Me.lblMasse)
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
@@ -40,8 +66,11 @@
         Me.Name = "frmZitherMasse"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Zither-Masse"
+        CType(Me.nudSaitenAbstand, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub
     Friend WithEvents lblMasse As System.Windows.Forms.Label
+    Friend WithEvents nudSaitenAbstand As System.Windows.Forms.NumericUpDown
+    Friend WithEvents cmdOK As System.Windows.Forms.Button
 End Class
