@@ -374,11 +374,11 @@ Partial Module SubRoutinen
     ' Instrument programmieren abbrechen
     ' (das vor dem Programmieren gerettete Notenblatt kommt zurück)
     Public Sub NotenBlattZurückStellen()
+        If Not ProgrammierNotenBlattAktiv Then Exit Sub
         If ZitherMasseOffen Then frmZitherMasse.Close()
         NotenBlattErstellen()
         ProgrammierNotenBlattAktiv = False
         InstrumentEingabeAktiv = False
-        frmZither.lblTitel.Text = StückName
         ObersteZeile = 1
         NotenblattZeichnen(ObersteZeile)
     End Sub

@@ -1348,10 +1348,19 @@ Module ZitherBlatt
         If s <> "" Then InstrumentNameZeile2(10) = s
 
         NotenBlattRetten()
-        NotenBlattInit()
+        Array.Clear(NotenBild, 0, NotenBild.Length)
+        Array.Clear(Sort, 0, Sort.Length)
+        Array.Clear(NotenBildFehler, 0, NotenBildFehler.Length)
+        Array.Clear(NotenBildZeichenStimme, 0, NotenBildZeichenStimme.Length)
+        Array.Clear(NotenBildTaktNummer, 0, NotenBildTaktNummer.Length)
+        Array.Clear(AkkGeniNotenBildArray, 0, AkkGeniNotenBildArray.Length)
+        For k = 1 To ZeilenMax
+            Tonart(k) = 0
+            Taktart(k) = 44
+        Next
         pNotenBildMax = 0
         zeile = 1
-        x = NotenAnfangX
+        x = NotenAnfangX + 10
         oktave = 0
         ' Tiefe Saiten eine Oktave höher geschrieben, in einem Takt mit "8"
         If InstrumentTöne(10)(1) < NotenMidi(1) Then
@@ -1361,7 +1370,7 @@ Module ZitherBlatt
         For k = 1 To Math.Max(Bereich1EndeSaite(10), Bereich2EndeSaite(10))
             If x > NotenEndeX Then
                 zeile = 2
-                x = NotenAnfangX
+                x = NotenAnfangX + 10
             End If
             ton = InstrumentTöne(10)(k)
             If oktave > 0 And ton >= NotenMidi(1) Then
@@ -1383,15 +1392,13 @@ Module ZitherBlatt
         Next
         pNotenBild = pNotenBildMax + 1
 
-        ZitherBlattAktiv = False
-        RasterBlattAktiv = False
-        frmZither.gbxZitherblatt.Visible = False
+        If ZitherBlattAktiv Or RasterBlattAktiv Then AnsichtOriginalEinschalten()
         ProgrammierNotenBlattAktiv = True
         InstrumentEingabeAktiv = True
         StatusStückBearbeiten = True
         StatusSpeichernUnter = "Instrument"
         ZweiBereiche = Bereich2EndeSaite(10) > 0
-        frmZither.lblTitel.Text = frmZitherSprache.UebersetzenWort("Instrument") & ": " & InstrumentNameZeile1(10) & ", " & InstrumentNameZeile2(10)
+        frmZither.mnuHören.Enabled = False
         frmZither.gbxQuelle.Visible = True
         ObersteZeile = 1
         NotenblattZeichnen(ObersteZeile)
