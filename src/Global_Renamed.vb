@@ -68,6 +68,7 @@ Module Global_Renamed
     Public KorrekturSchrägerBlickAktiv As Short                 ' 0/1
     Public KorrekturSchrägerBlickProzent As Single
     Public FussZeilePfad As Short                               ' 0 ohne, 1 mit Pfad
+    Public DruckMitDatum As Short                               ' 1 = Fusszeile mit Datum
     Public FeldStandartText(2, 3) As String                     ' (Stimme, Feld)
     Public LetzteSchriftWahl As Font = SystemFonts.DefaultFont  ' darf vor FontDialog nicht Nothing sein
 

@@ -106,6 +106,13 @@ Partial Module SubRoutinen
 
     '-----------------------------------------------------------------------------------------
     Public Sub NoteZeichnen(ByVal NotenWert As Short, ByVal NotenArt As Short, ByVal VerschiebungY As Short)
+        Using g As Graphics = BlattGrafikHolen()
+            NoteZeichnen(g, NotenWert, NotenArt, VerschiebungY)
+        End Using
+    End Sub
+
+    ' Auch für den Drucker (SubroutinenDrucken.NoteDrucken)
+    Friend Sub NoteZeichnen(ByVal g As Graphics, ByVal NotenWert As Short, ByVal NotenArt As Short, ByVal VerschiebungY As Short)
         Dim px, py, yL, xH As Single
         Dim p As Integer
         Dim la As Single
@@ -119,7 +126,6 @@ Partial Module SubRoutinen
         py = (yNote - 1 - ZeileMitteY) * VGFaktor + ZeileMitteY
         la = NotenLinienAbstandPixel
 
-        Using g As Graphics = BlattGrafikHolen()
             Using stift As New Pen(NotenFarbe, NotenStrichBreite), pinsel As New SolidBrush(NotenFarbe)
 
                 ' Hilfslinien: unter dem System ab c' (Lage 4), über dem System ab a'' (Lage 16)
@@ -200,11 +206,17 @@ Partial Module SubRoutinen
                 End If
 
             End Using
-        End Using
     End Sub
 
     '-----------------------------------------------------------------------------------------
     Public Sub ZeichenZeichnen(ByVal ZeichenWert As Short, ByVal SchlüsselBild As Short, ByVal TextNummer As Short)
+        Using g As Graphics = BlattGrafikHolen()
+            ZeichenZeichnen(g, ZeichenWert, SchlüsselBild, TextNummer)
+        End Using
+    End Sub
+
+    ' Auch für den Drucker (SubroutinenDrucken.ZeichenDrucken)
+    Friend Sub ZeichenZeichnen(ByVal g As Graphics, ByVal ZeichenWert As Short, ByVal SchlüsselBild As Short, ByVal TextNummer As Short)
         Dim px, py, la As Single
         Dim text As String
 
@@ -212,7 +224,6 @@ Partial Module SubRoutinen
         py = (yZeichen - ZeileMitteY) * VGFaktor + ZeileMitteY
         la = NotenLinienAbstandPixel
 
-        Using g As Graphics = BlattGrafikHolen()
             Using stift As New Pen(ZeichenFarbe, ZeichenStrichBreite), pinsel As New SolidBrush(ZeichenFarbe)
 
                 Select Case ZeichenWert
@@ -311,7 +322,6 @@ Partial Module SubRoutinen
                 End Select
 
             End Using
-        End Using
     End Sub
 
     '-----------------------------------------------------------------------------------------
@@ -762,7 +772,7 @@ Partial Module SubRoutinen
         Return g
     End Function
 
-    Private Sub TextMittigZeichnen(ByVal g As Graphics, ByVal text As String, ByVal schrift As Font, ByVal pinsel As Brush, ByVal x As Single, ByVal y As Single)
+    Friend Sub TextMittigZeichnen(ByVal g As Graphics, ByVal text As String, ByVal schrift As Font, ByVal pinsel As Brush, ByVal x As Single, ByVal y As Single)
         Using ausrichtung As New StringFormat()
             ausrichtung.Alignment = StringAlignment.Center
             ausrichtung.LineAlignment = StringAlignment.Center
@@ -793,14 +803,14 @@ Partial Module SubRoutinen
         End If
     End Function
 
-    Private Sub TaktartZahlenZeichnen(ByVal g As Graphics, ByVal pinsel As Brush, ByVal taktart As Short, ByVal x As Single, ByVal yMitte As Single)
+    Friend Sub TaktartZahlenZeichnen(ByVal g As Graphics, ByVal pinsel As Brush, ByVal taktart As Short, ByVal x As Single, ByVal yMitte As Single)
         Dim la As Single = NotenLinienAbstandPixel
         TextMittigZeichnen(g, CStr(taktart \ 10), TaktartSchrift, pinsel, x, yMitte - la)
         TextMittigZeichnen(g, CStr(taktart Mod 10), TaktartSchrift, pinsel, x, yMitte + la)
     End Sub
 
     ' Kreuz mit Mitte (x, y), Grösse nach dem Linienabstand la (Pixel)
-    Private Sub KreuzZeichnen(ByVal g As Graphics, ByVal pinsel As Brush, ByVal x As Single, ByVal y As Single, ByVal la As Single)
+    Friend Sub KreuzZeichnen(ByVal g As Graphics, ByVal pinsel As Brush, ByVal x As Single, ByVal y As Single, ByVal la As Single)
         Using dünn As New Pen(pinsel, System.Math.Max(1.0F, 0.12F * la)), dick As New Pen(pinsel, System.Math.Max(1.5F, 0.3F * la))
             g.DrawLine(dünn, x - 0.25F * la, y - 1.2F * la, x - 0.25F * la, y + 1.3F * la)
             g.DrawLine(dünn, x + 0.25F * la, y - 1.3F * la, x + 0.25F * la, y + 1.2F * la)
@@ -810,7 +820,7 @@ Partial Module SubRoutinen
     End Sub
 
     ' b mit Bauch-Mitte (x, y)
-    Private Sub BeZeichnen(ByVal g As Graphics, ByVal pinsel As Brush, ByVal x As Single, ByVal y As Single, ByVal la As Single)
+    Friend Sub BeZeichnen(ByVal g As Graphics, ByVal pinsel As Brush, ByVal x As Single, ByVal y As Single, ByVal la As Single)
         Using dünn As New Pen(pinsel, System.Math.Max(1.0F, 0.12F * la)), dick As New Pen(pinsel, System.Math.Max(1.2F, 0.22F * la))
             g.DrawLine(dünn, x - 0.35F * la, y - 1.9F * la, x - 0.35F * la, y + 0.5F * la)
             g.DrawBezier(dick, x - 0.35F * la, y - 0.1F * la, x + 0.2F * la, y - 0.7F * la, x + 0.9F * la, y - 0.2F * la, x - 0.35F * la, y + 0.5F * la)
@@ -861,7 +871,7 @@ Partial Module SubRoutinen
     End Sub
 
     ' Violinschlüssel, (x, yG) = Mitte auf der g'-Linie
-    Private Sub SchlüsselZeichnen(ByVal g As Graphics, ByVal stift As Pen, ByVal pinsel As Brush, ByVal x As Single, ByVal yG As Single, ByVal la As Single)
+    Friend Sub SchlüsselZeichnen(ByVal g As Graphics, ByVal stift As Pen, ByVal pinsel As Brush, ByVal x As Single, ByVal yG As Single, ByVal la As Single)
         Dim p() As PointF = {
             New PointF(x + 0.05F * la, SchlüsselY(yG, -0.45F, la)), New PointF(x - 0.45F * la, SchlüsselY(yG, 0.05F, la)),
             New PointF(x - 0.1F * la, SchlüsselY(yG, 0.55F, la)), New PointF(x + 0.6F * la, SchlüsselY(yG, 0.45F, la)),

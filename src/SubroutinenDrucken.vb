@@ -1,4 +1,6 @@
 Imports System.Drawing.Printing
+Imports PdfSharp.Drawing
+Imports PdfSharp.Pdf
 
 ''' <summary>
 ''' Drucken: Notenblatt (Einheit 1/100 Zoll) und Zitherblatt (Einheit mm).
@@ -66,55 +68,443 @@ Module SubroutinenDrucken
 
     ' Seiteneinstellung Notenblatt, ZeileYDrucker(1..ZeilenZahl+1) füllen
     Public Sub DruckerInitNotenblatt()
-        Throw New NotImplementedException("Printing")
+        Dim i As Integer
+        Dim dy, höhe As Single
+
+        ' Zeilen-Mitten in 1/100 Zoll: die erste unter dem Titel, die übrigen bis über die Fusszeile verteilt
+        höhe = 1169
+        If DruckenQuer Then höhe = 827
+        dy = 105
+        If ZeilenZahl > 1 Then dy = Math.Min(dy, (höhe - 300) / (ZeilenZahl - 1))
+        For i = 0 To ZeilenMax + 1
+            ZeileYDrucker(i) = 190 + (i - 1) * dy
+        Next
+    End Sub
+
+    ' Drucken ohne Vorschau (unter Mono bliebe nach einer Vorschau deren PreviewPrintController am Dokument).
+    ' Mono setzt auf dem Drucker (PostScript) Text und Kurven nicht nach PageUnit, Linien aber schon:
+    ' dort werden die Seiten erst als Bilder gezeichnet, wie in der Vorschau, und diese gedruckt.
+    ' dpi: 100 für Seiten in PageUnit Display (auf einem Bild 1 Einheit = 1 Punkt)
+    Public Sub DruckenAufDrucker(ByVal doc As PrintDocument, Optional ByVal dpi As Integer = 300)
+        If Type.GetType("Mono.Runtime") Is Nothing Then
+            doc.PrintController = New StandardPrintController()
+            doc.Print()
+            Exit Sub
+        End If
+        Dim bilder As New SeitenBilder With {.Dpi = dpi}
+        doc.PrintController = bilder
+        doc.Print()
+        Dim n As Integer = 0
+        Using druck As New PrintDocument()
+            druck.PrinterSettings = doc.PrinterSettings
+            druck.DefaultPageSettings = doc.DefaultPageSettings
+            druck.DocumentName = doc.DocumentName
+            AddHandler druck.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
+                                            e.Graphics.PageUnit = GraphicsUnit.Point
+                                            e.Graphics.DrawImage(bilder.Seiten(n), New RectangleF(0, 0, e.PageBounds.Width * 0.72F, e.PageBounds.Height * 0.72F))
+                                            n = n + 1
+                                            e.HasMorePages = n < bilder.Seiten.Count
+                                        End Sub
+            If bilder.Seiten.Count > 0 Then druck.Print()
+        End Using
+        For Each bild As Bitmap In bilder.Seiten
+            bild.Dispose()
+        Next
+    End Sub
+
+    ' Text als Fläche (GraphicsPath): Mono (libgdiplus) setzt DrawString nicht nach PageUnit, Flächen aber schon
+    Public Sub TextDrucken(ByVal g As Graphics, ByVal text As String, ByVal font As Font, ByVal brush As Brush, ByVal x As Single, ByVal y As Single, Optional ByVal format As StringFormat = Nothing)
+        TextDrucken(g, text, font, brush, New RectangleF(x, y, 0, 0), format)
+    End Sub
+    Public Sub TextDrucken(ByVal g As Graphics, ByVal text As String, ByVal font As Font, ByVal brush As Brush, ByVal feld As RectangleF, Optional ByVal format As StringFormat = Nothing)
+        Dim proZoll As Single = 100                     ' Display
+        Select Case g.PageUnit
+            Case GraphicsUnit.Millimeter : proZoll = 25.4F
+            Case GraphicsUnit.Point : proZoll = 72
+            Case GraphicsUnit.Inch : proZoll = 1
+            Case GraphicsUnit.Document : proZoll = 300
+            Case GraphicsUnit.Pixel : proZoll = g.DpiY
+        End Select
+        Using pfad As New Drawing2D.GraphicsPath()
+            pfad.AddString(text, font.FontFamily, CInt(font.Style), font.SizeInPoints / 72 * proZoll, feld, If(format, StringFormat.GenericDefault))
+            g.FillPath(brush, pfad)
+        End Using
+    End Sub
+
+    ' Leere Seite als Bild, b x h in 1/100 Zoll
+    Private Function SeitenBild(ByVal b As Integer, ByVal h As Integer, ByVal dpi As Integer) As Bitmap
+        Dim bild As New Bitmap(b * dpi \ 100, h * dpi \ 100, Imaging.PixelFormat.Format24bppRgb)
+        bild.SetResolution(dpi, dpi)
+        Using g As Graphics = Graphics.FromImage(bild)
+            g.Clear(Color.White)
+        End Using
+        Return bild
+    End Function
+
+    ' PrintController, der jede Seite auf ein Bild zeichnen lässt
+    Private Class SeitenBilder
+        Inherits PrintController
+        Public Seiten As New List(Of Bitmap)
+        Public Dpi As Integer
+        Public Overrides Function OnStartPage(ByVal document As PrintDocument, ByVal e As PrintPageEventArgs) As Graphics
+            Seiten.Add(SeitenBild(e.PageBounds.Width, e.PageBounds.Height, Dpi))
+            Return Graphics.FromImage(Seiten(Seiten.Count - 1))
+        End Function
+        Public Overrides Sub OnEndPage(ByVal document As PrintDocument, ByVal e As PrintPageEventArgs)
+            e.Graphics.Dispose()
+        End Sub
+    End Class
+
+    ' Druckermasse der Noten und Zeichen: 1 logische Einheit = 1/100 Zoll (VGFaktor 1), danach wieder die des Bildschirms
+    Private VGFaktorBildschirm As Single = 1
+    Public Sub NotenblattDruckBeginn()
+        VGFaktorBildschirm = VGFaktor
+        DruckMasseSetzen(1)
+    End Sub
+    Public Sub NotenblattDruckEnde()
+        DruckMasseSetzen(VGFaktorBildschirm)
+    End Sub
+    Private Sub DruckMasseSetzen(ByVal faktor As Single)
+        VGFaktor = faktor
+        KonstantenNoten()
+        NotenMasseVergrössern()
+        ZeichenDatenBerechnen(ZeichenFaktorBildschirm, faktor)
     End Sub
 #End Region
 
 #Region "Notenblatt drucken"
+    ' Wie NotenLinien: 5 schwarze Linien und die hellen Hilfslinien, y = Mittellinie
     Public Sub NotenlinienDrucken(ByVal y As Integer, ByVal e As PrintPageEventArgs)
-        Throw New NotImplementedException("Printing")
+        Dim i As Integer
+        Dim yL As Single
+        For i = 0 To 9
+            yL = y + (4 - i) * NotenLinienAbstand
+            e.Graphics.DrawLine(If(i > 1 And i < 7, Pens.Black, Pens.LightGray), NotenBlattLinkerRand, yL, NotenLinienLänge, yL)
+        Next
     End Sub
 
     Public Sub TitelDrucken(ByVal e As PrintPageEventArgs)
-        Throw New NotImplementedException("Printing")
+        Using titelFont As New Font("Arial", 15, FontStyle.Bold), font As New Font("Arial", 10)
+            e.Graphics.DrawString(StückName, titelFont, Brushes.Black, NotenBlattLinkerRand, 40)
+            e.Graphics.DrawString(Komponist, font, Brushes.Black, NotenLinienLänge - e.Graphics.MeasureString(Komponist, font).Width, 50)
+            e.Graphics.DrawString(frmZither.lblTitelStimme.Text, font, Brushes.Black, NotenBlattLinkerRand, 75)
+        End Using
     End Sub
 
+    ' Schlüssel und Tonart-Vorzeichen am Anfang jeder Zeile (wie VorzeichenSetzen)
     Public Sub VorzeichenDrucken(ByVal e As PrintPageEventArgs)
-        Throw New NotImplementedException("Printing")
+        Dim zeile, i As Integer
+        Dim la As Single = NotenLinienAbstand
+        Dim KreuzLage() As Integer = {14, 11, 15, 12}
+        Dim BeLage() As Integer = {10, 13, 9, 12}
+        Using stift As New Pen(Color.Black, 1.4F)
+            For zeile = 1 To ZeilenZahl
+                SchlüsselZeichnen(e.Graphics, stift, Brushes.Black, NotenBlattLinkerRand + 11, ZeileYDrucker(zeile) + la, la)
+                For i = 1 To Math.Min(Math.Abs(CInt(Tonart(zeile))), 4)
+                    If Tonart(zeile) > 0 Then
+                        KreuzZeichnen(e.Graphics, Brushes.Black, NotenBlattLinkerRand + 26 + (i - 1) * 7, ZeileYDrucker(zeile) + (10 - KreuzLage(i - 1)) * la / 2, la)
+                    Else
+                        BeZeichnen(e.Graphics, Brushes.Black, NotenBlattLinkerRand + 26 + (i - 1) * 7, ZeileYDrucker(zeile) + (10 - BeLage(i - 1)) * la / 2, la)
+                    End If
+                Next
+            Next
+        End Using
     End Sub
 
+    ' Taktart vor dem Notenanfang jeder Zeile (11 = offen: keine Angabe)
     Public Sub TaktartDrucken(ByVal e As PrintPageEventArgs)
-        Throw New NotImplementedException("Printing")
+        Dim zeile As Integer
+        For zeile = 1 To ZeilenZahl
+            If Taktart(zeile) > 11 Then TaktartZahlenZeichnen(e.Graphics, Brushes.Black, Taktart(zeile), NotenBlattLinkerRand + NotenAnfangX - 22, ZeileYDrucker(zeile))
+        Next
     End Sub
 
-    ' Taktwechsel innerhalb einer Zeile (offene Taktart)
+    ' Taktwechsel innerhalb einer Zeile (offene Taktart): x wie Spalte 2, y = Zeile (wie TaktArtDazwischenSetzen)
     Public Sub TaktartDazwischenDrucken(ByVal e As PrintPageEventArgs, ByVal taktart As Short, ByVal x As Integer, ByVal y As Integer)
-        Throw New NotImplementedException("Printing")
+        If taktart <= 11 Or y < 0 Or y > ZeilenMax + 1 Then Exit Sub
+        TaktartZahlenZeichnen(e.Graphics, Brushes.Black, taktart, x + NotenBlattLinkerRand, ZeileYDrucker(y))
     End Sub
 
     Public Sub ZeilenNummerierungDrucken(ByVal e As PrintPageEventArgs)
-        Throw New NotImplementedException("Printing")
+        Dim zeile As Integer
+        Using font As New Font("Arial", 8)
+            For zeile = 1 To ZeilenZahl
+                e.Graphics.DrawString(CStr(zeile), font, Brushes.Gray, 2, ZeileYDrucker(zeile) - font.GetHeight(e.Graphics) / 2)
+            Next
+        End Using
     End Sub
 
+    ' Programmname, Datei (mit Pfad nach Einstellung) und Datum (Druck mit Datum) unten am Blatt
     Public Sub FussZeileDrucken(ByVal e As PrintPageEventArgs)
-        Throw New NotImplementedException("Printing")
+        Using font As New Font("Arial", 8)
+            e.Graphics.DrawString(FussZeileText(), font, Brushes.Black, NotenBlattLinkerRand, e.PageBounds.Height - 70)
+        End Using
     End Sub
 
-    ' Note bei xNote/yNote drucken
+    Public Function FussZeileText() As String
+        Dim s As String = ProgrammNameDeutsch & "   "
+        If FussZeilePfad = 1 Then s = s & PfadUndDateiName Else s = s & System.IO.Path.GetFileName(PfadUndDateiName)
+        If DruckMitDatum = 1 Then s = s & "   " & Date.Today.ToShortDateString()
+        Return s
+    End Function
+
+    ' Note bei xNote/yNote drucken (Masse von NotenblattDruckBeginn)
     Public Sub NoteDrucken(ByVal wert As Short, ByVal art As Short, ByVal anzeigeCode As Short, ByVal e As PrintPageEventArgs)
-        Throw New NotImplementedException("Printing")
+        Dim i As Integer
+        ' Mittellinie der Zeile der Note für die Hilfslinien
+        ZeileMitteY = ZeileYDrucker(1)
+        For i = 2 To ZeilenMax
+            If Math.Abs(yNote - ZeileYDrucker(i)) < Math.Abs(yNote - ZeileMitteY) Then ZeileMitteY = ZeileYDrucker(i)
+        Next
+        If Not DruckenFarbig Then NotenFarbe = Color.Black
+        e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        NoteZeichnen(e.Graphics, wert, art, anzeigeCode)
     End Sub
 
     ' Zeichen bei xZeichen/yZeichen drucken (textNr: Nummer des Notentexts bei Zeichen 120)
     Public Sub ZeichenDrucken(ByVal wert As Short, ByVal e As PrintPageEventArgs, ByVal tonart As Short, ByVal textNr As Short)
-        Throw New NotImplementedException("Printing")
+        If Not DruckenFarbig Then ZeichenFarbe = Color.Black
+        ZeileMitteY = yZeichen
+        e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        ZeichenZeichnen(e.Graphics, wert, tonart, textNr)
     End Sub
 #End Region
 
 #Region "Zitherblatt drucken"
-    ' BlattDaten in mm drucken (PageUnit = Millimeter ist gesetzt)
+    Private DruckVersatzX, DruckVersatzY As Single
+
+    ' Blatt (mm, y über dem unteren Blattrand) -> Seite (mm ab der Ecke des Druckbereichs)
+    Private Function DX(ByVal x As Single) As Single
+        Return x - DruckVersatzX
+    End Function
+    Private Function DY(ByVal y As Single) As Single
+        Return ZBBlattHöhe - y - DruckVersatzY
+    End Function
+    ' Schwarz-weiss: bunte Farben schwarz, Grautöne bleiben
+    Private Function DF(ByVal farbe As Color) As Color
+        If DruckenFarbig Or farbe.GetSaturation() = 0 Then Return farbe
+        Return Color.Black
+    End Function
+
+    ' BlattDaten in mm drucken (PageUnit = Millimeter ist gesetzt), 1:1 wie ZitherGrafikZeichnen auf dem Bildschirm.
+    ' Zwei Blätter: Seite 1 bis zur Trennlinie, Seite 2 ab der Trennlinie.
     Public Sub ZitherblattDrucken(ByVal e As PrintPageEventArgs)
-        Throw New NotImplementedException("Printing")
+        Dim g As Graphics = e.Graphics
+        Dim p, q, k, n As Integer
+        Dim x, y, d, y1 As Single
+        Dim s As String
+        Dim farbe As Color
+        Dim farben() As Color = {Color.Black, Color.Red, Color.Green}
+        Dim strich As Single = ZitherLinienBreite
+        Dim fein As Single = 0.25F
+        Dim fmt As New StringFormat()
+        Dim xLinks As Single = SaiteX(1) - 3
+        Dim xRechts As Single = SaiteX(SaitenAnzahl) + 3
+
+        g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+        ' Lage ab der Papierkante: der Drucker zeichnet ab seinem harten Rand, die PDF-Datei ab der Blattecke
+        DruckVersatzX = 0
+        DruckVersatzY = 0
+        If Not DruckenPDF Then
+            DruckVersatzX = DruckerRandLinks
+            DruckVersatzY = DruckerRandOben
+        End If
+        If ZweiBlätter And Blatt = 2 Then DruckVersatzX = DruckVersatzX + TrennLinieX
+        If ZweiBlätter Then
+            If Blatt = 2 Then g.SetClip(New RectangleF(DX(TrennLinieX), DY(ZBBlattHöhe), ZBBlattBreite, ZBBlattHöhe)) Else g.SetClip(New RectangleF(DX(0), DY(ZBBlattHöhe), TrennLinieX, ZBBlattHöhe))
+        End If
+
+        ' Saitenjustierung: Marken oben und unten an jeder Saite, die Referenz-Saite länger
+        Using font As New Font("Arial", 2, GraphicsUnit.Millimeter)
+            For k = 1 To SaitenAnzahl
+                x = SaiteX(k)
+                d = If(k = ReferenzSaite, 8, 4)
+                Using stift As New Pen(DF(If(k = ReferenzSaite, Color.Red, Color.Gray)), fein)
+                    g.DrawLine(stift, DX(x), DY(ZBBlattHöhe), DX(x), DY(ZBBlattHöhe - d))
+                    g.DrawLine(stift, DX(x), DY(0), DX(x), DY(d))
+                End Using
+                If SaitenBezeichnungEin = 1 Then
+                    If Sprache = "D" Then s = NotenName(ZitherTöne(k), 4) Else s = NotenName(ZitherTöne(k), 5)
+                    fmt.Alignment = StringAlignment.Center
+                    TextDrucken(g, s, font, Brushes.DimGray, DX(x), DY(ZBBlattHöhe - d - 0.5F), fmt)
+                End If
+            Next
+        End Using
+        g.FillPolygon(Brushes.Black, New PointF() {New PointF(DX(0), DY(ZBUntererRand + 2)), New PointF(DX(0), DY(ZBUntererRand - 2)), New PointF(DX(3), DY(ZBUntererRand))})
+        If AnzahlAkkorde(InstrumentNummer) > 0 Then
+            Using penSchnitt As New Pen(Color.DimGray, fein) With {.DashStyle = Drawing2D.DashStyle.Dash}
+                For k = 1 To 2
+                    g.DrawLine(penSchnitt, DX(AbschneidX(k)), DY(ZBBlattHöhe - AbschneidY(k)), DX(AbschneidX(k + 1)), DY(ZBBlattHöhe - AbschneidY(k + 1)))
+                Next
+            End Using
+        End If
+        If ZitherBeideStimmen = "ja" And pBlattDatenMitte > 0 And pBlattDatenMax > pBlattDatenMitte Then
+            Using penMitte As New Pen(Color.Gray, fein) With {.DashStyle = Drawing2D.DashStyle.DashDot}
+                g.DrawLine(penMitte, DX(xLinks), DY(BeideStimmenyMitte - AbstandStimme1Stimme2 / 2), DX(xRechts), DY(BeideStimmenyMitte - AbstandStimme1Stimme2 / 2))
+            End Using
+        End If
+
+        ' Linien quer: Takt-Markierung, Wiederholung, Teil, Schluss
+        Dim wiederholAnfangY As Single = -1
+        For p = 1 To pBlattDatenMax
+            y = BlattDaten(p, 6)
+            Select Case BlattDaten(p, 1)
+                Case 4
+                    If ZitherMarkierungAktiv > 0 Then g.DrawLine(New Pen(If(ZitherMarkierungAktiv = 2, Color.DarkGray, Color.Gainsboro), If(ZitherMarkierungAktiv = 2, 2 * fein, fein)), DX(xLinks), DY(y), DX(xRechts), DY(y))
+                Case 5, 6
+                    If BlattDaten(p, 1) = 5 Then wiederholAnfangY = y
+                    If ZitherWiederholLinieAktiv <> 0 Then
+                        g.DrawLine(New Pen(DF(Color.DarkGreen), strich) With {.DashStyle = Drawing2D.DashStyle.Dash}, DX(xLinks), DY(y), DX(xRechts), DY(y))
+                        y1 = If(BlattDaten(p, 1) = 5, y + 1.5F, y - 1.5F)
+                        g.FillEllipse(New SolidBrush(DF(Color.DarkGreen)), DX(xLinks) - 0.5F, DY(y1) - 0.5F, 1, 1)
+                        g.FillEllipse(New SolidBrush(DF(Color.DarkGreen)), DX(xRechts) - 0.5F, DY(y1) - 0.5F, 1, 1)
+                    End If
+                    If BlattDaten(p, 1) = 6 And PfeileEin <> 0 Then
+                        y1 = If(wiederholAnfangY >= 0, wiederholAnfangY, BlattDaten(1, 6))
+                        PfeilDrucken(g, New Pen(DF(Color.DarkGreen), strich), xLinks - 2, y, xLinks - 2, y1)
+                    End If
+                Case 7
+                    If ZitherTeilLinieAktiv <> 0 Then g.DrawLine(New Pen(DF(Color.SteelBlue), strich), DX(xLinks), DY(y), DX(xRechts), DY(y))
+                    s = If(TeilBezeichnungArt = 1, Chr(64 + CInt(BlattDaten(p, 4))), CStr(BlattDaten(p, 4)))
+                    Using font As New Font("Arial", 4, FontStyle.Bold, GraphicsUnit.Millimeter)
+                        TextDrucken(g, s, font, New SolidBrush(DF(Color.SteelBlue)), DX(xRechts + 1), DY(y + 2))
+                    End Using
+                    If TeilBezeichnungMarkiert = 1 Then g.DrawRectangle(New Pen(DF(Color.SteelBlue), fein), DX(xRechts + 0.5F), DY(y + 2.5F), 5.0F, 5.5F)
+                Case 8
+                    Dim penS As New Pen(Color.Black, strich * 2)
+                    If ZitherSchlussLinienArt <> 0 Then penS.DashStyle = Drawing2D.DashStyle.Dash
+                    g.DrawLine(penS, DX(xLinks), DY(y), DX(xRechts), DY(y))
+            End Select
+        Next
+
+        ' Verbindungslinien der Noten eines Blocks
+        q = 0
+        For p = 1 To pBlattDatenMax
+            If BlattDaten(p, 1) = 0 And p > 1 Then If BlattDaten(p - 1, 1) = 0 Or p = pBlattDatenMitte + 1 Then q = 0
+            If BlattDaten(p, 1) = 8 Then q = 0
+            If BlattDaten(p, 1) <> 1 Then Continue For
+            If q > 0 Then
+                If (AbwechselndeNotenFarbenAktiv And 2) <> 0 Then farbe = Color.Black Else farbe = If(BlattDaten(p, 5) = 2, FarbeZweiteStimme, Color.DimGray)
+                g.DrawLine(New Pen(DF(farbe), strich), DX(BlattDaten(q, 2)), DY(BlattDaten(q, 6)), DX(BlattDaten(p, 2)), DY(BlattDaten(p, 6)))
+            ElseIf PfeileEin <> 0 Then
+                PfeilDrucken(g, New Pen(Color.DimGray, strich), BlattDaten(p, 2), BlattDaten(p, 6) - 8, BlattDaten(p, 2), BlattDaten(p, 6) - BlattDaten(p, 7) / 2 - 0.3F)
+            End If
+            q = p
+        Next
+
+        ' Noten, Pausen, Akkorde
+        fmt.Alignment = StringAlignment.Far
+        fmt.LineAlignment = StringAlignment.Center
+        n = 0
+        For p = 1 To pBlattDatenMax
+            x = BlattDaten(p, 2)
+            y = BlattDaten(p, 6)
+            Select Case BlattDaten(p, 1)
+                Case 1
+                    d = BlattDaten(p, 7)
+                    farbe = If(BlattDaten(p, 5) = 2, FarbeZweiteStimme, FarbeErsteStimme)
+                    If (AbwechselndeNotenFarbenAktiv And 1) <> 0 Then
+                        farbe = farben(n Mod 3)
+                        n = n + 1
+                    End If
+                    farbe = DF(farbe)
+                    If BlattDaten(p, 4) >= 16 Then
+                        g.FillEllipse(Brushes.White, DX(x - d / 2), DY(y + d / 2), d, d)
+                        g.DrawEllipse(New Pen(farbe, d / 6), DX(x - d / 2), DY(y + d / 2), d, d)
+                    Else
+                        g.FillEllipse(New SolidBrush(farbe), DX(x - d / 2), DY(y + d / 2), d, d)
+                    End If
+                    Select Case BlattDaten(p, 4)
+                        Case 3, 6, 12, 24
+                            g.FillEllipse(New SolidBrush(farbe), DX(x + d / 2 + 0.5F), DY(y + 0.4F), 0.8F, 0.8F)
+                    End Select
+                Case 2
+                    g.FillRectangle(Brushes.DimGray, DX(x + 1), DY(y + 0.5F), 3, 1)
+                Case 3, 9
+                    If AkkordWahl > 0 Then
+                        s = AkkordText(CInt(BlattDaten(p, 4)), BlattDaten(p, 7) = 1, CInt(BlattDaten(p, 9)))
+                        d = 3 + 0.4F * (AkkordGrösser + AkkordGrösserKorr)
+                        If BlattDaten(p, 1) = 9 Then d = d * 0.7F
+                        Using font As New Font("Arial", d, If(BlattDaten(p, 1) = 3, FontStyle.Bold, FontStyle.Regular), GraphicsUnit.Millimeter)
+                            TextDrucken(g, s, font, New SolidBrush(DF(Color.DarkRed)), DX(x - 2.5F), DY(y), fmt)
+                        End Using
+                    End If
+            End Select
+        Next
+
+        ' Textfelder der Stimme (Lage in mm ab der linken oberen Blattecke)
+        For k = 1 To 3
+            If TextFeldBelegt(TextStimme, k) = 1 Then
+                Dim feld As New RectangleF(DX(TextFeldXPos(TextStimme, k)), TextFeldYPos(TextStimme, k) - DruckVersatzY, TextFeldBreite(TextStimme, k), TextFeldHöhe(TextStimme, k))
+                Dim stil As FontStyle = If(SchriftFett(TextStimme, k) = 1, FontStyle.Bold, FontStyle.Regular) Or If(SchriftSchräg(TextStimme, k) = 1, FontStyle.Italic, FontStyle.Regular)
+                Using font As New Font(SchriftName(TextStimme, k), Math.Max(1, SchriftGrösse(TextStimme, k)), stil)
+                    TextDrucken(g, TextFeldText(TextStimme, k), font, Brushes.Black, feld)
+                End Using
+                If TextMitRahmen = 1 Then g.DrawRectangle(New Pen(Color.Black, fein), feld.X, feld.Y, feld.Width, feld.Height)
+            End If
+        Next
+        ' Bild in seiner Grösse nach dpi
+        If BildVorhanden Then
+            x = If(ZitherStimme = 2, BildXpos2, BildXpos1)
+            y = If(ZitherStimme = 2, BildYpos2, BildYpos1)
+            If x <> BildPosGelöscht And x <> BildPosAusserhalb Then
+                d = If(BildAuflösung > 0, BildAuflösung, 96)
+                g.DrawImage(BildFeld, DX(x), y - DruckVersatzY, BildFeld.Width / d * 25.4F, BildFeld.Height / d * 25.4F)
+            End If
+        End If
+        ' Fusszeile unten links am Blatt
+        Using font As New Font("Arial", 2.5F, GraphicsUnit.Millimeter)
+            TextDrucken(g, FussZeileText(), font, Brushes.Black, DX(If(Blatt = 2, TrennLinieX, 0) + 10), DY(4))
+        End Using
+
+        g.ResetClip()
+        If ZweiBlätter And Blatt = 1 Then
+            Blatt = 2
+            e.HasMorePages = True
+        Else
+            Blatt = 1
+            e.HasMorePages = False
+        End If
+    End Sub
+
+    Private Sub PfeilDrucken(ByVal g As Graphics, ByVal stift As Pen, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
+        stift.CustomEndCap = New Drawing2D.AdjustableArrowCap(3, 4)
+        g.DrawLine(stift, DX(x1), DY(y1), DX(x2), DY(y2))
+    End Sub
+
+    ' Seiten einer PrintPage-Routine als Bilder (300 dpi) in eine PDF-Datei schreiben, A4 (quer: vertauscht)
+    Public Sub PdfSchreiben(ByVal datei As String, ByVal seite As PrintPageEventHandler, ByVal quer As Boolean)
+        Dim pdf As New PdfDocument()
+        Dim b As Integer = 827
+        Dim h As Integer = 1169                         ' A4 in 1/100 Zoll
+        Dim weiter As Boolean = True
+        Dim e As PrintPageEventArgs
+        If quer Then
+            b = 1169
+            h = 827
+        End If
+        DruckenPDF = True
+        Do While weiter
+            Using bild As Bitmap = SeitenBild(b, h, 300)
+                Using g As Graphics = Graphics.FromImage(bild)
+                    e = New PrintPageEventArgs(g, New Rectangle(0, 0, b, h), New Rectangle(0, 0, b, h), Nothing)
+                    seite(Nothing, e)
+                    weiter = e.HasMorePages
+                End Using
+                Dim page As PdfPage = pdf.AddPage()
+                page.Width = XUnit.FromPoint(b * 0.72)
+                page.Height = XUnit.FromPoint(h * 0.72)
+                Using ms As New System.IO.MemoryStream()
+                    bild.Save(ms, Imaging.ImageFormat.Png)
+                    ms.Position = 0
+                    Using xg As XGraphics = XGraphics.FromPdfPage(page), img As XImage = XImage.FromStream(ms)
+                        xg.DrawImage(img, 0, 0, page.Width.Point, page.Height.Point)
+                    End Using
+                End Using
+            End Using
+        Loop
+        pdf.Save(datei)
+        DruckenPDF = False
     End Sub
 #End Region
 

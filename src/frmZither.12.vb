@@ -56,16 +56,16 @@ Partial Friend Class frmZither
         files = Directory.GetFiles(Pfad)              'file list reads from directory
         s = files.Length - 1                          'Systemzahl bis zur höchsten Dateinummer
         If StückListeMonate = 1000 Then
-            e.Graphics.DrawString(frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") + Pfad + "  " + frmZitherSprache.UebersetzenWort("Alles"), printFont14, printBrush, x, z)
+            TextDrucken(e.Graphics, frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") + Pfad + "  " + frmZitherSprache.UebersetzenWort("Alles"), printFont14, printBrush, x, z)
         Else
-            e.Graphics.DrawString(frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") + Pfad + "  " & StückListeMonate & " " & frmZitherSprache.UebersetzenWort("Monate"), printFont14, printBrush, x, z)
+            TextDrucken(e.Graphics, frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") + Pfad + "  " & StückListeMonate & " " & frmZitherSprache.UebersetzenWort("Monate"), printFont14, printBrush, x, z)
         End If
         z = z + y
         If StückListeArt = 0 Then
-            e.Graphics.DrawString(frmZitherSprache.UebersetzenWort("Blatt ") & Blatt & frmZitherSprache.UebersetzenSatz("  (gedruckt vom Programm  ") + Me.Text + "  " + frmZitherSprache.UebersetzenWort("am ") & Date.Today & ")", printFont, printBrush, x + 1, z)
+            TextDrucken(e.Graphics, frmZitherSprache.UebersetzenWort("Blatt ") & Blatt & frmZitherSprache.UebersetzenSatz("  (gedruckt vom Programm  ") + Me.Text + "  " + frmZitherSprache.UebersetzenWort("am ") & Date.Today & ")", printFont, printBrush, x + 1, z)
         End If
         If StückListeArt = 1 Then
-            e.Graphics.DrawString(frmZitherSprache.UebersetzenWort("Blatt ") & Blatt & frmZitherSprache.UebersetzenSatz(" ohne Klammer/Underline  (gedruckt vom Programm  ") + Me.Text + "  " + frmZitherSprache.UebersetzenWort("am ") & Date.Today & ")", printFont, printBrush, x + 1, z)
+            TextDrucken(e.Graphics, frmZitherSprache.UebersetzenWort("Blatt ") & Blatt & frmZitherSprache.UebersetzenSatz(" ohne Klammer/Underline  (gedruckt vom Programm  ") + Me.Text + "  " + frmZitherSprache.UebersetzenWort("am ") & Date.Today & ")", printFont, printBrush, x + 1, z)
         End If
         ' The search info line is printed only when the folder path contains OrdnerSuchen. A
         ' missing or unreadable SearchInfo.txt skips that line without moving z.
@@ -76,7 +76,7 @@ Partial Friend Class frmZither
                 FileOpen(ff, Pfad & "\SearchInfo.txt", OpenMode.Input)
                 Input(ff, SearchInfoText)
                 z = z + y
-                e.Graphics.DrawString(SearchInfoText, printFont14, printBrush, x, z)
+                TextDrucken(e.Graphics, SearchInfoText, printFont14, printBrush, x, z)
             Catch
             End Try
         End If
@@ -141,16 +141,16 @@ Partial Friend Class frmZither
                     ' the same column.
                     Select Case StückZähler
                         Case 1 To 9
-                            e.Graphics.DrawString(StückZähler, printFont, printBrush, x + 4, z)
+                            TextDrucken(e.Graphics, StückZähler, printFont, printBrush, x + 4, z)
                         Case 10 To 99
-                            e.Graphics.DrawString(StückZähler, printFont, printBrush, x + 2, z)
+                            TextDrucken(e.Graphics, StückZähler, printFont, printBrush, x + 2, z)
                         Case Is > 99
-                            e.Graphics.DrawString(StückZähler, printFont, printBrush, x, z)
+                            TextDrucken(e.Graphics, StückZähler, printFont, printBrush, x, z)
                     End Select
 
-                    e.Graphics.DrawString(s2, printFont, printBrush, x + 15, z)
-                    e.Graphics.DrawString(Dateidatum.Date, printFont, printBrush, x + 110, z)
-                    e.Graphics.DrawString(SearchText, printFont, printBrush, x + 135, z)
+                    TextDrucken(e.Graphics, s2, printFont, printBrush, x + 15, z)
+                    TextDrucken(e.Graphics, Dateidatum.Date, printFont, printBrush, x + 110, z)
+                    TextDrucken(e.Graphics, SearchText, printFont, printBrush, x + 135, z)
                     z = z + y
 
                     ' After every 50th entry the page ends. Exit For keeps n on the current file,
@@ -174,17 +174,16 @@ Partial Friend Class frmZither
                         StückZähler = StückZähler + 1
                         Select Case StückZähler
                             Case 1 To 9
-                                e.Graphics.DrawString(StückZähler, printFont, printBrush, x + 4, z)
+                                TextDrucken(e.Graphics, StückZähler, printFont, printBrush, x + 4, z)
                             Case 10 To 99
-                                e.Graphics.DrawString(StückZähler, printFont, printBrush, x + 2, z)
+                                TextDrucken(e.Graphics, StückZähler, printFont, printBrush, x + 2, z)
                             Case Is > 99
-                                e.Graphics.DrawString(StückZähler, printFont, printBrush, x, z)
+                                TextDrucken(e.Graphics, StückZähler, printFont, printBrush, x, z)
                         End Select
-                        e.Graphics.DrawString(TitelName, printFont, printBrush, x + 15, z)
-                        e.Graphics.DrawString(Dateidatum.Date, printFont, printBrush, x + 90, z)
-                        e.Graphics.DrawString(SearchText, printFont, printBrush, x + 115, z)
+                        TextDrucken(e.Graphics, TitelName, printFont, printBrush, x + 15, z)
+                        TextDrucken(e.Graphics, Dateidatum.Date, printFont, printBrush, x + 90, z)
+                        TextDrucken(e.Graphics, SearchText, printFont, printBrush, x + 115, z)
 
-                        StückName = TitelName
                         z = z + y
 
                         If StückZähler Mod 50 = 0 Then
@@ -467,7 +466,7 @@ Partial Friend Class frmZither
         ' Entry 0 holds the sheet title.
         x = RasterArrayXa(0)
         y = RasterArrayY(0)
-        e.Graphics.DrawString(RasterArrayText(0), SchriftSchwarzFett, BrushSchwarz, x, y)
+        TextDrucken(e.Graphics, RasterArrayText(0), SchriftSchwarzFett, BrushSchwarz, x, y)
 
         n = 1
         ' Rows are drawn from entry 1 until the first entry with Y of 0 or less, which ends the
@@ -480,13 +479,13 @@ Partial Friend Class frmZither
             ' Row 1 is bold, is labelled at both ends, and its line stops 5 mm short to leave room
             ' for the right label.
             If n = 1 Then
-                e.Graphics.DrawString(z, SchriftSchwarzFett, BrushSchwarz, x - 8, y - 2.5)
-                e.Graphics.DrawString(z, SchriftSchwarzFett, BrushSchwarz, x1 - 4, y - 2.5)
+                TextDrucken(e.Graphics, z, SchriftSchwarzFett, BrushSchwarz, x - 8, y - 2.5)
+                TextDrucken(e.Graphics, z, SchriftSchwarzFett, BrushSchwarz, x1 - 4, y - 2.5)
                 If DruckenFarbig Then e.Graphics.DrawLine(penzRot, x, y, x1 - 5, y)
                 If Not DruckenFarbig Then e.Graphics.DrawLine(penGrey, x, y, x1 - 5, y)
 
             Else
-                e.Graphics.DrawString(z, SchriftSchwarz, BrushSchwarz, x - 8, y - 2.5)
+                TextDrucken(e.Graphics, z, SchriftSchwarz, BrushSchwarz, x - 8, y - 2.5)
                 If DruckenFarbig Then e.Graphics.DrawLine(penRot, x, y, x1, y)
                 If Not DruckenFarbig Then e.Graphics.DrawLine(penGrey, x, y, x1 - 5, y)
             End If

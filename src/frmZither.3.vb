@@ -343,8 +343,8 @@ Partial Friend Class frmZither
 	''' Prints every active sheet in turn: zither, then notes, then raster. Cancel at any prompt
 	''' exits the whole routine, so the sheets after it are not printed either.
 	''' </summary>
-	Private Sub mnuDruckenSchwarzWeiss_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDruckenSchwarzWeiss.Click
-		DruckenFarbig = False ' Druckfarben Variablen setzen
+	Private Sub mnuDruckenSchwarzWeiss_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDruckenSchwarzWeiss.Click, mnuDruckenFarbig.Click
+		DruckenFarbig = (sender Is mnuDruckenFarbig) ' Druckfarben Variablen setzen
 		DruckenPDF = False
 
 		If ZitherBlattAktiv Then ' wenn das ZitherBlatt eingeschalten ist...
@@ -416,7 +416,7 @@ Partial Friend Class frmZither
 
 			Else
 
-				PrintZitherblatt.Print()
+				DruckenAufDrucker(PrintZitherblatt)
 
 			End If
 
@@ -450,7 +450,7 @@ Partial Friend Class frmZither
 
 			Else
 
-				PrintNotenblatt.Print()
+				DruckenAufDrucker(PrintNotenblatt, 100)
 
 
 			End If
@@ -478,7 +478,7 @@ Partial Friend Class frmZither
 
 			Else
 
-				PrintRasterblatt.Print()
+				DruckenAufDrucker(PrintRasterblatt)
 
 			End If
 
