@@ -86,7 +86,7 @@ Module SubroutinenDrucken
     ' dort werden die Seiten erst als Bilder gezeichnet, wie in der Vorschau, und diese gedruckt.
     ' dpi: 100 für Seiten in PageUnit Display (auf einem Bild 1 Einheit = 1 Punkt)
     Public Sub DruckenAufDrucker(ByVal doc As PrintDocument, Optional ByVal dpi As Integer = 300)
-        If Type.GetType("Mono.Runtime") Is Nothing Then
+        If Not UnterMono Then
             doc.PrintController = New StandardPrintController()
             doc.Print()
             Exit Sub
@@ -112,23 +112,31 @@ Module SubroutinenDrucken
         Next
     End Sub
 
-    ' Text als Fläche (GraphicsPath): Mono (libgdiplus) setzt DrawString nicht nach PageUnit, Flächen aber schon
+    ' Text an (x, y) in Seiteneinheiten
     Public Sub TextDrucken(ByVal g As Graphics, ByVal text As String, ByVal font As Font, ByVal brush As Brush, ByVal x As Single, ByVal y As Single, Optional ByVal format As StringFormat = Nothing)
         TextDrucken(g, text, font, brush, New RectangleF(x, y, 0, 0), format)
     End Sub
+    ' Mono (libgdiplus) setzt Text nicht nach PageUnit, sondern in Bildpunkten und die Schrift zu 96 dpi:
+    ' dort wird für den Text in Bildpunkte umgerechnet (Mono druckt die Seiten als Bilder)
     Public Sub TextDrucken(ByVal g As Graphics, ByVal text As String, ByVal font As Font, ByVal brush As Brush, ByVal feld As RectangleF, Optional ByVal format As StringFormat = Nothing)
-        Dim proZoll As Single = 100                     ' Display
-        Select Case g.PageUnit
-            Case GraphicsUnit.Millimeter : proZoll = 25.4F
-            Case GraphicsUnit.Point : proZoll = 72
-            Case GraphicsUnit.Inch : proZoll = 1
-            Case GraphicsUnit.Document : proZoll = 300
-            Case GraphicsUnit.Pixel : proZoll = g.DpiY
-        End Select
-        Using pfad As New Drawing2D.GraphicsPath()
-            pfad.AddString(text, font.FontFamily, CInt(font.Style), font.SizeInPoints / 72 * proZoll, feld, If(format, StringFormat.GenericDefault))
-            g.FillPath(brush, pfad)
+        Dim proZoll As Single
+        Dim zustand As Drawing2D.GraphicsState
+        If format Is Nothing Then format = New StringFormat()
+        If Not UnterMono Or g.PageUnit = GraphicsUnit.Pixel Or g.PageUnit = GraphicsUnit.Display Then
+            g.DrawString(text, font, brush, feld, format)
+            Exit Sub
+        End If
+        proZoll = 25.4F
+        If g.PageUnit = GraphicsUnit.Point Then proZoll = 72
+        If g.PageUnit = GraphicsUnit.Inch Then proZoll = 1
+        If g.PageUnit = GraphicsUnit.Document Then proZoll = 300
+        zustand = g.Save()
+        g.PageUnit = GraphicsUnit.Pixel
+        g.ScaleTransform(g.DpiX / proZoll, g.DpiY / proZoll)
+        Using f As New Font(font.FontFamily, font.SizeInPoints * proZoll / 96, font.Style, GraphicsUnit.Point)
+            g.DrawString(text, f, brush, feld, format)
         End Using
+        g.Restore(zustand)
     End Sub
 
     ' Leere Seite als Bild, b x h in 1/100 Zoll
@@ -272,6 +280,7 @@ Module SubroutinenDrucken
 
 #Region "Zitherblatt drucken"
     Private DruckVersatzX, DruckVersatzY As Single
+    Private ReadOnly UnterMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
 
     ' Blatt (mm, y über dem unteren Blattrand) -> Seite (mm ab der Ecke des Druckbereichs)
     Private Function DX(ByVal x As Single) As Single
@@ -295,8 +304,10 @@ Module SubroutinenDrucken
         Dim s As String
         Dim farbe As Color
         Dim farben() As Color = {Color.Black, Color.Red, Color.Green}
-        Dim strich As Single = ZitherLinienBreite
-        Dim fein As Single = 0.25F
+        ' Mono (libgdiplus) nimmt Stiftbreiten in Bildpunkten statt in PageUnit
+        Dim b As Single = If(UnterMono, g.DpiX / 25.4F, 1)
+        Dim strich As Single = ZitherLinienBreite * b
+        Dim fein As Single = 0.25F * b
         Dim fmt As New StringFormat()
         Dim xLinks As Single = SaiteX(1) - 3
         Dim xRechts As Single = SaiteX(SaitenAnzahl) + 3
@@ -410,7 +421,7 @@ Module SubroutinenDrucken
                     farbe = DF(farbe)
                     If BlattDaten(p, 4) >= 16 Then
                         g.FillEllipse(Brushes.White, DX(x - d / 2), DY(y + d / 2), d, d)
-                        g.DrawEllipse(New Pen(farbe, d / 6), DX(x - d / 2), DY(y + d / 2), d, d)
+                        g.DrawEllipse(New Pen(farbe, d / 6 * b), DX(x - d / 2), DY(y + d / 2), d, d)
                     Else
                         g.FillEllipse(New SolidBrush(farbe), DX(x - d / 2), DY(y + d / 2), d, d)
                     End If
@@ -467,9 +478,11 @@ Module SubroutinenDrucken
         End If
     End Sub
 
+    ' Pfeil von (x1, y1) nach (x2, y2) mit Spitze 1.2 mm (senkrecht, wie auf dem Blatt gebraucht)
     Private Sub PfeilDrucken(ByVal g As Graphics, ByVal stift As Pen, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
-        stift.CustomEndCap = New Drawing2D.AdjustableArrowCap(3, 4)
-        g.DrawLine(stift, DX(x1), DY(y1), DX(x2), DY(y2))
+        Dim r As Single = If(y2 > y1, 1.2F, -1.2F)
+        g.DrawLine(stift, DX(x1), DY(y1), DX(x2), DY(y2 - r))
+        g.FillPolygon(New SolidBrush(stift.Color), New PointF() {New PointF(DX(x2), DY(y2)), New PointF(DX(x2 - 0.5F), DY(y2 - r)), New PointF(DX(x2 + 0.5F), DY(y2 - r))})
     End Sub
 
     ' Seiten einer PrintPage-Routine als Bilder (300 dpi) in eine PDF-Datei schreiben, A4 (quer: vertauscht)
