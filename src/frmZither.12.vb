@@ -90,7 +90,7 @@ Partial Friend Class frmZither
             Dateidatum = Directory.GetLastWriteTime(s1)
             DateidatumLetztesSpeichern = Dateidatum
             ' Example: for "...\Jodler(2)_A.zit", s3 becomes ".zit" and s2 becomes "Jodler(2)_A".
-            pp = s1.LastIndexOf("\")       ' gibt an bei welchem Zeichen (ab 0) im array pp vorkommt
+            pp = s1.LastIndexOfAny("\/".ToCharArray()) ' gibt an bei welchem Zeichen (ab 0) im array pp vorkommt
             ss = s1.LastIndexOf(".")         ' gibt an, bei welchem Zeichen (ab 0) im array ss vorkommt
             s3 = s1.Substring(ss, Len(s1) - ss) ' gibt von ss bis Ende aus
             s2 = s1.Substring(pp + 1, ss - pp - 1)     ' gibt Ausgabe von pp+1 aufwärts bis zur Länge ss-pp-1
