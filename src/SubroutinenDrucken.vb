@@ -81,6 +81,13 @@ Module SubroutinenDrucken
         Next
     End Sub
 
+    ' Ohne Drucker gibt es weder Druck noch Vorschau (PDF-Dateien gehen)
+    Public Function KeinDruckerMelden() As Boolean
+        If DruckerName <> "" Then Return False
+        MsgBox(frmZitherSprache.UebersetzenSatz("Kein Drucker installiert"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Drucker-Meldung"))
+        Return True
+    End Function
+
     ' Drucken ohne Vorschau (unter Mono bliebe nach einer Vorschau deren PreviewPrintController am Dokument).
     ' Mono setzt auf dem Drucker (PostScript) Text und Kurven nicht nach PageUnit, Linien aber schon:
     ' dort werden die Seiten erst als Bilder gezeichnet, wie in der Vorschau, und diese gedruckt.

@@ -37,6 +37,8 @@ Partial Friend Class frmZither
             CommonDialogDateiSave.OverwritePrompt = True
             If CommonDialogDateiSave.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             SubroutinenDrucken.PdfSchreiben(CommonDialogDateiSave.FileName, AddressOf PrintStückListe_PrintPage, False)
+        ElseIf KeinDruckerMelden() Then
+            Exit Sub
         ElseIf DruckVorschauEin = 1 Then
             PrintPreviewStückListe.ShowDialog()
         Else

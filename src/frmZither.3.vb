@@ -346,6 +346,7 @@ Partial Friend Class frmZither
 	Private Sub mnuDruckenSchwarzWeiss_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDruckenSchwarzWeiss.Click, mnuDruckenFarbig.Click
 		DruckenFarbig = (sender Is mnuDruckenFarbig) ' Druckfarben Variablen setzen
 		DruckenPDF = False
+		If KeinDruckerMelden() Then Exit Sub
 
 		If ZitherBlattAktiv Then ' wenn das ZitherBlatt eingeschalten ist...
 
