@@ -3,8 +3,7 @@ Imports PdfSharp.Drawing
 Imports PdfSharp.Pdf
 
 ''' <summary>
-''' Drucken: Notenblatt (Einheit 1/100 Zoll) und Zitherblatt (Einheit mm).
-''' Platzhalter: die Logik fehlt noch.
+''' Drucken: Notenblatt (Einheit 1/100 Zoll) und Zitherblatt (Einheit mm), PDF-Dateien (PDFsharp).
 ''' </summary>
 Module SubroutinenDrucken
 
