@@ -1,4 +1,4 @@
-Module Global_Renamed
+﻿Module Global_Renamed
     ' Gemeinsame Variablen des Programms, die alle Formulare und Module teilen.
 
     ' --- Speichergrösse ---
@@ -573,5 +573,17 @@ Module Global_Renamed
     Public ProgressBarAnfang As Integer
     Public ProgressBarBereich As Integer
     Public SuchStartZeit As Double
+    Public BildSchwarz(,) As Boolean                '(x, y) Schwarz/Weiss-Bild; nach NotenLinienEntfernen ohne Notenlinien
+    Public LinienPixelPos(0) As Integer             'y der Pixelzeilen der Notenlinien, 1..LinienPixelPosMax
+    Public SystemMax As Integer                     'Anzahl gefundener Notensysteme (je 5 Linien)
+    Public SystemLinieY(100, 5) As Single           'Mitte der Linien 1..5 (oben -> unten)
+    Public SystemLinieOben(100, 5) As Integer       'oberste und unterste Pixelzeile jeder Linie
+    Public SystemLinieUnten(100, 5) As Integer
+    Public SystemXAnfang(100) As Integer            'Anfang und Ende der Linien (Pixel)
+    Public SystemXEnde(100) As Integer
+    Public SystemInhaltX(100) As Integer            'x nach Schlüssel, Tonart und Taktart
+    Public SystemTonart(100) As Integer
+    Public SystemTaktart(100) As Integer
+    Public MusterGefunden(5000, 10) As Integer      'System, x, y, Wert, Note(1)/Zeichen(0), Notenlage, Hals(1 auf, 2 ab), Zeile, Stimme, X(Zither)
 
 End Module

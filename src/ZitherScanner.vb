@@ -266,6 +266,15 @@ Partial Public Class ZitherScanner
     Private Sub mnuDateiBeenden_Click(sender As Object, e As EventArgs) Handles mnuDateiBeenden.Click
         Close()
     End Sub
+    Private Sub ZitherScanner_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ScannerAktiv = False                    'Öffnen Scanner zeigt das Fenster wieder
+        Timer1.Enabled = False
+        If Not ScannerNormalBetrieb Then ScannerEinstellungSchreiben()
+    End Sub
+    Private Sub mnuTestAnzeigeLinienMarkierenEin_Click(sender As Object, e As EventArgs) Handles mnuTestAnzeigeLinienMarkierenEin.Click
+        LinienMarkierenAktiv = True
+        TestRoutinen.LinienPixelZeichnen()
+    End Sub
     Function BildToByteArray(ByVal bild As System.Drawing.Image) As Byte()
         Using ms As New System.IO.MemoryStream()
             bild.Save(ms, bild.RawFormat)
