@@ -1,0 +1,187 @@
+Imports System.Drawing.Imaging
+
+Public Class ScannerTests
+    Implements IDisposable
+
+    Private ReadOnly Ordner As String = Path.Combine(Path.GetTempPath(), "ZitherTest" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly AltesVerzeichnis As String = CurDir()
+    Private ReadOnly f As frmZither
+    Private Const D As Integer = 12              'Linienabstand im Testbild
+    Private Const Y1 As Integer = 100            'oberste Linie
+
+    Public Sub New()
+        Directory.CreateDirectory(Ordner)
+        f = Starten(Ordner)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If ScannerAktiv Then Formulare.ZitherScanner.Close()
+        DatenGeändert = False
+        f.Close()
+        NotenBlattAktiv = False
+        ChDir(AltesVerzeichnis)
+        Directory.Delete(Ordner, True)
+    End Sub
+
+    ' ---- Testbild zeichnen: ein Notensystem (Linie 1 oben bei Y1), Lage 10 = Mittellinie ----
+    Private Shared Function Y(lage As Integer) As Integer
+        Return Y1 + 2 * D - (lage - 10) * D \ 2
+    End Function
+
+    Private Shared Sub Kopf(g As Graphics, x As Integer, lage As Integer, hohl As Boolean)
+        If hohl Then
+            g.DrawEllipse(New Pen(Color.Black, 2), x - 7, Y(lage) - 5, 14, 10)
+        Else
+            g.FillEllipse(Brushes.Black, x - 7, Y(lage) - 5, 14, 10)
+        End If
+    End Sub
+
+    ' Note mit Hals (auf: rechts nach oben bis yEnde, ab: links nach unten); fähnchen am Halsende
+    Private Shared Sub Note(g As Graphics, x As Integer, lage As Integer, hohl As Boolean, auf As Boolean, Optional fähnchen As Integer = 0, Optional yEnde As Integer = 0)
+        Kopf(g, x, lage, hohl)
+        Dim hx As Integer = If(auf, x + 6, x - 6)
+        If yEnde = 0 Then yEnde = If(auf, Y(lage) - 42, Y(lage) + 42)
+        g.DrawLine(New Pen(Color.Black, 2), hx, Y(lage), hx, yEnde)
+        For k As Integer = 0 To fähnchen - 1
+            Dim ys As Integer = yEnde + If(auf, 8, -8) * k
+            g.DrawLine(New Pen(Color.Black, 4), hx, ys, hx + 10, ys + If(auf, 14, -14))
+        Next
+    End Sub
+
+    Private Shared Sub Takt(g As Graphics, x As Integer)
+        g.DrawLine(New Pen(Color.Black, 2), x, Y1, x, Y1 + 4 * D)
+    End Sub
+
+    ' Schlüssel, Kreuz auf Lage 14, Taktart oben/unten
+    Private Shared Function Blatt(oben As String, unten As String) As Bitmap
+        Dim b As New Bitmap(800, 260)
+        Dim g = Graphics.FromImage(b)
+        g.Clear(Color.White)
+        For k As Integer = 0 To 4
+            g.DrawLine(Pens.Black, 20, Y1 + k * D, 780, Y1 + k * D)
+        Next
+        g.DrawLine(New Pen(Color.Black, 3), 45, Y1 - 20, 45, Y1 + 65)
+        g.DrawEllipse(New Pen(Color.Black, 3), 33, Y1 + 25, 24, 20)
+        Dim yk = Y(14)
+        g.DrawLine(New Pen(Color.Black, 2), 75, yk - 16, 75, yk + 16)
+        g.DrawLine(New Pen(Color.Black, 2), 81, yk - 16, 81, yk + 16)
+        g.DrawLine(New Pen(Color.Black, 3), 72, yk - 3, 84, yk - 6)
+        g.DrawLine(New Pen(Color.Black, 3), 72, yk + 6, 84, yk + 3)
+        Using schrift As New Font("DejaVu Sans", 30, FontStyle.Bold, GraphicsUnit.Pixel)
+            g.DrawString(oben, schrift, Brushes.Black, 92, Y1 - 5)
+            g.DrawString(unten, schrift, Brushes.Black, 92, Y1 + 2 * D - 5)
+        End Using
+        g.DrawLine(New Pen(Color.Black, 4), 778, Y1, 778, Y1 + 4 * D)
+        b.Tag = g
+        Return b
+    End Function
+
+    ' Bild als BMP speichern, im Scanner öffnen (Dateidialog beantworten)
+    Private Function Öffnen(b As Bitmap) As ZitherScanner
+        CType(b.Tag, Graphics).Dispose()
+        Dim datei = Path.Combine(Ordner, "Lied.bmp")
+        b.Save(datei, ImageFormat.Bmp)
+        f.mnuDateiÖffnenScanner.PerformClick()
+        Dim s = Formulare.ZitherScanner
+        Dateidialog(datei)
+        s.mnuDateiÖffnenNeu.PerformClick()
+        Assert.True(BildBereit)
+        Return s
+    End Function
+
+    ' Mono-Dateidialog: Namen eintragen und mit OK schliessen
+    Private Shared Sub Dateidialog(datei As String)
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler t.Tick,
+            Sub()
+                For Each d As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If Not d.Modal Then Continue For
+                    t.Stop()
+                    Dim feld = Controls(d).OfType(Of ComboBox)().First(Function(k) k.GetType() Is GetType(ComboBox) AndAlso k.Text = "")
+                    feld.Text = datei
+                    CType(d.AcceptButton, Button).PerformClick()
+                Next
+            End Sub
+        t.Start()
+    End Sub
+
+    Private Shared Function Controls(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(Controls(k)))
+    End Function
+
+    ' Notenblatt des Hauptfensters in Leseordnung: Wert/Notenlage
+    Private Shared Function Noten() As String
+        Return String.Join(" ", Enumerable.Range(1, pNotenBildMax).Select(Function(i) NotenBild(Sort(i), 4) & "/" & NotenBild(Sort(i), 7)))
+    End Function
+
+    <Fact>
+    Public Sub NotenblattWirdGelesen()
+        Dim b = Blatt("2", "4")
+        Dim g = CType(b.Tag, Graphics)
+        Note(g, 150, 8, False, True)                                'Viertel g'
+        g.DrawLines(New Pen(Color.Black, 3), {New Point(200, 110), New Point(207, 119), New Point(201, 126), New Point(208, 135), New Point(202, 140)})  'Viertelpause
+        Takt(g, 260)
+        Note(g, 300, 6, False, True, 0, Y1) : Note(g, 340, 7, False, True, 0, Y1)     'zwei Achtel mit Balken
+        g.FillRectangle(Brushes.Black, 306, Y1, 40, 6)
+        Note(g, 400, 11, False, False)                              'Viertel, Hals ab
+        Takt(g, 450)
+        Note(g, 520, 9, True, True)                                 'Halbe
+        Dim s = Öffnen(b)
+        DialogeBeantworten()
+        s.mnuAusgabNotenDatenZeilen123.PerformClick()
+
+        Assert.Equal(1, SystemMax)
+        Assert.Equal("8/8 8/10 103/10 4/6 4/7 8/11 103/10 16/9 103/10", Noten())
+        Assert.Equal(24, Taktart(1))
+        Assert.Equal(1, Tonart(1))
+        Assert.Equal(NotenMidi(8), NotenBild(Sort(1), 6))
+        Assert.Equal("ScannerDatei", StatusSpeichernUnter)
+    End Sub
+
+    <Fact>
+    Public Sub WerteAusKopfFähnchenUndPunkt()
+        Dim b = Blatt("4", "4")
+        Dim g = CType(b.Tag, Graphics)
+        Kopf(g, 150, 10, True)                                      'Ganze (ohne Hals)
+        Takt(g, 200)
+        Note(g, 240, 5, False, True, 1)                             'Achtel mit Fähnchen, unter dem System
+        Note(g, 290, 4, False, True, 2)                             'Sechzehntel, c' mit Hilfslinie
+        g.DrawLine(Pens.Black, 279, Y(4), 301, Y(4))
+        Note(g, 340, 13, False, False)                              'punktierte Viertel
+        g.FillEllipse(Brushes.Black, 350, Y(13) - 3, 6, 6)
+        Dim s = Öffnen(b)
+        DialogeBeantworten()
+        s.mnuAusgabNotenDatenZeilen123.PerformClick()
+
+        Assert.Equal(D, CInt(BildUntersuchen.Abstand(1)))
+        Assert.Equal(10, BildUntersuchen.Lage(1, Y1 + 2 * D))
+        Assert.Equal(4, BildUntersuchen.Lage(1, Y1 + 5 * D))
+        Assert.Equal("32/10 103/10 4/5 2/4 12/13", String.Join(" ", Noten().Split(" "c).Take(5)))
+    End Sub
+
+    <Fact>
+    Public Sub BildOhneNotenlinien()
+        Dim b As New Bitmap(400, 200)
+        Dim g = Graphics.FromImage(b)
+        g.Clear(Color.White)
+        g.DrawString("Kein Notenblatt", New Font("DejaVu Sans", 20), Brushes.Black, 50, 80)
+        b.Tag = g
+        Dim s = Öffnen(b)
+        Dim titel = DialogeBeantworten()
+        s.mnuAusgabNotenDatenZeilen123.PerformClick()
+
+        Assert.True(Abbruch)
+        Assert.Equal(0, SystemMax)
+        Assert.Equal(0, pNotenBildMax)
+        Assert.Contains("Zither-Scanner", titel)
+    End Sub
+
+    <Fact>
+    Public Sub ScannerÖffnetNachSchliessenWieder()
+        f.mnuDateiÖffnenScanner.PerformClick()
+        Formulare.ZitherScanner.Close()
+        Assert.False(ScannerAktiv)
+        f.mnuDateiÖffnenScanner.PerformClick()
+        Assert.True(Formulare.ZitherScanner.Visible)
+    End Sub
+End Class
