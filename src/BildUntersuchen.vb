@@ -287,7 +287,7 @@ Module BildUntersuchen
         End If
     End Sub
 
-    ' Zeile und Stimme je Notensystem nach ZeilenAusgabe, x ins Zither-Mass (80..690)
+    ' Zeile und Stimme je Notensystem nach ZeilenAusgabe, x ins Zither-Mass (Inhalt ab NotenAnfangX bis BildXEnde)
     Public Sub NotenBlattKonstruieren()
         Dim s, i, zeile, stimme As Integer
         Dim antwort As String
@@ -321,7 +321,7 @@ Module BildUntersuchen
             End If
             MusterGefunden(i, 8) = zeile
             MusterGefunden(i, 9) = stimme
-            MusterGefunden(i, 10) = BildXAnfang + CInt((MusterGefunden(i, 2) - SystemInhaltX(s)) * (BildXEnde - BildXAnfang) / Math.Max(1, SystemXEnde(s) - SystemInhaltX(s)))
+            MusterGefunden(i, 10) = NotenAnfangX + CInt((MusterGefunden(i, 2) - SystemInhaltX(s)) * (BildXEnde - NotenAnfangX) / Math.Max(1, SystemXEnde(s) - SystemInhaltX(s)))
             MusterGefunden(i, 10) = Math.Max(BildXAnfang, Math.Min(BildXEnde, MusterGefunden(i, 10)))
         Next
     End Sub
@@ -353,19 +353,19 @@ Module BildUntersuchen
                 BildNotenBild(n, 7) = 10
                 If MusterGefunden(i, 4) <> 103 Then BildNotenBild(n, 9) = MusterGefunden(i, 9)
             Else                                                        'Note, Vorzeichen
-                    p = MusterGefunden(i, 6)
-                    If p < 1 Then p += 7 : BildNotenBild(n, 13) = -7 'eine Oktave tiefer geschrieben
-                    If p < 1 Or p > NotenPosMax Then                  'ausser dem Bereich
-                        p = Math.Max(1, Math.Min(NotenPosMax, p)) : BildNotenBild(n, 12) = zeile
-                    End If
-                    BildNotenBild(n, 7) = p
-                    BildNotenBild(n, 3) = CInt(BildNotenPosY(p))
-                    If MusterGefunden(i, 5) = 1 Then
-                        BildNotenBild(n, 3) += 1
-                        BildNotenBild(n, 6) = BildNotenMidi(p)
-                        BildNotenBild(n, 9) = MusterGefunden(i, 9)
-                        BildNotenBild(n, 5) = If(MusterGefunden(i, 4) = 32, -1, 1) * MusterGefunden(i, 9)
-                    End If
+                p = MusterGefunden(i, 6)
+                If p < 1 Then p += 7 : BildNotenBild(n, 13) = -7      'eine Oktave tiefer geschrieben
+                If p < 1 Or p > NotenPosMax Then                       'ausser dem Bereich
+                    p = Math.Max(1, Math.Min(NotenPosMax, p)) : BildNotenBild(n, 12) = zeile
+                End If
+                BildNotenBild(n, 7) = p
+                BildNotenBild(n, 3) = CInt(BildNotenPosY(p))
+                If MusterGefunden(i, 5) = 1 Then
+                    BildNotenBild(n, 3) += 1
+                    BildNotenBild(n, 6) = BildNotenMidi(p)
+                    BildNotenBild(n, 9) = MusterGefunden(i, 9)
+                    BildNotenBild(n, 5) = If(MusterGefunden(i, 4) = 32, -1, 1) * MusterGefunden(i, 9)
+                End If
             End If
             BildSort(n) = n
         Next
@@ -784,10 +784,13 @@ Module BildUntersuchen
         x = -1
         For Each i In reihe
             If StimmenNoten(stimme, i, 1) <> zeile Then zeile = StimmenNoten(stimme, i, 1) : t = 0 : z = 0 : x = -1
-            If StimmenNoten(stimme, i, 4) = 103 Then t += 1 : z = 0 : x = -1
             If StimmenNoten(stimme, i, 2) <> x Then x = StimmenNoten(stimme, i, 2) : zeit(0) = z  'Akkord: gleiche Zeit
-            zeit(i) = zeit(0) : takt(i) = t
-            If StimmenNoten(stimme, i, 4) >= 2 And StimmenNoten(stimme, i, 4) <= 32 And StimmenNoten(stimme, i, 9) <> 2 Then z = zeit(0) + StimmenNoten(stimme, i, 4)
+            zeit(i) = zeit(0) : takt(i) = t                 'ein Taktstrich: Ende seines Taktes
+            If StimmenNoten(stimme, i, 4) = 103 Then
+                t += 1 : z = 0 : x = -1
+            ElseIf StimmenNoten(stimme, i, 4) >= 2 And StimmenNoten(stimme, i, 4) <= 32 And StimmenNoten(stimme, i, 9) <> 2 Then
+                z = zeit(0) + StimmenNoten(stimme, i, 4)
+            End If
         Next
     End Sub
 

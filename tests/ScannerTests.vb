@@ -176,6 +176,42 @@ Public Class ScannerTests
         Assert.Contains("Zither-Scanner", titel)
     End Sub
 
+    ' Stimme als Zither-Datei speichern: je Eintrag X, Wert, Notenlage (0 = Taktstrich)
+    Private Function StimmeSpeichern(name As String, ParamArray e() As Integer) As String
+        Array.Clear(NotenBild, 0, NotenBild.Length)
+        pNotenBildMax = e.Length \ 3
+        For i As Integer = 1 To pNotenBildMax
+            Dim lage = e(3 * i - 1)
+            NotenBild(i, 1) = 1 : NotenBild(i, 2) = e(3 * i - 3) : NotenBild(i, 4) = e(3 * i - 2)
+            NotenBild(i, 7) = If(lage = 0, 10, lage)
+            If lage > 0 Then NotenBild(i, 5) = 1 : NotenBild(i, 9) = 1 : NotenBild(i, 3) = NotenPosY(lage) + 1
+            Sort(i) = i
+        Next
+        Tonart(1) = -1 : Taktart(1) = 24
+        PfadUndDateiName = Path.Combine(Ordner, name)
+        DatenGeändert = True
+        f.mnuDateiSpeichern_Click(f.mnuDateiSpeichern, EventArgs.Empty)
+        Return PfadUndDateiName
+    End Function
+
+    <Fact>
+    Public Sub ZweiStimmenZusammenfügen()
+        Dim datei1 = StimmeSpeichern("Oben.zit", 120, 8, 8, 160, 8, 9, 200, 103, 0, 240, 16, 10, 300, 103, 0)
+        Dim datei2 = StimmeSpeichern("Unten.zit", 130, 16, 4, 210, 103, 0, 250, 8, 3, 280, 8, 2, 320, 103, 0)
+        f.mnuDateiÖffnenScanner.PerformClick()
+        Dim s = Formulare.ZitherScanner
+        ScannerPfadUndDateiName = datei1 : BildStimme = 1 : BildUntersuchen.BildZitherDateiLesen()
+        ScannerPfadUndDateiName = datei2 : BildStimme = 2 : BildUntersuchen.BildZitherDateiLesen()
+        Warten(300)
+        s.mnuBearbeitenZusammenfügen.PerformClick()
+
+        Dim zweite = Enumerable.Range(1, pNotenBildMax).Select(Function(i) Sort(i)).Where(Function(k) NotenBild(k, 9) = 2)
+        Assert.Equal("120/4 240/3 270/2", String.Join(" ", zweite.Select(Function(k) NotenBild(k, 2) & "/" & NotenBild(k, 7))))
+        Assert.Equal(2, Enumerable.Range(1, pNotenBildMax).Count(Function(i) NotenBild(i, 4) = 103))
+        Assert.Equal(-1, Tonart(1))
+        Assert.Equal("ScannerZusammen", StatusSpeichernUnter)
+    End Sub
+
     <Fact>
     Public Sub ScannerÖffnetNachSchliessenWieder()
         f.mnuDateiÖffnenScanner.PerformClick()
