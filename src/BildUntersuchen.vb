@@ -480,7 +480,12 @@ Module BildUntersuchen
                     If lauf = 0 Then anfang = x
                     lauf += 1
                 ElseIf lauf > 0 Then
-                    köpfe.Add({anfang + lauf \ 2, y, 0}) : lauf = 0
+                    Dim kx As Integer = anfang + lauf \ 2
+                    lauf = 0
+                    ' ein Kopf ist nicht höher als 1.4 d, ausser im Akkord mit einem Kopf darüber oder darunter
+                    If HalsLauf(c.Nr, kx, y, -1) + HalsLauf(c.Nr, kx, y, 1) <= 1.4 * d OrElse Füllung(c.Nr, kx, CInt(LageY(s, p + 2)), rx, ry) >= 0.92 OrElse Füllung(c.Nr, kx, CInt(LageY(s, p - 2)), rx, ry) >= 0.92 Then
+                        köpfe.Add({kx, y, 0})
+                    End If
                 End If
             Next
         Next
