@@ -438,7 +438,7 @@ Module BildUntersuchen
                 If Math.Abs(c.y0 - SystemLinieY(s, 2)) <= 0.35 * d Then wert = 32
                 If Math.Abs(c.y1 - y3) <= 0.35 * d Then wert = 16
             ElseIf c.Breite >= 0.4 * d And c.Breite <= 1.4 * d And c.y0 >= y1 - d And c.y1 <= y5 + d And Löcher(c, d).Count = 0 Then
-                If c.Höhe >= 2.2 * d And c.Höhe <= 3.4 * d Then wert = 8
+                If c.Höhe >= 2.2 * d And c.Höhe <= 3.4 * d Then wert = If(Schräg(c), 2, 8)    'Sechzehntel: gerader Schrägstrich
                 If c.Höhe >= 1.2 * d And c.Höhe < 2.2 * d Then wert = 4
             End If
             If wert > 0 Then MusterEintragen(s, (c.x0 + c.x1) \ 2, CInt(y3), wert, 0, 10, 0) : inhalt = True
@@ -677,6 +677,21 @@ Module BildUntersuchen
             If zahl > 0 Then mitteX = summe \ zahl
         End If
     End Sub
+
+    ' unteres Teil ein gerader Strich nach links unten (Achtel-, Sechzehntelpause), kein Zickzack (Viertelpause)
+    Private Function Schräg(ByVal c As Komponente) As Boolean
+        Dim x, y, rechts, vorher As Integer
+        vorher = c.x1 + 1
+        For y = CInt(c.y1 - 0.4 * c.Höhe) To c.y1
+            rechts = -1
+            For x = c.x1 To c.x0 Step -1
+                If Kennung(x, y) = c.Nr Then rechts = x : Exit For
+            Next
+            If rechts > vorher + 1 Then Return False
+            If rechts >= 0 Then vorher = Math.Min(vorher, rechts)
+        Next
+        Return True
+    End Function
 
     ' Ziffer der Taktart (2, 3, 4, 6, 8, 9) nach Löchern und Form; 0 = keine
     Private Function ZifferErkennen(ByVal c As Komponente, ByVal d As Single) As Integer

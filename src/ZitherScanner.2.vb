@@ -154,7 +154,7 @@ Partial Public Class ZitherScanner
     Private Sub mnuBearbeitenAkkordeLöschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBearbeitenAkkordeLöschen.Click
         AkkordeLöschen()
         If ScannerNormalBetrieb = True Then AusgabeZither()
-        AusgabeDatei("Schluss_Zusammenfügen")
+        AusgabeDatei("Schluss_AkkordeLöschen")
     End Sub
 #End Region
 

@@ -149,6 +149,9 @@ Public Class ScannerTests
         g.DrawLine(Pens.Black, 279, Y(4), 301, Y(4))
         Note(g, 340, 13, False, False)                              'punktierte Viertel
         g.FillEllipse(Brushes.Black, 350, Y(13) - 3, 6, 6)
+        g.FillEllipse(Brushes.Black, 403, Y(12) - 4, 7, 7)                'Sechzehntelpause
+        g.FillEllipse(Brushes.Black, 399, Y(10) - 4, 7, 7)
+        g.DrawLine(New Pen(Color.Black, 2), 411, Y(12) - 4, 399, Y(7) + 1)
         Dim s = Öffnen(b)
         DialogeBeantworten()
         s.mnuAusgabNotenDatenZeilen123.PerformClick()
@@ -156,7 +159,7 @@ Public Class ScannerTests
         Assert.Equal(D, CInt(BildUntersuchen.Abstand(1)))
         Assert.Equal(10, BildUntersuchen.Lage(1, Y1 + 2 * D))
         Assert.Equal(4, BildUntersuchen.Lage(1, Y1 + 5 * D))
-        Assert.Equal("32/10 103/10 4/5 2/4 12/13", String.Join(" ", Noten().Split(" "c).Take(5)))
+        Assert.Equal("32/10 103/10 4/5 2/4 12/13 2/10", String.Join(" ", Noten().Split(" "c).Take(6)))
     End Sub
 
     <Fact>
