@@ -55,6 +55,8 @@ Module BildUntersuchen
         End Select
         If Array.IndexOf({1, 4, 8, 24, 32}, BmpBits) < 0 Then Throw New FormatException("BMP " & BmpBits & " Bit")
         BmpZeile = ((BildBreite * BmpBits + 31) \ 32) * 4
+        ZitherScanner.lblBildInfoNeu.Text = BildBreite & " x " & BildHöhe & " Pixel, " & BmpBits & " Bit"
+        ZitherScanner.lblDekoderInfo.Text = ""
     End Sub
 
     ' Bild in Graustufen umwandeln
@@ -280,6 +282,16 @@ Module BildUntersuchen
             ScannerNotenTyp = If(FalscheHalsProzent > 50, 2, 1)
         End If
         ZitherScanner.mnuUntersuchenAusgabeOhneDekodierung.Enabled = True
+        Dim anzahl(3) As Integer                    'Noten, Pausen, Taktstriche, Vorzeichen
+        For i = 1 To MusterGefundenMax
+            anzahl(If(MusterGefunden(i, 5) = 1, 0, If(MusterGefunden(i, 4) = 103, 2, If(MusterGefunden(i, 4) >= 2, 1, 3)))) += 1
+        Next
+        With frmZitherSprache
+            ZitherScanner.lblDekoderInfo.Text = .UebersetzenWort("Notensysteme") & ": " & SystemMax & vbCrLf & .UebersetzenWort("Linienabstand") & ": " & FormatNumber(Abstand(1), 1) & " Pixel" & vbCrLf &
+                .UebersetzenWort("Tonart") & ": " & SystemTonart(1) & "   " & .UebersetzenWort("Taktart") & ": " & SystemTaktart(1) & vbCrLf &
+                .UebersetzenWort("Noten") & ": " & anzahl(0) & "   " & .UebersetzenWort("Pausen") & ": " & anzahl(1) & vbCrLf &
+                .UebersetzenWort("Taktstriche") & ": " & anzahl(2) & "   " & .UebersetzenWort("Vorzeichen") & ": " & anzahl(3)
+        End With
         If NotenAusgabeAktiv Then
             NotenBlattKonstruieren()
             BildNotenBildGenerieren()

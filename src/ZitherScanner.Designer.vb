@@ -74,6 +74,8 @@
         Me.hscBild = New System.Windows.Forms.HScrollBar()
         Me.gbxBildInfoNeu = New System.Windows.Forms.GroupBox()
         Me.gbxDekoderInfo = New System.Windows.Forms.GroupBox()
+        Me.lblBildInfoNeu = New System.Windows.Forms.Label()
+        Me.lblDekoderInfo = New System.Windows.Forms.Label()
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar()
         Me.lblFortSchritt = New System.Windows.Forms.Label()
         Me.gbxLupe = New System.Windows.Forms.GroupBox()
@@ -459,6 +461,7 @@
         '
         'gbxBildInfoNeu
         '
+        Me.gbxBildInfoNeu.Controls.Add(Me.lblBildInfoNeu)
         Me.gbxBildInfoNeu.Location = New System.Drawing.Point(845, 30)
         Me.gbxBildInfoNeu.Name = "gbxBildInfoNeu"
         Me.gbxBildInfoNeu.Size = New System.Drawing.Size(300, 200)
@@ -467,11 +470,24 @@
         '
         'gbxDekoderInfo
         '
+        Me.gbxDekoderInfo.Controls.Add(Me.lblDekoderInfo)
         Me.gbxDekoderInfo.Location = New System.Drawing.Point(845, 240)
         Me.gbxDekoderInfo.Name = "gbxDekoderInfo"
         Me.gbxDekoderInfo.Size = New System.Drawing.Size(300, 200)
         Me.gbxDekoderInfo.TabIndex = 6
         Me.gbxDekoderInfo.Text = "Dekoder-Info"
+        '
+        'lblBildInfoNeu
+        '
+        Me.lblBildInfoNeu.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lblBildInfoNeu.Name = "lblBildInfoNeu"
+        Me.lblBildInfoNeu.Text = ""
+        '
+        'lblDekoderInfo
+        '
+        Me.lblDekoderInfo.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lblDekoderInfo.Name = "lblDekoderInfo"
+        Me.lblDekoderInfo.Text = ""
         '
         'ProgressBar1
         '
@@ -789,6 +805,8 @@
     Friend WithEvents hscBild As System.Windows.Forms.HScrollBar
     Friend WithEvents gbxBildInfoNeu As System.Windows.Forms.GroupBox
     Friend WithEvents gbxDekoderInfo As System.Windows.Forms.GroupBox
+    Friend WithEvents lblBildInfoNeu As System.Windows.Forms.Label
+    Friend WithEvents lblDekoderInfo As System.Windows.Forms.Label
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents lblFortSchritt As System.Windows.Forms.Label
     Friend WithEvents gbxLupe As System.Windows.Forms.GroupBox
