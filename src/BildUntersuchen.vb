@@ -423,6 +423,14 @@ Module BildUntersuchen
                 If (art = 1 Or art = -1) And oben = 0 And unten = 0 Then                                 'Tonart
                     tonart += art : SystemInhaltX(s) = c.x1 : Continue For
                 End If
+                If c.Höhe >= 3.4 * d And c.Höhe <= 4.6 * d And c.Breite >= 0.6 * d And c.Breite <= 2 * d Then   'Ziffern an der Mittellinie verbunden
+                    Dim teil1 As Komponente = c, teil2 As Komponente = c
+                    teil1.y1 = SystemLinieOben(s, 3) - 1 : teil2.y0 = SystemLinieUnten(s, 3) + 1
+                    If ZifferErkennen(teil1, d) > 0 And ZifferErkennen(teil2, d) > 0 Then
+                        oben = ZifferErkennen(teil1, d) : unten = ZifferErkennen(teil2, d)
+                        SystemInhaltX(s) = Math.Max(SystemInhaltX(s), c.x1) : Continue For
+                    End If
+                End If
                 ziffer = ZifferErkennen(c, d)
                 If ziffer > 0 And c.y1 <= y3 + 0.4 * d And c.y0 >= y1 - 0.5 * d Then oben = ziffer : SystemInhaltX(s) = Math.Max(SystemInhaltX(s), c.x1) : Continue For
                 If ziffer > 0 And c.y0 >= y3 - 0.4 * d And c.y1 <= y5 + 0.5 * d Then unten = ziffer : SystemInhaltX(s) = Math.Max(SystemInhaltX(s), c.x1) : Continue For
@@ -714,22 +722,25 @@ Module BildUntersuchen
         If löch.Count = 1 Then
             If (löch(0)(2) + löch(0)(3)) / 2 - c.y0 > 0.55 * c.Höhe Then Return 6
             links = c.x1
-            For y = CInt(c.y1 - 0.2 * c.Höhe) To c.y1
+            For y = CInt(c.y1 - 0.12 * c.Höhe) To c.y1
                 For x = c.x0 To c.x1
                     If Kennung(x, y) = c.Nr Then links = Math.Min(links, x) : Exit For
                 Next
             Next
             Return If(links - c.x0 >= 0.35 * c.Breite, 4, 9)
         End If
-        Dim breit As Integer = 0
-        For y = c.y1 - 1 To c.y1
+        For y = c.y1 - 1 To c.y1                     '2: Fuss von ganz links bis ganz rechts
             Dim n As Integer = 0
-            For x = c.x0 To c.x1
-                If Kennung(x, y) = c.Nr Then n += 1
+            For x = c.x0 To c.x1 + 1
+                If x <= c.x1 AndAlso Kennung(x, y) = c.Nr Then
+                    n += 1
+                Else
+                    If n > 0 And x - n <= c.x0 + 0.1 * c.Breite And x - 1 >= c.x1 - 0.1 * c.Breite Then Return 2
+                    n = 0
+                End If
             Next
-            breit = Math.Max(breit, n)
         Next
-        Return If(breit >= 0.6 * c.Breite, 2, 3)
+        Return 3
     End Function
 
     Private Sub MusterEintragen(ByVal s As Integer, ByVal x As Integer, ByVal y As Integer, ByVal wert As Integer, ByVal note As Integer, ByVal lage As Integer, ByVal hals As Integer)

@@ -116,23 +116,26 @@ Public Class ScannerTests
 
     <Fact>
     Public Sub NotenblattWirdGelesen()
-        Dim b = Blatt("2", "4")
+        Dim b = Blatt("3", "4")
         Dim g = CType(b.Tag, Graphics)
         Note(g, 150, 8, False, True)                                'Viertel g'
-        g.DrawLines(New Pen(Color.Black, 3), {New Point(200, 110), New Point(207, 119), New Point(201, 126), New Point(208, 135), New Point(202, 140)})  'Viertelpause
+        g.DrawLines(New Pen(Color.Black, 3), {New Point(190, 110), New Point(197, 119), New Point(191, 126), New Point(198, 135), New Point(192, 140)})  'Viertelpause
+        Note(g, 230, 9, False, True)
         Takt(g, 260)
         Note(g, 300, 6, False, True, 0, Y1) : Note(g, 340, 7, False, True, 0, Y1)     'zwei Achtel mit Balken
         g.FillRectangle(Brushes.Black, 306, Y1, 40, 6)
-        Note(g, 400, 11, False, False)                              'Viertel, Hals ab
+        Note(g, 390, 11, False, False)                              'Viertel, Hals ab
+        Note(g, 425, 12, False, False)
         Takt(g, 450)
-        Note(g, 520, 9, True, True)                                 'Halbe
+        Note(g, 520, 9, True, True)                                 'punktierte Halbe
+        g.FillEllipse(Brushes.Black, 530, Y(9) - 3, 6, 6)
         Dim s = Öffnen(b)
         DialogeBeantworten()
         s.mnuAusgabNotenDatenZeilen123.PerformClick()
 
         Assert.Equal(1, SystemMax)
-        Assert.Equal("8/8 8/10 103/10 4/6 4/7 8/11 103/10 16/9 103/10", Noten())
-        Assert.Equal(24, Taktart(1))
+        Assert.Equal("8/8 8/10 8/9 103/10 4/6 4/7 8/11 8/12 103/10 24/9 103/10", Noten())
+        Assert.Equal(34, Taktart(1))                                'aus dem Bild, die Taktsummen allein gäben 34 oder 68
         Assert.Equal(1, Tonart(1))
         Assert.Equal(NotenMidi(8), NotenBild(Sort(1), 6))
         Assert.Equal("ScannerDatei", StatusSpeichernUnter)
