@@ -1,4 +1,4 @@
-﻿Module Global_Renamed
+Module Global_Renamed
     ' Gemeinsame Variablen des Programms, die alle Formulare und Module teilen.
 
     ' --- Speichergrösse ---
