@@ -291,8 +291,8 @@ Partial Public Class ZitherScanner
         Dim tmpPos As Integer
         Dim tmp As String = ScannerPfadUndDateiName
         ' For "C:\Noten\Lied.bmp" this gives the path "C:\Noten\", the name "Lied.bmp" and, below,
-        ' "Lied". Without a backslash ScannerDateiName keeps the value it had before.
-        tmpPos = tmp.LastIndexOf("\")								   'den letzten "\" finden
+        ' "Lied". Without a backslash (or, under Mono, a slash) ScannerDateiName keeps the value it had before.
+        tmpPos = tmp.LastIndexOfAny({"\"c, "/"c})								   'den letzten "\" finden
         If Not (tmpPos < 0) Then				 'falls ein "\" gefunden wurde
             ScannerPfad = (tmp.Substring(0, tmpPos + 1))									'Pfad
             ScannerDateiName = (tmp.Substring(tmpPos + 1, Len(tmp) - tmpPos - 1))			'Datei-Name
