@@ -366,8 +366,19 @@ Partial Module SubRoutinen
     End Sub
 
     ' Zitherblatt -> Einstellung von -> Original
+    ' Die Werte der persönlichen Einstellung (EinstellungVonLesen) bekommen wieder die Vorgaben
+    ' des Programms (wie in EinstellungenLesen)
     Public Sub EinstellungenVonOriginal()
-        Throw New NotImplementedException("Zither sheet")
+        FussZeilePfad = 0
+        ZitherLinienBreite = 0.3
+        ZitherSchlussLinienArt = 0
+        ZitherMarkierungAktiv = 1
+        ZitherWiederholLinieAktiv = 1
+        ZitherTeilLinieAktiv = 1
+        PfeileEin = 1
+        AkkordGrösserKorr = 0
+        PersoEinstellungenAktiv = False
+        EinstellungVonPersonName = ""
     End Sub
 
     ' Instrument programmieren abbrechen

@@ -820,9 +820,21 @@ Module ZitherBlatt
         End With
     End Sub
 
-    ' Klick auf das Blatt bei aktiver Trennlinien-Bearbeitung (Blatt 1 // Blatt 2)
+    ' Klick auf das Blatt bei aktiver Trennlinien-Bearbeitung (Blatt 1 // Blatt 2): die Trennlinie
+    ' kommt an den Klick (mm ab linkem Blattrand), wenn er auf dem ersten Blatt rechts vom linken
+    ' Rand liegt (wie in KonstantenZitherBlatt); danach ist die Bearbeitung beendet.
     Public Sub TrennlinieBearbeitenClick(ByVal e As MouseEventArgs)
-        Throw New NotImplementedException("Zither sheet")
+        Dim x As Single
+
+        If TrennlinieMausStatus <> "Trennlinie" Then Exit Sub
+        x = (e.X - xOffset) / PixelProMillimeter
+        If x > ZBLinkerRand And x <= ZBBlattBreite Then
+            TrennLinieX = x
+            DatenGeändert = True
+        End If
+        TrennLinieBearbeitenAktiv = False
+        TrennlinieMausStatus = ""
+        ZitherGrafikZeichnen(True)
     End Sub
 #End Region
 

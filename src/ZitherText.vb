@@ -1,6 +1,5 @@
 ''' <summary>
 ''' Textfelder (TextBox1..6) und Bildfeld (picBild) auf dem Zitherblatt.
-''' Platzhalter: die Logik fehlt noch.
 ''' </summary>
 Module ZitherText
 
@@ -106,14 +105,89 @@ Module ZitherText
 #End Region
 
 #Region "Textfelder"
-    ' Klick auf das Blatt bei aktiver Text-Bearbeitung
+    ' Klick auf das Blatt bei aktiver Text-Bearbeitung (Lage in mm ab der linken oberen Blattecke).
+    ' "TextAbQuelle": das leere Feld an den Klick setzen. "FeldBereit": der Klick wählt den nächsten
+    ' Schritt nach seiner Lage zum Feld: rechts daneben die Breite, darunter die Höhe, sonst Verschieben;
+    ' der folgende Klick (aufs Blatt oder ins Feld) führt ihn aus. Auf dem Papierkorb wird das Feld
+    ' gelöscht, ohne gewähltes Feld endet die Text-Bearbeitung.
     Public Sub TextBearbeitenClick(ByVal e As MouseEventArgs)
-        Throw New NotImplementedException("Sheet fields")
+        Dim x, y As Single
+        Dim s As Short = TextStimme
+        Dim f As Short = TextFeldNummer
+
+        If ZitherBlattAktiv = False Or f < 1 Or s < 1 Then Exit Sub
+        x = (e.X - xOffset) / PixelProMillimeter
+        y = (e.Y + yOffset) / PixelProMillimeter
+
+        If TextFeldBelegt(s, f) = 1 And e.X / VGFaktor > xPosPapierkorb And e.Y / VGFaktor > yPosPapierkorb Then
+            TextFeldBelegt(s, f) = 0
+            TextFeldText(s, f) = FeldStandartText(s, f)
+            ZitherVergrösserung.OriginalMassSetzen(TextFeldBox(s, f))
+            TextFeldBox(s, f).Text = FeldStandartText(s, f)
+            TextMausStatus = "TextBearbeiten"
+            frmZither.panNotenblatt.Cursor = Cursors.Default
+            DatenGeändert = True
+            Exit Sub
+        End If
+
+        Select Case TextMausStatus
+            Case "TextAbQuelle"
+                TextFeldXPos(s, f) = x
+                TextFeldYPos(s, f) = y
+                TextFeldBelegt(s, f) = 1
+                TextMausStatus = "FeldBereit"
+            Case "FeldBereit"
+                If x > TextFeldXPos(s, f) + TextFeldBreite(s, f) And y >= TextFeldYPos(s, f) And y <= TextFeldYPos(s, f) + TextFeldHöhe(s, f) Then
+                    TextMausStatus = "BreiteSetzen"
+                ElseIf y > TextFeldYPos(s, f) + TextFeldHöhe(s, f) And x >= TextFeldXPos(s, f) And x <= TextFeldXPos(s, f) + TextFeldBreite(s, f) Then
+                    TextMausStatus = "HöheSetzen"
+                Else
+                    TextMausStatus = "TextAbBlatt"
+                End If
+                frmZither.panNotenblatt.Cursor = Cursors.Cross
+                Exit Sub
+            Case "BreiteSetzen"
+                TextFeldBreite(s, f) = Math.Max(x - TextFeldXPos(s, f), TextFeldMinimum)
+                TextMausStatus = "FeldBereit"
+            Case "HöheSetzen"
+                TextFeldHöhe(s, f) = Math.Max(y - TextFeldYPos(s, f), TextFeldMinimum)
+                TextMausStatus = "FeldBereit"
+            Case "TextAbBlatt"
+                TextFeldXPos(s, f) = x
+                TextFeldYPos(s, f) = y
+                TextMausStatus = "FeldBereit"
+            Case Else
+                TextBearbeitenAktiv = False
+                Exit Sub
+        End Select
+        frmZither.panNotenblatt.Cursor = Cursors.Default
+        TextFeldBox(s, f).Cursor = Cursors.Default
+        TextFeldSetzen()
+        DatenGeändert = True
     End Sub
 
     ' TextBox für TextStimme/TextFeldNummer auf dem Blatt platzieren
     Public Sub TextFeldSetzen()
-        Throw New NotImplementedException("Sheet fields")
+        If TextStimme >= 1 And TextFeldNummer >= 1 Then TextFeldSetzen(TextStimme, TextFeldNummer)
+    End Sub
+
+    ' Ein gesetztes Feld liegt auf dem Formular über panNotenblatt: Lage und Grösse aus mm
+    ' (PixelProMillimeter, Scroll-Verschiebung xOffset/yOffset), Schrift in ihrer gedruckten Grösse.
+    Private Sub TextFeldSetzen(ByVal s As Short, ByVal f As Short)
+        Dim box As TextBox = TextFeldBox(s, f)
+        Dim stil As FontStyle = FontStyle.Regular
+        Dim pan As Panel = frmZither.panNotenblatt
+
+        If SchriftFett(s, f) = 1 Then stil = stil Or FontStyle.Bold
+        If SchriftSchräg(s, f) = 1 Then stil = stil Or FontStyle.Italic
+        ' Punkt -> mm (25.4 / 72) -> Pixel
+        box.Font = New Font(SchriftName(s, f), Math.Max(1, SchriftGrösse(s, f) * 25.4F / 72 * PixelProMillimeter), stil, GraphicsUnit.Pixel)
+        If TextFeldBelegt(s, f) = 0 Then Exit Sub
+        Dim lage As Point = frmZither.PointToClient(pan.PointToScreen(New Point(CInt(TextFeldXPos(s, f) * PixelProMillimeter + xOffset), _
+                                                                            CInt(TextFeldYPos(s, f) * PixelProMillimeter - yOffset))))
+        box.SetBounds(lage.X, lage.Y, CInt(TextFeldBreite(s, f) * PixelProMillimeter), CInt(TextFeldHöhe(s, f) * PixelProMillimeter))
+        If box.Text <> TextFeldText(s, f) Then box.Text = TextFeldText(s, f)
+        box.BringToFront()
     End Sub
 
     ' TextBox1..6 in die Ruhe-Position unter dem Blatt
@@ -131,16 +205,65 @@ Module ZitherText
         Next
     End Sub
 
-    ' Textfelder ausserhalb des Blatts wieder hinein setzen
+    ' Gesetzte Textfelder, die (nach neuer Blattgrösse, quer/hoch) über das Blatt hinaus reichen,
+    ' an den Blattrand zurück setzen
     Public Sub TextFelderAusserhalb()
-        Throw New NotImplementedException("Sheet fields")
+        Dim s, f As Short
+        Dim breite, x, y As Single
+
+        breite = ZBBlattBreite
+        If ZweiBlätter Then breite = TrennLinieX + ZBBlattBreite
+        For s = 1 To 2
+            For f = 1 To 3
+                If TextFeldBelegt(s, f) = 1 Then
+                    x = Math.Max(0, Math.Min(TextFeldXPos(s, f), breite - TextFeldBreite(s, f)))
+                    y = Math.Max(0, Math.Min(TextFeldYPos(s, f), ZBBlattHöhe - TextFeldHöhe(s, f)))
+                    If x <> TextFeldXPos(s, f) Or y <> TextFeldYPos(s, f) Then
+                        TextFeldXPos(s, f) = x
+                        TextFeldYPos(s, f) = y
+                        TextFeldSetzen(s, f)
+                    End If
+                End If
+            Next
+        Next
     End Sub
 #End Region
 
 #Region "Bildfeld"
-    ' Klick auf das Blatt bei aktiver Bild-Bearbeitung
+    ' Klick auf das Blatt ausserhalb der Stück-Bearbeitung. Ist das Bild gewählt ("BildSuchen"),
+    ' kommt seine linke obere Ecke an den Klick (mm ab der linken oberen Blattecke, für ZitherStimme)
+    ' und der Kreuz-Cursor auf dem Bild erlaubt das Feinverschieben (picBild_MouseClick); auf dem
+    ' Papierkorb wird es gelöscht. Sonst beendet der Klick ein Feinverschieben.
     Public Sub BildFeldBearbeitenClick(ByVal e As MouseEventArgs)
-        Throw New NotImplementedException("Sheet fields")
+        Dim x, y As Single
+
+        If ZitherBlattAktiv = False Or BildVorhanden = False Then Exit Sub
+        If BildBearbeitenAktiv = False Or BildMausStatus <> "BildSuchen" Then
+            frmZither.picBild.Cursor = Cursors.Default
+            Exit Sub
+        End If
+
+        If e.X / VGFaktor > xPosPapierkorb And e.Y / VGFaktor > yPosPapierkorb Then
+            x = BildPosGelöscht
+            y = BildPosGelöscht
+            BildBearbeitenAktiv = False
+            BildMausStatus = "Ruhe"
+            frmZither.picBild.Cursor = Cursors.Default
+            frmZither.picBild.BorderStyle = BorderStyle.None
+        Else
+            x = (e.X - xOffset) / PixelProMillimeter
+            y = (e.Y + yOffset) / PixelProMillimeter
+            frmZither.picBild.Cursor = Cursors.Cross
+        End If
+        If ZitherStimme = 2 Then
+            BildXpos2 = x
+            BildYpos2 = y
+        Else
+            BildXpos1 = x
+            BildYpos1 = y
+        End If
+        BildFeldSetzen()
+        DatenGeändert = True
     End Sub
 
     ' picBild an BildXpos/BildYpos der Stimme auf dem Blatt platzieren
