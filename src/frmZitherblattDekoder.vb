@@ -1,11 +1,134 @@
 ''' <summary>
 ''' Zitherblatt-Dekoder: Noten aus einem Zitherblatt zurückgewinnen (Zitherblatt - Dekodieren, frmZither.5.vb).
+''' Aus der Saite jeder Note des gezeigten Zitherblatts (BlattDaten) ihr Ton, aus der Reihenfolge
+''' der Elemente die Zeit; das Ergebnis ist ein neues Notenblatt (C-Dur, Taktart der ersten Zeile),
+''' gespeichert wird es mit der Endung "(dec)" (StatusSpeichernUnter "Dekoder").
 ''' </summary>
 Public Class frmZitherblattDekoder
 
+    ' Pixel je 1/32 auf dem Notenblatt (Viertel = 40), Zeile bis NotenEndeX
+    Private Const xJeZweiunddreissigstel As Integer = 5
+
+    Private Sub frmZitherblattDekoder_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        DekoderAktiv = True
+    End Sub
+
+    Private Sub frmZitherblattDekoder_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        DekoderAktiv = False
+    End Sub
+
     ''' <summary>Formular zeigen und das Dekodieren starten.</summary>
     Public Sub ZitherblattDekodierung()
-        Throw New NotImplementedException("Zither sheet")
+        Dim p, q, t, x, zeile, lage, ton, stimme, takt, zeilenDauer, anzahl As Integer
+        Dim taktartAlt As Short = Taktart(1)
+        Dim ersteStimme As Integer = CInt(BlattDaten(1, 5))
+
+        If ZitherBlattAktiv = False Or pBlattDatenMax < 1 Then
+            MsgBox(frmZitherSprache.UebersetzenSatz("Zuerst ein Zitherblatt zeigen !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Zitherblatt-Dekoder"))
+            Exit Sub
+        End If
+
+        ' Eine Zeile fasst ganze Takte, höchstens 128/32 (NotenEndeX - NotenAnfangX = 640 Pixel)
+        takt = 32
+        If taktartAlt Mod 10 > 0 Then takt = (taktartAlt \ 10) * 32 \ (taktartAlt Mod 10)
+        zeilenDauer = takt * Math.Max(1, 128 \ takt)
+
+        Array.Clear(NotenBild, 0, NotenBild.Length)
+        Array.Clear(Sort, 0, Sort.Length)
+        Array.Clear(NotenBildFehler, 0, NotenBildFehler.Length)
+        Array.Clear(NotenBildFehlerZeile, 0, NotenBildFehlerZeile.Length)
+        Array.Clear(AkkGeniNotenBildArray, 0, AkkGeniNotenBildArray.Length)
+        For zeile = 0 To ZeilenMax + 1
+            Tonart(zeile) = 0
+            Taktart(zeile) = taktartAlt
+        Next
+
+        For p = 1 To pBlattDatenMax
+            ' Der zweite Block zählt nur mit einer anderen Stimme (nicht die versetzte Kopie bei tief/hoch)
+            If BlattDaten(p, 10) = 2 And CInt(BlattDaten(p, 5)) = ersteStimme Then Exit For
+            If p > 1 And BlattDaten(p, 10) = 2 And BlattDaten(p - 1, 10) <> 2 Then t = 0
+            stimme = CInt(BlattDaten(p, 5))
+            zeile = t \ zeilenDauer + 1
+            x = NotenAnfangX + (t Mod zeilenDauer) * xJeZweiunddreissigstel
+            If BlattDaten(p, 1) = 4 And t Mod zeilenDauer = 0 And t > 0 Then
+                ' Taktstrich am Zeilenende
+                zeile = zeile - 1
+                x = NotenAnfangX + zeilenDauer * xJeZweiunddreissigstel
+            End If
+            If zeile > ZeilenMax Then
+                MsgBox(frmZitherSprache.UebersetzenSatz("Das Notenblatt hat mehr als 9 Zeilen !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> Der Rest wird nicht ausgegeben"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Zitherblatt-Dekoder"))
+                Exit For
+            End If
+            If q + 3 > SpeicherVoll Then Exit For
+            Select Case BlattDaten(p, 1)
+                Case 1
+                    ' Ton der Saite, auf das Notensystem geholt; zwischen zwei Stammtönen mit Kreuz
+                    ton = ZitherTöne(CInt(BlattDaten(p, 3)))
+                    Do While ton > NotenMidi(NotenPosMax)
+                        ton = ton - 12
+                    Loop
+                    Do While ton < NotenMidi(1)
+                        ton = ton + 12
+                    Loop
+                    lage = Array.IndexOf(NotenMidi, ton, 1)
+                    If lage < 1 Or lage > NotenPosMax Then
+                        lage = Array.IndexOf(NotenMidi, ton - 1, 1)
+                        Eintrag(q, zeile, x - 10, NotenPosY(lage), 1, 0, 0, lage, 0)
+                    End If
+                    Eintrag(q, zeile, x, NotenPosY(lage) + 1, CInt(BlattDaten(p, 4)), If(BlattDaten(p, 4) = 32, -stimme, stimme), ton, lage, stimme)
+                    t = t + CInt(BlattDaten(p, 4))
+                    anzahl = anzahl + 1
+                Case 2
+                    Eintrag(q, zeile, x, NotenPosY(10), CInt(BlattDaten(p, 4)), 0, 0, 10, stimme)
+                    t = t + CInt(BlattDaten(p, 4))
+                Case 3
+                    Eintrag(q, zeile, x, NotenPosY(0) + 8, CInt(BlattDaten(p, 4)), 0, 0, 0, 0)
+                    If BlattDaten(p, 7) = 1 Then Eintrag(q, zeile, x + 8, NotenPosY(0) + 8, 109, 0, 0, 0, 0)
+                Case 4
+                    If stimme = ersteStimme Then Eintrag(q, zeile, x, NotenPosY(10), 103, 0, 0, 10, 0)
+                Case 5
+                    If stimme = ersteStimme Then Eintrag(q, zeile, x, NotenPosY(10), 104, 0, 0, 10, 0)
+                Case 6
+                    If stimme = ersteStimme Then Eintrag(q, zeile, x, NotenPosY(10), 105, 0, 0, 10, 0)
+            End Select
+        Next
+
+        pNotenBildMax = q
+        pNotenBild = q + 1
+        SortierenNotenBild()
+        NotenZählen()
+        StatusDatenVorhanden = True
+        AlleMenuEnabled()
+        NotenBlattRetten()
+        TitelSchreiben()
+        AnsichtOriginalEinschalten()
+        StatusSpeichernUnter = "Dekoder"
+        DatenGeändert = True
+        ObersteZeile = 1
+        If frmZither.VScrollBar1.Value <> 1 Then
+            frmZither.VScrollBar1.Value = 1
+        Else
+            NotenblattZeichnen(ObersteZeile)
+        End If
+
+        Me.Show()
+        lblDekoder.Text = frmZitherSprache.UebersetzenSatz("Noten vom Zitherblatt dekodieren") & ":  " & anzahl & " " & frmZitherSprache.UebersetzenWort("Noten")
+    End Sub
+
+    ' Eine Zeile an NotenBild anhängen (q = letzte belegte Zeile)
+    Private Sub Eintrag(ByRef q As Integer, ByVal zeile As Integer, ByVal x As Integer, ByVal y As Integer, ByVal wert As Integer,
+                        ByVal art As Integer, ByVal midi As Integer, ByVal lage As Integer, ByVal stimme As Integer)
+        q = q + 1
+        NotenBild(q, 1) = zeile
+        NotenBild(q, 2) = x
+        NotenBild(q, 3) = y
+        NotenBild(q, 4) = wert
+        NotenBild(q, 5) = art
+        NotenBild(q, 6) = midi
+        NotenBild(q, 7) = lage
+        NotenBild(q, 8) = midi
+        NotenBild(q, 9) = stimme
+        Sort(q) = q
     End Sub
 
 End Class
