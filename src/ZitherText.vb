@@ -164,6 +164,8 @@ Module ZitherText
         TextFeldBox(s, f).Cursor = Cursors.Default
         TextFeldSetzen()
         DatenGeändert = True
+        ' Ein neu gesetztes Feld zeigt noch seinen Standard-Text: die Eingabe ersetzt ihn
+        If TextFeldText(s, f) = FeldStandartText(s, f) Then TextFeldBox(s, f).SelectAll()
     End Sub
 
     ' TextBox für TextStimme/TextFeldNummer auf dem Blatt platzieren

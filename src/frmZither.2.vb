@@ -155,7 +155,8 @@ Partial Friend Class frmZither
 			Try
 				' The path is stored before the read, so after a failed read BildPfadUndDateiname
 				' still holds the unreadable file.
-				BildFeld = New System.Drawing.Bitmap(BildPfadUndDateiname)
+				' Über die Bytes gelesen: GDI+ (libgdiplus) öffnet einen Pfad mit "\" nicht selbst
+				BildFeld = New System.Drawing.Bitmap(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(BildPfadUndDateiname)))
 				BildLesen()
 				' A value of 0 means no resolution is known, and the check is skipped.
 				If BildAuflösung > 0 Then 'nicht leer --> hat auch einen Wert

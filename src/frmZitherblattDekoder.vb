@@ -6,7 +6,7 @@
 ''' </summary>
 Public Class frmZitherblattDekoder
 
-    ' Pixel je 1/32 auf dem Notenblatt (Viertel = 40), Zeile bis NotenEndeX
+    ' Pixel je 1/32 auf dem Notenblatt (Viertel = 40); Noten ab NotenAnfangX + 10, Taktstriche 5 davor
     Private Const xJeZweiunddreissigstel As Integer = 5
 
     Private Sub frmZitherblattDekoder_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
@@ -28,10 +28,10 @@ Public Class frmZitherblattDekoder
             Exit Sub
         End If
 
-        ' Eine Zeile fasst ganze Takte, höchstens 128/32 (NotenEndeX - NotenAnfangX = 640 Pixel)
+        ' Eine Zeile fasst ganze Takte, höchstens 120/32 (600 der 640 Pixel von NotenAnfangX bis NotenEndeX)
         takt = 32
         If taktartAlt Mod 10 > 0 Then takt = (taktartAlt \ 10) * 32 \ (taktartAlt Mod 10)
-        zeilenDauer = takt * Math.Max(1, 128 \ takt)
+        zeilenDauer = takt * Math.Max(1, 120 \ takt)
 
         Array.Clear(NotenBild, 0, NotenBild.Length)
         Array.Clear(Sort, 0, Sort.Length)
@@ -49,11 +49,11 @@ Public Class frmZitherblattDekoder
             If p > 1 And BlattDaten(p, 10) = 2 And BlattDaten(p - 1, 10) <> 2 Then t = 0
             stimme = CInt(BlattDaten(p, 5))
             zeile = t \ zeilenDauer + 1
-            x = NotenAnfangX + (t Mod zeilenDauer) * xJeZweiunddreissigstel
+            x = NotenAnfangX + 10 + (t Mod zeilenDauer) * xJeZweiunddreissigstel
             If BlattDaten(p, 1) = 4 And t Mod zeilenDauer = 0 And t > 0 Then
                 ' Taktstrich am Zeilenende
                 zeile = zeile - 1
-                x = NotenAnfangX + zeilenDauer * xJeZweiunddreissigstel
+                x = NotenAnfangX + 10 + zeilenDauer * xJeZweiunddreissigstel
             End If
             If zeile > ZeilenMax Then
                 MsgBox(frmZitherSprache.UebersetzenSatz("Das Notenblatt hat mehr als 9 Zeilen !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> Der Rest wird nicht ausgegeben"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Zitherblatt-Dekoder"))
@@ -85,11 +85,11 @@ Public Class frmZitherblattDekoder
                     Eintrag(q, zeile, x, NotenPosY(0) + 8, CInt(BlattDaten(p, 4)), 0, 0, 0, 0)
                     If BlattDaten(p, 7) = 1 Then Eintrag(q, zeile, x + 8, NotenPosY(0) + 8, 109, 0, 0, 0, 0)
                 Case 4
-                    If stimme = ersteStimme Then Eintrag(q, zeile, x, NotenPosY(10), 103, 0, 0, 10, 0)
+                    If stimme = ersteStimme Then Eintrag(q, zeile, x - 5, NotenPosY(10), 103, 0, 0, 10, 0)
                 Case 5
-                    If stimme = ersteStimme Then Eintrag(q, zeile, x, NotenPosY(10), 104, 0, 0, 10, 0)
+                    If stimme = ersteStimme Then Eintrag(q, zeile, x - 5, NotenPosY(10), 104, 0, 0, 10, 0)
                 Case 6
-                    If stimme = ersteStimme Then Eintrag(q, zeile, x, NotenPosY(10), 105, 0, 0, 10, 0)
+                    If stimme = ersteStimme Then Eintrag(q, zeile, x - 5, NotenPosY(10), 105, 0, 0, 10, 0)
             End Select
         Next
 
