@@ -83,7 +83,7 @@ Partial Module SubRoutinen
         ' Bild der Datei laden
         If BildVorhanden = True Then
             Try
-                BildFeld = New System.Drawing.Bitmap(BildPfadUndDateiname)
+                BildFeld = New System.Drawing.Bitmap(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(BildPfadUndDateiname)))
                 BildLesen()
             Catch ex As Exception
                 BildVorhanden = False

@@ -506,7 +506,7 @@ Module ZitherBlatt
             g.FillRectangle(Brushes.White, SX(TrennLinieX), SY(ZBBlattHöhe), ZBBlattBreite * mmFaktor, ZBBlattHöhe * mmFaktor)
             g.DrawRectangle(Pens.DimGray, SX(TrennLinieX), SY(ZBBlattHöhe), ZBBlattBreite * mmFaktor, ZBBlattHöhe * mmFaktor)
             g.DrawLine(New Pen(TrennlinienFarbe, 1), SX(TrennLinieX), SY(ZBBlattHöhe), SX(TrennLinieX), SY(0))
-            frmZither.lblTrennLinie.Left = frmZither.panNotenblatt.Left + CInt(SX(TrennLinieX)) - frmZither.lblTrennLinie.Width \ 2
+            frmZither.lblTrennLinie.Left = CInt(SX(TrennLinieX)) - frmZither.lblTrennLinie.Width \ 2
         End If
         ZitherBlattMalen(g)
         g.Dispose()
