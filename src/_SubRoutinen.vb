@@ -80,7 +80,7 @@ Partial Module SubRoutinen
     Public Sub EinstellungsDateinameTrennen(kompletDateiname As String)
         Dim pos1, pos2, pos3 As Integer
 
-        pos1 = kompletDateiname.LastIndexOf("\")
+        pos1 = kompletDateiname.LastIndexOfAny({"\"c, "/"c})
         pos2 = kompletDateiname.LastIndexOf("_")
         pos3 = kompletDateiname.LastIndexOf(".")
 
