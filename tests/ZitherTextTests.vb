@@ -202,6 +202,9 @@ Public Class ZitherTextTests
     ' Beantwortet die Dialoge eines Menüs: ein Datei-Dialog bekommt den Dateinamen und "Save"/"Open",
     ' jede Meldung OK; endet mit dem Menü
     Private Shared Sub MenüMitDateiDialog(item As ToolStripMenuItem, datei As String)
+        ' der Beantworter eines früheren Tests (Programm.DialogeBeantworten) darf den Datei-Dialog nicht nehmen
+        Dim alt = CType(GetType(Programm).GetField("Beantworter", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), System.Windows.Forms.Timer)
+        If alt IsNot Nothing Then alt.Stop()
         Dim t As New System.Windows.Forms.Timer With {.Interval = 150}
         AddHandler t.Tick,
             Sub()
