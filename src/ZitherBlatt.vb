@@ -509,7 +509,7 @@ Module ZitherBlatt
             g.FillRectangle(Brushes.White, SX(TrennLinieX), SY(ZBBlattHöhe), ZBBlattBreite * mmFaktor, ZBBlattHöhe * mmFaktor)
             g.DrawRectangle(Pens.DimGray, SX(TrennLinieX), SY(ZBBlattHöhe), ZBBlattBreite * mmFaktor, ZBBlattHöhe * mmFaktor)
             g.DrawLine(New Pen(TrennlinienFarbe, 1), SX(TrennLinieX), SY(ZBBlattHöhe), SX(TrennLinieX), SY(0))
-            frmZither.lblTrennLinie.Left = frmZither.panNotenblatt.Left + CInt(SX(TrennLinieX)) - frmZither.lblTrennLinie.Width \ 2
+            frmZither.lblTrennLinie.Left = CInt(SX(TrennLinieX)) - frmZither.lblTrennLinie.Width \ 2
         End If
         ZitherBlattMalen(g)
         g.Dispose()
@@ -823,9 +823,21 @@ Module ZitherBlatt
         End With
     End Sub
 
-    ' Klick auf das Blatt bei aktiver Trennlinien-Bearbeitung (Blatt 1 // Blatt 2)
+    ' Klick auf das Blatt bei aktiver Trennlinien-Bearbeitung (Blatt 1 // Blatt 2): die Trennlinie
+    ' kommt an den Klick (mm ab linkem Blattrand), wenn er auf dem ersten Blatt rechts vom linken
+    ' Rand liegt (wie in KonstantenZitherBlatt); danach ist die Bearbeitung beendet.
     Public Sub TrennlinieBearbeitenClick(ByVal e As MouseEventArgs)
-        Throw New NotImplementedException("Zither sheet")
+        Dim x As Single
+
+        If TrennlinieMausStatus <> "Trennlinie" Then Exit Sub
+        x = (e.X - xOffset) / PixelProMillimeter
+        If x > ZBLinkerRand And x <= ZBBlattBreite Then
+            TrennLinieX = x
+            DatenGeändert = True
+        End If
+        TrennLinieBearbeitenAktiv = False
+        TrennlinieMausStatus = ""
+        ZitherGrafikZeichnen(True)
     End Sub
 #End Region
 
