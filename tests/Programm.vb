@@ -36,7 +36,7 @@ Friend Module Programm
     ''' jeder Dialog wird mit OK geschlossen. Die Titel der Dialoge landen in der Liste.
     ''' </summary>
     ' Der Timer des letzten Aufrufs; ein neuer Aufruf hält ihn an
-    Private Beantworter As System.Windows.Forms.Timer
+    Friend Beantworter As System.Windows.Forms.Timer
 
     Friend Function DialogeBeantworten(ParamArray Antworten() As String) As List(Of String)
         Dim Titel As New List(Of String)

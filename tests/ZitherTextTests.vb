@@ -203,8 +203,7 @@ Public Class ZitherTextTests
     ' jede Meldung OK; endet mit dem Menü
     Private Shared Sub MenüMitDateiDialog(item As ToolStripMenuItem, datei As String)
         ' der Beantworter eines früheren Tests (Programm.DialogeBeantworten) darf den Datei-Dialog nicht nehmen
-        Dim alt = CType(GetType(Programm).GetField("Beantworter", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), System.Windows.Forms.Timer)
-        If alt IsNot Nothing Then alt.Stop()
+        If Beantworter IsNot Nothing Then Beantworter.Stop()
         Dim t As New System.Windows.Forms.Timer With {.Interval = 150}
         AddHandler t.Tick,
             Sub()
