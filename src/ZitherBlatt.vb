@@ -47,6 +47,8 @@ Module ZitherBlatt
         If ZitherBlattDurchgang = 1 Then
             KonstantenZitherBlatt()
             AbschneidMasseBerechnen()
+            ' Aus einer anderen Ansicht: die Steuerelemente zeigen die Werte des Stücks
+            If Not ZitherBlattAktiv Then ZitherBlattEinstellungenSetzen()
         End If
         block = If(pBlattDatenMin > 1, 2, 1)
         ' Klingende Tonhöhe: Vorzeichen und die '8' (eine Oktave tiefer) wie beim Hören

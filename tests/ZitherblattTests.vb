@@ -90,9 +90,11 @@ Public Class ZitherblattTests
     <Fact>
     Public Sub ErsteStimmeLiegtAufIhrenSaiten()
         StückZweistimmig()
+        f.lblNotenAbstand1.Text = ""
         Menü(f.mnuZitherBlattErsteStimme)
         Assert.False(Abbruch)
         Assert.True(ZitherBlattAktiv)
+        Assert.Equal(Format(ZBNotenAbstand1, "0.0"), f.lblNotenAbstand1.Text) ' die Steuerelemente zeigen die Werte des Stücks
         ' c' liegt auf der Saite 6 (g, gis, a, b, h, c'), jede Viertel 3 mm höher ab dem unteren Rand 15 mm
         Assert.Equal(6, ReferenzSaite)
         Assert.Equal({"6@15.0", "8@18.0", "10@21.0", "11@24.0", "13@27.0"}, Noten(1, pBlattDatenMax))
