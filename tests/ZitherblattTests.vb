@@ -68,14 +68,11 @@ Public Class ZitherblattTests
         SubRoutinen.NotenblattZeichnen(ObersteZeile)
     End Sub
 
-    ' Menü wie vom Benutzer gewählt; die Textfelder (anderer Bereich) dürfen noch fehlen
+    ' Menü wie vom Benutzer gewählt
     Private Sub Menü(item As ToolStripMenuItem)
         Warten(700)   ' der Timer gibt die Menüs frei
         Assert.True(item.Enabled)
-        Try
-            item.PerformClick()
-        Catch ex As NotImplementedException When ex.Message = "Sheet fields"
-        End Try
+        item.PerformClick()
     End Sub
 
     ' Zeilen einer Art im Bereich als (Saite, y)
