@@ -470,7 +470,7 @@ Module XML_Routinen
     End Function
 
     ' Eine Zeile an NotenBild anhängen (p = letzte belegte Zeile)
-    Private Sub XML_Zeile(ByRef p As Integer, ByVal zeile As Integer, ByVal x As Integer, ByVal y As Integer, ByVal wert As Integer,
+    Friend Sub XML_Zeile(ByRef p As Integer, ByVal zeile As Integer, ByVal x As Integer, ByVal y As Integer, ByVal wert As Integer,
                           ByVal art As Integer, ByVal midi As Integer, ByVal lage As Integer, ByVal stimme As Integer)
         p = p + 1
         NotenBild(p, 1) = zeile

@@ -73,23 +73,23 @@ Public Class frmZitherblattDekoder
                     lage = Array.IndexOf(NotenMidi, ton, 1)
                     If lage < 1 Or lage > NotenPosMax Then
                         lage = Array.IndexOf(NotenMidi, ton - 1, 1)
-                        Eintrag(q, zeile, x - 10, NotenPosY(lage), 1, 0, 0, lage, 0)
+                        XML_Zeile(q, zeile, x - 10, NotenPosY(lage), 1, 0, 0, lage, 0)
                     End If
-                    Eintrag(q, zeile, x, NotenPosY(lage) + 1, CInt(BlattDaten(p, 4)), If(BlattDaten(p, 4) = 32, -stimme, stimme), ton, lage, stimme)
+                    XML_Zeile(q, zeile, x, NotenPosY(lage) + 1, CInt(BlattDaten(p, 4)), If(BlattDaten(p, 4) = 32, -stimme, stimme), ton, lage, stimme)
                     t = t + CInt(BlattDaten(p, 4))
                     anzahl = anzahl + 1
                 Case 2
-                    Eintrag(q, zeile, x, NotenPosY(10), CInt(BlattDaten(p, 4)), 0, 0, 10, stimme)
+                    XML_Zeile(q, zeile, x, NotenPosY(10), CInt(BlattDaten(p, 4)), 0, 0, 10, stimme)
                     t = t + CInt(BlattDaten(p, 4))
                 Case 3
-                    Eintrag(q, zeile, x, NotenPosY(0) + 8, CInt(BlattDaten(p, 4)), 0, 0, 0, 0)
-                    If BlattDaten(p, 7) = 1 Then Eintrag(q, zeile, x + 8, NotenPosY(0) + 8, 109, 0, 0, 0, 0)
+                    XML_Zeile(q, zeile, x, NotenPosY(0) + 8, CInt(BlattDaten(p, 4)), 0, 0, 0, 0)
+                    If BlattDaten(p, 7) = 1 Then XML_Zeile(q, zeile, x + 8, NotenPosY(0) + 8, 109, 0, 0, 0, 0)
                 Case 4
-                    If stimme = ersteStimme Then Eintrag(q, zeile, x - 5, NotenPosY(10), 103, 0, 0, 10, 0)
+                    If stimme = ersteStimme Then XML_Zeile(q, zeile, x - 5, NotenPosY(10), 103, 0, 0, 10, 0)
                 Case 5
-                    If stimme = ersteStimme Then Eintrag(q, zeile, x - 5, NotenPosY(10), 104, 0, 0, 10, 0)
+                    If stimme = ersteStimme Then XML_Zeile(q, zeile, x - 5, NotenPosY(10), 104, 0, 0, 10, 0)
                 Case 6
-                    If stimme = ersteStimme Then Eintrag(q, zeile, x - 5, NotenPosY(10), 105, 0, 0, 10, 0)
+                    If stimme = ersteStimme Then XML_Zeile(q, zeile, x - 5, NotenPosY(10), 105, 0, 0, 10, 0)
             End Select
         Next
 
@@ -113,22 +113,6 @@ Public Class frmZitherblattDekoder
 
         Me.Show()
         lblDekoder.Text = frmZitherSprache.UebersetzenSatz("Noten vom Zitherblatt dekodieren") & ":  " & anzahl & " " & frmZitherSprache.UebersetzenWort("Noten")
-    End Sub
-
-    ' Eine Zeile an NotenBild anhängen (q = letzte belegte Zeile)
-    Private Sub Eintrag(ByRef q As Integer, ByVal zeile As Integer, ByVal x As Integer, ByVal y As Integer, ByVal wert As Integer,
-                        ByVal art As Integer, ByVal midi As Integer, ByVal lage As Integer, ByVal stimme As Integer)
-        q = q + 1
-        NotenBild(q, 1) = zeile
-        NotenBild(q, 2) = x
-        NotenBild(q, 3) = y
-        NotenBild(q, 4) = wert
-        NotenBild(q, 5) = art
-        NotenBild(q, 6) = midi
-        NotenBild(q, 7) = lage
-        NotenBild(q, 8) = midi
-        NotenBild(q, 9) = stimme
-        Sort(q) = q
     End Sub
 
 End Class
