@@ -295,28 +295,15 @@ Module SubroutinenDrucken
     Private Function DY(ByVal y As Single) As Single
         Return ZBBlattHöhe - y - DruckVersatzY
     End Function
-    ' Schwarz-weiss: bunte Farben schwarz, Grautöne bleiben
-    Private Function DF(ByVal farbe As Color) As Color
-        If DruckenFarbig Or farbe.GetSaturation() = 0 Then Return farbe
-        Return Color.Black
-    End Function
-
-    ' BlattDaten in mm drucken (PageUnit = Millimeter ist gesetzt), 1:1 wie ZitherGrafikZeichnen auf dem Bildschirm.
-    ' Zwei Blätter: Seite 1 bis zur Trennlinie, Seite 2 ab der Trennlinie.
+    ' Zitherblatt drucken (PageUnit = Millimeter ist gesetzt): der Inhalt wie auf dem Bildschirm mit ZitherBlattMalen,
+    ' dazu Textfelder, Bild und Fusszeile. Zwei Blätter: Seite 1 bis zur Trennlinie, Seite 2 ab der Trennlinie.
     Public Sub ZitherblattDrucken(ByVal e As PrintPageEventArgs)
         Dim g As Graphics = e.Graphics
-        Dim p, q, k, n As Integer
-        Dim x, y, d, y1 As Single
-        Dim s As String
-        Dim farbe As Color
-        Dim farben() As Color = {Color.Black, Color.Red, Color.Green}
+        Dim k As Integer
+        Dim x, y, d As Single
         ' Mono (libgdiplus) nimmt Stiftbreiten in Bildpunkten statt in PageUnit
-        Dim b As Single = If(UnterMono, g.DpiX / 25.4F, 1)
-        Dim strich As Single = ZitherLinienBreite * b
-        Dim fein As Single = 0.25F * b
-        Dim fmt As New StringFormat()
-        Dim xLinks As Single = SaiteX(1) - 3
-        Dim xRechts As Single = SaiteX(SaitenAnzahl) + 3
+        Dim fein As Single = 0.25F * If(UnterMono, g.DpiX / 25.4F, 1)
+        Dim faktor As Single = g.DpiX / 25.4F
 
         g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
         ' Lage ab der Papierkante: der Drucker zeichnet ab seinem harten Rand, die PDF-Datei ab der Blattecke
@@ -331,123 +318,11 @@ Module SubroutinenDrucken
             If Blatt = 2 Then g.SetClip(New RectangleF(DX(TrennLinieX), DY(ZBBlattHöhe), ZBBlattBreite, ZBBlattHöhe)) Else g.SetClip(New RectangleF(DX(0), DY(ZBBlattHöhe), TrennLinieX, ZBBlattHöhe))
         End If
 
-        ' Saitenjustierung: Marken oben und unten an jeder Saite, die Referenz-Saite länger
-        Using font As New Font("Arial", 2, GraphicsUnit.Millimeter)
-            For k = 1 To SaitenAnzahl
-                x = SaiteX(k)
-                d = If(k = ReferenzSaite, 8, 4)
-                Using stift As New Pen(DF(If(k = ReferenzSaite, Color.Red, Color.Gray)), fein)
-                    g.DrawLine(stift, DX(x), DY(ZBBlattHöhe), DX(x), DY(ZBBlattHöhe - d))
-                    g.DrawLine(stift, DX(x), DY(0), DX(x), DY(d))
-                End Using
-                If SaitenBezeichnungEin = 1 Then
-                    If Sprache = "D" Then s = NotenName(ZitherTöne(k), 4) Else s = NotenName(ZitherTöne(k), 5)
-                    fmt.Alignment = StringAlignment.Center
-                    TextDrucken(g, s, font, Brushes.DimGray, DX(x), DY(ZBBlattHöhe - d - 0.5F), fmt)
-                End If
-            Next
-        End Using
-        g.FillPolygon(Brushes.Black, New PointF() {New PointF(DX(0), DY(ZBUntererRand + 2)), New PointF(DX(0), DY(ZBUntererRand - 2)), New PointF(DX(3), DY(ZBUntererRand))})
-        If AnzahlAkkorde(InstrumentNummer) > 0 Then
-            Using penSchnitt As New Pen(Color.DimGray, fein) With {.DashStyle = Drawing2D.DashStyle.Dash}
-                For k = 1 To 2
-                    g.DrawLine(penSchnitt, DX(AbschneidX(k)), DY(ZBBlattHöhe - AbschneidY(k)), DX(AbschneidX(k + 1)), DY(ZBBlattHöhe - AbschneidY(k + 1)))
-                Next
-            End Using
-        End If
-        If ZitherBeideStimmen = "ja" And pBlattDatenMitte > 0 And pBlattDatenMax > pBlattDatenMitte Then
-            Using penMitte As New Pen(Color.Gray, fein) With {.DashStyle = Drawing2D.DashStyle.DashDot}
-                g.DrawLine(penMitte, DX(xLinks), DY(BeideStimmenyMitte - AbstandStimme1Stimme2 / 2), DX(xRechts), DY(BeideStimmenyMitte - AbstandStimme1Stimme2 / 2))
-            End Using
-        End If
-
-        ' Linien quer: Takt-Markierung, Wiederholung, Teil, Schluss
-        Dim wiederholAnfangY As Single = -1
-        For p = 1 To pBlattDatenMax
-            y = BlattDaten(p, 6)
-            Select Case BlattDaten(p, 1)
-                Case 4
-                    If ZitherMarkierungAktiv > 0 Then g.DrawLine(New Pen(If(ZitherMarkierungAktiv = 2, Color.DarkGray, Color.Gainsboro), If(ZitherMarkierungAktiv = 2, 2 * fein, fein)), DX(xLinks), DY(y), DX(xRechts), DY(y))
-                Case 5, 6
-                    If BlattDaten(p, 1) = 5 Then wiederholAnfangY = y
-                    If ZitherWiederholLinieAktiv <> 0 Then
-                        g.DrawLine(New Pen(DF(Color.DarkGreen), strich) With {.DashStyle = Drawing2D.DashStyle.Dash}, DX(xLinks), DY(y), DX(xRechts), DY(y))
-                        y1 = If(BlattDaten(p, 1) = 5, y + 1.5F, y - 1.5F)
-                        g.FillEllipse(New SolidBrush(DF(Color.DarkGreen)), DX(xLinks) - 0.5F, DY(y1) - 0.5F, 1, 1)
-                        g.FillEllipse(New SolidBrush(DF(Color.DarkGreen)), DX(xRechts) - 0.5F, DY(y1) - 0.5F, 1, 1)
-                    End If
-                    If BlattDaten(p, 1) = 6 And PfeileEin <> 0 Then
-                        y1 = If(wiederholAnfangY >= 0, wiederholAnfangY, BlattDaten(1, 6))
-                        PfeilDrucken(g, New Pen(DF(Color.DarkGreen), strich), xLinks - 2, y, xLinks - 2, y1)
-                    End If
-                Case 7
-                    If ZitherTeilLinieAktiv <> 0 Then g.DrawLine(New Pen(DF(Color.SteelBlue), strich), DX(xLinks), DY(y), DX(xRechts), DY(y))
-                    s = If(TeilBezeichnungArt = 1, Chr(64 + CInt(BlattDaten(p, 4))), CStr(BlattDaten(p, 4)))
-                    Using font As New Font("Arial", 4, FontStyle.Bold, GraphicsUnit.Millimeter)
-                        TextDrucken(g, s, font, New SolidBrush(DF(Color.SteelBlue)), DX(xRechts + 1), DY(y + 2))
-                    End Using
-                    If TeilBezeichnungMarkiert = 1 Then g.DrawRectangle(New Pen(DF(Color.SteelBlue), fein), DX(xRechts + 0.5F), DY(y + 2.5F), 5.0F, 5.5F)
-                Case 8
-                    Dim penS As New Pen(Color.Black, strich * 2)
-                    If ZitherSchlussLinienArt <> 0 Then penS.DashStyle = Drawing2D.DashStyle.Dash
-                    g.DrawLine(penS, DX(xLinks), DY(y), DX(xRechts), DY(y))
-            End Select
-        Next
-
-        ' Verbindungslinien der Noten eines Blocks
-        q = 0
-        For p = 1 To pBlattDatenMax
-            If BlattDaten(p, 1) = 0 And p > 1 Then If BlattDaten(p - 1, 1) = 0 Or p = pBlattDatenMitte + 1 Then q = 0
-            If BlattDaten(p, 1) = 8 Then q = 0
-            If BlattDaten(p, 1) <> 1 Then Continue For
-            If q > 0 Then
-                If (AbwechselndeNotenFarbenAktiv And 2) <> 0 Then farbe = Color.Black Else farbe = If(BlattDaten(p, 5) = 2, FarbeZweiteStimme, Color.DimGray)
-                g.DrawLine(New Pen(DF(farbe), strich), DX(BlattDaten(q, 2)), DY(BlattDaten(q, 6)), DX(BlattDaten(p, 2)), DY(BlattDaten(p, 6)))
-            ElseIf PfeileEin <> 0 Then
-                PfeilDrucken(g, New Pen(Color.DimGray, strich), BlattDaten(p, 2), BlattDaten(p, 6) - 8, BlattDaten(p, 2), BlattDaten(p, 6) - BlattDaten(p, 7) / 2 - 0.3F)
-            End If
-            q = p
-        Next
-
-        ' Noten, Pausen, Akkorde
-        fmt.Alignment = StringAlignment.Far
-        fmt.LineAlignment = StringAlignment.Center
-        n = 0
-        For p = 1 To pBlattDatenMax
-            x = BlattDaten(p, 2)
-            y = BlattDaten(p, 6)
-            Select Case BlattDaten(p, 1)
-                Case 1
-                    d = BlattDaten(p, 7)
-                    farbe = If(BlattDaten(p, 5) = 2, FarbeZweiteStimme, FarbeErsteStimme)
-                    If (AbwechselndeNotenFarbenAktiv And 1) <> 0 Then
-                        farbe = farben(n Mod 3)
-                        n = n + 1
-                    End If
-                    farbe = DF(farbe)
-                    If BlattDaten(p, 4) >= 16 Then
-                        g.FillEllipse(Brushes.White, DX(x - d / 2), DY(y + d / 2), d, d)
-                        g.DrawEllipse(New Pen(farbe, d / 6 * b), DX(x - d / 2), DY(y + d / 2), d, d)
-                    Else
-                        g.FillEllipse(New SolidBrush(farbe), DX(x - d / 2), DY(y + d / 2), d, d)
-                    End If
-                    Select Case BlattDaten(p, 4)
-                        Case 3, 6, 12, 24
-                            g.FillEllipse(New SolidBrush(farbe), DX(x + d / 2 + 0.5F), DY(y + 0.4F), 0.8F, 0.8F)
-                    End Select
-                Case 2
-                    g.FillRectangle(Brushes.DimGray, DX(x + 1), DY(y + 0.5F), 3, 1)
-                Case 3, 9
-                    If AkkordWahl > 0 Then
-                        s = AkkordText(CInt(BlattDaten(p, 4)), BlattDaten(p, 7) = 1, CInt(BlattDaten(p, 9)))
-                        d = 3 + 0.4F * (AkkordGrösser + AkkordGrösserKorr)
-                        If BlattDaten(p, 1) = 9 Then d = d * 0.7F
-                        Using font As New Font("Arial", d, If(BlattDaten(p, 1) = 3, FontStyle.Bold, FontStyle.Regular), GraphicsUnit.Millimeter)
-                            TextDrucken(g, s, font, New SolidBrush(DF(Color.DarkRed)), DX(x - 2.5F), DY(y), fmt)
-                        End Using
-                    End If
-            End Select
-        Next
+        ' Inhalt in Bildpunkten (libgdiplus setzt Text auf Millimeter-Seiten falsch)
+        Dim zustand As Drawing2D.GraphicsState = g.Save()
+        g.PageUnit = GraphicsUnit.Pixel
+        ZitherBlattMalen(g, faktor, -DruckVersatzX * faktor, -DruckVersatzY * faktor, 0, True)
+        g.Restore(zustand)
 
         ' Textfelder der Stimme (Lage in mm ab der linken oberen Blattecke)
         For k = 1 To 3
@@ -482,13 +357,6 @@ Module SubroutinenDrucken
             Blatt = 1
             e.HasMorePages = False
         End If
-    End Sub
-
-    ' Pfeil von (x1, y1) nach (x2, y2) mit Spitze 1.2 mm (senkrecht, wie auf dem Blatt gebraucht)
-    Private Sub PfeilDrucken(ByVal g As Graphics, ByVal stift As Pen, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
-        Dim r As Single = If(y2 > y1, 1.2F, -1.2F)
-        g.DrawLine(stift, DX(x1), DY(y1), DX(x2), DY(y2 - r))
-        g.FillPolygon(New SolidBrush(stift.Color), New PointF() {New PointF(DX(x2), DY(y2)), New PointF(DX(x2 - 0.5F), DY(y2 - r)), New PointF(DX(x2 + 0.5F), DY(y2 - r))})
     End Sub
 
     ' Seiten einer PrintPage-Routine als Bilder (300 dpi) in eine PDF-Datei schreiben, A4 (quer: vertauscht)

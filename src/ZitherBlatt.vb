@@ -446,6 +446,7 @@ Module ZitherBlatt
     Private mmFaktor As Single
     Private x0, y0 As Single
     Private minStrich As Single
+    Private Druck As Boolean                        ' für den Drucker: siehe ZitherBlattMalen
 
     ' x (mm ab linkem Blattrand) und y (mm über dem unteren Blattrand) -> Pixel
     Private Function SX(ByVal x As Single) As Single
@@ -457,7 +458,18 @@ Module ZitherBlatt
 
     ' Stift mit Breite in mm
     Private Function StiftMm(ByVal farbe As Color, ByVal mm As Single) As Pen
-        Return New Pen(farbe, Math.Max(minStrich, mm * mmFaktor))
+        Return New Pen(DF(farbe), Math.Max(minStrich, mm * mmFaktor))
+    End Function
+
+    ' Druck schwarz-weiss (DruckenFarbig aus): bunte Farben schwarz, Grautöne bleiben
+    Private Function DF(ByVal farbe As Color) As Color
+        If Not Druck Or DruckenFarbig Or farbe.GetSaturation() = 0 Then Return farbe
+        Return Color.Black
+    End Function
+
+    ' Feine Linie: auf dem Bildschirm mm, gedruckt 0.25 mm
+    Private Function Fein(ByVal mm As Single) As Single
+        Return If(Druck, 0.25F, mm)
     End Function
 
     ' Schrift mit Höhe in mm
@@ -534,14 +546,16 @@ Module ZitherBlatt
 
     ' Inhalt des Zitherblatts (BlattDaten, Marken, Linien) auf g zeichnen, für Bildschirm und Drucker:
     ' faktor = Pixel von g je mm, dx/dy = Lage der linken oberen Blattecke in Pixel, dünnste Linie
-    ' in Pixel. g in Pixel (PageUnit = Pixel), denn libgdiplus setzt Text auf Millimeter-Seiten falsch;
-    ' Drucker z.B. ZitherBlattMalen(e.Graphics, e.Graphics.DpiX / 25.4, -TrennLinieX * faktor, 0, 0) für Blatt 2
-    Public Sub ZitherBlattMalen(ByVal g As Graphics, ByVal faktor As Single, ByVal dx As Single, ByVal dy As Single, ByVal dünnsteLinie As Single)
+    ' in Pixel. g in Pixel (PageUnit = Pixel), denn libgdiplus setzt Text auf Millimeter-Seiten falsch.
+    ' fürDrucker (ZitherblattDrucken): schwarz-weiss nach DruckenFarbig, feine Linien 0.25 mm, Pfeile als Dreiecke (Mono)
+    Public Sub ZitherBlattMalen(ByVal g As Graphics, ByVal faktor As Single, ByVal dx As Single, ByVal dy As Single, ByVal dünnsteLinie As Single, Optional ByVal fürDrucker As Boolean = False)
         mmFaktor = faktor
         x0 = dx
         y0 = dy
         minStrich = dünnsteLinie
+        Druck = fürDrucker
         ZitherBlattMalen(g)
+        Druck = False
     End Sub
 
     Private Sub ZitherBlattMalen(ByVal g As Graphics)
@@ -557,8 +571,8 @@ Module ZitherBlatt
         For k = 1 To SaitenAnzahl
             x = SaiteX(k)
             d = If(k = ReferenzSaite, 8, 4)
-            g.DrawLine(StiftMm(If(k = ReferenzSaite, Color.Red, Color.Gray), 0.2), SX(x), SY(ZBBlattHöhe), SX(x), SY(ZBBlattHöhe - d))
-            g.DrawLine(StiftMm(If(k = ReferenzSaite, Color.Red, Color.Gray), 0.2), SX(x), SY(0), SX(x), SY(d))
+            g.DrawLine(StiftMm(If(k = ReferenzSaite, Color.Red, Color.Gray), Fein(0.2F)), SX(x), SY(ZBBlattHöhe), SX(x), SY(ZBBlattHöhe - d))
+            g.DrawLine(StiftMm(If(k = ReferenzSaite, Color.Red, Color.Gray), Fein(0.2F)), SX(x), SY(0), SX(x), SY(d))
             If SaitenBezeichnungEin = 1 Then
                 If Sprache = "D" Then s = NotenName(ZitherTöne(k), 4) Else s = NotenName(ZitherTöne(k), 5)
                 fmt.Alignment = StringAlignment.Center
@@ -569,7 +583,7 @@ Module ZitherBlatt
         g.FillPolygon(Brushes.Black, New PointF() {New PointF(SX(0), SY(ZBUntererRand + 2)), New PointF(SX(0), SY(ZBUntererRand - 2)), New PointF(SX(3), SY(ZBUntererRand))})
         ' Abschneid-Dreieck bei den Akkord-Saiten
         If AnzahlAkkorde(InstrumentNummer) > 0 Then
-            Dim penSchnitt As Pen = StiftMm(Color.DimGray, 0.3)
+            Dim penSchnitt As Pen = StiftMm(Color.DimGray, Fein(0.3F))
             penSchnitt.DashStyle = Drawing2D.DashStyle.Dash
             For k = 1 To 2
                 g.DrawLine(penSchnitt, SX(AbschneidX(k)), SY(ZBBlattHöhe - AbschneidY(k)), SX(AbschneidX(k + 1)), SY(ZBBlattHöhe - AbschneidY(k + 1)))
@@ -580,7 +594,7 @@ Module ZitherBlatt
         Dim xLinks As Single = SaiteX(1) - 3
         Dim xRechts As Single = SaiteX(SaitenAnzahl) + 3
         If ZitherBeideStimmen = "ja" And pBlattDatenMitte > 0 And pBlattDatenMax > pBlattDatenMitte Then
-            Dim penMitte As Pen = StiftMm(Color.Gray, 0.3)
+            Dim penMitte As Pen = StiftMm(Color.Gray, Fein(0.3F))
             penMitte.DashStyle = Drawing2D.DashStyle.DashDot
             g.DrawLine(penMitte, SX(xLinks), SY(BeideStimmenyMitte - AbstandStimme1Stimme2 / 2), SX(xRechts), SY(BeideStimmenyMitte - AbstandStimme1Stimme2 / 2))
         End If
@@ -592,7 +606,7 @@ Module ZitherBlatt
             Select Case BlattDaten(p, 1)
                 Case 4
                     If ZitherMarkierungAktiv > 0 Then
-                        g.DrawLine(StiftMm(If(ZitherMarkierungAktiv = 2, Color.DarkGray, Color.Gainsboro), If(ZitherMarkierungAktiv = 2, 0.5F, 0.2F)), SX(xLinks), SY(y), SX(xRechts), SY(y))
+                        g.DrawLine(StiftMm(If(ZitherMarkierungAktiv = 2, Color.DarkGray, Color.Gainsboro), If(ZitherMarkierungAktiv = 2, 0.5F, Fein(0.2F))), SX(xLinks), SY(y), SX(xRechts), SY(y))
                     End If
                 Case 5, 6
                     If BlattDaten(p, 1) = 5 Then wiederholAnfangY = y
@@ -601,8 +615,8 @@ Module ZitherBlatt
                         penW.DashStyle = Drawing2D.DashStyle.Dash
                         g.DrawLine(penW, SX(xLinks), SY(y), SX(xRechts), SY(y))
                         y1 = If(BlattDaten(p, 1) = 5, y + 1.5, y - 1.5)
-                        g.FillEllipse(Brushes.DarkGreen, SX(xLinks - 0.5F), SY(y1 + 0.5F), mmFaktor, mmFaktor)
-                        g.FillEllipse(Brushes.DarkGreen, SX(xRechts - 0.5F), SY(y1 + 0.5F), mmFaktor, mmFaktor)
+                        g.FillEllipse(New SolidBrush(DF(Color.DarkGreen)), SX(xLinks - 0.5F), SY(y1 + 0.5F), mmFaktor, mmFaktor)
+                        g.FillEllipse(New SolidBrush(DF(Color.DarkGreen)), SX(xRechts - 0.5F), SY(y1 + 0.5F), mmFaktor, mmFaktor)
                     End If
                     ' Pfeil am linken Rand zurück zum Anfang der Wiederholung
                     If BlattDaten(p, 1) = 6 And PfeileEin <> 0 Then
@@ -614,8 +628,8 @@ Module ZitherBlatt
                         g.DrawLine(StiftMm(Color.SteelBlue, strich), SX(xLinks), SY(y), SX(xRechts), SY(y))
                     End If
                     s = If(TeilBezeichnungArt = 1, Chr(64 + CInt(BlattDaten(p, 4))), CStr(BlattDaten(p, 4)))
-                    g.DrawString(s, SchriftMm(4, FontStyle.Bold), Brushes.SteelBlue, SX(xRechts + 1), SY(y + 2))
-                    If TeilBezeichnungMarkiert = 1 Then g.DrawRectangle(StiftMm(Color.SteelBlue, 0.2), SX(xRechts + 0.5F), SY(y + 2.5F), 5.0F * mmFaktor, 5.5F * mmFaktor)
+                    g.DrawString(s, SchriftMm(4, FontStyle.Bold), New SolidBrush(DF(Color.SteelBlue)), SX(xRechts + 1), SY(y + 2))
+                    If TeilBezeichnungMarkiert = 1 Then g.DrawRectangle(StiftMm(Color.SteelBlue, Fein(0.2F)), SX(xRechts + 0.5F), SY(y + 2.5F), 5.0F * mmFaktor, 5.5F * mmFaktor)
                 Case 8
                     Dim penS As Pen = StiftMm(Color.Black, strich * 2)
                     If ZitherSchlussLinienArt <> 0 Then penS.DashStyle = Drawing2D.DashStyle.Dash
@@ -658,6 +672,7 @@ Module ZitherBlatt
                         farbe = farben(n Mod 3)
                         n = n + 1
                     End If
+                    farbe = DF(farbe)
                     x1 = SX(x - d / 2)
                     y1 = SY(y + d / 2)
                     ' Halbe und Ganze hohl, kürzere gefüllt; punktiert mit Punkt rechts
@@ -679,7 +694,7 @@ Module ZitherBlatt
                         s = AkkordText(CInt(BlattDaten(p, 4)), BlattDaten(p, 7) = 1, CInt(BlattDaten(p, 9)))
                         d = 3 + 0.4F * (AkkordGrösser + AkkordGrösserKorr)
                         If BlattDaten(p, 1) = 9 Then d = d * 0.7F
-                        g.DrawString(s, SchriftMm(d, If(BlattDaten(p, 1) = 3, FontStyle.Bold, FontStyle.Regular)), Brushes.DarkRed, SX(x - 2.5F), SY(y), fmt)
+                        g.DrawString(s, SchriftMm(d, If(BlattDaten(p, 1) = 3, FontStyle.Bold, FontStyle.Regular)), New SolidBrush(DF(Color.DarkRed)), SX(x - 2.5F), SY(y), fmt)
                     End If
             End Select
         Next
@@ -687,6 +702,13 @@ Module ZitherBlatt
 
     ' Pfeil von (x1, y1) nach (x2, y2), in mm
     Private Sub PfeilZeichnen(ByVal g As Graphics, ByVal stift As Pen, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single)
+        If Druck Then
+            ' gedruckt (Mono) Linie und Dreieck statt der Linienkappe, Spitze 1.2 mm (senkrecht, wie auf dem Blatt gebraucht)
+            Dim r As Single = If(y2 > y1, 1.2F, -1.2F)
+            g.DrawLine(stift, SX(x1), SY(y1), SX(x2), SY(y2 - r))
+            g.FillPolygon(New SolidBrush(stift.Color), New PointF() {New PointF(SX(x2), SY(y2)), New PointF(SX(x2 - 0.5F), SY(y2 - r)), New PointF(SX(x2 + 0.5F), SY(y2 - r))})
+            Exit Sub
+        End If
         stift.CustomEndCap = New Drawing2D.AdjustableArrowCap(3, 4)
         g.DrawLine(stift, SX(x1), SY(y1), SX(x2), SY(y2))
     End Sub
