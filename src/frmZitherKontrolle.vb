@@ -9,6 +9,7 @@ Public Class frmZitherKontrolle
 
     Private Sub frmZitherKontrolle_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         KontrollFormularOffen = True
+        Text = frmZitherSprache.UebersetzenWort("Zitherblatt-Kontrolle")
         lblKontrolle.Text = frmZitherSprache.UebersetzenSatz("Kontrolle der Noten vom Zitherblatt")
         KontrolleFüllen()
     End Sub

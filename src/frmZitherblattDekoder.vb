@@ -112,6 +112,7 @@ Public Class frmZitherblattDekoder
         End If
 
         Me.Show()
+        Text = frmZitherSprache.UebersetzenWort("Zitherblatt-Dekoder")
         lblDekoder.Text = frmZitherSprache.UebersetzenSatz("Noten vom Zitherblatt dekodieren") & ":  " & anzahl & " " & frmZitherSprache.UebersetzenWort("Noten")
     End Sub
 
