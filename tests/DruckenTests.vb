@@ -84,10 +84,7 @@ Public Class DruckenTests
     Private Sub ErsteStimmeZitherblatt()
         Stück()
         Warten(700)
-        Try
-            f.mnuZitherBlattErsteStimme.PerformClick()
-        Catch ex As NotImplementedException When ex.Message = "Sheet fields"
-        End Try
+        f.mnuZitherBlattErsteStimme.PerformClick()
         Assert.True(ZitherBlattAktiv)
     End Sub
 
