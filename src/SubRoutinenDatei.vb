@@ -39,14 +39,14 @@ Partial Module SubRoutinen
             FileClose(Nummer)
         Catch ex As Exception
             FileClose(Nummer)
-            MsgBox(frmZitherSprache.UebersetzenSatz("Datei konnte nicht gelesen werden !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> falsche oder fehlerhafte Datei !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Lese-Fehler !"))
-            ' Die halb gelesenen Daten werden verworfen, ohne Dateinamen kann nichts
-            ' überschrieben werden
+            ' Die halb gelesenen Daten werden vor der Meldung verworfen (unter ihr wird das
+            ' Notenblatt neu gezeichnet), ohne Dateinamen kann nichts überschrieben werden
             NotenblattLöschen()
             DateiName = ""
             DateiNameOhneExt = ""
             PfadUndDateiName = ""
             DatenGeändert = False
+            MsgBox(frmZitherSprache.UebersetzenSatz("Datei konnte nicht gelesen werden !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> falsche oder fehlerhafte Datei !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Lese-Fehler !"))
             Exit Sub
         End Try
 
