@@ -118,4 +118,20 @@ Public Class DateiTests
         Assert.Contains("Unerlaubtes Zeichen !", Dialoge)
         Assert.True(StatusStückBearbeiten)
     End Sub
+
+    <Fact>
+    Public Sub KaputteDateiGibtEinLeeresNotenblatt()
+        StückFüllen()
+        PfadUndDateiName = Ordner & "\Lied.zit"
+        SubRoutinen.DateiSpeichern()
+        Dim Zeilen = File.ReadAllLines(PfadUndDateiName).ToList()
+        Zeilen.RemoveAt(1)                                  ' die Zeilenzahl fehlt
+        File.WriteAllLines(PfadUndDateiName, Zeilen)
+
+        Dim Dialoge = DialogeBeantworten()
+        SubRoutinen.DateiLesen()                            ' unter der Meldung wird das Notenblatt gezeichnet
+        Assert.Equal({"Lese-Fehler !"}, Dialoge)
+        Assert.Equal({0, 44}, {pNotenBildMax, CInt(Taktart(1))})
+        Assert.Equal("", PfadUndDateiName)
+    End Sub
 End Class
