@@ -441,8 +441,9 @@ Partial Module SubRoutinen
     End Sub
 
     ' Zeilenumbrüche auf Taktstriche legen: ein Takt, der nicht mehr in die Zeile passt, beginnt
-    ' die nächste Zeile (nur ein Takt länger als eine Zeile wird geteilt). Mehr als ZeilenMax
-    ' Zeilen: FehlerZusammenschieben.
+    ' die nächste Zeile (nur ein Takt länger als eine Zeile wird geteilt). 103 / 105 gleich nach
+    ' dem Taktstrich an derselben Stelle bleiben bei ihm. Mehr als ZeilenMax Zeilen:
+    ' FehlerZusammenschieben.
     Public Sub ZusammenschiebenOptimieren()
         Dim i, j, von, Zeile, ZeileVon, Anfang, Breite, m As Integer
 
@@ -454,6 +455,10 @@ Partial Module SubRoutinen
         von = 1
         For i = 1 To pNotenBildMax
             If NotenBildMasstab(Sort(i), 2) = 1 Or i = pNotenBildMax Then
+                Do While i < pNotenBildMax AndAlso NotenBild(Sort(i + 1), 5) = 0 AndAlso (NotenBild(Sort(i + 1), 4) = 103 Or NotenBild(Sort(i + 1), 4) = 105) _
+                         AndAlso NotenBildMasstab(Sort(i + 1), 1) = NotenBildMasstab(Sort(i), 1)
+                    i += 1
+                Loop
                 If NotenBildMasstab(Sort(i), 1) - Anfang > Breite And von > ZeileVon Then
                     Zeile += 1
                     ZeileVon = von

@@ -332,4 +332,17 @@ Public Class BearbeitenTests
         Assert.Equal(250 + LeerTaktlänge, NotenBild(6, 2))
         Assert.Equal("Leertakt", StatusSpeichernUnter)
     End Sub
+
+    <Fact>
+    Public Sub WiederholungsEndeBleibtAmZeilenEnde()
+        Takt(1, 120, 4, 6, 8, 11)
+        Takt(1, 250, 4, 6, 8, 11)
+        Takt(1, 380, 4, 6, 8, 11)
+        Dim Strich = pNotenBildMax                          ' dritter Taktstrich: bei 150 % Ende der ersten Zeile
+        Dim Ende = Zeichen(1, 500, 105)                     ' :|| an derselben Stelle
+        Takt(1, 510, 4, 6, 8, 11)
+        Wählen(f.mnuNotenblattBearbeitenZusammenSchieben150Prozent)
+        Assert.Equal({1, 1}, {NotenBild(Strich, 1), NotenBild(Ende, 1)})
+        Assert.Equal(NotenBild(Strich, 2), NotenBild(Ende, 2))
+    End Sub
 End Class
