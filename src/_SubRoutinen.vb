@@ -102,7 +102,14 @@ Partial Module SubRoutinen
         Dim i As Integer
         Dim anz As Integer = 0
         Dim lng As Integer
+        Dim amStrich As Integer = pBildGefunden
 
+        ' 103 / 105 gleich nach dem Taktstrich an derselben Stelle bleiben bei ihm, der Leertakt
+        ' kommt dahinter
+        Do While amStrich < pNotenBildMax AndAlso NotenBild(amStrich + 1, 5) = 0 AndAlso (NotenBild(amStrich + 1, 4) = 103 Or NotenBild(amStrich + 1, 4) = 105) _
+                 AndAlso NotenBild(amStrich + 1, 1) = NotenBild(pBildGefunden, 1) AndAlso NotenBild(amStrich + 1, 2) = NotenBild(pBildGefunden, 2)
+            amStrich += 1
+        Loop
         MasstabFüllen()
         For i = 1 To pNotenBildMax
             If NotenBildMasstab(Sort(i), 2) = 1 Then
@@ -115,8 +122,8 @@ Partial Module SubRoutinen
         LeerTaktlänge = Math.Floor(lng / anz) + 20
         For i = 1 To pNotenBildMax
             ' The test is on the stored index Sort(i), not on the loop position, so only entries
-            ' created after pBildGefunden move right.
-            If Sort(i) > pBildGefunden Then
+            ' created after amStrich move right.
+            If Sort(i) > amStrich Then
                 NotenBildMasstab(Sort(i), 1) = NotenBildMasstab(Sort(i), 1) + LeerTaktlänge
             End If
         Next
@@ -126,8 +133,8 @@ Partial Module SubRoutinen
         ' These reads come after PositionenKorrigieren and ZusammenschiebenOptimieren, so they see
         ' the positions those calls leave. The new entry takes row and x from the next entry, 15
         ' to its left. The other columns come from the clicked entry, and column 8 is not set.
-        NotenBild(pNotenBild, 1) = NotenBild(pBildGefunden + 1, 1)
-        NotenBild(pNotenBild, 2) = NotenBild(pBildGefunden + 1, 2) - 15
+        NotenBild(pNotenBild, 1) = NotenBild(amStrich + 1, 1)
+        NotenBild(pNotenBild, 2) = NotenBild(amStrich + 1, 2) - 15
         NotenBild(pNotenBild, 3) = NotenBild(pBildGefunden, 3)
         NotenBild(pNotenBild, 4) = NotenBild(pBildGefunden, 4)
         NotenBild(pNotenBild, 5) = NotenBild(pBildGefunden, 5)

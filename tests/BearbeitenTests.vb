@@ -334,7 +334,7 @@ Public Class BearbeitenTests
     End Sub
 
     <Fact>
-    Public Sub WiederholungsEndeBleibtAmZeilenEnde()
+    Public Sub WiederholungsEndeBleibtAmTaktstrich()
         Takt(1, 120, 4, 6, 8, 11)
         Takt(1, 250, 4, 6, 8, 11)
         Takt(1, 380, 4, 6, 8, 11)
@@ -344,5 +344,8 @@ Public Class BearbeitenTests
         Wählen(f.mnuNotenblattBearbeitenZusammenSchieben150Prozent)
         Assert.Equal({1, 1}, {NotenBild(Strich, 1), NotenBild(Ende, 1)})
         Assert.Equal(NotenBild(Strich, 2), NotenBild(Ende, 2))
+
+        SubRoutinen.LeerTaktEinfügen(Strich)                ' Klick auf diesen Taktstrich: der Leertakt kommt hinter :||
+        Assert.Equal({NotenBild(Strich, 1), NotenBild(Strich, 2)}, {NotenBild(Ende, 1), NotenBild(Ende, 2)})
     End Sub
 End Class
