@@ -99,11 +99,14 @@ Partial Module SubRoutinen
         frmZither.HScrollBar1.Visible = False
     End Sub
 
-    ' Einstellungen aus ZitherEinstellungen lesen (Reihenfolge wie EinstellungenSpeichern).
+    ' Einstellungen aus ZitherEinstellungen lesen (Reihenfolge wie EinstellungenSpeichern), oder
+    ' aus EinstellungenDatei (Alte Einstellung lesen).
     ' Ohne Datei: neue Installation mit Vorgaben. Keine Meldungen (Timer beim Start).
-    Public Sub EinstellungenLesen()
+    Public Sub EinstellungenLesen(Optional ByVal EinstellungenDatei As String = "")
         Dim Datei As Integer
         Dim iVersionLesen As Integer
+
+        If EinstellungenDatei = "" Then EinstellungenDatei = ZitherEinstellungen
 
         ' Vorgaben, auch für Werte, die in einer fehlerhaften Datei fehlen
         Sprache = "D"
@@ -140,7 +143,7 @@ Partial Module SubRoutinen
         AkkordGrösserKorr = 0
         ZitherBlatt.InstrumenteLesen()
 
-        If Not System.IO.File.Exists(ZitherEinstellungen) Then
+        If Not System.IO.File.Exists(EinstellungenDatei) Then
             NeuInstallation = True
             Exit Sub
         End If
@@ -148,7 +151,7 @@ Partial Module SubRoutinen
 
         Datei = FreeFile()
         Try
-            FileOpen(Datei, ZitherEinstellungen, OpenMode.Input)
+            FileOpen(Datei, EinstellungenDatei, OpenMode.Input)
             Input(Datei, Sprache)
             Input(Datei, Pfad)
             Input(Datei, XML_Pfad)

@@ -108,6 +108,7 @@ Partial Module SubRoutinen
          ZitherBlatt.TaktartOffenBerechnen("aus")
       End If
       TakteNummerieren()
+      TakteKontrollieren()
       If StatusStückBearbeiten Then
          If frmZither.optNotenQuelle.Checked Then
             NotenQuelleZeichnen()

@@ -615,6 +615,54 @@ Partial Module SubRoutinen
     End Sub
 
     '-----------------------------------------------------------------------------------------
+    ' Einstellungen -> Notenblatt-Kontrolle: die Noten und Pausen jedes Taktes, dessen Summe
+    ' (wie in TakteNummerieren: die längere der beiden Stimmen) die Taktart seiner Zeile nicht
+    ' füllt, bekommen die Fehlerfarbe. Ausgenommen sind offene 1/1-Zeilen und der erste Takt
+    ' (Auftakt). Aus: keine Marken.
+    Public Sub TakteKontrollieren()
+        Dim i, k, eintrag, anfang, zeile As Integer
+        Dim summe1, summe2 As Integer
+        Dim ersterTakt As Boolean
+
+        For i = 1 To pNotenBildMax
+            If NotenBildFehler(i) = "TaktNichtVoll" Then NotenBildFehler(i) = ""
+        Next
+        If Not NotenBlattKontrolleAktiv Then Exit Sub
+
+        anfang = 1
+        ersterTakt = True
+        For i = 1 To pNotenBildMax + 1
+            eintrag = 0
+            If i <= pNotenBildMax Then eintrag = Sort(i)
+            If eintrag > 0 AndAlso NotenBild(eintrag, 1) < 1 Then Continue For
+            If eintrag = 0 OrElse (NotenBild(eintrag, 5) = 0 And NotenBild(eintrag, 4) = 103) Then
+                ' Taktende (Taktstrich oder Ende des Stücks)
+                If summe2 > summe1 Then summe1 = summe2
+                If summe1 > 0 And Not ersterTakt And Taktart(zeile) <> 11 Then
+                    If summe1 < (Taktart(zeile) \ 10) * 32 \ (Taktart(zeile) Mod 10) Then
+                        For k = anfang To i - 1
+                            If NotenBild(Sort(k), 1) > 0 And NotenBild(Sort(k), 4) >= 2 And NotenBild(Sort(k), 4) <= 32 And NotenBildFehler(Sort(k)) = "" Then NotenBildFehler(Sort(k)) = "TaktNichtVoll"
+                        Next
+                    End If
+                End If
+                ersterTakt = False
+                anfang = i + 1
+                summe1 = 0
+                summe2 = 0
+            ElseIf NotenBild(eintrag, 4) >= 2 And NotenBild(eintrag, 4) <= 32 Then
+                If summe1 = 0 And summe2 = 0 Then zeile = NotenBild(eintrag, 1)
+                If NotenBild(eintrag, 5) <> 0 Then
+                    If NotenBild(eintrag, 9) = 1 Then summe1 = summe1 + NotenBild(eintrag, 4)
+                    If NotenBild(eintrag, 9) = 2 Then summe2 = summe2 + NotenBild(eintrag, 4)
+                Else
+                    If NotenBild(eintrag, 9) <> 2 Then summe1 = summe1 + NotenBild(eintrag, 4)
+                    If NotenBild(eintrag, 9) <> 1 Then summe2 = summe2 + NotenBild(eintrag, 4)
+                End If
+            End If
+        Next
+    End Sub
+
+    '-----------------------------------------------------------------------------------------
     ' Lage der Quellen unten im Notenblatt (für Zeichnen und Maus): logische x-Mitte je Platz,
     ' y-Mitte = ZeichenQuelleY1 (KonstantenNotenBlatt)
     Public Function NotenQuellePosX(ByVal Platz As Integer) As Integer

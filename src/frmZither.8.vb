@@ -418,10 +418,15 @@ Partial Friend Class frmZither
 		SubroutinenDrucken.DruckbereichLesen()
 	End Sub
 	
-	' Einstellungen -> Alte Einstellung lesen: die Einstellungsdatei (Stand beim Programmstart)
-	' noch einmal lesen und Sprache, Vergrösserung und Blatt danach richten.
+	' Einstellungen -> Alte Einstellung lesen: die beim Schliessen geschriebene Einstellung
+	' Pfad & ZitherEinstellungenAlt lesen und Sprache, Vergrösserung und Blatt danach richten.
+	' Fehlt sie, bleibt die Einstellung, wie sie ist.
 	Private Sub mnuEinstellungenAlteEinstellungLesen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenAlteEinstellungLesen.Click
-		SubRoutinen.EinstellungenLesen()
+		If Not System.IO.File.Exists(Pfad & ZitherEinstellungenAlt) Then
+			MsgBox(frmZitherSprache.UebersetzenSatz("Datei konnte nicht gelesen werden !") & vbNewLine & Pfad & ZitherEinstellungenAlt, MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Lese-Fehler !"))
+			Exit Sub
+		End If
+		SubRoutinen.EinstellungenLesen(Pfad & ZitherEinstellungenAlt)
 		frmZitherSprache.SprachUmschaltung()
 		ZitherVergrösserung.Vergrössern()
 		If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)

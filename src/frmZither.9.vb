@@ -160,10 +160,12 @@ Partial Friend Class frmZither
     'Notenblatt: Notenblatt-Kontrolle ------------------------------------
     Private Sub mnuEinstellungenNotenblattKontrolleEin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenNotenblattKontrolleEin.Click
         NotenBlattKontrolleAktiv = True
+        If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
     End Sub
 
     Private Sub mnuEinstellungenNotenblattKontrolleAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenNotenblattKontrolleAus.Click
         NotenBlattKontrolleAktiv = False
+        If NotenBlattAktiv Then NotenblattZeichnen(ObersteZeile)
     End Sub
 
 
