@@ -872,6 +872,7 @@ Partial Friend Class frmZither
         Dim pBildAbstand As Integer
 
         If NotenBlattAktiv = False Then Exit Sub
+        If InfoAnzeige Then InfoZeigen(e)
         If TextBearbeitenAktiv Or TrennLinieBearbeitenAktiv Then Exit Sub
         If StatusStückBearbeiten = False And NotenBereichAktiv = 0 Then Exit Sub
 
@@ -1004,6 +1005,41 @@ Partial Friend Class frmZither
 
         End If
 
+    End Sub
+
+    ' Hilfe -> Info: lblinfo zeigt, was unter der Maus liegt (wie lblInfo im Zither-Scanner): die
+    ' nächste der drei sichtbaren Zeilen, x / y in Blatt-Einheiten wie NotenBild Spalte 2 / 3, und
+    ' der nächste Eintrag dieser Zeile innerhalb 10 Einheiten mit Wert, Notenname und Stimme.
+    Private Sub InfoZeigen(ByVal e As MouseEventArgs)
+        Dim pPosX, pPosY As Integer
+        Dim i, zeile, gefunden As Integer
+        Dim pAbstand, pAbstandMin As Integer
+
+        pPosX = (e.X / VGFaktor) - NotenBlattLinkerRand
+        pPosY = (e.Y / VGFaktor)
+        zeile = ObersteZeile
+        For i = ObersteZeile + 1 To Min(ObersteZeile + 2, ZeilenMax)
+            If Abs(pPosY - ZeileY(i)) < Abs(pPosY - ZeileY(zeile)) Then zeile = i
+        Next i
+        pPosY = pPosY - ZeileY(zeile)
+        lblinfo.Text = frmZitherSprache.UebersetzenWort("Zeile") & " " & zeile & "   x=" & pPosX & "   y=" & pPosY
+
+        gefunden = 0
+        pAbstandMin = 20
+        For i = 1 To pNotenBildMax
+            If NotenBild(i, 1) <> zeile Or Abs(pPosX - NotenBild(i, 2)) >= 10 Or Abs(pPosY - NotenBild(i, 3)) >= 10 Then Continue For
+            pAbstand = Abs(pPosX - NotenBild(i, 2)) + Abs(pPosY - NotenBild(i, 3))
+            If pAbstand < pAbstandMin Then
+                pAbstandMin = pAbstand
+                gefunden = i
+            End If
+        Next i
+        If gefunden = 0 Then Exit Sub
+
+        lblinfo.Text = lblinfo.Text & vbCrLf & frmZitherSprache.UebersetzenWort("Wert") & " " & NotenBild(gefunden, 4)
+        ' Notenname wie lblReferenzSaite: deutsch mit Oktav-Strichen, sonst mit Oktav-Nummer
+        If NotenBild(gefunden, 5) <> 0 Then lblinfo.Text = lblinfo.Text & "   " & NotenName(NotenBild(gefunden, 8), If(Sprache = "D", 4, 5))
+        lblinfo.Text = lblinfo.Text & "   " & frmZitherSprache.UebersetzenWort("Stimme") & " " & NotenBild(gefunden, 9)
     End Sub
 
 End Class

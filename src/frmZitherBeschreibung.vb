@@ -5,6 +5,7 @@
 Public Class frmZitherBeschreibung
 
     Private Sub frmZitherBeschreibung_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        frmZitherSprache.FensterUmschalten(Me)
         HilfeBeschreibungOffen = True
     End Sub
 

@@ -4,6 +4,7 @@
 Public Class frmZitherMasse
 
     Private Sub frmZitherMasse_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        frmZitherSprache.FensterUmschalten(Me)
         ZitherMasseOffen = True
         nudSaitenAbstand.Value = CDec(Math.Min(20, Math.Max(1, InstrumentSaitenAbstand(10))))
     End Sub

@@ -141,6 +141,14 @@ Public Class frmZitherSprache
         TextUmschalten("ZitherScanner", "ZitherScanner", ZitherScanner.Text, Sub(t) ZitherScanner.Text = t)
     End Sub
 
+    ''' <summary>Titel und Texte eines weiteren Fensters (Suchen, Vergleichen ...) in die eingestellte Sprache umschalten.</summary>
+    Public Sub FensterUmschalten(ByVal Fenster As Form)
+        For Each c As Control In Fenster.Controls
+            ControlUmschalten(Fenster.Name, c)
+        Next
+        TextUmschalten(Fenster.Name, Fenster.Name, Fenster.Text, Sub(t) Fenster.Text = t)
+    End Sub
+
     ' Steuerelement und alle enthaltenen (auch Menüleisten) umschalten. Textfelder enthalten Benutzertext.
     Private Sub ControlUmschalten(ByVal Formular As String, ByVal c As Control)
         If TypeOf c Is TextBoxBase Then Exit Sub
@@ -188,6 +196,9 @@ Public Class frmZitherSprache
     Public Sub SpracheTitelNotenblatt()
         Dim t As String = frmZither.lblTitelStimme.Text
         t = Replace(t, " und ", " " & UebersetzenWort("und") & " ")
+        ' Stimmen mit dem deutschen Standardnamen (z.B. aus einer Datei) in der eingestellten Sprache
+        t = Replace(t, "1.Stimme", UebersetzenWort("1.Stimme"))
+        t = Replace(t, "2.Stimme", UebersetzenWort("2.Stimme"))
         If frmZither.lblTitelStimme.Text <> t Then frmZither.lblTitelStimme.Text = t
     End Sub
 #End Region

@@ -4,4 +4,7 @@
 ''' </summary>
 Public Class frmZitherStartZeit
 
+    Private Sub frmZitherStartZeit_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        frmZitherSprache.FensterUmschalten(Me)
+    End Sub
 End Class

@@ -31,6 +31,7 @@ Public Class frmZitherSuchen
     Private OrdnerDateien As New List(Of String)
 
     Private Sub frmZitherSuchen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        frmZitherSprache.FensterUmschalten(Me)
         SuchTextKategorieFüllen()
         SuchTextLandFüllen()
         SuchTextRegionFüllen()
