@@ -196,9 +196,12 @@ Public Class frmZitherSprache
     Public Sub SpracheTitelNotenblatt()
         Dim t As String = frmZither.lblTitelStimme.Text
         t = Replace(t, " und ", " " & UebersetzenWort("und") & " ")
-        ' Stimmen mit dem deutschen Standardnamen (z.B. aus einer Datei) in der eingestellten Sprache
-        t = Replace(t, "1.Stimme", UebersetzenWort("1.Stimme"))
-        t = Replace(t, "2.Stimme", UebersetzenWort("2.Stimme"))
+        ' Stimmen ohne eigenen Namen (Standardname einer Sprache, z.B. aus einer Datei) heissen wie
+        ' der Standardname der eingestellten Sprache, hier und in den Menüs
+        For Each Sp As String In {"D", "F", "E"}
+            If StimmeBezeichnung1 = InSprache("1.Stimme", Sp) Then t = Replace(t, StimmeBezeichnung1, StimmeBezeichnung1Default) : StimmeBezeichnung1 = StimmeBezeichnung1Default
+            If StimmeBezeichnung2 = InSprache("2.Stimme", Sp) Then t = Replace(t, StimmeBezeichnung2, StimmeBezeichnung2Default) : StimmeBezeichnung2 = StimmeBezeichnung2Default
+        Next
         If frmZither.lblTitelStimme.Text <> t Then frmZither.lblTitelStimme.Text = t
     End Sub
 #End Region
