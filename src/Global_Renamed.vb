@@ -241,7 +241,7 @@ Module Global_Renamed
     Public SearchInfoText As String
     Public StatusSpeichernUnter As String = ""
     Public ZitherEinstellungen As String
-    Public ZitherEinstellungenAlt As String = "ZitherEinstellungenAlt.txt"  'Dateiname, beim Beenden mit Pfad ergänzt
+    Public ZitherEinstellungenAlt As String = "ZitherEinstellungenAlt.txt"  'Dateiname im Ordner Pfad (beim Schliessen geschrieben)
     Public NotenTextDateiName As String = "ZitherNotenTexte.txt"           'Dateiname der Notentexte in Pfad
 
     '----- Stückdaten -----

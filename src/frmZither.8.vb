@@ -351,9 +351,7 @@ Partial Friend Class frmZither
 		Dim ProgrammEnde As Short
 		' Settings are written before the save question, on every close.
 		SubRoutinen.EinstellungenSpeichern(ZitherEinstellungen)
-		' This prepends Pfad to the global itself, so it must run only once.
-		ZitherEinstellungenAlt = Pfad & ZitherEinstellungenAlt
-		SubRoutinen.EinstellungenSpeichern(ZitherEinstellungenAlt)
+		SubRoutinen.EinstellungenSpeichern(Pfad & ZitherEinstellungenAlt)
 		If DatenGeändert = True Then
 			' This compares strings and is true for any non-empty name.
 			If PfadUndDateiName > vbNullString Then

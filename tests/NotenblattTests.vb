@@ -57,7 +57,7 @@ Public Class NotenblattTests
                            GetType(Control).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(p, {e})
                        End Sub
         Auslösen("OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
-        Auslösen("OnMouseClick", New MouseEventArgs(taste, 1, x, y, 0))
+        If klicks > 0 Then Auslösen("OnMouseClick", New MouseEventArgs(taste, 1, x, y, 0))
         If klicks = 2 Then Auslösen("OnMouseDoubleClick", New MouseEventArgs(taste, 2, x, y, 0))
     End Sub
 
@@ -162,5 +162,42 @@ Public Class NotenblattTests
         Maus(NotenBlattLinkerRand + 200, ZeileY(1) + NotenPosY(9) + 1, klicks:=2)
         Assert.Equal(1, pNotenBildMax)
         Assert.Equal(400, NotenBild(1, 2))
+    End Sub
+
+    ' Notenblatt-Kontrolle: ein Takt, der die 4/4 nicht füllt, bekommt die Fehlerfarbe;
+    ' Auftakt und offene 1/1-Zeile nicht
+    <Fact>
+    Public Sub KontrolleMarkiertTakteDieDieTaktartNichtFüllen()
+        Dim Auftakt = Note(1, 100, 9, 8)
+        Zeichen(1, 130, 103)
+        Dim Voll = Note(1, 150, 9, 16)
+        Note(1, 200, 4, 32, 2)
+        Note(1, 220, 9, 16)
+        Zeichen(1, 270, 103)
+        Dim Kurz = Note(1, 300, 9, 16)
+        Dim Pause = Zeichen(1, 330, 8)
+        Zeichen(1, 360, 103)
+        Taktart(2) = 11
+        Dim Offen = Note(2, 100, 9, 8)
+        Zeichen(2, 130, 103)
+
+        f.mnuEinstellungenNotenblattKontrolleEin.PerformClick()
+        Assert.Equal({False, False, True, True, False}, {NotenBildFehler(Auftakt) <> "", NotenBildFehler(Voll) <> "", NotenBildFehler(Kurz) <> "", NotenBildFehler(Pause) <> "", NotenBildFehler(Offen) <> ""})
+        f.mnuEinstellungenNotenblattKontrolleAus.PerformClick()
+        Assert.True(NotenBildFehler(Kurz) = "")
+    End Sub
+
+    ' Hilfe -> Info: lblinfo zeigt Zeile, x / y und den Eintrag unter der Maus
+    <Fact>
+    Public Sub InfoZeigtDenEintragUnterDerMaus()
+        Note(1, 200, 9, 8, 2)
+        NotenblattZeichnen(ObersteZeile)
+        f.mnuHilfeInfo.PerformClick()
+        Try
+            Maus(NotenBlattLinkerRand + 202, ZeileY(1) + NotenPosY(9) + 1, klicks:=0)
+            Assert.Equal("Zeile 1   x=202   y=" & (NotenPosY(9) + 1) & vbCrLf & "Wert 8   a'   Stimme 2", f.lblinfo.Text)
+        Finally
+            f.mnuHilfeInfo.PerformClick()
+        End Try
     End Sub
 End Class

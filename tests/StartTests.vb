@@ -97,4 +97,28 @@ Public Class StartTests
         Assert.Equal(wortErwartet, Formulare.frmZitherSprache.UebersetzenWort("Transponier-Fehler"))
         Sprache = "D"
     End Sub
+
+    ' Alte Einstellung lesen liest, was das Schliessen nach Pfad & ZitherEinstellungenAlt schrieb
+    <Fact>
+    Public Sub AlteEinstellungKommtAusDerBeimSchliessenGeschriebenenDatei()
+        ZitherEinstellungen = Ordner & "\ZitherEinstellungen.txt"
+        SubRoutinen.EinstellungenLesen()
+        Pfad = Ordner & "\"
+        Sprache = "E"
+        SubRoutinen.EinstellungenSpeichern(ZitherEinstellungen)
+        Sprache = "D"
+        MidiTempo = 9
+        SubRoutinen.EinstellungenSpeichern(Ordner & "\ZitherEinstellungenAlt.txt")
+
+        Dim f = Starten(Ordner)
+        Try
+            Assert.Equal("E", Sprache)
+            f.mnuEinstellungenAlteEinstellungLesen.PerformClick()
+            Assert.Equal("D", Sprache)
+            Assert.Equal(9, MidiTempo)
+            Assert.Equal("Datei", f.mnuDatei.Text)
+        Finally
+            f.Close()
+        End Try
+    End Sub
 End Class

@@ -165,4 +165,23 @@ Public Class SuchenTests
         Assert.Equal(2, VergleichNoten(1, 4, 1))
     End Sub
 
+
+    ' In Englisch: Stück Information beschriftet, Stimmen mit deutschem Standardnamen aus der Datei übersetzt
+    <Fact>
+    Public Sub StückInformationUndStimmenFolgenDerSprache()
+        Speichern("Lied", "Lied", "Anna", Walzer, {1, 100, 1, 4, 1, 47, 10})
+        Dim Sp = Formulare.frmZitherSprache
+        Sp.Show()
+        Sp.optEnglish.Checked = True
+        Sp.butOK.PerformClick()
+        Try
+            SubRoutinen.DateiLesen()
+            f.mnuAnsichtErsteStimmeOriginal.PerformClick()
+            Assert.Equal("( 1st voice  original )", f.lblTitelStimme.Text)
+            f.mnuAnsichtStückInfo.PerformClick()
+            Assert.Equal({"Piece data", "Piece name", "Category", "Occasion", "Search"}, {Formulare.frmZitherSuchen.gbxStückDaten.Text, Formulare.frmZitherSuchen.lblStückName.Text, Formulare.frmZitherSuchen.lblKategorie.Text, Formulare.frmZitherSuchen.lblAnlass.Text, Formulare.frmZitherSuchen.Text})
+        Finally
+            Sprache = "D"
+        End Try
+    End Sub
 End Class
