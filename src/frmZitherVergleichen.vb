@@ -84,7 +84,7 @@ Public Class frmZitherVergleichen
         lblVergleichen.Text = IO.Path.GetFileName(Datei) & vbCrLf &
             Fehler1 & " " & frmZitherSprache.UebersetzenSatz("Einträge nur in dieser Datei (farbig markiert)") & vbCrLf &
             Fehler2 & " " & frmZitherSprache.UebersetzenSatz("Einträge nur im Notenblatt")
-        Text = frmZitherSprache.UebersetzenWort("Vergleichen")
+        Me.Text = frmZitherSprache.UebersetzenWort("Vergleichen")
         Me.Show()
     End Sub
 
