@@ -141,6 +141,14 @@ Public Class frmZitherSprache
         TextUmschalten("ZitherScanner", "ZitherScanner", ZitherScanner.Text, Sub(t) ZitherScanner.Text = t)
     End Sub
 
+    ''' <summary>Titel und Texte eines weiteren Fensters (Suchen, Vergleichen ...) in die eingestellte Sprache umschalten.</summary>
+    Public Sub FensterUmschalten(ByVal Fenster As Form)
+        For Each c As Control In Fenster.Controls
+            ControlUmschalten(Fenster.Name, c)
+        Next
+        TextUmschalten(Fenster.Name, Fenster.Name, Fenster.Text, Sub(t) Fenster.Text = t)
+    End Sub
+
     ' Steuerelement und alle enthaltenen (auch Menüleisten) umschalten. Textfelder enthalten Benutzertext.
     Private Sub ControlUmschalten(ByVal Formular As String, ByVal c As Control)
         If TypeOf c Is TextBoxBase Then Exit Sub
@@ -188,6 +196,12 @@ Public Class frmZitherSprache
     Public Sub SpracheTitelNotenblatt()
         Dim t As String = frmZither.lblTitelStimme.Text
         t = Replace(t, " und ", " " & UebersetzenWort("und") & " ")
+        ' Stimmen ohne eigenen Namen (Standardname einer Sprache, z.B. aus einer Datei) heissen wie
+        ' der Standardname der eingestellten Sprache, hier und in den Menüs
+        For Each Sp As String In {"D", "F", "E"}
+            If StimmeBezeichnung1 = InSprache("1.Stimme", Sp) Then t = Replace(t, StimmeBezeichnung1, StimmeBezeichnung1Default) : StimmeBezeichnung1 = StimmeBezeichnung1Default
+            If StimmeBezeichnung2 = InSprache("2.Stimme", Sp) Then t = Replace(t, StimmeBezeichnung2, StimmeBezeichnung2Default) : StimmeBezeichnung2 = StimmeBezeichnung2Default
+        Next
         If frmZither.lblTitelStimme.Text <> t Then frmZither.lblTitelStimme.Text = t
     End Sub
 #End Region
