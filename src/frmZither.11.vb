@@ -255,6 +255,7 @@ Partial Friend Class frmZither
             End If
 
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
 
         End If
     End Sub
@@ -335,6 +336,7 @@ Partial Friend Class frmZither
                 KorrekturLinieAufAktiv = 0
             End If
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -350,6 +352,7 @@ Partial Friend Class frmZither
                 AbwechselndeNotenFarbenAktiv = AbwechselndeNotenFarbenAktiv And 2
             End If
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -362,6 +365,7 @@ Partial Friend Class frmZither
                 AbwechselndeNotenFarbenAktiv = AbwechselndeNotenFarbenAktiv And 1
             End If
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -549,6 +553,7 @@ Partial Friend Class frmZither
                 TextMitRahmen = 0
             End If
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 End Class

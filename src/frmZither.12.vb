@@ -355,6 +355,7 @@ Partial Friend Class frmZither
             AkkordGrösser = hscAkkordGrösser.Value
             lblAkkordGrösserWert.Text = AkkordGrösser
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
     Private Sub cmdAbspielenSchliessen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAbspielenSchliessen.Click

@@ -439,6 +439,7 @@ Partial Friend Class frmZither
 			If optZiffernDur.Checked = True Then
 				AkkordWahl = 1
 				DatenGeändert = True
+				ZitherblattNeuAnordnen()
 			End If
 		End If
 	End Sub
@@ -448,6 +449,7 @@ Partial Friend Class frmZither
 			If optBuchstaben.Checked = True Then
 				AkkordWahl = 2
 				DatenGeändert = True
+				ZitherblattNeuAnordnen()
 			End If
 		End If
 	End Sub
@@ -457,6 +459,7 @@ Partial Friend Class frmZither
 			If optZiffernImmer.Checked = True Then
 				AkkordWahl = 3
 				DatenGeändert = True
+				ZitherblattNeuAnordnen()
 			End If
 		End If
 	End Sub
@@ -466,6 +469,7 @@ Partial Friend Class frmZither
 			If optBuchstabenNeu.Checked = True Then
 				AkkordWahl = 4
 				DatenGeändert = True
+				ZitherblattNeuAnordnen()
 			End If
 		End If
 	End Sub
@@ -476,6 +480,7 @@ Partial Friend Class frmZither
 			If optKeineAkkorde.Checked = True Then
 				AkkordWahl = 0
 				DatenGeändert = True
+				ZitherblattNeuAnordnen()
 			End If
 		End If
 	End Sub

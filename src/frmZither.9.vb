@@ -18,6 +18,7 @@ Partial Friend Class frmZither
             Else : ZeichnenQuer = False
             End If
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -37,6 +38,7 @@ Partial Friend Class frmZither
                 chkAkkordeBeiPausenSchlag1.Checked = False
             End If
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -50,6 +52,7 @@ Partial Friend Class frmZither
             Else : AkkordBeiPausen = 0
             End If
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -70,6 +73,7 @@ Partial Friend Class frmZither
                 End If
             End If
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -86,6 +90,7 @@ Partial Friend Class frmZither
                 End If
             End If
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -98,6 +103,7 @@ Partial Friend Class frmZither
                 AkkordMollX = 0
             End If
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -362,6 +368,18 @@ Partial Friend Class frmZither
 
     'Menü Zitherblatt-Layout ______________________________________________________________________________
 
+    ' Steuerelemente des Zitherblatts: das gezeigte Blatt gleich mit dem neuen Wert anordnen und
+    ' zeichnen, wie der Menüpunkt, der es zeigt
+    Private Sub ZitherblattNeuAnordnen()
+        Select Case ZitherBeideStimmen
+            Case "ja" : mnuZitherBlattBeideStimmen_Click(Nothing, Nothing)
+            Case "zwei" : mnuZitherBlattZweiStimmig_Click(Nothing, Nothing)
+            Case "tiefhoch1" : mnuZitherBlattStimme1TiefHoch_Click(Nothing, Nothing)
+            Case "tiefhoch2" : mnuZitherBlattStimme2TiefHoch_Click(Nothing, Nothing)
+            Case Else : If ZitherStimme = 2 Then mnuZitherBlattZweiteStimme_Click(Nothing, Nothing) Else mnuZitherBlattErsteStimme_Click(Nothing, Nothing)
+        End Select
+    End Sub
+
 
     Private Sub vscUntererRand_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles vscUntererRand.Scroll
         ' Holds the margin from before this scroll so that the case of exactly 30 can tell which
@@ -405,6 +423,7 @@ Partial Friend Class frmZither
             lblUntererRand.Text = CStr(ZBUntererRand)
 
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -414,6 +433,7 @@ Partial Friend Class frmZither
             ZBLinkerRand = (vscLinkerRand.Minimum + vscLinkerRand.Maximum) - vscLinkerRand.Value
             lblLinkerRand.Text = CStr(ZBLinkerRand)
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -424,6 +444,7 @@ Partial Friend Class frmZither
             ZBNotenHöhe1 = ((vscNotenHöhe1.Minimum + vscNotenHöhe1.Maximum) - vscNotenHöhe1.Value) / 10
             lblNotenHöhe1.Text = Format(ZBNotenHöhe1, "0.0")
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -433,6 +454,7 @@ Partial Friend Class frmZither
             ZBNotenHöhe2 = ((vscNotenHöhe2.Minimum + vscNotenHöhe2.Maximum) - vscNotenHöhe2.Value) / 10
             lblNotenHöhe2.Text = Format(ZBNotenHöhe2, "0.0")
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -442,6 +464,7 @@ Partial Friend Class frmZither
             ZBNotenAbstand1 = ((vscNotenAbstand1.Minimum + vscNotenAbstand1.Maximum) - vscNotenAbstand1.Value) / 10
             lblNotenAbstand1.Text = Format(ZBNotenAbstand1, "0.0")
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -451,6 +474,7 @@ Partial Friend Class frmZither
             ZBNotenAbstand2 = ((vscNotenAbstand2.Minimum + vscNotenAbstand2.Maximum) - vscNotenAbstand2.Value) / 10
             lblNotenAbstand2.Text = Format(ZBNotenAbstand2, "0.0")
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         End If
     End Sub
 
@@ -756,6 +780,7 @@ Partial Friend Class frmZither
             ' The reference string choice is reset whenever an existing instrument is picked.
             ReferenzSaiteWahl = 0
             DatenGeändert = True
+            ZitherblattNeuAnordnen()
         Else
             lblInstrument.Text = "Nr." & CStr(InstrumentNummer) & vbNewLine & frmZitherSprache.UebersetzenWort("Instrument") & vbNewLine & _
                                  frmZitherSprache.UebersetzenWort("fehlt !")
