@@ -325,13 +325,16 @@ ZitherBlattErsteStimme_:
         lblTitelStimme.Text = StimmeBezeichnung1 & "  *  " & TonartText & "  *  " & TaktartText & "  *  " & AkkordeUmschaltText & "  *  " & InstrumentNameZeile1(InstrumentNummer) & " " & InstrumentNameZeile2(InstrumentNummer)
         ' A mode that differs from the file's clears the three text fields of row 1 to their
         ' default text and marks the file for saving under a new name. A matching mode clears that
-        ' mark.
+        ' mark. A redraw from the panel controls (ZitherblattNeuAnordnen, no sender) keeps the
+        ' placed text fields.
         If ZitherBeideStimmen <> ZitherBeideStimmenDatei Then
-            For Zeile = 1 To 3
-                TextFeldBelegt(1, Zeile) = 0
-                TextFeldText(1, Zeile) = FeldStandartText(1, Zeile)
-            Next
-            TextfelderRuhePosition()
+            If sender IsNot Nothing Then
+                For Zeile = 1 To 3
+                    TextFeldBelegt(1, Zeile) = 0
+                    TextFeldText(1, Zeile) = FeldStandartText(1, Zeile)
+                Next
+                TextfelderRuhePosition()
+            End If
             DatenGeändert = True
             StatusSpeichernUnter = "BeideStimmen"
         Else
