@@ -6,7 +6,9 @@
 ''' </summary>
 Public Class frmZitherblattDekoder
 
-    ' Pixel je 1/32 auf dem Notenblatt (Viertel = 40); Noten ab NotenAnfangX + 10, Taktstriche 5 davor
+    ' Pixel je 1/32 auf dem Notenblatt (Viertel = 40). Wie beim MusicXML-Lesen beginnt jeder Takt mit
+    ' 2 * xRaster Platz: dort stehen Taktstrich, Wiederholung und Teil-Nummer, die Noten danach.
+    ' Akkorde, Pausen, Striche und Teile kommen aus der ersten Stimme (die zweite hat dieselben).
     Private Const xJeZweiunddreissigstel As Integer = 5
 
     Private Sub frmZitherblattDekoder_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
@@ -19,7 +21,8 @@ Public Class frmZitherblattDekoder
 
     ''' <summary>Formular zeigen und das Dekodieren starten.</summary>
     Public Sub ZitherblattDekodierung()
-        Dim p, q, t, x, zeile, lage, ton, stimme, takt, zeilenDauer, anzahl As Integer
+        Dim p, q, t, x, zeile, lage, ton, stimme, takt, zeilenDauer, anzahl, versatz, zeileAlt As Integer
+        Dim strich As Boolean
         Dim taktartAlt As Short = Taktart(1)
         Dim ersteStimme As Integer = CInt(BlattDaten(1, 5))
 
@@ -28,10 +31,10 @@ Public Class frmZitherblattDekoder
             Exit Sub
         End If
 
-        ' Eine Zeile fasst ganze Takte, höchstens 120/32 (600 der 640 Pixel von NotenAnfangX bis NotenEndeX)
+        ' Eine Zeile fasst ganze Takte mit ihrem Platz davor in 600 der 640 Pixel von NotenAnfangX bis NotenEndeX
         takt = 32
         If taktartAlt Mod 10 > 0 Then takt = (taktartAlt \ 10) * 32 \ (taktartAlt Mod 10)
-        zeilenDauer = takt * Math.Max(1, 120 \ takt)
+        zeilenDauer = takt * Math.Max(1, 600 \ (takt * xJeZweiunddreissigstel + 2 * xRaster))
 
         Array.Clear(NotenBild, 0, NotenBild.Length)
         Array.Clear(Sort, 0, Sort.Length)
@@ -46,15 +49,19 @@ Public Class frmZitherblattDekoder
         For p = 1 To pBlattDatenMax
             ' Der zweite Block zählt nur mit einer anderen Stimme (nicht die versetzte Kopie bei tief/hoch)
             If BlattDaten(p, 10) = 2 And CInt(BlattDaten(p, 5)) = ersteStimme Then Exit For
-            If p > 1 And BlattDaten(p, 10) = 2 And BlattDaten(p - 1, 10) <> 2 Then t = 0
+            If p > 1 And BlattDaten(p, 10) = 2 And BlattDaten(p - 1, 10) <> 2 Then t = 0 : zeileAlt = 0
             stimme = CInt(BlattDaten(p, 5))
             zeile = t \ zeilenDauer + 1
-            x = NotenAnfangX + 10 + (t Mod zeilenDauer) * xJeZweiunddreissigstel
-            If BlattDaten(p, 1) = 4 And t Mod zeilenDauer = 0 And t > 0 Then
-                ' Taktstrich am Zeilenende
+            x = t Mod zeilenDauer
+            If (BlattDaten(p, 1) = 4 Or BlattDaten(p, 1) = 6) And x = 0 And t > 0 Then
+                ' Taktstrich und Wiederholung Ende am Zeilenende
                 zeile = zeile - 1
-                x = NotenAnfangX + 10 + zeilenDauer * xJeZweiunddreissigstel
+                x = zeilenDauer
             End If
+            ' Der Zeilenanfang gilt als Strich; nach einem Strich rücken Akkord, Note und Pause 2 * xRaster weiter
+            If zeile <> zeileAlt Then versatz = 0 : strich = True : zeileAlt = zeile
+            If strich And BlattDaten(p, 1) <= 3 Then versatz = versatz + 2 * xRaster : strich = False
+            x = NotenAnfangX + x * xJeZweiunddreissigstel + versatz
             If zeile > ZeilenMax Then
                 MsgBox(frmZitherSprache.UebersetzenSatz("Das Notenblatt hat mehr als 9 Zeilen !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> Der Rest wird nicht ausgegeben"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Zitherblatt-Dekoder"))
                 Exit For
@@ -79,17 +86,20 @@ Public Class frmZitherblattDekoder
                     t = t + CInt(BlattDaten(p, 4))
                     anzahl = anzahl + 1
                 Case 2
-                    XML_Zeile(q, zeile, x, NotenPosY(10), CInt(BlattDaten(p, 4)), 0, 0, 10, stimme)
+                    If stimme = ersteStimme Then XML_Zeile(q, zeile, x, NotenPosY(10), CInt(BlattDaten(p, 4)), 0, 0, 10, stimme)
                     t = t + CInt(BlattDaten(p, 4))
                 Case 3
-                    XML_Zeile(q, zeile, x, NotenPosY(0) + 8, CInt(BlattDaten(p, 4)), 0, 0, 0, 0)
-                    If BlattDaten(p, 7) = 1 Then XML_Zeile(q, zeile, x + 8, NotenPosY(0) + 8, 109, 0, 0, 0, 0)
-                Case 4
-                    If stimme = ersteStimme Then XML_Zeile(q, zeile, x - 5, NotenPosY(10), 103, 0, 0, 10, 0)
-                Case 5
-                    If stimme = ersteStimme Then XML_Zeile(q, zeile, x - 5, NotenPosY(10), 104, 0, 0, 10, 0)
-                Case 6
-                    If stimme = ersteStimme Then XML_Zeile(q, zeile, x - 5, NotenPosY(10), 105, 0, 0, 10, 0)
+                    If stimme = ersteStimme Then
+                        XML_Zeile(q, zeile, x, NotenPosY(0) + 8, CInt(BlattDaten(p, 4)), 0, 0, 0, 0)
+                        If BlattDaten(p, 7) = 1 Then XML_Zeile(q, zeile, x + 8, NotenPosY(0) + 8, 109, 0, 0, 0, 0)
+                    End If
+                Case 4, 5, 6
+                    ' Taktstrich 103, Wiederholung Anfang 104 / Ende 105 auf der Mittellinie
+                    If stimme = ersteStimme Then XML_Zeile(q, zeile, x, NotenPosY(10), CInt(BlattDaten(p, 1)) + 99, 0, 0, 10, 0)
+                    strich = True
+                Case 7
+                    ' Teil-Nummer 111..114 über der Zeile
+                    If stimme = ersteStimme Then XML_Zeile(q, zeile, x, -NotenPosY(0) - 6, CInt(BlattDaten(p, 4)) + 110, 0, 0, 0, 0)
             End Select
         Next
 
