@@ -265,4 +265,31 @@ Public Class ZitherblattTests
         Menü(f.mnuZitherBlattErsteStimme)
         Assert.Equal(1, Enumerable.Range(1, pBlattDatenMax).Count(Function(p) BlattDaten(p, 1) = 3 And BlattDaten(p, 4) = 71))
     End Sub
+
+    <Fact>
+    Public Sub SteuerelementOrdnetDasGezeigteBlattGleichNeuAn()
+        StückZweistimmig()
+        Menü(f.mnuZitherBlattBeideStimmen)
+        TextFeldBelegt(1, 1) = 1                        ' ein gesetztes Textfeld bleibt stehen
+        f.vscUntererRand.Value -= 5                     ' "unten" fünfmal nach oben
+        GetType(ScrollBar).GetMethod("OnScroll", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.vscUntererRand, {New ScrollEventArgs(ScrollEventType.EndScroll, f.vscUntererRand.Value)})
+        Assert.Equal({"6@20.0", "8@23.0", "10@26.0", "11@29.0", "13@32.0"}, Noten(1, pBlattDatenMitte))
+        Assert.Equal(5, Noten(pBlattDatenMitte + 2, pBlattDatenMax).Count)
+        Assert.Equal(1S, TextFeldBelegt(1, 1))
+    End Sub
+
+    <Fact>
+    Public Sub DekoderGibtJedesZeichenEinmalNebenDieNoten()
+        StückZweistimmig()
+        Zeichen(110, 111, -56) : Zeichen(112, 104, 0) : Zeichen(280, 112, -56) : Zeichen(360, 105, 0)
+        SubRoutinen.SortierenNotenBild()
+        Menü(f.mnuZitherBlattBeideStimmen)
+        Menü(f.mnuZitherBlattDekodieren)
+        ' Teil und Striche vor dem Platz ihres Takts, Akkorde unter ihrer Note
+        Dim Symbole = Enumerable.Range(1, pNotenBildMax).Select(Function(k) Sort(k)).Where(Function(i) NotenBild(i, 5) = 0) _
+                      .Select(Function(i) NotenBild(i, 4) & "@" & NotenBild(i, 2)).ToList()
+        Assert.Equal({"111@100", "104@100", "67@120", "103@280", "112@280", "71@300", "105@380"}, Symbole)
+        Assert.Equal(10, Enumerable.Range(1, pNotenBildMax).Count(Function(i) NotenBild(i, 5) <> 0))
+        Formulare.frmZitherblattDekoder.Close()
+    End Sub
 End Class
