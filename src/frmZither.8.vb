@@ -442,6 +442,7 @@ Partial Friend Class frmZither
 			If optZiffernDur.Checked = True Then
 				AkkordWahl = 1
 				DatenGeändert = True
+				ZitherblattNeuAnordnen()
 			End If
 		End If
 	End Sub
@@ -451,6 +452,7 @@ Partial Friend Class frmZither
 			If optBuchstaben.Checked = True Then
 				AkkordWahl = 2
 				DatenGeändert = True
+				ZitherblattNeuAnordnen()
 			End If
 		End If
 	End Sub
@@ -460,6 +462,7 @@ Partial Friend Class frmZither
 			If optZiffernImmer.Checked = True Then
 				AkkordWahl = 3
 				DatenGeändert = True
+				ZitherblattNeuAnordnen()
 			End If
 		End If
 	End Sub
@@ -469,6 +472,7 @@ Partial Friend Class frmZither
 			If optBuchstabenNeu.Checked = True Then
 				AkkordWahl = 4
 				DatenGeändert = True
+				ZitherblattNeuAnordnen()
 			End If
 		End If
 	End Sub
@@ -479,6 +483,7 @@ Partial Friend Class frmZither
 			If optKeineAkkorde.Checked = True Then
 				AkkordWahl = 0
 				DatenGeändert = True
+				ZitherblattNeuAnordnen()
 			End If
 		End If
 	End Sub
