@@ -136,9 +136,12 @@ Module SubroutinenDrucken
         If g.PageUnit = GraphicsUnit.Point Then proZoll = 72
         If g.PageUnit = GraphicsUnit.Inch Then proZoll = 1
         If g.PageUnit = GraphicsUnit.Document Then proZoll = 300
+        ' libgdiplus rechnet eine Begrenzung (Clip, z.B. ein Blatt von zwei) beim Umstellen mit um: sie wird danach wieder gesetzt
+        Dim begrenzung As RectangleF = g.ClipBounds
         zustand = g.Save()
         g.PageUnit = GraphicsUnit.Pixel
         g.ScaleTransform(g.DpiX / proZoll, g.DpiY / proZoll)
+        g.SetClip(begrenzung)
         Using f As New Font(font.FontFamily, font.SizeInPoints * proZoll / 96, font.Style, GraphicsUnit.Point)
             g.DrawString(text, f, brush, feld, format)
         End Using

@@ -196,4 +196,22 @@ Public Class DruckenTests
         f.mnuDruckenSchwarzWeiss.PerformClick()
         Assert.Equal({"Drucker-Meldung"}, Titel)
     End Sub
+
+    <Fact>
+    Public Sub ZweiBlätterJedesMitFusszeileUndTextfeld()
+        Dim weiter As Boolean
+        ErsteStimmeZitherblatt()
+        ZweiBlätter = True
+        TrennLinieX = 100
+        ' je ein Textfeld auf jedem Blatt
+        For k = 1 To 2
+            TextFeldBelegt(1, k) = 1 : TextFeldText(1, k) = "MMMM" : TextFeldXPos(1, k) = 50 + 100 * (k - 1) : TextFeldYPos(1, k) = 100
+        Next
+        Dim seite1 = Seite("PrintZitherblatt_PrintPage", weiter)
+        Dim seite2 = Seite("PrintZitherblatt_PrintPage", weiter)
+        For Each s In {seite1, seite2}
+            Assert.True(Tinte(s, Mm(20), Mm(ZBBlattHöhe - 3), 20) > 0)   ' Fusszeile ab 10 mm, 4 mm über dem unteren Rand
+            Assert.True(Tinte(s, Mm(55), Mm(103), 15) > 0)               ' Textfeld 50 mm rechts der Blattkante
+        Next
+    End Sub
 End Class
