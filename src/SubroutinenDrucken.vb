@@ -331,8 +331,7 @@ Module SubroutinenDrucken
         For k = 1 To 3
             If TextFeldBelegt(TextStimme, k) = 1 Then
                 Dim feld As New RectangleF(DX(TextFeldXPos(TextStimme, k)), TextFeldYPos(TextStimme, k) - DruckVersatzY, TextFeldBreite(TextStimme, k), TextFeldHöhe(TextStimme, k))
-                Dim stil As FontStyle = If(SchriftFett(TextStimme, k) = 1, FontStyle.Bold, FontStyle.Regular) Or If(SchriftSchräg(TextStimme, k) = 1, FontStyle.Italic, FontStyle.Regular)
-                Using font As New Font(SchriftName(TextStimme, k), Math.Max(1, SchriftGrösse(TextStimme, k)), stil)
+                Using font As New Font(SchriftName(TextStimme, k), Math.Max(1, SchriftGrösse(TextStimme, k)), ZitherText.TextFeldStil(TextStimme, k))
                     TextDrucken(g, TextFeldText(TextStimme, k), font, Brushes.Black, feld)
                 End Using
                 If TextMitRahmen = 1 Then g.DrawRectangle(New Pen(Color.Black, fein), feld.X, feld.Y, feld.Width, feld.Height)

@@ -590,19 +590,45 @@ Module ZitherBlatt
             Next
         End If
 
+        ' ----- Korrekturen, nur gezeichnet und gedruckt (BlattDaten bleiben): yK(p) = gezeichnete Lage der Zeile p -----
+        ' Linie auf: die Stimme läuft auf dem Blatt aufwärts; jede Verbindungslinie steigt mindestens um 20 % ihrer Breite
+        ' quer zu den Saiten, mit "Linie auf steil" (KorrekturLinieAufAktiv) um 50 %. Wäre sie flacher, rücken die Note und
+        ' alles danach höher (bei Stimme1 + Stimme2 auch die zweite Stimme, die darüber liegt).
+        ' Schräger Blick (gewählte Lesart): der Spieler sitzt am unteren Blattrand und sieht das Blatt unter den Saiten schräg;
+        ' was weiter weg liegt, sieht er weiter oben. Jede Lage über dem unteren Blattrand wird darum um
+        ' KorrekturSchrägerBlickProzent % länger (y * (1 + Prozent / 100)); quer zu den Saiten bleibt alles.
+        Dim yK(UBound(BlattDaten, 1)) As Single
+        Dim versatz As Single = 0
+        Dim steil As Single = If(KorrekturLinieAufAktiv = 1, 0.5F, 0.2F)
+        Dim schräg As Single = If(KorrekturSchrägerBlickAktiv = 1, 1 + KorrekturSchrägerBlickProzent / 100, 1)
+        q = 0
+        For p = 1 To pMax
+            If BlattDaten(p, 10) = 2 And BlattDaten(p - 1, 10) <> 2 And ZitherBeideStimmen <> "ja" Then versatz = 0
+            If BlattDaten(p, 1) = 1 Then
+                If q > 0 Then versatz = versatz + Math.Max(0, steil * Math.Abs(BlattDaten(p, 2) - BlattDaten(q, 2)) - (BlattDaten(p, 6) - BlattDaten(q, 6)))
+                ' was vor der Note auf ihrer Höhe eingetragen ist (Akkord, Taktstrich), rückt mit ihr
+                For k = p - 1 To q + 1 Step -1
+                    If BlattDaten(k, 6) = BlattDaten(p, 6) Then yK(k) = (BlattDaten(k, 6) + versatz) * schräg
+                Next
+                q = p
+            End If
+            If BlattDaten(p, 1) = 8 Then q = 0
+            yK(p) = (BlattDaten(p, 6) + versatz) * schräg
+        Next
+
         ' Breite der Noten über alle Saiten eines Blocks (für Linien quer)
         Dim xLinks As Single = SaiteX(1) - 3
         Dim xRechts As Single = SaiteX(SaitenAnzahl) + 3
         If ZitherBeideStimmen = "ja" And pBlattDatenMitte > 0 And pBlattDatenMax > pBlattDatenMitte Then
             Dim penMitte As Pen = StiftMm(Color.Gray, Fein(0.3F))
             penMitte.DashStyle = Drawing2D.DashStyle.DashDot
-            g.DrawLine(penMitte, SX(xLinks), SY(BeideStimmenyMitte - AbstandStimme1Stimme2 / 2), SX(xRechts), SY(BeideStimmenyMitte - AbstandStimme1Stimme2 / 2))
+            g.DrawLine(penMitte, SX(xLinks), SY((yK(pBlattDatenMitte) + yK(pBlattDatenMitte + 2)) / 2), SX(xRechts), SY((yK(pBlattDatenMitte) + yK(pBlattDatenMitte + 2)) / 2))
         End If
 
         ' ----- Linien quer: Takt-Markierung, Wiederholung, Teil, Schluss -----
         Dim wiederholAnfangY As Single = -1
         For p = 1 To pMax
-            y = BlattDaten(p, 6)
+            y = yK(p)
             Select Case BlattDaten(p, 1)
                 Case 4
                     If ZitherMarkierungAktiv > 0 Then
@@ -620,7 +646,7 @@ Module ZitherBlatt
                     End If
                     ' Pfeil am linken Rand zurück zum Anfang der Wiederholung
                     If BlattDaten(p, 1) = 6 And PfeileEin <> 0 Then
-                        y1 = If(wiederholAnfangY >= 0, wiederholAnfangY, BlattDaten(1, 6))
+                        y1 = If(wiederholAnfangY >= 0, wiederholAnfangY, yK(1))
                         PfeilZeichnen(g, StiftMm(Color.DarkGreen, strich), xLinks - 2, y, xLinks - 2, y1)
                     End If
                 Case 7
@@ -650,10 +676,10 @@ Module ZitherBlatt
                 Else
                     farbe = If(BlattDaten(p, 5) = 2, FarbeZweiteStimme, Color.DimGray)
                 End If
-                g.DrawLine(StiftMm(farbe, strich), SX(BlattDaten(q, 2)), SY(BlattDaten(q, 6)), SX(BlattDaten(p, 2)), SY(BlattDaten(p, 6)))
+                g.DrawLine(StiftMm(farbe, strich), SX(BlattDaten(q, 2)), SY(yK(q)), SX(BlattDaten(p, 2)), SY(yK(p)))
             ElseIf PfeileEin <> 0 Then
                 ' Anfang des Blocks: Pfeil von unten zur ersten Note
-                PfeilZeichnen(g, StiftMm(Color.DimGray, strich), BlattDaten(p, 2), BlattDaten(p, 6) - 8, BlattDaten(p, 2), BlattDaten(p, 6) - BlattDaten(p, 7) / 2 - 0.3)
+                PfeilZeichnen(g, StiftMm(Color.DimGray, strich), BlattDaten(p, 2), yK(p) - 8, BlattDaten(p, 2), yK(p) - BlattDaten(p, 7) / 2 - 0.3)
             End If
             q = p
         Next
@@ -663,7 +689,7 @@ Module ZitherBlatt
         fmt.LineAlignment = StringAlignment.Center
         For p = 1 To pMax
             x = BlattDaten(p, 2)
-            y = BlattDaten(p, 6)
+            y = yK(p)
             Select Case BlattDaten(p, 1)
                 Case 1
                     d = BlattDaten(p, 7)

@@ -99,6 +99,8 @@ Module ZitherText
                 Else
                     box.BorderStyle = BorderStyle.FixedSingle
                 End If
+                ' Kursiv/Fett markieren ein- oder ausgeschaltet: das gesetzte Feld bekommt seine Schrift neu
+                If TextFeldBelegt(s, f) = 1 And box.Font.Style <> TextFeldStil(s, f) Then TextFeldSetzen(s, f)
             Next
         Next
     End Sub
@@ -177,11 +179,9 @@ Module ZitherText
     ' (PixelProMillimeter, Scroll-Verschiebung xOffset/yOffset), Schrift in ihrer gedruckten Grösse.
     Private Sub TextFeldSetzen(ByVal s As Short, ByVal f As Short)
         Dim box As TextBox = TextFeldBox(s, f)
-        Dim stil As FontStyle = FontStyle.Regular
+        Dim stil As FontStyle = TextFeldStil(s, f)
         Dim pan As Panel = frmZither.panNotenblatt
 
-        If SchriftFett(s, f) = 1 Then stil = stil Or FontStyle.Bold
-        If SchriftSchräg(s, f) = 1 Then stil = stil Or FontStyle.Italic
         ' Punkt -> mm (25.4 / 72) -> Pixel
         box.Font = New Font(SchriftName(s, f), Math.Max(1, SchriftGrösse(s, f) * 25.4F / 72 * PixelProMillimeter), stil, GraphicsUnit.Pixel)
         If TextFeldBelegt(s, f) = 0 Then Exit Sub
@@ -191,6 +191,14 @@ Module ZitherText
         If box.Text <> TextFeldText(s, f) Then box.Text = TextFeldText(s, f)
         box.BringToFront()
     End Sub
+
+    ' Schrift-Stil eines Textfelds (Bildschirm und Druck); "Textfeld Kursiv/Fett markieren" Ein: jedes Feld kursiv und fett
+    Public Function TextFeldStil(ByVal s As Short, ByVal f As Short) As FontStyle
+        Dim stil As FontStyle = FontStyle.Regular
+        If SchriftFett(s, f) = 1 Or KursivFettMarkieren = 1 Then stil = stil Or FontStyle.Bold
+        If SchriftSchräg(s, f) = 1 Or KursivFettMarkieren = 1 Then stil = stil Or FontStyle.Italic
+        Return stil
+    End Function
 
     ' TextBox1..6 in die Ruhe-Position unter dem Blatt
     Public Sub TextfelderRuhePosition()

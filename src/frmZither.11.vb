@@ -335,6 +335,7 @@ Partial Friend Class frmZither
                 KorrekturLinieAufAktiv = 0
             End If
             DatenGeändert = True
+            ZitherblattNeuZeichnen()
         End If
     End Sub
 
@@ -421,10 +422,12 @@ Partial Friend Class frmZither
 
     Private Sub mnuEinstellungenSchrägerblickEin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenSchrägerblickEin.Click
         KorrekturSchrägerBlickAktiv = 1
+        ZitherblattNeuZeichnen()
     End Sub
 
     Private Sub mnuEinstellungenSchrägerblickAus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenSchrägerblickAus.Click
         KorrekturSchrägerBlickAktiv = 0
+        ZitherblattNeuZeichnen()
     End Sub
 
     Private Sub mnuEinstellungenSchrägerblickProzent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEinstellungenSchrägerblickProzent.Click
@@ -449,6 +452,7 @@ Partial Friend Class frmZither
                 ' The range 0.5 to 2.5 is inclusive; a value outside it keeps the old percentage.
                 If Prozent >= "0.5" And Prozent <= "2.5" Then
                     KorrekturSchrägerBlickProzent = Prozent
+                    ZitherblattNeuZeichnen()
                 Else
                     MsgBox(frmZitherSprache.UebersetzenSatz("Korrektur schräger Blick ausserhalb vom Bereich !"), MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Einstellungen"))
                 End If

@@ -27,6 +27,7 @@ Public Class DruckenTests
         ZitherBlattAktiv = False
         ZweiBlätter = False
         DruckenPDF = False
+        KorrekturLinieAufAktiv = 0
         f.Close()
         NotenBlattAktiv = False
         ChDir(AltesVerzeichnis)
@@ -213,5 +214,19 @@ Public Class DruckenTests
             Assert.True(Tinte(s, Mm(20), Mm(ZBBlattHöhe - 3), 20) > 0)   ' Fusszeile ab 10 mm, 4 mm über dem unteren Rand
             Assert.True(Tinte(s, Mm(55), Mm(103), 15) > 0)               ' Textfeld 50 mm rechts der Blattkante
         Next
+    End Sub
+
+    <Fact>
+    Public Sub LinieAufSteilHebtDieNächsteNote()
+        Dim weiter As Boolean
+        ErsteStimmeZitherblatt()
+        ' c' -> d': zwei Saiten (12 mm) quer und 3 mm höher; steil (50 %) wird d' 6 mm über c' gezeichnet
+        Dim noten = Enumerable.Range(1, pBlattDatenMax).Where(Function(p) BlattDaten(p, 1) = 1).ToArray()
+        Dim x = BlattDaten(noten(1), 2)
+        Dim y = BlattDaten(noten(0), 6) + 0.5F * (x - BlattDaten(noten(0), 2))
+        f.chkLinieAuf.Checked = True
+        Dim bild = Seite("PrintZitherblatt_PrintPage", weiter)
+        Assert.True(Tinte(bild, Mm(x), Mm(ZBBlattHöhe - y)) > 10)
+        Assert.Equal(0, Tinte(bild, Mm(x), Mm(ZBBlattHöhe - BlattDaten(noten(1), 6))))
     End Sub
 End Class
