@@ -183,6 +183,9 @@ Partial Module SubRoutinen
             Input(Datei, AkkordGrösserKorr)
             Input(Datei, iVersionLesen)
             Input(Datei, iVersionLesen)
+            Input(Datei, TeilBezeichnungArt)
+            Input(Datei, TeilBezeichnungMarkiert)
+            Input(Datei, SaitenBezeichnungEin)
         Catch ex As Exception
             ' Fehlerhafte oder ältere Datei: die gelesenen Werte bleiben, der Rest sind Vorgaben
         Finally
@@ -234,6 +237,9 @@ Partial Module SubRoutinen
             WriteLine(Nummer, AkkordGrösserKorr)
             WriteLine(Nummer, iVersionSchreiben)
             WriteLine(Nummer, iVersionSchreiben)
+            WriteLine(Nummer, TeilBezeichnungArt)
+            WriteLine(Nummer, TeilBezeichnungMarkiert)
+            WriteLine(Nummer, SaitenBezeichnungEin)
         Catch ex As Exception
             ' Beim Schliessen keine Meldung: es gilt dann die zuletzt gespeicherte Einstellung
         Finally

@@ -368,7 +368,6 @@ Public Class frmZitherSprache
         End With
     End Sub
 
-    ' Für die folgenden Einstellungen gibt es (noch) keine Variable: nur die Texte.
     Public Sub SpracheMenuEinstellungenNotenblattKontrolle()
         With frmZither
             Beschriften(.mnuEinstellungenNotenblattKontrolle)
@@ -396,24 +395,26 @@ Public Class frmZitherSprache
     Public Sub SpracheMenuEinstellungenDruckDatum()
         With frmZither
             Beschriften(.mnuEinstellungenDruckMitDatum)
-            Beschriften(.mnuEinstellungenDruckMitDatumEin)
-            Beschriften(.mnuEinstellungenDruckMitDatumAus)
+            Setze(.mnuEinstellungenDruckMitDatumEin, DruckMitDatum = 1)
+            Setze(.mnuEinstellungenDruckMitDatumAus, DruckMitDatum = 0)
         End With
     End Sub
 
     Public Sub SpracheMenuEinstellungenTeilBezeichnung()
         With frmZither
             Beschriften(.mnuEinstellungenTeilbezeichnung)
-            Beschriften(.mnuEinstellungenTeilbezeichnung1234Markiert)
-            Beschriften(.mnuEinstellungenTeilbezeichnungABCDMarkiert)
+            SetzeHaken(.mnuEinstellungenTeilbezeichnung1234, TeilBezeichnungArt = 0 And TeilBezeichnungMarkiert = 0)
+            SetzeHaken(.mnuEinstellungenTeilbezeichnungABCD, TeilBezeichnungArt = 1 And TeilBezeichnungMarkiert = 0)
+            Setze(.mnuEinstellungenTeilbezeichnung1234Markiert, TeilBezeichnungArt = 0 And TeilBezeichnungMarkiert = 1)
+            Setze(.mnuEinstellungenTeilbezeichnungABCDMarkiert, TeilBezeichnungArt = 1 And TeilBezeichnungMarkiert = 1)
         End With
     End Sub
 
     Public Sub SpracheMenuEinstellungenSaitenBezeichnung()
         With frmZither
             Beschriften(.mnuEinstellungenSaitenBezeichnung)
-            Beschriften(.mnuEinstellungenSaitenBezeichnungEin)
-            Beschriften(.mnuEinstellungenSaitenBezeichnungAus)
+            Setze(.mnuEinstellungenSaitenBezeichnungEin, SaitenBezeichnungEin = 1)
+            Setze(.mnuEinstellungenSaitenBezeichnungAus, SaitenBezeichnungEin = 0)
         End With
     End Sub
 
