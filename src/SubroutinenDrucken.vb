@@ -136,9 +136,12 @@ Module SubroutinenDrucken
         If g.PageUnit = GraphicsUnit.Point Then proZoll = 72
         If g.PageUnit = GraphicsUnit.Inch Then proZoll = 1
         If g.PageUnit = GraphicsUnit.Document Then proZoll = 300
+        ' libgdiplus rechnet eine Begrenzung (Clip, z.B. ein Blatt von zwei) beim Umstellen mit um: sie wird danach wieder gesetzt
+        Dim begrenzung As RectangleF = g.ClipBounds
         zustand = g.Save()
         g.PageUnit = GraphicsUnit.Pixel
         g.ScaleTransform(g.DpiX / proZoll, g.DpiY / proZoll)
+        g.SetClip(begrenzung)
         Using f As New Font(font.FontFamily, font.SizeInPoints * proZoll / 96, font.Style, GraphicsUnit.Point)
             g.DrawString(text, f, brush, feld, format)
         End Using
@@ -328,8 +331,7 @@ Module SubroutinenDrucken
         For k = 1 To 3
             If TextFeldBelegt(TextStimme, k) = 1 Then
                 Dim feld As New RectangleF(DX(TextFeldXPos(TextStimme, k)), TextFeldYPos(TextStimme, k) - DruckVersatzY, TextFeldBreite(TextStimme, k), TextFeldHöhe(TextStimme, k))
-                Dim stil As FontStyle = If(SchriftFett(TextStimme, k) = 1, FontStyle.Bold, FontStyle.Regular) Or If(SchriftSchräg(TextStimme, k) = 1, FontStyle.Italic, FontStyle.Regular)
-                Using font As New Font(SchriftName(TextStimme, k), Math.Max(1, SchriftGrösse(TextStimme, k)), stil)
+                Using font As New Font(SchriftName(TextStimme, k), Math.Max(1, SchriftGrösse(TextStimme, k)), ZitherText.TextFeldStil(TextStimme, k))
                     TextDrucken(g, TextFeldText(TextStimme, k), font, Brushes.Black, feld)
                 End Using
                 If TextMitRahmen = 1 Then g.DrawRectangle(New Pen(Color.Black, fein), feld.X, feld.Y, feld.Width, feld.Height)

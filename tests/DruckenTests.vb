@@ -27,6 +27,7 @@ Public Class DruckenTests
         ZitherBlattAktiv = False
         ZweiBlätter = False
         DruckenPDF = False
+        KorrekturLinieAufAktiv = 0
         f.Close()
         NotenBlattAktiv = False
         ChDir(AltesVerzeichnis)
@@ -195,5 +196,37 @@ Public Class DruckenTests
         Dim Titel = DialogeBeantworten()
         f.mnuDruckenSchwarzWeiss.PerformClick()
         Assert.Equal({"Drucker-Meldung"}, Titel)
+    End Sub
+
+    <Fact>
+    Public Sub ZweiBlätterJedesMitFusszeileUndTextfeld()
+        Dim weiter As Boolean
+        ErsteStimmeZitherblatt()
+        ZweiBlätter = True
+        TrennLinieX = 100
+        ' je ein Textfeld auf jedem Blatt
+        For k = 1 To 2
+            TextFeldBelegt(1, k) = 1 : TextFeldText(1, k) = "MMMM" : TextFeldXPos(1, k) = 50 + 100 * (k - 1) : TextFeldYPos(1, k) = 100
+        Next
+        Dim seite1 = Seite("PrintZitherblatt_PrintPage", weiter)
+        Dim seite2 = Seite("PrintZitherblatt_PrintPage", weiter)
+        For Each s In {seite1, seite2}
+            Assert.True(Tinte(s, Mm(20), Mm(ZBBlattHöhe - 3), 20) > 0)   ' Fusszeile ab 10 mm, 4 mm über dem unteren Rand
+            Assert.True(Tinte(s, Mm(55), Mm(103), 15) > 0)               ' Textfeld 50 mm rechts der Blattkante
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LinieAufSteilHebtDieNächsteNote()
+        Dim weiter As Boolean
+        ErsteStimmeZitherblatt()
+        ' c' -> d': zwei Saiten (12 mm) quer und 3 mm höher; steil (50 %) wird d' 6 mm über c' gezeichnet
+        Dim noten = Enumerable.Range(1, pBlattDatenMax).Where(Function(p) BlattDaten(p, 1) = 1).ToArray()
+        Dim x = BlattDaten(noten(1), 2)
+        Dim y = BlattDaten(noten(0), 6) + 0.5F * (x - BlattDaten(noten(0), 2))
+        f.chkLinieAuf.Checked = True
+        Dim bild = Seite("PrintZitherblatt_PrintPage", weiter)
+        Assert.True(Tinte(bild, Mm(x), Mm(ZBBlattHöhe - y)) > 10)
+        Assert.Equal(0, Tinte(bild, Mm(x), Mm(ZBBlattHöhe - BlattDaten(noten(1), 6))))
     End Sub
 End Class
