@@ -22,6 +22,7 @@ Module XML_Routinen
         Public Alter As Integer
         Public Wert As Integer          ' NotenBild Spalte 4
         Public Triole As Boolean        ' erste Note einer Triole
+        Public Bogen As Boolean         ' Haltebogen zur nächsten Note der Stimme
         Public Vz As Integer            ' Vorzeichen vor der Note: 1, -1, -2 (Auflösung), 0 = keins
         Public Fehler As Boolean        ' Wert nicht darstellbar
     End Class
@@ -37,6 +38,7 @@ Module XML_Routinen
         Public Schluss As Integer       ' 121 / 122
         Public Dynamik As Integer       ' 116 / 117 / 118
         Public DynamikZeit As Integer
+        Public Akkorde As New List(Of Integer())    ' {Zeit, Halbton des Grundtons, 109 = Moll}
     End Class
 
     Private XML_Takte As New List(Of XML_Takt)
@@ -261,6 +263,12 @@ Module XML_Routinen
                                 Next
                             Next
                         End If
+                    Case "harmony"
+                        ' Akkordzeichen (nur aus dem Melodie-Teil): Grundton mit Versetzung, Moll-Arten mit m
+                        nr = "C_D_EF_G_A_B".IndexOf(XML_Wert(el.Element("root"), "root-step"))
+                        If Erster And XML_Wert(el.Element("root"), "root-step") <> "" And nr >= 0 Then
+                            takt.Akkorde.Add({zeit, nr + CInt(Val(XML_Wert(el.Element("root"), "root-alter"))), If(XML_Wert(el, "kind").StartsWith("minor"), 109, 0)})
+                        End If
                     Case "note"
                         If el.Element("grace") IsNot Nothing Or el.Element("cue") IsNot Nothing Then Continue For
                         dauer = CInt(Val(XML_Wert(el, "duration"))) * XML_TeileViertel \ divisions
@@ -305,6 +313,9 @@ Module XML_Routinen
                         For Each tu As XElement In el.Descendants("tuplet")
                             If CStr(tu.Attribute("type")) = "start" Then n.Triole = True
                         Next
+                        For Each b As XElement In el.Elements("tie").Concat(el.Descendants("tied"))
+                            If CStr(b.Attribute("type")) = "start" Then n.Bogen = True
+                        Next
 
                         ' Akkord: nur die höchste Note einer Stimme bleibt
                         If el.Element("chord") IsNot Nothing Then
@@ -348,6 +359,7 @@ Module XML_Routinen
         Dim Zeiten As List(Of Integer)
         Dim Pos As New Dictionary(Of Integer, Integer)
         Dim Versetzung As New Dictionary(Of Integer, Integer)
+        Dim BogenZeile(2), BogenX(2) As Integer
         Dim oktave As Boolean
         Dim zeileLeer As Boolean = True
         Dim FehlerBereich As Boolean
@@ -403,7 +415,7 @@ Module XML_Routinen
                 Taktart(zeile) = CShort(takt.Taktart)
                 zeileLeer = False
             End If
-            If p + 3 * takt.Noten.Count + 8 > SpeicherVoll Then
+            If p + 4 * takt.Noten.Count + 2 * takt.Akkorde.Count + 8 > SpeicherVoll Then
                 MsgBox(frmZitherSprache.UebersetzenSatz("Notenblatt-Speicher voll !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("XML-Fehler"))
                 Exit For
             End If
@@ -412,6 +424,11 @@ Module XML_Routinen
             If takt.Schluss > 0 Then XML_Zeile(p, zeile, basis + xRaster, -NotenPosY(0) - NotenLinienAbstand \ 2, takt.Schluss, 0, 0, 0, 0)
             If oktave Then XML_Zeile(p, zeile, basis + 4, NotenPosY(2), 56, 0, 0, 2, 0)
             If takt.Dynamik > 0 And Pos.ContainsKey(takt.DynamikZeit) Then XML_Zeile(p, zeile, basis + Pos(takt.DynamikZeit), -NotenPosY(0) + 5, takt.Dynamik, 0, 0, 0, 0)
+            ' Akkordzeichen unter der Note, vor der es steht, Moll-m daneben (wie AkkordGenerator)
+            For Each a As Integer() In takt.Akkorde.Where(Function(k) Pos.ContainsKey(k(0)))
+                XML_Zeile(p, zeile, basis + Pos(a(0)), NotenPosY(0) + 8, AkkordCode((a(1) + 12) Mod 12, takt.Tonart), 0, 0, 0, 0)
+                If a(2) = 109 Then XML_Zeile(p, zeile, basis + Pos(a(0)) + 8, NotenPosY(0) + 8, 109, 0, 0, 0, 0)
+            Next
 
             For Each n In takt.Noten.OrderBy(Function(k) k.Zeit)
                 x = basis + Pos(n.Zeit)
@@ -419,6 +436,14 @@ Module XML_Routinen
                 If n.Pause Then
                     XML_Zeile(p, zeile, x, NotenPosY(10), n.Wert, 0, 0, 10, n.Stimme)
                 Else
+                    ' Haltebogen (101 oben für die 1. Stimme, 102 unten für die 2.) zwischen die gebundenen
+                    ' Noten, bei einem Zeilenwechsel hinter die erste
+                    If BogenZeile(n.Stimme) > 0 Then
+                        If BogenZeile(n.Stimme) = zeile Then i = (BogenX(n.Stimme) + x) \ 2 Else i = BogenX(n.Stimme) + xRaster
+                        XML_Zeile(p, BogenZeile(n.Stimme), i, If(n.Stimme = 1, -NotenPosY(0), NotenPosY(0)), 100 + n.Stimme, 0, 0, 0, 0)
+                        BogenZeile(n.Stimme) = 0
+                    End If
+                    If n.Bogen Then BogenZeile(n.Stimme) = zeile : BogenX(n.Stimme) = x
                     lage = n.Lage
                     If oktave Then lage = lage + 7
                     If lage >= 1 And lage <= NotenPosMax Then

@@ -3130,6 +3130,7 @@ Partial Friend Class frmZither
         Me.lblXML_DateiInfo.Size = New System.Drawing.Size(99, 18)
         Me.lblXML_DateiInfo.TabIndex = 32
         Me.lblXML_DateiInfo.Text = "XML_Datei Info"
+        Me.lblXML_DateiInfo.UseCompatibleTextRendering = True
         Me.lblXML_DateiInfo.Visible = False
         '
         'lblZeichenErklärung
