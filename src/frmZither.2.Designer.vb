@@ -3272,7 +3272,7 @@ Partial Friend Class frmZither
         Me.lblTitelStimme.Location = New System.Drawing.Point(48, 48)
         Me.lblTitelStimme.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
         Me.lblTitelStimme.Name = "lblTitelStimme"
-        Me.lblTitelStimme.Size = New System.Drawing.Size(448, 16)
+        Me.lblTitelStimme.Size = New System.Drawing.Size(448, 20)
         Me.lblTitelStimme.TabIndex = 21
         Me.lblTitelStimme.Text = "Stimme"
         '
