@@ -50,6 +50,12 @@ Module BildUntersuchen
         BmpBits = BitConverter.ToInt16(Bild, 28)
         Select Case BitConverter.ToInt32(Bild, 30)      'Kompression: keine oder Bitfelder
             Case 0, 3
+            Case 1, 2                                   'RLE: das geladene Bild ohne Kompression nehmen
+                Using b As New Bitmap(BildNeu), ms As New IO.MemoryStream()
+                    b.Save(ms, Imaging.ImageFormat.Bmp)
+                    Bild = ms.ToArray()
+                End Using
+                BildDatenSetzen() : Exit Sub
             Case Else
                 Throw New FormatException("BMP-Kompression")
         End Select
@@ -76,6 +82,15 @@ Module BildUntersuchen
                 BildGrauWert(x, y) = (CInt(Bild(pos + 2)) * 299 + CInt(Bild(pos + 1)) * 587 + CInt(Bild(pos)) * 114) \ 1000
             Next
         Next
+        If BmpBits = 1 Then                             'gerastertes Grau (1 Bit): mit den Nachbarn mitteln (1-2-1)
+            Dim grau(,) As Integer = CType(BildGrauWert.Clone(), Integer(,))
+            For y = 1 To BildHöhe - 2
+                For x = 1 To BildBreite - 2
+                    BildGrauWert(x, y) = (4 * grau(x, y) + 2 * (grau(x - 1, y) + grau(x + 1, y) + grau(x, y - 1) + grau(x, y + 1)) +
+                        grau(x - 1, y - 1) + grau(x + 1, y - 1) + grau(x - 1, y + 1) + grau(x + 1, y + 1)) \ 16
+                Next
+            Next
+        End If
         BildGrauWertZuSchwarzWeiss()
     End Sub
 
@@ -248,7 +263,9 @@ Module BildUntersuchen
                             y1 = y
                         End If
                     Next
-                    If y0 > yH - dicke - 1 And y1 < yH + dicke + 1 And y0 >= 0 AndAlso y1 - y0 < dicke + 1 Then
+                    ' nicht, wo ein hohler Kopf nur darunter oder nur darüber anstösst (sonst wäre sein Loch offen)
+                    If y0 > yH - dicke - 1 And y1 < yH + dicke + 1 And y0 >= 0 AndAlso y1 - y0 < dicke + 1 AndAlso
+                        Belegt(x, y1 + 2, CInt(y1 + 0.8 * d)) = Belegt(x, CInt(y0 - 0.8 * d), y0 - 2) Then
                         For y = y0 To y1
                             BildSchwarz(x, y) = False
                         Next
@@ -268,6 +285,11 @@ Module BildUntersuchen
             Fortschritt(10 + s * 80 \ SystemMax)
             If Abbruch Then Exit Sub
         Next
+        If AkkordBereichVorgabe = 1 Or AkkordBereichVorgabe = 2 Then
+            For s = 1 To SystemMax
+                AkkordeSuchen(s)
+            Next
+        End If
         ' Hälse gegen die Regel (auf über der Mitte, ab darunter): viele = Chornoten
         For i = 1 To MusterGefundenMax
             If MusterGefunden(i, 5) = 1 And MusterGefunden(i, 7) > 0 And MusterGefunden(i, 6) <> 10 Then
@@ -299,10 +321,12 @@ Module BildUntersuchen
         End If
     End Sub
 
-    ' Zeile und Stimme je Notensystem nach ZeilenAusgabe, x ins Zither-Mass (Inhalt ab NotenAnfangX bis BildXEnde)
+    ' Zeile und Stimme je Notensystem nach ZeilenAusgabe, x ins Zither-Mass: die Notenlinien so lang wie die des Notenblatts,
+    ' der Inhalt nicht vor NotenAnfangX - NotenLinienAbstand
     Public Sub NotenBlattKonstruieren()
-        Dim s, i, zeile, stimme As Integer
+        Dim s, i, zeile, stimme, grösse As Integer
         Dim antwort As String
+        Dim faktor As Single
         If ZeilenBereichAktiv Then
             antwort = InputBox(frmZitherSprache.UebersetzenSatz("Zeilenbereich von"), frmZitherSprache.UebersetzenWort("Zither-Scanner"), "1")
             ZeilenAusgabeVon = CInt(Val(antwort))
@@ -324,19 +348,40 @@ Module BildUntersuchen
                 Case Else
                     zeile = s
             End Select
+            grösse = If(ZeilenAusgabe = 135, 2, If(ZeilenAusgabe = 147 Or ZeilenAusgabe = 258 Or ZeilenAusgabe = 1245, 3, 0))
+            If AkkordBereichVorgabe = 4 And grösse > 0 AndAlso s Mod grösse = 0 And MusterGefunden(i, 5) = 1 Then
+                zeile = If(BassAkkord(i, s), s \ grösse, 0)                       'Bassnote: Akkord der Zeile darüber
+            End If
             If ZeilenAusgabeVon > 0 And ZeilenAusgabeBis > 0 And zeile > 0 Then
                 If zeile < ZeilenAusgabeVon Or zeile > ZeilenAusgabeBis Then zeile = 0 Else zeile = zeile - ZeilenAusgabeVon + 1
             End If
             If stimme = 2 And MusterGefunden(i, 4) = 103 Then zeile = 0          'Taktstriche nur von der oberen Zeile
             If stimme = 0 And MusterGefunden(i, 5) = 1 Then                      'Stimme der Note
                 stimme = If(ScannerNotenTyp = 2 And MusterGefunden(i, 7) = 2, 2, 1)
+                Dim k As Integer = i                                             'Ganze (ohne Hals) unter einer Note: 2. Stimme
+                If ScannerNotenTyp = 2 And MusterGefunden(i, 7) = 0 AndAlso Enumerable.Range(1, MusterGefundenMax).Any(Function(j) MusterGefunden(j, 1) = s And MusterGefunden(j, 5) = 1 And
+                        Math.Abs(MusterGefunden(j, 2) - MusterGefunden(k, 2)) <= Abstand(s) And MusterGefunden(j, 6) > MusterGefunden(k, 6)) Then stimme = 2
             End If
+            If stimme = 0 And MusterGefunden(i, 5) = 0 And MusterGefunden(i, 4) >= 2 And MusterGefunden(i, 4) <= 32 Then stimme = 1     'Pause
             MusterGefunden(i, 8) = zeile
             MusterGefunden(i, 9) = stimme
-            MusterGefunden(i, 10) = NotenAnfangX + CInt((MusterGefunden(i, 2) - SystemInhaltX(s)) * (BildXEnde - NotenAnfangX) / Math.Max(1, SystemXEnde(s) - SystemInhaltX(s)))
-            MusterGefunden(i, 10) = Math.Max(BildXAnfang, Math.Min(BildXEnde, MusterGefunden(i, 10)))
+            faktor = (NotenLinienLänge - NotenBlattLinkerRand) / Math.Max(1, SystemXEnde(s) - SystemXAnfang(s))
+            MusterGefunden(i, 10) = CInt((MusterGefunden(i, 2) - SystemXAnfang(s)) * faktor + Math.Max(0, NotenAnfangX - NotenLinienAbstand - (SystemInhaltX(s) - SystemXAnfang(s)) * faktor))
+            MusterGefunden(i, 10) = Math.Max(BildXAnfang, Math.Min(NotenLinienLänge - NotenBlattLinkerRand, MusterGefunden(i, 10)))
+            If MusterGefunden(i, 4) >= 65 And MusterGefunden(i, 4) <= 82 And MusterGefunden(i, 5) = 0 Then MusterGefunden(i, 10) = ((MusterGefunden(i, 10) + 5) \ 10) * 10   'Akkord wie seine Note gerastert
         Next
     End Sub
+
+    ' Bassnote (Bass-Schlüssel) i des Systems s als Akkord unter der Zeile darüber: Buchstabe der Note, mit
+    ' den Vorzeichen der Tonart einen Halbton versetzt (K..R); eine Bassnote am selben x gibt keinen zweiten
+    Private Function BassAkkord(ByVal i As Integer, ByVal s As Integer) As Boolean
+        Dim buchstabe As Char = "CDEFGAH"(((MusterGefunden(i, 6) + 5) Mod 7 + 7) Mod 7)
+        Dim code As Integer = 65 + "ABCDEFGH".IndexOf(buchstabe)
+        If (SystemTonart(s) > 0 And "FCGDAEH".IndexOf(buchstabe) < SystemTonart(s)) Or "HEADGCF".IndexOf(buchstabe) < -SystemTonart(s) Then code += 10
+        If Enumerable.Range(1, i - 1).Any(Function(j) MusterGefunden(j, 1) = s And MusterGefunden(j, 5) = 0 And MusterGefunden(j, 4) >= 65 And Math.Abs(MusterGefunden(j, 2) - MusterGefunden(i, 2)) <= Abstand(s) / 2) Then Return False
+        MusterGefunden(i, 3) = CInt(SystemLinieY(s, 3) + 6 * Abstand(s)) : MusterGefunden(i, 4) = code : MusterGefunden(i, 5) = 0
+        Return True
+    End Function
 
     ' BildNotenBild, BildSort, BildNotenBildMax aus den erkannten Mustern schreiben
     Public Sub BildNotenBildGenerieren()
@@ -349,6 +394,7 @@ Module BildUntersuchen
         Array.Clear(BildSort, 0, BildSort.Length)
         Array.Clear(BildTaktart, 0, BildTaktart.Length)
         Array.Clear(BildTonart, 0, BildTonart.Length)
+        AkkordeMax = 0
         For i = 1 To MusterGefundenMax
             zeile = MusterGefunden(i, 8)
             If zeile = 0 Or n >= 2000 Then Continue For
@@ -360,7 +406,10 @@ Module BildUntersuchen
             BildNotenBild(n, 1) = zeile
             BildNotenBild(n, 2) = MusterGefunden(i, 10)
             BildNotenBild(n, 4) = MusterGefunden(i, 4)
-            If MusterGefunden(i, 4) = 103 Or (MusterGefunden(i, 4) >= 2 And MusterGefunden(i, 5) = 0) Then    'Taktstrich, Pause
+            If MusterGefunden(i, 4) >= 65 And MusterGefunden(i, 5) = 0 And MusterGefunden(i, 4) <> 103 Then     'Akkord: y zur Mittellinie
+                BildNotenBild(n, 3) = CInt((MusterGefunden(i, 3) - SystemLinieY(s, 3)) * NotenLinienAbstand / Abstand(s))
+                AkkordeMax += 1
+            ElseIf MusterGefunden(i, 4) = 103 Or (MusterGefunden(i, 4) >= 2 And MusterGefunden(i, 5) = 0) Then    'Taktstrich, Pause
                 BildNotenBild(n, 3) = ScannerNotenPosY(10)
                 BildNotenBild(n, 7) = 10
                 If MusterGefunden(i, 4) <> 103 Then BildNotenBild(n, 9) = MusterGefunden(i, 9)
@@ -385,7 +434,6 @@ Module BildUntersuchen
         For zeile = 2 To 40                     'Zeilen ohne eigene Taktart: wie die vorige
             If BildTaktart(zeile) = 0 Then BildTaktart(zeile) = BildTaktart(zeile - 1)
         Next
-        AkkordeMax = 0
         BildStimme = 0
     End Sub
 
@@ -396,6 +444,7 @@ Module BildUntersuchen
         Dim yOben As Integer = CInt(Math.Max(0, y1 - 4.5 * d)), yUnten As Integer = CInt(Math.Min(BildHöhe - 1, y5 + 4.5 * d))
         If s > 1 Then yOben = Math.Max(yOben, CInt((SystemLinieY(s - 1, 5) + y1) / 2))
         If s < SystemMax Then yUnten = Math.Min(yUnten, CInt((SystemLinieY(s + 1, 1) + y5) / 2))
+        Dim yHals As Integer = CInt(Math.Min(BildHöhe - 1, y5 + 6 * d))        'Hälse nach unten reichen über die Mitte zum nächsten System
         Dim xLinks As Integer = Math.Max(0, SystemXAnfang(s) - 2), xRechts As Integer = Math.Min(BildBreite - 1, SystemXEnde(s) + 2)
         Dim teile As New List(Of Komponente)
         Dim x, y, i, art, wert, ziffer, oben, unten, tonart, ersterMuster As Integer
@@ -404,7 +453,7 @@ Module BildUntersuchen
 
         For x = xLinks To xRechts
             For y = yOben To yUnten
-                If BildSchwarz(x, y) And Kennung(x, y) = 0 Then teile.Add(Füllen(x, y, xLinks, xRechts, yOben, yUnten))
+                If BildSchwarz(x, y) And Kennung(x, y) = 0 Then teile.Add(Füllen(x, y, xLinks, xRechts, yOben, yHals))
             Next
         Next
         teile.Sort(Function(a, b) a.x0.CompareTo(b.x0))
@@ -424,8 +473,7 @@ Module BildUntersuchen
                     tonart += art : SystemInhaltX(s) = c.x1 : Continue For
                 End If
                 If c.Höhe >= 3.4 * d And c.Höhe <= 4.6 * d And c.Breite >= 0.6 * d And c.Breite <= 2 * d Then   'Ziffern an der Mittellinie verbunden
-                    Dim teil1 As Komponente = c, teil2 As Komponente = c
-                    teil1.y1 = SystemLinieOben(s, 3) - 1 : teil2.y0 = SystemLinieUnten(s, 3) + 1
+                    Dim teil1 As Komponente = Zuschneiden(c, c.y0, SystemLinieOben(s, 3) - 1), teil2 As Komponente = Zuschneiden(c, SystemLinieUnten(s, 3) + 1, c.y1)
                     If ZifferErkennen(teil1, d) > 0 And ZifferErkennen(teil2, d) > 0 Then
                         oben = ZifferErkennen(teil1, d) : unten = ZifferErkennen(teil2, d)
                         SystemInhaltX(s) = Math.Max(SystemInhaltX(s), c.x1) : Continue For
@@ -442,7 +490,7 @@ Module BildUntersuchen
             If c.Breite <= 0.7 * d And c.Höhe <= 0.7 * d And c.Breite >= 0.2 * d And c.Höhe >= 0.2 * d Then punkte.Add(c) : Continue For
             ' Taktstrich
             If c.Breite <= 0.5 * d And Math.Abs(c.y0 - y1) <= 0.6 * d And Math.Abs(c.y1 - y5) <= 0.6 * d Then
-                If inhalt And c.x0 - letzterTakt > 1.5 * d Then MusterEintragen(s, c.x0, CInt(y3), 103, 0, 10, 0)
+                If inhalt And c.x0 - letzterTakt > 1.5 * d Then MusterEintragen(s, (c.x0 + c.x1) \ 2, CInt(y3), 103, 0, 10, 0)
                 letzterTakt = c.x1 : Continue For
             End If
             ' Vorzeichen
@@ -484,6 +532,106 @@ Module BildUntersuchen
                 SystemTaktart(s) = oben * 10 + unten
         End Select
     End Sub
+
+    ' Akkord-Buchstaben A..H und m über (AkkordBereichVorgabe 1) oder unter (2) dem System s: Vergleich mit den
+    ' Buchstaben, die das Programm selbst in seiner Akkord-Schrift zeichnet, in der gemessenen Höhe, kursiv mit AkkordSchräge
+    Private Sub AkkordeSuchen(ByVal s As Integer)
+        Const namen As String = "ABCDEFGHm"
+        Dim d As Single = Abstand(s)
+        Dim xa As Integer = SystemXAnfang(s), xe As Integer = SystemXEnde(s)
+        Dim ya, ye, x, y, i, j, k, höhe, gesamt, anzahl, beide, schwarz As Integer
+        If AkkordBereichVorgabe = 1 Then
+            ya = CInt(Math.Max(0, SystemLinieY(s, 1) - 5 * d)) : ye = CInt(SystemLinieY(s, 1) - 0.5 * d)
+        Else
+            ya = CInt(SystemLinieY(s, 5) + 0.5 * d) : ye = CInt(Math.Min(BildHöhe - 1, SystemLinieY(s, 5) + 6 * d))
+        End If
+        ' Höhe: Mitte der Teile in Buchstabengrösse im Band
+        ReDim Kennung(BildBreite, BildHöhe) : KennungNr = 0
+        Dim höhen As New List(Of Integer)
+        For x = xa To xe
+            For y = ya To ye
+                If BildSchwarz(x, y) And Kennung(x, y) = 0 Then
+                    Dim c As Komponente = Füllen(x, y, xa, xe, ya, ye)
+                    If c.Höhe >= 0.7 * d And c.Höhe <= 2.2 * d And c.Breite >= 0.4 * d And c.Breite <= 2 * d And c.y0 > ya And c.y1 < ye Then höhen.Add(c.Höhe)
+                End If
+            Next
+        Next
+        If höhen.Count = 0 Then Exit Sub
+        höhen.Sort()
+        höhe = höhen(höhen.Count \ 2)
+        Dim mx(8), my(8) As Integer
+        Dim vorlagen(8)(,) As Boolean
+        Dim grösse As Single = 100 * höhe / TextBild("H", 100, 0, 0).GetLength(1)
+        Dim treffer As New List(Of Single())            'Güte, x, y, Buchstabe
+        For k = 0 To 8
+            vorlagen(k) = TextBild(namen(k), grösse, mx(k), my(k))
+            Dim v As Boolean(,) = vorlagen(k)
+            Dim w As Integer = v.GetLength(0), h As Integer = v.GetLength(1)
+            gesamt = 0
+            For Each p As Boolean In v
+                If p Then gesamt += 1
+            Next
+            For y = ya To ye - h + 1
+                For x = xa To xe - w + 1
+                    beide = 0 : schwarz = 0 : anzahl = 0
+                    For i = 0 To w - 1
+                        If (Punkt(x + i, y - 1) And Punkt(x + i, y - 3)) Or (Punkt(x + i, y + h) And Punkt(x + i, y + h + 2)) Then Continue For   'Hals reicht hinein
+                        For j = 0 To h - 1
+                            If v(i, j) Then anzahl += 1
+                            If BildSchwarz(x + i, y + j) Then
+                                schwarz += 1
+                                If v(i, j) Then beide += 1
+                            End If
+                        Next
+                    Next
+                    If anzahl >= 0.7 * gesamt And beide >= 0.7 * (anzahl + schwarz - beide) Then treffer.Add({beide / (anzahl + schwarz - beide), x, y, k})
+                Next
+            Next
+            Fortschritt(90 + k)
+        Next
+        ' beste Treffer zuerst, ohne Überschneidung
+        treffer.Sort(Function(a, b) b(0).CompareTo(a(0)))
+        Dim genommen As New List(Of Single())
+        For Each t As Single() In treffer
+            k = CInt(t(3))
+            If genommen.Any(Function(g) Math.Abs(g(1) - t(1)) < 0.8 * vorlagen(k).GetLength(0) And Math.Abs(g(2) - t(2)) < vorlagen(k).GetLength(1)) Then Continue For
+            genommen.Add(t)
+            x = CInt(t(1)) + mx(k) : y = CInt(t(2)) + my(k)
+            If k < 8 Then                                   'Buchstabe an das x seiner Note
+                For i = 1 To MusterGefundenMax
+                    If MusterGefunden(i, 1) = s And MusterGefunden(i, 5) = 1 AndAlso Math.Abs(MusterGefunden(i, 2) - x) <= 0.6 * d Then x = MusterGefunden(i, 2) : Exit For
+                Next
+            End If
+            MusterEintragen(s, x, y, If(k = 8, 109, 65 + k), 0, 0, 0)
+        Next
+    End Sub
+
+    ' Text, wie das Programm ihn zeichnet (TextMittigZeichnen, fett), als Schwarz/Weiss-Punkte bis an den Rand;
+    ' mitteX/mitteY: wo darin die Mitte liegt, um die gezeichnet wurde
+    Private Function TextBild(ByVal text As String, ByVal grösse As Single, ByRef mitteX As Integer, ByRef mitteY As Integer) As Boolean(,)
+        Dim n As Integer = CInt(grösse * 3)
+        Dim x, y, x0, x1, y0, y1 As Integer
+        Using b As New Bitmap(n, n), g As Graphics = Graphics.FromImage(b), schrift As New Font("Arial", grösse, FontStyle.Bold, GraphicsUnit.Pixel)
+            g.Clear(Color.White)
+            g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+            g.Transform = New Drawing2D.Matrix(1, 0, -AkkordSchräge, 1, AkkordSchräge * n / 2, 0)
+            TextMittigZeichnen(g, text, schrift, Brushes.Black, n / 2, n / 2)
+            x0 = n : y0 = n : x1 = -1 : y1 = -1
+            For x = 0 To n - 1
+                For y = 0 To n - 1
+                    If b.GetPixel(x, y).R < SchwelleSchwarzWeiss Then x0 = Math.Min(x0, x) : x1 = Math.Max(x1, x) : y0 = Math.Min(y0, y) : y1 = Math.Max(y1, y)
+                Next
+            Next
+            Dim bild(x1 - x0, y1 - y0) As Boolean
+            For x = x0 To x1
+                For y = y0 To y1
+                    bild(x - x0, y - y0) = b.GetPixel(x, y).R < SchwelleSchwarzWeiss
+                Next
+            Next
+            mitteX = n \ 2 - x0 : mitteY = n \ 2 - y0
+            Return bild
+        End Using
+    End Function
 
     ' Notenköpfe einer Komponente: ausgefüllt (Ellipse voll) oder hohl (Loch in Kopfgrösse);
     ' dazu Hals, Fähnchen/Balken und Wert. True, wenn Köpfe gefunden wurden.
@@ -631,6 +779,18 @@ Module BildUntersuchen
         Loop
     End Sub
 
+    ' Komponente auf ihre Punkte zwischen ya und ye beschränken (keine Punkte: Höhe 0)
+    Private Function Zuschneiden(ByVal c As Komponente, ByVal ya As Integer, ByVal ye As Integer) As Komponente
+        Dim t As Komponente = c
+        t.x0 = c.x1 : t.x1 = c.x0 : t.y0 = ye + 1 : t.y1 = ye
+        For x As Integer = c.x0 To c.x1
+            For y As Integer = Math.Max(ya, c.y0) To Math.Min(ye, c.y1)
+                If Kennung(x, y) = c.Nr Then t.x0 = Math.Min(t.x0, x) : t.x1 = Math.Max(t.x1, x) : t.y0 = Math.Min(t.y0, y) : t.y1 = Math.Max(t.y1, y)
+            Next
+        Next
+        Return t
+    End Function
+
     ' Komponente ab (x, y) in den Grenzen kennzeichnen (8 Nachbarn)
     Private Function Füllen(ByVal x As Integer, ByVal y As Integer, ByVal xa As Integer, ByVal xe As Integer, ByVal ya As Integer, ByVal ye As Integer) As Komponente
         Dim c As New Komponente
@@ -762,6 +922,14 @@ Module BildUntersuchen
 
     Public Function LageY(ByVal s As Integer, ByVal p As Integer) As Single
         Return SystemLinieY(s, 3) - (p - 10) * Abstand(s) / 2
+    End Function
+
+    ' ein schwarzer Punkt in der Spalte x zwischen ya und ye
+    Private Function Belegt(ByVal x As Integer, ByVal ya As Integer, ByVal ye As Integer) As Boolean
+        For y As Integer = ya To ye
+            If Punkt(x, y) Then Return True
+        Next
+        Return False
     End Function
 
     Private Function Punkt(ByVal x As Integer, ByVal y As Integer) As Boolean

@@ -46,7 +46,7 @@ Partial Public Class ZitherScanner
         SchwelleSchwarzWeiss = SchwelleSchwarzWeissInit
         BildXAnfang = 80			'1.BildSpalte vor Anwenduing von OffsetX
         BildXEnde = 690			  '"X"-Wert für Zeilenende, falls das Bild breit genug ist
-        AkkordKursivSchräge = 0.25	'Faktor für die Schräge der unteren Akkord-Zeile
+        AkkordKursivSchräge = 0.25	'Faktor für die Schräge kursiver Akkord-Buchstaben (oben und unten)
         If Not ScannerNormalBetrieb Then		'Lesen als Test-Routine
             ScannerEinstellungLesen()				  'var. Informationen für Scanner, soll Start wie beim letzten Mal verwenden
             TestRoutinen.TestGrafikEinstellungSetzen()  '...zugehörige Grafik zeichnen
