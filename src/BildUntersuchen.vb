@@ -285,11 +285,7 @@ Module BildUntersuchen
             Fortschritt(10 + s * 80 \ SystemMax)
             If Abbruch Then Exit Sub
         Next
-        If AkkordBereichVorgabe = 1 Or AkkordBereichVorgabe = 2 Then
-            For s = 1 To SystemMax
-                AkkordeSuchen(s)
-            Next
-        End If
+        If AkkordBereichVorgabe = 1 Or AkkordBereichVorgabe = 2 Then AkkordeSuchen()
         ' Hälse gegen die Regel (auf über der Mitte, ab darunter): viele = Chornoten
         For i = 1 To MusterGefundenMax
             If MusterGefunden(i, 5) = 1 And MusterGefunden(i, 7) > 0 And MusterGefunden(i, 6) <> 10 Then
@@ -533,76 +529,84 @@ Module BildUntersuchen
         End Select
     End Sub
 
-    ' Akkord-Buchstaben A..H und m über (AkkordBereichVorgabe 1) oder unter (2) dem System s: Vergleich mit den
+    ' Akkord-Buchstaben A..H und m über (AkkordBereichVorgabe 1) oder unter (2) den Systemen: Vergleich mit den
     ' Buchstaben, die das Programm selbst in seiner Akkord-Schrift zeichnet, in der gemessenen Höhe, kursiv mit AkkordSchräge
-    Private Sub AkkordeSuchen(ByVal s As Integer)
+    Private Sub AkkordeSuchen()
         Const namen As String = "ABCDEFGHm"
-        Dim d As Single = Abstand(s)
-        Dim xa As Integer = SystemXAnfang(s), xe As Integer = SystemXEnde(s)
-        Dim ya, ye, x, y, i, j, k, höhe, gesamt, anzahl, beide, schwarz As Integer
-        If AkkordBereichVorgabe = 1 Then
-            ya = CInt(Math.Max(0, SystemLinieY(s, 1) - 5 * d)) : ye = CInt(SystemLinieY(s, 1) - 0.5 * d)
-        Else
-            ya = CInt(SystemLinieY(s, 5) + 0.5 * d) : ye = CInt(Math.Min(BildHöhe - 1, SystemLinieY(s, 5) + 6 * d))
-        End If
-        ' Höhe: Mitte der Teile in Buchstabengrösse im Band
+        Dim d As Single
+        Dim s, xa, xe, x, y, i, j, k, höhe, gesamt, anzahl, beide, schwarz As Integer
+        Dim ya(SystemMax), ye(SystemMax) As Integer
+        ' Höhe: Mitte der Teile in Buchstabengrösse in den Bändern aller Systeme
         ReDim Kennung(BildBreite, BildHöhe) : KennungNr = 0
         Dim höhen As New List(Of Integer)
-        For x = xa To xe
-            For y = ya To ye
-                If BildSchwarz(x, y) And Kennung(x, y) = 0 Then
-                    Dim c As Komponente = Füllen(x, y, xa, xe, ya, ye)
-                    If c.Höhe >= 0.7 * d And c.Höhe <= 2.2 * d And c.Breite >= 0.4 * d And c.Breite <= 2 * d And c.y0 > ya And c.y1 < ye Then höhen.Add(c.Höhe)
-                End If
+        For s = 1 To SystemMax
+            d = Abstand(s)
+            If AkkordBereichVorgabe = 1 Then
+                ya(s) = CInt(Math.Max(0, SystemLinieY(s, 1) - 5 * d)) : ye(s) = CInt(SystemLinieY(s, 1) - 0.5 * d)
+            Else
+                ya(s) = CInt(SystemLinieY(s, 5) + 0.5 * d) : ye(s) = CInt(Math.Min(BildHöhe - 1, SystemLinieY(s, 5) + 6 * d))
+            End If
+            For x = SystemXAnfang(s) To SystemXEnde(s)
+                For y = ya(s) To ye(s)
+                    If BildSchwarz(x, y) And Kennung(x, y) = 0 Then
+                        Dim c As Komponente = Füllen(x, y, SystemXAnfang(s), SystemXEnde(s), ya(s), ye(s))
+                        If c.Höhe >= 0.7 * d And c.Höhe <= 2.2 * d And c.Breite >= 0.4 * d And c.Breite <= 2 * d And c.y0 > ya(s) And c.y1 < ye(s) Then höhen.Add(c.Höhe)
+                    End If
+                Next
             Next
         Next
         If höhen.Count = 0 Then Exit Sub
         höhen.Sort()
         höhe = höhen(höhen.Count \ 2)
-        Dim mx(8), my(8) As Integer
+        Dim mx(8), my(8), gesamtK(8) As Integer
         Dim vorlagen(8)(,) As Boolean
         Dim grösse As Single = 100 * höhe / TextBild("H", 100, 0, 0).GetLength(1)
-        Dim treffer As New List(Of Single())            'Güte, x, y, Buchstabe
         For k = 0 To 8
             vorlagen(k) = TextBild(namen(k), grösse, mx(k), my(k))
-            Dim v As Boolean(,) = vorlagen(k)
-            Dim w As Integer = v.GetLength(0), h As Integer = v.GetLength(1)
-            gesamt = 0
-            For Each p As Boolean In v
-                If p Then gesamt += 1
+            For Each p As Boolean In vorlagen(k)
+                If p Then gesamtK(k) += 1
             Next
-            For y = ya To ye - h + 1
-                For x = xa To xe - w + 1
-                    beide = 0 : schwarz = 0 : anzahl = 0
-                    For i = 0 To w - 1
-                        If (Punkt(x + i, y - 1) And Punkt(x + i, y - 3)) Or (Punkt(x + i, y + h) And Punkt(x + i, y + h + 2)) Then Continue For   'Hals reicht hinein
-                        For j = 0 To h - 1
-                            If v(i, j) Then anzahl += 1
-                            If BildSchwarz(x + i, y + j) Then
-                                schwarz += 1
-                                If v(i, j) Then beide += 1
-                            End If
-                        Next
-                    Next
-                    If anzahl >= 0.7 * gesamt And beide >= 0.7 * (anzahl + schwarz - beide) Then treffer.Add({beide / (anzahl + schwarz - beide), x, y, k})
-                Next
-            Next
-            Fortschritt(90 + k)
         Next
-        ' beste Treffer zuerst, ohne Überschneidung
-        treffer.Sort(Function(a, b) b(0).CompareTo(a(0)))
-        Dim genommen As New List(Of Single())
-        For Each t As Single() In treffer
-            k = CInt(t(3))
-            If genommen.Any(Function(g) Math.Abs(g(1) - t(1)) < 0.8 * vorlagen(k).GetLength(0) And Math.Abs(g(2) - t(2)) < vorlagen(k).GetLength(1)) Then Continue For
-            genommen.Add(t)
-            x = CInt(t(1)) + mx(k) : y = CInt(t(2)) + my(k)
-            If k < 8 Then                                   'Buchstabe an das x seiner Note
-                For i = 1 To MusterGefundenMax
-                    If MusterGefunden(i, 1) = s And MusterGefunden(i, 5) = 1 AndAlso Math.Abs(MusterGefunden(i, 2) - x) <= 0.6 * d Then x = MusterGefunden(i, 2) : Exit For
+        For s = 1 To SystemMax
+            d = Abstand(s) : xa = SystemXAnfang(s) : xe = SystemXEnde(s)
+            Dim treffer As New List(Of Single())            'Güte, x, y, Buchstabe
+            For k = 0 To 8
+                Dim v As Boolean(,) = vorlagen(k)
+                Dim w As Integer = v.GetLength(0), h As Integer = v.GetLength(1)
+                gesamt = gesamtK(k)
+                For y = ya(s) To ye(s) - h + 1
+                    For x = xa To xe - w + 1
+                        beide = 0 : schwarz = 0 : anzahl = 0
+                        For i = 0 To w - 1
+                            If (Punkt(x + i, y - 1) And Punkt(x + i, y - 3)) Or (Punkt(x + i, y + h) And Punkt(x + i, y + h + 2)) Then Continue For   'Hals reicht hinein
+                            For j = 0 To h - 1
+                                If v(i, j) Then anzahl += 1
+                                If BildSchwarz(x + i, y + j) Then
+                                    schwarz += 1
+                                    If v(i, j) Then beide += 1
+                                End If
+                            Next
+                        Next
+                        If anzahl >= 0.7 * gesamt And beide >= 0.7 * (anzahl + schwarz - beide) Then treffer.Add({beide / (anzahl + schwarz - beide), x, y, k})
+                    Next
                 Next
-            End If
-            MusterEintragen(s, x, y, If(k = 8, 109, 65 + k), 0, 0, 0)
+            Next
+            Fortschritt(90 + s * 10 \ SystemMax)
+            ' beste Treffer zuerst, ohne Überschneidung
+            treffer.Sort(Function(a, b) b(0).CompareTo(a(0)))
+            Dim genommen As New List(Of Single())
+            For Each t As Single() In treffer
+                k = CInt(t(3))
+                If genommen.Any(Function(g) Math.Abs(g(1) - t(1)) < 0.8 * vorlagen(k).GetLength(0) And Math.Abs(g(2) - t(2)) < vorlagen(k).GetLength(1)) Then Continue For
+                genommen.Add(t)
+                x = CInt(t(1)) + mx(k) : y = CInt(t(2)) + my(k)
+                If k < 8 Then                                   'Buchstabe an das x seiner Note
+                    For i = 1 To MusterGefundenMax
+                        If MusterGefunden(i, 1) = s And MusterGefunden(i, 5) = 1 AndAlso Math.Abs(MusterGefunden(i, 2) - x) <= 0.6 * d Then x = MusterGefunden(i, 2) : Exit For
+                    Next
+                End If
+                MusterEintragen(s, x, y, If(k = 8, 109, 65 + k), 0, 0, 0)
+            Next
         Next
     End Sub
 

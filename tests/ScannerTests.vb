@@ -1,4 +1,6 @@
 Imports System.Drawing.Imaging
+Imports System.Drawing.Printing
+Imports System.Reflection
 
 Public Class ScannerTests
     Implements IDisposable
@@ -216,6 +218,61 @@ Public Class ScannerTests
         Assert.Equal(2, Enumerable.Range(1, pNotenBildMax).Count(Function(i) NotenBild(i, 4) = 103))
         Assert.Equal(-1, Tonart(1))
         Assert.Equal("ScannerZusammen", StatusSpeichernUnter)
+    End Sub
+
+    ' Eintrag im Notenblatt: Note (art = Spalte 5: Stimme, Ganze negativ) auf der Lage, sonst Zeichen mit Spalte 3 = y
+    Private Shared Sub Eintrag(zeile As Integer, x As Integer, wert As Integer, lage As Integer, art As Integer, Optional y As Integer = 0)
+        pNotenBildMax += 1
+        Dim i = pNotenBildMax
+        NotenBild(i, 1) = zeile : NotenBild(i, 2) = x : NotenBild(i, 3) = y : NotenBild(i, 4) = wert : NotenBild(i, 5) = art : NotenBild(i, 7) = lage
+        If art <> 0 Then NotenBild(i, 3) = NotenPosY(lage) + 1 : NotenBild(i, 6) = NotenMidi(lage) : NotenBild(i, 9) = Math.Abs(art)
+        If art = 0 And wert <= 32 Then NotenBild(i, 9) = 1                     'Pause
+        Sort(i) = i
+    End Sub
+
+    ' Notenblatt des Hauptfensters Eintrag für Eintrag: Zeile/x/Wert/Spalte 5/Lage/Stimme, Akkorde Zeile/x/Wert/y (auf 10 gerundet)
+    Private Shared Function Einträge() As String
+        Return String.Join(" ", Enumerable.Range(1, pNotenBildMax).Select(
+            Function(i) NotenBild(i, 1) & "/" & If(NotenBild(i, 4) >= 65 And NotenBild(i, 4) <> 103,
+                Math.Round(NotenBild(i, 2) / 10) * 10 & "/" & NotenBild(i, 4) & "/" & Math.Round(NotenBild(i, 3) / 10) * 10,
+                Math.Round(NotenBild(i, 2) / 10) * 10 & "/" & NotenBild(i, 4) & "/" & NotenBild(i, 5) & "/" & NotenBild(i, 7) & "/" & NotenBild(i, 9))).OrderBy(Function(t) t))
+    End Function
+
+    <Fact>
+    Public Sub EigenesNotenblattMitAkkordenWirdGelesen()
+        SubRoutinen.NotenBlattInit()
+        Eintrag(1, 110, 8, 8, 1) : Eintrag(1, 150, 8, 9, 1) : Eintrag(1, 190, 16, 10, 1)          'g' a' h' und g, d' (2. Stimme)
+        Eintrag(1, 110, 16, 1, 2) : Eintrag(1, 190, 16, 5, 2)
+        Eintrag(1, 110, 71, 0, 0, -40) : Eintrag(1, 190, 68, 0, 0, -40) : Eintrag(1, 270, 103, 10, 0)
+        Eintrag(1, 290, 4, 12, 1) : Eintrag(1, 310, 4, 12, 1) : Eintrag(1, 330, 8, 10, 0) : Eintrag(1, 370, 16, 11, 1)   'zwei Achtel, Pause, Halbe
+        Eintrag(1, 290, 32, 5, -2) : Eintrag(1, 290, 67, 0, 0, -40) : Eintrag(1, 370, 69, 0, 0, -40) : Eintrag(1, 382, 109, 0, 0, -40)
+        Eintrag(1, 450, 103, 10, 0)
+        Eintrag(2, 110, 24, 9, 1) : Eintrag(2, 230, 8, 8, 1) : Eintrag(2, 110, 32, 3, -2) : Eintrag(2, 110, 65, 0, 0, -40) : Eintrag(2, 270, 103, 10, 0)
+        ZeilenZahl = 2 : Tonart(1) = 1 : Tonart(2) = 1 : Taktart(1) = 44 : Taktart(2) = 44
+        Dim original = Einträge()
+        ' die Seite, wie der Schwarz-weiss-Druck sie zeichnet (100 dpi)
+        SubroutinenDrucken.DruckerInitNotenblatt()
+        SubroutinenDrucken.NotenblattDruckBeginn()
+        Dim b As New Bitmap(827, 1169)
+        b.SetResolution(100, 100)
+        Using g = Graphics.FromImage(b)
+            g.Clear(Color.White)
+            GetType(frmZither).GetMethod("PrintNotenblatt_PrintPage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, New PrintPageEventArgs(g, New Rectangle(0, 0, 827, 1169), New Rectangle(0, 0, 827, 1169), Nothing)})
+        End Using
+        SubroutinenDrucken.NotenblattDruckEnde()
+        b.Tag = Graphics.FromImage(b)
+        Dim s = Öffnen(b)
+        s.mnuAusgabeAkkordLageOben.PerformClick()
+        DialogeBeantworten()
+        s.mnuAusgabNotenDatenZeilen123.PerformClick()
+
+        Assert.Equal(original, Einträge())
+        Assert.Equal(44, Taktart(1))
+        Assert.Equal(1, Tonart(2))
+        Assert.Equal(6, AkkordeMax)
+        Warten(300)
+        s.mnuBearbeitenAkkordeLöschen.PerformClick()
+        Assert.DoesNotContain(Enumerable.Range(1, pNotenBildMax), Function(i) NotenBild(Sort(i), 4) >= 65 And NotenBild(Sort(i), 4) <> 103)
     End Sub
 
     <Fact>
