@@ -86,8 +86,8 @@ Module BildUntersuchen
             Dim grau(,) As Integer = CType(BildGrauWert.Clone(), Integer(,))
             For y = 1 To BildHöhe - 2
                 For x = 1 To BildBreite - 2
-                    BildGrauWert(x, y) = (4 * grau(x, y) + 2 * (grau(x - 1, y) + grau(x + 1, y) + grau(x, y - 1) + grau(x, y + 1)) +
-                        grau(x - 1, y - 1) + grau(x + 1, y - 1) + grau(x - 1, y + 1) + grau(x + 1, y + 1)) \ 16
+                    BildGrauWert(x, y) = Math.Min(255, CInt((4 * grau(x, y) + 2 * (grau(x - 1, y) + grau(x + 1, y) + grau(x, y - 1) + grau(x, y + 1)) +
+                        grau(x - 1, y - 1) + grau(x + 1, y - 1) + grau(x - 1, y + 1) + grau(x + 1, y + 1)) / 16 * SchwelleSchwarzWeiss / 153))
                 Next
             Next
         End If
@@ -237,14 +237,17 @@ Module BildUntersuchen
     End Sub
 
     Public Sub NotenLinienEntfernen()
-        Dim s, k, x, y, dicke, yH As Integer
+        Dim s, k, x, y, dicke, yH, oben, unten As Integer
         Dim d As Single
         For s = 1 To SystemMax
             d = Abstand(s)
             For k = 1 To 5              'Linie weg, wo nichts darüber und darunter liegt
                 For x = SystemXAnfang(s) To SystemXEnde(s)
-                    If Not Punkt(x, SystemLinieOben(s, k) - 1) And Not Punkt(x, SystemLinieUnten(s, k) + 1) Then
-                        For y = SystemLinieOben(s, k) To SystemLinieUnten(s, k)
+                    oben = SystemLinieOben(s, k) : unten = SystemLinieUnten(s, k)
+                    If Rauh(x, oben - 1, -1) Then oben -= 1          'rauher Rand (gerastertes Bild)
+                    If Rauh(x, unten + 1, 1) Then unten += 1
+                    If Not Punkt(x, oben - 1) And Not Punkt(x, unten + 1) Then
+                        For y = oben To unten
                             BildSchwarz(x, y) = False
                         Next
                     End If
@@ -926,6 +929,11 @@ Module BildUntersuchen
 
     Public Function LageY(ByVal s As Integer, ByVal p As Integer) As Single
         Return SystemLinieY(s, 3) - (p - 10) * Abstand(s) / 2
+    End Function
+
+    ' einzelner Punkt (nicht in einem waagrechten Strich) am Rand einer Linie, nach aussen (richtung) nichts
+    Private Function Rauh(ByVal x As Integer, ByVal y As Integer, ByVal richtung As Integer) As Boolean
+        Return Punkt(x, y) And Not (Punkt(x - 1, y) And Punkt(x + 1, y)) And Not Punkt(x, y + richtung)
     End Function
 
     ' ein schwarzer Punkt in der Spalte x zwischen ya und ye
