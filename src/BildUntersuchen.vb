@@ -50,12 +50,6 @@ Module BildUntersuchen
         BmpBits = BitConverter.ToInt16(Bild, 28)
         Select Case BitConverter.ToInt32(Bild, 30)      'Kompression: keine oder Bitfelder
             Case 0, 3
-            Case 1, 2                                   'RLE: das geladene Bild ohne Kompression nehmen
-                Using b As New Bitmap(BildNeu), ms As New IO.MemoryStream()
-                    b.Save(ms, Imaging.ImageFormat.Bmp)
-                    Bild = ms.ToArray()
-                End Using
-                BildDatenSetzen() : Exit Sub
             Case Else
                 Throw New FormatException("BMP-Kompression")
         End Select
@@ -303,15 +297,16 @@ Module BildUntersuchen
             ScannerNotenTyp = If(FalscheHalsProzent > 50, 2, 1)
         End If
         ZitherScanner.mnuUntersuchenAusgabeOhneDekodierung.Enabled = True
-        Dim anzahl(3) As Integer                    'Noten, Pausen, Taktstriche, Vorzeichen
+        Dim anzahl(4) As Integer                    'Noten, Pausen, Taktstriche, Vorzeichen, Akkorde
         For i = 1 To MusterGefundenMax
-            anzahl(If(MusterGefunden(i, 5) = 1, 0, If(MusterGefunden(i, 4) = 103, 2, If(MusterGefunden(i, 4) >= 2, 1, 3)))) += 1
+            anzahl(If(MusterGefunden(i, 5) = 1, 0, If(MusterGefunden(i, 4) = 103, 2, If(MusterGefunden(i, 4) > 32, 4, If(MusterGefunden(i, 4) >= 2, 1, 3))))) += 1
         Next
         With frmZitherSprache
             ZitherScanner.lblDekoderInfo.Text = .UebersetzenWort("Notensysteme") & ": " & SystemMax & vbCrLf & .UebersetzenWort("Linienabstand") & ": " & FormatNumber(Abstand(1), 1) & " Pixel" & vbCrLf &
                 .UebersetzenWort("Tonart") & ": " & SystemTonart(1) & "   " & .UebersetzenWort("Taktart") & ": " & SystemTaktart(1) & vbCrLf &
                 .UebersetzenWort("Noten") & ": " & anzahl(0) & "   " & .UebersetzenWort("Pausen") & ": " & anzahl(1) & vbCrLf &
-                .UebersetzenWort("Taktstriche") & ": " & anzahl(2) & "   " & .UebersetzenWort("Vorzeichen") & ": " & anzahl(3)
+                .UebersetzenWort("Taktstriche") & ": " & anzahl(2) & "   " & .UebersetzenWort("Vorzeichen") & ": " & anzahl(3) & vbCrLf &
+                .UebersetzenWort("Akkorde") & ": " & anzahl(4)
         End With
         If NotenAusgabeAktiv Then
             NotenBlattKonstruieren()
