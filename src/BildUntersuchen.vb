@@ -50,6 +50,13 @@ Module BildUntersuchen
         BmpBits = BitConverter.ToInt16(Bild, 28)
         Select Case BitConverter.ToInt32(Bild, 30)      'Kompression: keine oder Bitfelder
             Case 0, 3
+            Case 1                                      'RLE8: entpacken, auch für die Anzeige
+                If BitConverter.ToInt16(Bild, 28) <> 8 Then Throw New FormatException("BMP-Kompression")
+                Bild = Rle8Entpacken()
+                Using ms As New IO.MemoryStream(Bild), b As New Bitmap(ms)
+                    BildNeu = New Bitmap(b)
+                End Using
+                ZitherScanner.PictureBox1.Image = BildNeu
             Case Else
                 Throw New FormatException("BMP-Kompression")
         End Select
@@ -58,6 +65,38 @@ Module BildUntersuchen
         ZitherScanner.lblBildInfoNeu.Text = BildBreite & " x " & BildHöhe & " Pixel, " & BmpBits & " Bit"
         ZitherScanner.lblDekoderInfo.Text = ""
     End Sub
+
+    ' RLE8-Bildpunkte aus Bild() als Bild ohne Kompression (Kopf und Farbtabelle wie gelesen)
+    Private Function Rle8Entpacken() As Byte()
+        Dim zeile As Integer = ((BildBreite * 8 + 31) \ 32) * 4
+        Dim neu(BmpOffset + zeile * BildHöhe - 1) As Byte
+        Dim p, x, y, k As Integer
+        Array.Copy(Bild, neu, BmpOffset)
+        Array.Clear(neu, 30, 4) : Array.Clear(neu, 34, 4)
+        p = BmpOffset
+        Do While p + 1 < Bild.Length And y < BildHöhe
+            If Bild(p) > 0 Then                                         'Folge gleicher Punkte
+                For k = 1 To Bild(p)
+                    If x < BildBreite Then neu(BmpOffset + y * zeile + x) = Bild(p + 1)
+                    x += 1
+                Next
+                p += 2
+            ElseIf Bild(p + 1) = 0 Then                                 'Zeilenende
+                x = 0 : y += 1 : p += 2
+            ElseIf Bild(p + 1) = 1 Then                                 'Bildende
+                Exit Do
+            ElseIf Bild(p + 1) = 2 Then                                 'Sprung
+                x += Bild(p + 2) : y += Bild(p + 3) : p += 4
+            Else                                                        'Punkte einzeln, auf 2 Bytes aufgefüllt
+                For k = 0 To Bild(p + 1) - 1
+                    If x < BildBreite Then neu(BmpOffset + y * zeile + x) = Bild(p + 2 + k)
+                    x += 1
+                Next
+                p += 2 + Bild(p + 1) + (Bild(p + 1) And 1)
+            End If
+        Loop
+        Return neu
+    End Function
 
     ' Bild in Graustufen umwandeln
     Public Sub GrauBildMachen()
@@ -318,7 +357,7 @@ Module BildUntersuchen
     ' Zeile und Stimme je Notensystem nach ZeilenAusgabe, x ins Zither-Mass: die Notenlinien so lang wie die des Notenblatts,
     ' der Inhalt nicht vor NotenAnfangX - NotenLinienAbstand
     Public Sub NotenBlattKonstruieren()
-        Dim s, i, zeile, stimme, grösse As Integer
+        Dim s, i, j, zeile, stimme, grösse As Integer
         Dim antwort As String
         Dim faktor As Single
         If ZeilenBereichAktiv Then
@@ -353,8 +392,8 @@ Module BildUntersuchen
             If stimme = 0 And MusterGefunden(i, 5) = 1 Then                      'Stimme der Note
                 stimme = If(ScannerNotenTyp = 2 And MusterGefunden(i, 7) = 2, 2, 1)
                 Dim k As Integer = i                                             'Ganze (ohne Hals) unter einer Note: 2. Stimme
-                If ScannerNotenTyp = 2 And MusterGefunden(i, 7) = 0 AndAlso Enumerable.Range(1, MusterGefundenMax).Any(Function(j) MusterGefunden(j, 1) = s And MusterGefunden(j, 5) = 1 And
-                        Math.Abs(MusterGefunden(j, 2) - MusterGefunden(k, 2)) <= Abstand(s) And MusterGefunden(j, 6) > MusterGefunden(k, 6)) Then stimme = 2
+                If ScannerNotenTyp = 2 And MusterGefunden(i, 7) = 0 AndAlso Enumerable.Range(1, MusterGefundenMax).Any(Function(n) MusterGefunden(n, 1) = s And MusterGefunden(n, 5) = 1 And
+                        Math.Abs(MusterGefunden(n, 2) - MusterGefunden(k, 2)) <= Abstand(s) And MusterGefunden(n, 6) > MusterGefunden(k, 6)) Then stimme = 2
             End If
             If stimme = 0 And MusterGefunden(i, 5) = 0 And MusterGefunden(i, 4) >= 2 And MusterGefunden(i, 4) <= 32 Then stimme = 1     'Pause
             MusterGefunden(i, 8) = zeile
@@ -362,7 +401,17 @@ Module BildUntersuchen
             faktor = (NotenLinienLänge - NotenBlattLinkerRand) / Math.Max(1, SystemXEnde(s) - SystemXAnfang(s))
             MusterGefunden(i, 10) = CInt((MusterGefunden(i, 2) - SystemXAnfang(s)) * faktor + Math.Max(0, NotenAnfangX - NotenLinienAbstand - (SystemInhaltX(s) - SystemXAnfang(s)) * faktor))
             MusterGefunden(i, 10) = Math.Max(BildXAnfang, Math.Min(NotenLinienLänge - NotenBlattLinkerRand, MusterGefunden(i, 10)))
-            If MusterGefunden(i, 4) >= 65 And MusterGefunden(i, 4) <= 82 And MusterGefunden(i, 5) = 0 Then MusterGefunden(i, 10) = ((MusterGefunden(i, 10) + 5) \ 10) * 10   'Akkord wie seine Note gerastert
+            If MusterGefunden(i, 4) <> 109 Then MusterGefunden(i, 10) = ((MusterGefunden(i, 10) + 5) \ 10) * 10     'wie die Noten gerastert (m bleibt neben seinem Buchstaben)
+        Next
+        For i = 1 To MusterGefundenMax                  'm: im selben Abstand neben seinem Buchstaben, auf dessen Höhe
+            s = MusterGefunden(i, 1)
+            For j = 1 To MusterGefundenMax
+                If MusterGefunden(i, 4) = 109 And MusterGefunden(j, 1) = s And MusterGefunden(j, 4) >= 65 And MusterGefunden(j, 4) <= 72 And MusterGefunden(j, 5) = 0 AndAlso
+                        MusterGefunden(i, 2) > MusterGefunden(j, 2) And MusterGefunden(i, 2) - MusterGefunden(j, 2) < 2 * Abstand(s) Then
+                    faktor = (NotenLinienLänge - NotenBlattLinkerRand) / Math.Max(1, SystemXEnde(s) - SystemXAnfang(s))
+                    MusterGefunden(i, 10) = MusterGefunden(j, 10) + CInt((MusterGefunden(i, 2) - MusterGefunden(j, 2)) * faktor) : MusterGefunden(i, 3) = MusterGefunden(j, 3)
+                End If
+            Next
         Next
     End Sub
 

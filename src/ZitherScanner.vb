@@ -164,9 +164,9 @@ Partial Public Class ZitherScanner
                 hscBild.Value = 0
                 Dim x As Integer							'... mit direktem Byte-Array-Zugriff...
                 Dim BildArray() As Byte 'Array für Byte-weises Lesen von BildNeu							
-                ' The array holds the image encoded in its original file format, header included,
-                ' not a bare grid of pixels, so any index into it depends on that file layout.
-                BildArray = BildToByteArray(BildNeu)  'Array für Byte-weises Lesen von BildNeu
+                ' The array holds the file's own bytes, header included (a re-encoded RLE8 bitmap
+                ' would come back with garbled pixels), so any index into it depends on that file layout.
+                BildArray = IO.File.ReadAllBytes(ScannerPfadUndDateiName)  'Array für Byte-weises Lesen der Datei
                 BildGrösse = BildArray.Length - 1						 'ganze Fläche
                 ' ReDim takes the upper bound, so Bild gets BildGrösse + 1 elements, the same
                 ' length as BildArray.
