@@ -868,7 +868,7 @@ Module BildUntersuchen
 
     ' Kreuz 1, b -1, Auflösungszeichen -2 oder 0: nach den Strichen oben und unten, mit Loch
     Private Function VorzeichenArt(ByVal c As Komponente, ByVal d As Single) As Integer
-        If c.Höhe < 1.7 * d Or c.Höhe > 3.4 * d Or c.Breite < 0.3 * d Or c.Breite > 1.3 * d Then Return 0
+        If c.Höhe < 1.7 * d Or c.Höhe > 3.4 * d Or c.Breite < 0.3 * d Or c.Breite > 1.5 * d Then Return 0
         If Löcher(c, d).Count = 0 Then Return 0
         Dim band As Integer = Math.Max(1, CInt(c.Höhe * 0.15))
         Dim obenN, obenX, untenN, untenX As Integer
