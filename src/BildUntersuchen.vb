@@ -226,7 +226,7 @@ Module BildUntersuchen
         For y = 0 To BildHöhe - 1
             lauf = 0 : längster = 0 : ende = 0
             For x = 0 To BildBreite - 1
-                If BildSchwarz(x, y) Then
+                If BildSchwarz(x, y) Or (lauf > 0 And (Punkt(x + 1, y) Or Punkt(x + 2, y))) Then      'Lücken bis 2 Punkte (gerastert) überbrücken
                     lauf += 1
                     If lauf > längster Then längster = lauf : ende = x
                 Else
@@ -236,7 +236,7 @@ Module BildUntersuchen
             If längster >= BildBreite * 0.4 And längster > 50 Then         'Pixelzeile einer Notenlinie
                 LinienPixelPosMax += 1 : LinienPixelPos(LinienPixelPosMax) = y
                 If n > 0 AndAlso lu(n) = y - 1 Then             'gehört zur Linie darüber
-                    lu(n) = y : la(n) = Math.Max(la(n), ende - längster + 1) : le(n) = Math.Min(le(n), ende)
+                    lu(n) = y : la(n) = Math.Min(la(n), ende - längster + 1) : le(n) = Math.Max(le(n), ende)
                 Else
                     n += 1 : lo(n) = y : lu(n) = y : la(n) = ende - längster + 1 : le(n) = ende
                 End If
@@ -251,12 +251,12 @@ Module BildUntersuchen
             Next
             If abst.Skip(1).Max() - abst.Skip(1).Min() <= Math.Max(2, abst(1) * 0.2) And abst(1) >= 4 Then
                 SystemMax += 1
-                SystemXAnfang(SystemMax) = 0 : SystemXEnde(SystemMax) = BildBreite
+                SystemXAnfang(SystemMax) = BildBreite : SystemXEnde(SystemMax) = 0          'Anfang und Ende der längsten Linie (gerastert: Lücken)
                 For k = 1 To 5
                     SystemLinieOben(SystemMax, k) = lo(i + k - 1) : SystemLinieUnten(SystemMax, k) = lu(i + k - 1)
                     SystemLinieY(SystemMax, k) = (lo(i + k - 1) + lu(i + k - 1)) / 2
-                    SystemXAnfang(SystemMax) = Math.Max(SystemXAnfang(SystemMax), la(i + k - 1))
-                    SystemXEnde(SystemMax) = Math.Min(SystemXEnde(SystemMax), le(i + k - 1))
+                    SystemXAnfang(SystemMax) = Math.Min(SystemXAnfang(SystemMax), la(i + k - 1))
+                    SystemXEnde(SystemMax) = Math.Max(SystemXEnde(SystemMax), le(i + k - 1))
                 Next
                 i += 5
             Else
