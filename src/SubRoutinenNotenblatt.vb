@@ -568,13 +568,7 @@ Partial Module SubRoutinen
                 End If
                 If NotenBild(eintrag, 5) = 0 And NotenBild(eintrag, 4) = 103 Then Exit For
                 If NotenBild(eintrag, 4) >= 2 And NotenBild(eintrag, 4) <= 32 Then
-                    If NotenBild(eintrag, 5) <> 0 Then
-                        If NotenBild(eintrag, 9) = 1 Then summe1 = summe1 + NotenBild(eintrag, 4)
-                        If NotenBild(eintrag, 9) = 2 Then summe2 = summe2 + NotenBild(eintrag, 4)
-                    Else
-                        If NotenBild(eintrag, 9) <> 2 Then summe1 = summe1 + NotenBild(eintrag, 4)
-                        If NotenBild(eintrag, 9) <> 1 Then summe2 = summe2 + NotenBild(eintrag, 4)
-                    End If
+                    TaktSummeAddieren(eintrag, summe1, summe2)
                 End If
             Next
             If summe2 > summe1 Then summe1 = summe2
@@ -614,6 +608,18 @@ Partial Module SubRoutinen
         Next
     End Sub
 
+    ' Wert eines Eintrags (Note oder Pause) zu den Taktsummen der Stimmen; eine Pause ohne Stimme
+    ' zählt in beiden
+    Private Sub TaktSummeAddieren(ByVal eintrag As Integer, ByRef summe1 As Integer, ByRef summe2 As Integer)
+        If NotenBild(eintrag, 5) <> 0 Then
+            If NotenBild(eintrag, 9) = 1 Then summe1 = summe1 + NotenBild(eintrag, 4)
+            If NotenBild(eintrag, 9) = 2 Then summe2 = summe2 + NotenBild(eintrag, 4)
+        Else
+            If NotenBild(eintrag, 9) <> 2 Then summe1 = summe1 + NotenBild(eintrag, 4)
+            If NotenBild(eintrag, 9) <> 1 Then summe2 = summe2 + NotenBild(eintrag, 4)
+        End If
+    End Sub
+
     '-----------------------------------------------------------------------------------------
     ' Einstellungen -> Notenblatt-Kontrolle: die Noten und Pausen jedes Taktes, dessen Summe
     ' (wie in TakteNummerieren: die längere der beiden Stimmen) die Taktart seiner Zeile nicht
@@ -651,13 +657,7 @@ Partial Module SubRoutinen
                 summe2 = 0
             ElseIf NotenBild(eintrag, 4) >= 2 And NotenBild(eintrag, 4) <= 32 Then
                 If summe1 = 0 And summe2 = 0 Then zeile = NotenBild(eintrag, 1)
-                If NotenBild(eintrag, 5) <> 0 Then
-                    If NotenBild(eintrag, 9) = 1 Then summe1 = summe1 + NotenBild(eintrag, 4)
-                    If NotenBild(eintrag, 9) = 2 Then summe2 = summe2 + NotenBild(eintrag, 4)
-                Else
-                    If NotenBild(eintrag, 9) <> 2 Then summe1 = summe1 + NotenBild(eintrag, 4)
-                    If NotenBild(eintrag, 9) <> 1 Then summe2 = summe2 + NotenBild(eintrag, 4)
-                End If
+                TaktSummeAddieren(eintrag, summe1, summe2)
             End If
         Next
     End Sub
