@@ -1115,7 +1115,8 @@ Partial Module SubRoutinen
         Next
     End Sub
 
-    ' Bögen (101 oben, 102 unten) zwischen zwei gleich hohen Noten einer Stimme sind Haltebögen:
+    ' Ein Bogen (101 oben, 102 unten) zwischen zwei gleich hohen Noten einer Stimme ist ein Haltebogen einer
+    ' Stimme, zuerst der eigenen (101 der 1., 102 der 2.), sonst der anderen:
     ' "bba" Anfang, "bbea" Ende und Anfang, "bbe" Ende. Eine Fermate (119) gilt für die nächste Note ihrer Zeile.
     Public Sub BindebogenMarkieren()
         Dim k, j, s, eintrag, vor, nach, nächste As Integer
@@ -1129,7 +1130,7 @@ Partial Module SubRoutinen
             If NotenBild(eintrag, 5) <> 0 Or NotenBild(eintrag, 1) < 1 Then Continue For
             Select Case NotenBild(eintrag, 4)
                 Case 101, 102
-                    For s = 1 To 2
+                    For Each s In If(NotenBild(eintrag, 4) = 101, {1, 2}, {2, 1})
                         vor = 0
                         nach = 0
                         For j = k - 1 To 1 Step -1
@@ -1142,6 +1143,7 @@ Partial Module SubRoutinen
                             If NotenBild(vor, 8) = NotenBild(nach, 8) Then
                                 If NotenBildBindebogen(vor) = "bbe" Then NotenBildBindebogen(vor) = "bbea" Else NotenBildBindebogen(vor) = "bba"
                                 If NotenBildBindebogen(nach) = "bba" Then NotenBildBindebogen(nach) = "bbea" Else NotenBildBindebogen(nach) = "bbe"
+                                Exit For
                             End If
                         End If
                     Next

@@ -785,7 +785,7 @@ Module SubroutinenMidi
 
                             ' A tie sounds as one note whose length sums start, continuation
                             ' ("bbea") and end ("bbe") values. Continuation and end notes add no
-                            ' row. The scan stops at the first "bbe" after the start.
+                            ' row. The scan stops at the first "bbe" of the same voice after the start.
                             Case "bba"
                                 'Bindebogen-Anfang
                                 n = n + 1
@@ -800,10 +800,10 @@ Module SubroutinenMidi
 
                                 'sortierterNotenDurchlauf
                                 For i = k + 1 To pNotenBildMax
-                                    If NotenBildBindebogen(Sort(i)) = "bbea" Then
+                                    If NotenBildBindebogen(Sort(i)) = "bbea" And NotenBild(Sort(i), 9) = NotenBild(Sort(k), 9) Then
                                         BogenLänge = BogenLänge + NotenBild(Sort(i), 4)
                                     End If
-                                    If NotenBildBindebogen(Sort(i)) = "bbe" Then
+                                    If NotenBildBindebogen(Sort(i)) = "bbe" And NotenBild(Sort(i), 9) = NotenBild(Sort(k), 9) Then
                                         Noten(n, 4) = (BogenLänge + NotenBild(Sort(k), 4) + NotenBild(Sort(i), 4)) * FaktorStrich
                                         Exit For
                                     End If

@@ -130,14 +130,16 @@ Public Class MusicXmlTests
 
     <Fact>
     Public Sub HaltebogenUndAkkordzeichenKommenAusDerDatei()
-        ' Takt 1: G vor g', h' mit Haltebogen zum h'; Takt 2: e-Moll vor c''
+        ' Takt 1: G vor g', h' mit Haltebogen zum h'; Takt 2: e-Moll vor c''; der Alt d' d' um den Bogen bleibt ungebunden
         Öffnen(Lied.Replace("<step>A</step><octave>4</octave></pitch><duration>6</duration>", "<step>B</step><octave>4</octave></pitch><duration>6</duration><tie type=""start""/>").
             Replace("<p/></dynamics></direction-type></direction>", "<p/></dynamics></direction-type></direction><harmony><root><root-step>G</root-step></root><kind>major</kind></harmony>").
-            Replace("<measure number=""2""><note>", "<measure number=""2""><harmony><root><root-step>E</root-step></root><kind>minor</kind></harmony><note>"), "1")
+            Replace("<measure number=""2""><note>", "<measure number=""2""><harmony><root><root-step>E</root-step></root><kind>minor</kind></harmony><note>").
+            Replace("<step>E</step><octave>4</octave></pitch><duration>18</duration>", "<step>D</step><octave>4</octave></pitch><duration>18</duration>"), "1+2")
         Dim m = Noten(1)
         Assert.InRange(NotenBild(Einträge(101).Single(), 2), NotenBild(m(1), 2) + 1, NotenBild(m(2), 2) - 1)
         SubRoutinen.BindebogenMarkieren()
         Assert.Equal({"bba", "bbe"}, {NotenBildBindebogen(m(1)), NotenBildBindebogen(m(2))})
+        Assert.All(Noten(2), Sub(e) Assert.Equal("", NotenBildBindebogen(e)))
         ' G und E (Moll-m daneben) unter ihren Noten
         Assert.Equal({NotenBild(m(0), 2) - 3, NotenBild(m(3), 2) - 3, NotenBild(m(3), 2) + 5}, {NotenBild(Einträge(71).Single(), 2), NotenBild(Einträge(69).Single(), 2), NotenBild(Einträge(109).Single(), 2)})
     End Sub
