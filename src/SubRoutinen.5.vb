@@ -371,7 +371,7 @@ Partial Module SubRoutinen
         Array.Clear(ZeichenErklärungText, 0, ZeichenErklärungText.Length)
         For i = 0 To Werte.Length - 1
             ZeichenQuelleWert(i + 1) = Werte(i)
-            ZeichenErklärungText(i + 1) = frmZitherSprache.UebersetzenWort(Texte(i))
+            ZeichenErklärungText(i + 1) = Texte(i)
         Next
     End Sub
 

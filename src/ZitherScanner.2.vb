@@ -20,9 +20,9 @@ Partial Public Class ZitherScanner
             NeuMarkierenStart = False
             If ScannerNormalBetrieb = False Then NotenBlattMarkieren()
         End If
-        lblInfo.Text = "x(px)=" & FormatNumber(MausPositionX, 1) & "  y(px)=" & FormatNumber(MausPositionY, 1) & "  Grauwert=" & GrauWertZahl
+        lblInfo.Text = "x(px)=" & FormatNumber(MausPositionX, 1) & "  y(px)=" & FormatNumber(MausPositionY, 1) & "  " & frmZitherSprache.UebersetzenWort("Grauwert") & "=" & GrauWertZahl
         lblInfo.Text = lblInfo.Text & vbCrLf & "Stop: x=" & StopPunktX & " y=" & StopPunktY
-        lblInfo.Text = lblInfo.Text & vbCrLf & "Schwelle Schwarz/Weiss=" & SchwelleSchwarzWeiss
+        lblInfo.Text = lblInfo.Text & vbCrLf & frmZitherSprache.UebersetzenWort("Schwelle Schwarz/Weiss") & "=" & SchwelleSchwarzWeiss
         ' The zoom handlers clear BildTypNeu, so the Original option is greyed out from the next
         ' tick on.
         If BildTypNeu = True Then

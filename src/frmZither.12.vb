@@ -378,7 +378,7 @@ Partial Friend Class frmZither
                 ZeichenErklärungZeit = ZeichenErklärungZeit - 1
                 If ZeichenErklärungZeit = 0 Then
                     lblZeichenErklärung.Font = New Font(lblZeichenErklärung.Font.Name, p, FontStyle.Regular)
-                    lblZeichenErklärung.Text = ZeichenErklärungText(ZeichenPosition)
+                    lblZeichenErklärung.Text = frmZitherSprache.UebersetzenWort(ZeichenErklärungText(ZeichenPosition))
                     ' The label is placed 30 px left of the sign and 20 px above it, with the sign
                     ' position scaled by VGFaktor.
                     lblZeichenErklärung.Left = (ZeichenErklärungPositionX * VGFaktor - 30)
