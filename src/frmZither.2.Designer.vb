@@ -3144,6 +3144,7 @@ Partial Friend Class frmZither
         Me.lblZeichenErklärung.Size = New System.Drawing.Size(110, 17)
         Me.lblZeichenErklärung.TabIndex = 31
         Me.lblZeichenErklärung.Text = "Zeichen-Erklärung"
+        Me.lblZeichenErklärung.UseCompatibleTextRendering = True
         Me.lblZeichenErklärung.Visible = False
         '
         'gbxPlayer
