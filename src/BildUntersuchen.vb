@@ -605,11 +605,11 @@ Module BildUntersuchen
         If höhen.Count = 0 Then Exit Sub
         höhen.Sort()
         höhe = höhen(höhen.Count \ 2)
-        Dim mx(8), my(8), gesamtK(8) As Integer
-        Dim vorlagen(8)(,) As Boolean
+        Dim mx(17), my(17), gesamtK(17) As Integer
+        Dim vorlagen(17)(,) As Boolean
         Dim grösse As Single = 100 * höhe / TextBild("H", 100, 0, 0).GetLength(1)
-        For k = 0 To 8
-            vorlagen(k) = TextBild(namen(k), grösse, mx(k), my(k))
+        For k = 0 To 17                                     'auch einen Punkt kleiner: der Druck rundet die Höhe
+            vorlagen(k) = TextBild(namen(k Mod 9), If(k < 9, grösse, grösse * (höhe - 1) / höhe), mx(k), my(k))
             For Each p As Boolean In vorlagen(k)
                 If p Then gesamtK(k) += 1
             Next
@@ -617,7 +617,7 @@ Module BildUntersuchen
         For s = 1 To SystemMax
             d = Abstand(s) : xa = SystemXAnfang(s) : xe = SystemXEnde(s)
             Dim treffer As New List(Of Single())            'Güte, x, y, Buchstabe
-            For k = 0 To 8
+            For k = 0 To 17
                 Dim v As Boolean(,) = vorlagen(k)
                 Dim w As Integer = v.GetLength(0), h As Integer = v.GetLength(1)
                 gesamt = gesamtK(k)
@@ -634,25 +634,26 @@ Module BildUntersuchen
                                 End If
                             Next
                         Next
-                        If anzahl >= 0.7 * gesamt And beide >= 0.7 * (anzahl + schwarz - beide) Then treffer.Add({beide / (anzahl + schwarz - beide), x, y, k})
+                        If anzahl >= 0.7 * gesamt And beide >= If(k < 9, 0.7, 0.75) * (anzahl + schwarz - beide) Then treffer.Add({beide / (anzahl + schwarz - beide), x, y, k})
                     Next
                 Next
             Next
             Fortschritt(90 + s * 10 \ SystemMax)
-            ' beste Treffer zuerst, ohne Überschneidung
+            ' beste Treffer zuerst, ohne Überschneidung, auf der Zeile des besten
             treffer.Sort(Function(a, b) b(0).CompareTo(a(0)))
             Dim genommen As New List(Of Single())
             For Each t As Single() In treffer
                 k = CInt(t(3))
-                If genommen.Any(Function(g) Math.Abs(g(1) - t(1)) < 0.8 * vorlagen(k).GetLength(0) And Math.Abs(g(2) - t(2)) < vorlagen(k).GetLength(1)) Then Continue For
+                If genommen.Any(Function(g) Math.Abs(g(1) - t(1)) < 0.8 * Math.Min(vorlagen(k).GetLength(0), vorlagen(CInt(g(3))).GetLength(0)) And Math.Abs(g(2) - t(2)) < vorlagen(k).GetLength(1)) Then Continue For
+                If genommen.Count > 0 AndAlso Math.Abs(t(2) + my(k) - genommen(0)(2) - my(CInt(genommen(0)(3)))) > vorlagen(k).GetLength(1) / 2 Then Continue For
                 genommen.Add(t)
                 x = CInt(t(1)) + mx(k) : y = CInt(t(2)) + my(k)
-                If k < 8 Then                                   'Buchstabe an das x seiner Note
+                If k Mod 9 < 8 Then                             'Buchstabe an das x seiner Note
                     For i = 1 To MusterGefundenMax
                         If MusterGefunden(i, 1) = s And MusterGefunden(i, 5) = 1 AndAlso Math.Abs(MusterGefunden(i, 2) - x) <= 0.6 * d Then x = MusterGefunden(i, 2) : Exit For
                     Next
                 End If
-                MusterEintragen(s, x, y, If(k = 8, 109, 65 + k), 0, 0, 0)
+                MusterEintragen(s, x, y, If(k Mod 9 = 8, 109, 65 + k Mod 9), 0, 0, 0)
             Next
         Next
     End Sub
