@@ -532,7 +532,8 @@ Module BildUntersuchen
             ' Punkt (Verlängerung)
             If c.Breite <= 0.7 * d And c.Höhe <= 0.7 * d And c.Breite >= 0.2 * d And c.Höhe >= 0.2 * d Then punkte.Add(c) : Continue For
             ' Taktstrich
-            If c.Breite <= 0.5 * d And Math.Abs(c.y0 - y1) <= 0.6 * d And Math.Abs(c.y1 - y5) <= 0.6 * d Then
+            If Enumerable.Range(1, 4).All(Function(k) Zuschneiden(c, CInt(SystemLinieY(s, k) + 0.3 * d), CInt(SystemLinieY(s, k) + 0.7 * d)).Breite <= 0.5 * d) And
+                Math.Abs(c.y0 - y1) <= 0.6 * d And Math.Abs(c.y1 - y5) <= 0.6 * d Then                   'schmal zwischen den Linien (gerastert hängen Punkte der Linien daran)
                 If inhalt And c.x0 - letzterTakt > 1.5 * d Then MusterEintragen(s, (c.x0 + c.x1) \ 2, CInt(y3), 103, 0, 10, 0)
                 letzterTakt = c.x1 : Continue For
             End If
@@ -709,10 +710,10 @@ Module BildUntersuchen
                 End If
             Next
         Next
-        For Each l As Integer() In Löcher(c, d)        'x0, x1, y0, y1
+        For Each l As Integer() In Löcher(c, d)        'x0, x1, y0, y1; gerastert ist das Loch am Hals auch quadratisch
             Dim lb As Integer = l(1) - l(0) + 1, lh As Integer = l(3) - l(2) + 1
             y = (l(2) + l(3)) \ 2
-            If c.Breite >= d And lb >= 0.4 * d And lb <= 1.4 * d And lh >= 0.15 * d And lh <= 0.9 * d And lb > lh And Math.Abs(y - LageY(s, Lage(s, y))) <= 0.3 * d Then
+            If c.Breite >= d And lb >= 0.4 * d And lb <= 1.4 * d And lh >= 0.15 * d And lh <= 0.9 * d And (lb > lh Or (BmpBits = 1 And lb = lh And c.Höhe >= 3 * d)) And Math.Abs(y - LageY(s, Lage(s, y))) <= 0.3 * d Then
                 köpfe.Add({(l(0) + l(1)) \ 2, CInt(LageY(s, Lage(s, y))), 1})
             End If
         Next
@@ -723,10 +724,12 @@ Module BildUntersuchen
             Dim hoch, tief, hochX, tiefX, richtung, spitze, halsX, anzahl, wert As Integer
             For x = CInt(hx + 0.2 * d) To CInt(hx + 1.0 * d)            'Hals rechts nach oben
                 lauf = HalsLauf(c.Nr, x, hy, -1)
+                If BmpBits = 1 And lauf > 0 AndAlso Punkt(x, hy - lauf - 1) Then lauf += 1 + HalsLauf(Kennung(x, hy - lauf - 1), x, hy - lauf - 1, -1)    'gerastert: über eine Lücke von einem Punkt
                 If lauf > hoch Then hoch = lauf : hochX = x
             Next
             For x = CInt(hx - 1.0 * d) To CInt(hx - 0.2 * d)            'Hals links nach unten
                 lauf = HalsLauf(c.Nr, x, hy, 1)
+                If BmpBits = 1 And lauf > 0 AndAlso Punkt(x, hy + lauf + 1) Then lauf += 1 + HalsLauf(Kennung(x, hy + lauf + 1), x, hy + lauf + 1, 1)
                 If lauf > tief Then tief = lauf : tiefX = x
             Next
             If Math.Max(hoch, tief) >= 2.2 * d Then
