@@ -127,20 +127,11 @@ Partial Module SubRoutinen
         ZitherBlattUntererRand = 15
         ZitherBlattNotenabstand = 3
         ZitherBlattNotenHöhe = 3
-        FussZeilePfad = 0
-        ZitherLinienBreite = 0.3
-        ZitherSchlussLinienArt = 0
-        ZitherMarkierungAktiv = 1
-        ZitherWiederholLinieAktiv = 1
-        ZitherTeilLinieAktiv = 1
-        PfeileEin = 1
+        EinstellungenVonOriginal()
         KorrekturSchrägerBlickAktiv = 0
         KorrekturSchrägerBlickProzent = 1
         DruckVorschauEin = 1
         StückListeMonate = 1000
-        PersoEinstellungenAktiv = False
-        EinstellungVonPersonName = ""
-        AkkordGrösserKorr = 0
         ZitherBlatt.InstrumenteLesen()
 
         If Not System.IO.File.Exists(EinstellungenDatei) Then
@@ -377,7 +368,7 @@ Partial Module SubRoutinen
 
     ' Zitherblatt -> Einstellung von -> Original
     ' Die Werte der persönlichen Einstellung (EinstellungVonLesen) bekommen wieder die Vorgaben
-    ' des Programms (wie in EinstellungenLesen)
+    ' des Programms; EinstellungenLesen setzt so auch seine Vorgaben
     Public Sub EinstellungenVonOriginal()
         FussZeilePfad = 0
         ZitherLinienBreite = 0.3
