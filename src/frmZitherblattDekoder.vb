@@ -82,7 +82,7 @@ Public Class frmZitherblattDekoder
                         lage = Array.IndexOf(NotenMidi, ton - 1, 1)
                         XML_Zeile(q, zeile, x - 10, NotenPosY(lage), 1, 0, 0, lage, 0)
                     End If
-                    XML_Zeile(q, zeile, x, NotenPosY(lage) + 1, CInt(BlattDaten(p, 4)), If(BlattDaten(p, 4) = 32, -stimme, stimme), ton, lage, stimme)
+                    XML_Zeile(q, zeile, x, NotenPosY(lage) + 1, CInt(BlattDaten(p, 4)), If(BlattDaten(p, 4) = 32, -stimme, stimme), NotenMidi(lage), lage, stimme)
                     t = t + CInt(BlattDaten(p, 4))
                     anzahl = anzahl + 1
                 Case 2

@@ -282,14 +282,17 @@ Public Class ZitherblattTests
     Public Sub DekoderGibtJedesZeichenEinmalNebenDieNoten()
         StückZweistimmig()
         Zeichen(110, 111, -56) : Zeichen(112, 104, 0) : Zeichen(280, 112, -56) : Zeichen(360, 105, 0)
+        Zeichen(230, 1, NotenPosY(7)) : NotenBild(pNotenBildMax, 7) = 7   ' fis' auf der Saite zwischen f' und g'
         SubRoutinen.SortierenNotenBild()
         Menü(f.mnuZitherBlattBeideStimmen)
         Menü(f.mnuZitherBlattDekodieren)
         ' Teil und Striche vor dem Platz ihres Takts, Akkorde unter ihrer Note
         Dim Symbole = Enumerable.Range(1, pNotenBildMax).Select(Function(k) Sort(k)).Where(Function(i) NotenBild(i, 5) = 0) _
                       .Select(Function(i) NotenBild(i, 4) & "@" & NotenBild(i, 2)).ToList()
-        Assert.Equal({"111@100", "104@100", "67@120", "103@280", "112@280", "71@300", "105@380"}, Symbole)
+        Assert.Equal({"111@100", "104@100", "67@120", "1@230", "103@280", "112@280", "71@300", "105@380"}, Symbole)
         Assert.Equal(10, Enumerable.Range(1, pNotenBildMax).Count(Function(i) NotenBild(i, 5) <> 0))
+        ' Die Note steht auf f' mit dessen Ton, das Kreuz davor erhöht sie
+        Assert.Equal(NotenMidi(7), NotenBild(Enumerable.Range(1, pNotenBildMax).Single(Function(i) NotenBild(i, 5) <> 0 And NotenBild(i, 7) = 7), 6))
         Formulare.frmZitherblattDekoder.Close()
     End Sub
 End Class
