@@ -1043,9 +1043,10 @@ Partial Module SubRoutinen
     End Sub
 
     ' Mehrere Akkorde über einer Note der Stimme: ein Akkord-, Moll-, Begleit- oder Lautstärke-Zeichen,
-    ' das zwischen zwei Noten steht, bekommt die Zeit nach seinem x, auf ganze Schläge (8) gerundet
+    ' das zwischen zwei Noten steht, bekommt die Zeit nach seinem x, auf ganze Schläge (8) gerundet;
+    ' ein längerer Akkordname vor seiner Note gehört um seinen Überstand weiter zu ihr (AkkordNameÜberstand)
     Public Sub ZeitTaktMehrfachAkkorde(ByVal StimmeNr As Short)
-        Dim k, j, eintrag, a, b As Integer
+        Dim k, j, eintrag, a, b, überstand As Integer
 
         For k = 1 To pNotenBildMax
             eintrag = Sort(k)
@@ -1061,7 +1062,8 @@ Partial Module SubRoutinen
                         End If
                     Next
                     If a = 0 Or b = 0 Then Continue For
-                    If NotenBild(eintrag, 2) - NotenBild(a, 2) <= 5 Or NotenBild(b, 2) - NotenBild(eintrag, 2) <= 5 Then Continue For
+                    If NotenBild(eintrag, 4) < 100 Then überstand = AkkordNameÜberstand(NotenBild(eintrag, 4), Tonart(NotenBild(eintrag, 1))) Else überstand = 0
+                    If NotenBild(eintrag, 2) - NotenBild(a, 2) <= 5 Or NotenBild(b, 2) - NotenBild(eintrag, 2) <= 5 + überstand Then Continue For
                     ZeitTaktArray(eintrag) = ZeitTaktArray(a) + CInt((NotenBild(eintrag, 2) - NotenBild(a, 2)) / (NotenBild(b, 2) - NotenBild(a, 2)) * (ZeitTaktArray(b) - ZeitTaktArray(a)) / 8) * 8
             End Select
         Next

@@ -851,6 +851,16 @@ Partial Module SubRoutinen
         End If
     End Function
 
+    ' Wie weit ein Akkordname auf jeder Seite über seinen ersten Buchstaben hinausreicht (Einheiten des
+    ' Notenblatts, Schrift bei Faktor 1): um so viel rückt er nach links, das Moll-m steht dann hinter ihm
+    ' wie hinter einem Buchstaben
+    Friend Function AkkordNameÜberstand(ByVal wert As Integer, ByVal tonart As Integer) As Integer
+        Dim name As String = AkkordName(CShort(wert), CShort(tonart))
+        Using g As Graphics = BlattGrafikHolen(), schrift As New Font("Arial", 11, FontStyle.Bold)
+            Return CInt((g.MeasureString(name, schrift).Width - g.MeasureString(name.Substring(0, 1), schrift).Width) / 2)
+        End Using
+    End Function
+
     Friend Sub TaktartZahlenZeichnen(ByVal g As Graphics, ByVal pinsel As Brush, ByVal taktart As Short, ByVal x As Single, ByVal yMitte As Single)
         Dim la As Single = NotenLinienAbstandPixel
         TextMittigZeichnen(g, CStr(taktart \ 10), TaktartSchrift, pinsel, x, yMitte - la)

@@ -424,11 +424,13 @@ Module XML_Routinen
             If takt.Schluss > 0 Then XML_Zeile(p, zeile, basis + xRaster, -NotenPosY(0) - NotenLinienAbstand \ 2, takt.Schluss, 0, 0, 0, 0)
             If oktave Then XML_Zeile(p, zeile, basis + 4, NotenPosY(2), 56, 0, 0, 2, 0)
             If takt.Dynamik > 0 And Pos.ContainsKey(takt.DynamikZeit) Then XML_Zeile(p, zeile, basis + Pos(takt.DynamikZeit), -NotenPosY(0) + 5, takt.Dynamik, 0, 0, 0, 0)
-            ' Akkordzeichen unter der Note, vor der es steht, das Moll-m 8 rechts davon (wie AkkordGenerator),
-            ' beide höchstens 5 neben der Note: so haben sie beim Hören ihre Zeit (ZeitTaktBerechnen),
-            ' auch an der letzten Note der Zeile
+            ' Akkordzeichen unter der Note, vor der es steht, das Moll-m 8 rechts von einem Buchstaben (wie
+            ' AkkordGenerator), ein längerer Name um seinen Überstand weiter links; das m höchstens 5 neben
+            ' der Note: so haben sie beim Hören ihre Zeit (ZeitTaktBerechnen, ZeitTaktMehrfachAkkorde), auch an
+            ' der letzten Note der Zeile
             For Each a As Integer() In takt.Akkorde.Where(Function(k) Pos.ContainsKey(k(0)))
-                XML_Zeile(p, zeile, basis + Pos(a(0)) - 3, NotenPosY(0) + 8, AkkordCode((a(1) + 12) Mod 12, takt.Tonart), 0, 0, 0, 0)
+                i = AkkordCode((a(1) + 12) Mod 12, takt.Tonart)
+                XML_Zeile(p, zeile, basis + Pos(a(0)) - 3 - AkkordNameÜberstand(i, takt.Tonart), NotenPosY(0) + 8, i, 0, 0, 0, 0)
                 If a(2) = 109 Then XML_Zeile(p, zeile, basis + Pos(a(0)) + 5, NotenPosY(0) + 8, 109, 0, 0, 0, 0)
             Next
 

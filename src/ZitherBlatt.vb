@@ -1204,7 +1204,7 @@ Module ZitherBlatt
             For j = 1 To 2
                 If Takt(j) = 0 Or pNotenBild >= SpeicherVoll - 50 Then Continue For
                 NotenBild(pNotenBild, 1) = NotenBild(Takt(0), 1)
-                NotenBild(pNotenBild, 2) = NotenBild(Takt(0), 2) + (j - 1) * 8
+                NotenBild(pNotenBild, 2) = NotenBild(Takt(0), 2) + If(j = 1, -AkkordNameÜberstand(Takt(1), Tonart(NotenBild(Takt(0), 1))), 8)
                 NotenBild(pNotenBild, 3) = NotenPosY(0) + 8
                 NotenBild(pNotenBild, 4) = Takt(j)
                 For k = 5 To 13

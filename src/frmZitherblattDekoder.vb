@@ -90,7 +90,7 @@ Public Class frmZitherblattDekoder
                     t = t + CInt(BlattDaten(p, 4))
                 Case 3
                     If stimme = ersteStimme Then
-                        XML_Zeile(q, zeile, x, NotenPosY(0) + 8, CInt(BlattDaten(p, 4)), 0, 0, 0, 0)
+                        XML_Zeile(q, zeile, x - AkkordNameÜberstand(CInt(BlattDaten(p, 4)), Tonart(zeile)), NotenPosY(0) + 8, CInt(BlattDaten(p, 4)), 0, 0, 0, 0)
                         If BlattDaten(p, 7) = 1 Then XML_Zeile(q, zeile, x + 8, NotenPosY(0) + 8, 109, 0, 0, 0, 0)
                     End If
                 Case 4, 5, 6
