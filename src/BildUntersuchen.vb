@@ -22,6 +22,7 @@ Module BildUntersuchen
     Private StimmenNoten(2, SpeicherVoll, 13) As Integer    'gelesene Zither-Dateien Stimme 1 und 2
     Private StimmenTonart(2, ZeilenMax + 1) As Short
     Private StimmenTaktart(2, ZeilenMax + 1) As Short
+    Private Buchstaben As New List(Of Rectangle)   'Kästen der gefundenen Akkord-Buchstaben
 
     ' Komponente: Nummer, x0, x1, y0, y1, Anzahl Punkte
     Private Structure Komponente
@@ -299,9 +300,11 @@ Module BildUntersuchen
                             y1 = y
                         End If
                     Next
-                    ' nicht, wo ein hohler Kopf nur darunter oder nur darüber anstösst (sonst wäre sein Loch offen)
+                    ' nicht, wo ein hohler Kopf nur darunter oder nur darüber anstösst (sonst wäre sein Loch offen), und nicht
+                    ' der kurze Strich eines Buchstabens (Hilfslinien sind lang, Rasterpunkte kurz)
+                    Dim lauf As Integer = If(y0 >= 0, Enumerable.Range(y0, y1 - y0 + 1).Max(Function(yy) LaufBreite(x, yy)), 0)
                     If y0 > yH - dicke - 1 And y1 < yH + dicke + 1 And y0 >= 0 AndAlso y1 - y0 < dicke + 1 AndAlso
-                        Belegt(x, y1 + 2, CInt(y1 + 0.8 * d)) = Belegt(x, CInt(y0 - 0.8 * d), y0 - 2) Then
+                        Belegt(x, y1 + 2, CInt(y1 + 0.8 * d)) = Belegt(x, CInt(y0 - 0.8 * d), y0 - 2) AndAlso (lauf < 0.4 * d Or lauf >= 1.5 * d) Then
                         For y = y0 To y1
                             BildSchwarz(x, y) = False
                         Next
@@ -311,17 +314,39 @@ Module BildUntersuchen
         Next
     End Sub
 
+    ' Länge des waagrechten schwarzen Laufs durch (x, y) im Bild vor dem Entfernen der Linien
+    Private Function LaufBreite(ByVal x As Integer, ByVal y As Integer) As Integer
+        Dim a As Integer = x, b As Integer = x
+        Do While a > 0 AndAlso BildGrauWert(a - 1, y) < SchwelleSchwarzWeiss
+            a -= 1
+        Loop
+        Do While b < BildBreite - 1 AndAlso BildGrauWert(b + 1, y) < SchwelleSchwarzWeiss
+            b += 1
+        Loop
+        Return b - a + 1
+    End Function
+
     Public Sub NotenBlattUntersuchen()
         Dim s, i, falsch, mitHals As Integer
+        Dim akkorde As New List(Of Integer())
         If SystemMax = 0 Then Exit Sub
-        ReDim Kennung(BildBreite, BildHöhe)
-        KennungNr = 0 : MusterGefundenMax = 0
-        For s = 1 To SystemMax
-            SystemUntersuchen(s)
-            Fortschritt(10 + s * 80 \ SystemMax)
-            If Abbruch Then Exit Sub
+        Buchstaben.Clear()
+        Do                                          'mit gefundenen Akkord-Buchstaben ein zweites Mal: ihre Striche sind keine Fähnchen
+            ReDim Kennung(BildBreite, BildHöhe)
+            KennungNr = 0 : MusterGefundenMax = 0
+            For s = 1 To SystemMax
+                SystemUntersuchen(s)
+                Fortschritt(10 + s * 80 \ SystemMax)
+                If Abbruch Then Exit Sub
+            Next
+            If akkorde.Count > 0 Or Not (AkkordBereichVorgabe = 1 Or AkkordBereichVorgabe = 2) Then Exit Do
+            i = MusterGefundenMax
+            AkkordeSuchen()
+            akkorde = Enumerable.Range(i + 1, MusterGefundenMax - i).Select(Function(n) Enumerable.Range(1, 7).Select(Function(j) MusterGefunden(n, j)).ToArray()).ToList()
+        Loop While akkorde.Count > 0
+        For Each a As Integer() In akkorde
+            MusterEintragen(a(0), a(1), a(2), a(3), a(4), a(5), a(6))
         Next
-        If AkkordBereichVorgabe = 1 Or AkkordBereichVorgabe = 2 Then AkkordeSuchen()
         ' Hälse gegen die Regel (auf über der Mitte, ab darunter): viele = Chornoten
         For i = 1 To MusterGefundenMax
             If MusterGefunden(i, 5) = 1 And MusterGefunden(i, 7) > 0 And MusterGefunden(i, 6) <> 10 Then
@@ -646,8 +671,11 @@ Module BildUntersuchen
             For Each t As Single() In treffer
                 k = CInt(t(3))
                 If genommen.Any(Function(g) Math.Abs(g(1) - t(1)) < 0.8 * Math.Min(vorlagen(k).GetLength(0), vorlagen(CInt(g(3))).GetLength(0)) And Math.Abs(g(2) - t(2)) < vorlagen(k).GetLength(1)) Then Continue For
+                If Enumerable.Range(1, MusterGefundenMax).Any(Function(n) MusterGefunden(n, 5) = 1 AndAlso MusterGefunden(n, 2) >= t(1) And MusterGefunden(n, 2) < t(1) + vorlagen(k).GetLength(0) And
+                    MusterGefunden(n, 3) >= t(2) And MusterGefunden(n, 3) < t(2) + vorlagen(k).GetLength(1)) Then Continue For     'ein Notenkopf (mit Hilfslinie) ist kein Buchstabe
                 If genommen.Count > 0 AndAlso Math.Abs(t(2) + my(k) - genommen(0)(2) - my(CInt(genommen(0)(3)))) > vorlagen(k).GetLength(1) / 2 Then Continue For
                 genommen.Add(t)
+                Buchstaben.Add(New Rectangle(CInt(t(1)), CInt(t(2)), vorlagen(k).GetLength(0), vorlagen(k).GetLength(1)))
                 x = CInt(t(1)) + mx(k) : y = CInt(t(2)) + my(k)
                 If k Mod 9 < 8 Then                             'Buchstabe an das x seiner Note
                     For i = 1 To MusterGefundenMax
@@ -717,6 +745,7 @@ Module BildUntersuchen
                 köpfe.Add({(l(0) + l(1)) \ 2, CInt(LageY(s, Lage(s, y))), 1})
             End If
         Next
+        köpfe.RemoveAll(Function(k) Not HilfslinieDa(s, k(0), Lage(s, k(1)), d))
         If köpfe.Count = 0 Then Return False
 
         For Each k As Integer() In köpfe
@@ -755,6 +784,15 @@ Module BildUntersuchen
         Return True
     End Function
 
+    ' Kopf auf Lage p bei x: im System (5 bis 15) immer; darüber und darunter nur mit seiner ersten Hilfslinie
+    ' (16 / 4), im Bild vor dem Entfernen der Linien einen Linienabstand breit durchgehend (sonst Teil eines Buchstabens)
+    Private Function HilfslinieDa(ByVal s As Integer, ByVal x As Integer, ByVal p As Integer, ByVal d As Single) As Boolean
+        If p >= 5 And p <= 15 Then Return True
+        Dim y As Integer = CInt(LageY(s, If(p > 15, 16, 4))), dy As Integer = CInt(0.15 * d) + 1
+        Return Enumerable.Range(CInt(x - d / 2), CInt(d) + 1).All(Function(i) Enumerable.Range(y - dy, 2 * dy + 1).Any(
+            Function(j) i >= 0 And i < BildBreite And j >= 0 And j < BildHöhe AndAlso BildGrauWert(i, j) < SchwelleSchwarzWeiss))
+    End Function
+
     ' Anteil schwarzer Punkte der Komponente in der Ellipse um (x, y)
     Private Function Füllung(ByVal nr As Integer, ByVal x As Integer, ByVal y As Integer, ByVal rx As Single, ByVal ry As Single) As Single
         Dim dx, dy, alle, schwarz As Integer
@@ -779,12 +817,12 @@ Module BildUntersuchen
         Return n
     End Function
 
-    ' Anzahl dicker Striche der Komponente in der Spalte x zwischen y1 und y2
+    ' Anzahl dicker Striche der Komponente in der Spalte x zwischen y1 und y2, nicht in einem Akkord-Buchstaben
     Private Function Striche(ByVal nr As Integer, ByVal x As Integer, ByVal y1 As Integer, ByVal y2 As Integer, ByVal d As Single) As Integer
         Dim y, lauf, n As Integer
         If x < 0 Or x >= BildBreite Then Return 0
         For y = Math.Max(0, Math.Min(y1, y2)) To Math.Min(BildHöhe - 1, Math.Max(y1, y2)) + 1
-            If y <= Math.Max(y1, y2) AndAlso Kennung(x, y) = nr Then
+            If y <= Math.Max(y1, y2) AndAlso Kennung(x, y) = nr AndAlso Not Buchstaben.Any(Function(r) r.Contains(x, y)) Then
                 lauf += 1
             Else
                 If lauf >= Math.Max(2, 0.15 * d) Then n += 1
