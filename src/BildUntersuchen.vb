@@ -275,9 +275,19 @@ Module BildUntersuchen
         Dim d As Single
         For s = 1 To SystemMax
             d = Abstand(s)
-            For k = 1 To 5              'Linie weg, wo nichts darüber und darunter liegt
+            If BmpBits = 1 Then         'gerastert: Lücke von einem Punkt in einem langen senkrechten Strich (Taktstrich) schliessen
                 For x = SystemXAnfang(s) To SystemXEnde(s)
-                    oben = SystemLinieOben(s, k) : unten = SystemLinieUnten(s, k)
+                    For y = CInt(SystemLinieY(s, 1) - 4 * d) To CInt(SystemLinieY(s, 5) + 4 * d)
+                        If Not Punkt(x, y) AndAlso Enumerable.Range(1, CInt(d / 2)).All(Function(j) Punkt(x, y - j) And Punkt(x, y + j)) Then BildSchwarz(x, y) = True
+                    Next
+                Next
+            End If
+            For k = 1 To 5              'Linie weg, wo nichts darüber und darunter liegt
+                Dim lo As Integer = SystemLinieOben(s, k), lu As Integer = SystemLinieUnten(s, k), breite As Integer = SystemXEnde(s) - SystemXAnfang(s)
+                If BmpBits = 1 AndAlso Enumerable.Range(SystemXAnfang(s), breite).Count(Function(xx) Punkt(xx, lo - 1)) > breite / 2 Then lo -= 1     'gerastert: halb volle Randzeile gehört zur Linie
+                If BmpBits = 1 AndAlso Enumerable.Range(SystemXAnfang(s), breite).Count(Function(xx) Punkt(xx, lu + 1)) > breite / 2 Then lu += 1
+                For x = SystemXAnfang(s) To SystemXEnde(s)
+                    oben = lo : unten = lu
                     If Rauh(x, oben - 1, -1) Then oben -= 1          'rauher Rand (gerastertes Bild)
                     If Rauh(x, unten + 1, 1) Then unten += 1
                     If Not Punkt(x, oben - 1) And Not Punkt(x, unten + 1) Then
@@ -623,7 +633,7 @@ Module BildUntersuchen
                 For y = ya(s) To ye(s)
                     If BildSchwarz(x, y) And Kennung(x, y) = 0 Then
                         Dim c As Komponente = Füllen(x, y, SystemXAnfang(s), SystemXEnde(s), ya(s), ye(s))
-                        If c.Höhe >= 0.7 * d And c.Höhe <= 2.2 * d And c.Breite >= 0.4 * d And c.Breite <= 2 * d And c.y0 > ya(s) And c.y1 < ye(s) Then höhen.Add(c.Höhe)
+                        If c.Höhe >= 0.7 * d And c.Höhe <= 2.2 * d And c.Breite >= 0.4 * d And c.Breite <= 2 * d And c.y0 > ya(s) And c.y1 < ye(s) Then höhen.Add(KernHöhe(c))
                     End If
                 Next
             Next
@@ -686,6 +696,12 @@ Module BildUntersuchen
             Next
         Next
     End Sub
+
+    ' Höhe einer Komponente ohne die Zeilen oben und unten aus einzelnen Punkten (gerasterte helle Hilfslinie am Buchstaben)
+    Private Function KernHöhe(ByVal c As Komponente) As Integer
+        Dim zeilen As List(Of Integer) = Enumerable.Range(c.y0, c.Höhe).Where(Function(y) Enumerable.Range(c.x0, c.Breite).Any(Function(x) Kennung(x, y) = c.Nr And Kennung(x + 1, y) = c.Nr)).ToList()
+        Return If(zeilen.Count = 0, 0, zeilen.Last() - zeilen.First() + 1)
+    End Function
 
     ' Text, wie das Programm ihn zeichnet (TextMittigZeichnen, fett), als Schwarz/Weiss-Punkte bis an den Rand;
     ' mitteX/mitteY: wo darin die Mitte liegt, um die gezeichnet wurde
