@@ -988,15 +988,15 @@ Module BildUntersuchen
         Dim löch As List(Of Integer()) = Löcher(c, d).Where(Function(l) (l(1) - l(0) + 1) * (l(3) - l(2) + 1) >= 4).ToList()
         Dim x, y, links As Integer
         If löch.Count >= 2 Then Return 8
-        If löch.Count = 1 Then
-            If (löch(0)(2) + löch(0)(3)) / 2 - c.y0 > 0.55 * c.Höhe Then Return 6
+        If löch.Count = 1 Then                       '4: unten links leer (auch mit tiefem Loch), 6: Loch unten
             links = c.x1
-            For y = CInt(c.y1 - 0.12 * c.Höhe) To c.y1
+            For y = CInt(c.y1 - 0.1 * c.Höhe) To c.y1
                 For x = c.x0 To c.x1
-                    If Kennung(x, y) = c.Nr Then links = Math.Min(links, x) : Exit For
+                    If Kennung(x, y) = c.Nr And Kennung(x + 1, y) = c.Nr Then links = Math.Min(links, x) : Exit For
                 Next
             Next
-            Return If(links - c.x0 >= 0.35 * c.Breite, 4, 9)
+            If links - c.x0 >= 0.35 * c.Breite Then Return 4
+            Return If((löch(0)(2) + löch(0)(3)) / 2 - c.y0 > 0.55 * c.Höhe, 6, 9)
         End If
         For y = c.y1 - 1 To c.y1                     '2: Fuss von ganz links bis ganz rechts
             Dim n As Integer = 0
