@@ -312,9 +312,8 @@ Module BildUntersuchen
                     Next
                     ' nicht, wo ein hohler Kopf nur darunter oder nur darüber anstösst (sonst wäre sein Loch offen), und nicht
                     ' der kurze Strich eines Buchstabens (Hilfslinien sind lang, Rasterpunkte kurz)
-                    Dim lauf As Integer = If(y0 >= 0, Enumerable.Range(y0, y1 - y0 + 1).Max(Function(yy) LaufBreite(x, yy)), 0)
                     If y0 > yH - dicke - 1 And y1 < yH + dicke + 1 And y0 >= 0 AndAlso y1 - y0 < dicke + 1 AndAlso
-                        Belegt(x, y1 + 2, CInt(y1 + 0.8 * d)) = Belegt(x, CInt(y0 - 0.8 * d), y0 - 2) AndAlso (lauf < 0.4 * d Or lauf >= 1.5 * d) Then
+                        Belegt(x, y1 + 2, CInt(y1 + 0.8 * d)) = Belegt(x, CInt(y0 - 0.8 * d), y0 - 2) AndAlso Not BuchstabenStrich(x, y0, y1, d) Then
                         For y = y0 To y1
                             BildSchwarz(x, y) = False
                         Next
@@ -324,16 +323,21 @@ Module BildUntersuchen
         Next
     End Sub
 
-    ' Länge des waagrechten schwarzen Laufs durch (x, y) im Bild vor dem Entfernen der Linien
-    Private Function LaufBreite(ByVal x As Integer, ByVal y As Integer) As Integer
-        Dim a As Integer = x, b As Integer = x
-        Do While a > 0 AndAlso BildGrauWert(a - 1, y) < SchwelleSchwarzWeiss
-            a -= 1
-        Loop
-        Do While b < BildBreite - 1 AndAlso BildGrauWert(b + 1, y) < SchwelleSchwarzWeiss
-            b += 1
-        Loop
-        Return b - a + 1
+    ' Der längste waagrechte schwarze Lauf durch x in den Zeilen y0 bis y1 (im Bild vor dem Entfernen der Linien) ist
+    ' länger als ein Rasterpunkt und kürzer als eine Hilfslinie: der Strich eines Buchstabens
+    Private Function BuchstabenStrich(ByVal x As Integer, ByVal y0 As Integer, ByVal y1 As Integer, ByVal d As Single) As Boolean
+        Dim a, b, lauf As Integer
+        For y As Integer = y0 To y1
+            a = x : b = x
+            Do While a > 0 AndAlso BildGrauWert(a - 1, y) < SchwelleSchwarzWeiss
+                a -= 1
+            Loop
+            Do While b < BildBreite - 1 AndAlso BildGrauWert(b + 1, y) < SchwelleSchwarzWeiss
+                b += 1
+            Loop
+            lauf = Math.Max(lauf, b - a + 1)
+        Next
+        Return lauf >= 0.4 * d And lauf < 1.5 * d
     End Function
 
     Public Sub NotenBlattUntersuchen()

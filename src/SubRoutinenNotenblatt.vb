@@ -856,6 +856,7 @@ Partial Module SubRoutinen
     ' wie hinter einem Buchstaben
     Friend Function AkkordNameÜberstand(ByVal wert As Integer, ByVal tonart As Integer) As Integer
         Dim name As String = AkkordName(CShort(wert), CShort(tonart))
+        If name.Length = 1 Then Return 0
         Using g As Graphics = BlattGrafikHolen(), schrift As New Font("Arial", 11, FontStyle.Bold)
             Return CInt((g.MeasureString(name, schrift).Width - g.MeasureString(name.Substring(0, 1), schrift).Width) / 2)
         End Using
