@@ -23,6 +23,7 @@ Public Class frmZitherblattDekoder
     Public Sub ZitherblattDekodierung()
         Dim p, q, t, x, zeile, lage, ton, stimme, takt, zeilenDauer, anzahl, versatz, zeileAlt As Integer
         Dim strich As Boolean
+        Dim kreuz(NotenPosMax) As Boolean
         Dim taktartAlt As Short = Taktart(1)
         Dim ersteStimme As Integer = CInt(BlattDaten(1, 5))
 
@@ -59,7 +60,7 @@ Public Class frmZitherblattDekoder
                 x = zeilenDauer
             End If
             ' Der Zeilenanfang gilt als Strich; nach einem Strich rücken Akkord, Note und Pause 2 * xRaster weiter
-            If zeile <> zeileAlt Then versatz = 0 : strich = True : zeileAlt = zeile
+            If zeile <> zeileAlt Then versatz = 0 : strich = True : zeileAlt = zeile : Array.Clear(kreuz, 0, kreuz.Length)
             If strich And BlattDaten(p, 1) <= 3 Then versatz = versatz + 2 * xRaster : strich = False
             x = NotenAnfangX + x * xJeZweiunddreissigstel + versatz
             If zeile > ZeilenMax Then
@@ -69,7 +70,8 @@ Public Class frmZitherblattDekoder
             If q + 3 > SpeicherVoll Then Exit For
             Select Case BlattDaten(p, 1)
                 Case 1
-                    ' Ton der Saite, auf das Notensystem geholt; zwischen zwei Stammtönen mit Kreuz
+                    ' Ton der Saite, auf das Notensystem geholt; zwischen zwei Stammtönen mit Kreuz,
+                    ' ein Stammton nach einem Kreuz auf seiner Linie im Takt mit Auflösungszeichen
                     ton = ZitherTöne(CInt(BlattDaten(p, 3)))
                     Do While ton > NotenMidi(NotenPosMax)
                         ton = ton - 12
@@ -81,6 +83,10 @@ Public Class frmZitherblattDekoder
                     If lage < 1 Or lage > NotenPosMax Then
                         lage = Array.IndexOf(NotenMidi, ton - 1, 1)
                         XML_Zeile(q, zeile, x - 10, NotenPosY(lage), 1, 0, 0, lage, 0)
+                        kreuz(lage) = True
+                    ElseIf kreuz(lage) Then
+                        XML_Zeile(q, zeile, x - 10, NotenPosY(lage), -2, 0, 0, lage, 0)
+                        kreuz(lage) = False
                     End If
                     XML_Zeile(q, zeile, x, NotenPosY(lage) + 1, CInt(BlattDaten(p, 4)), If(BlattDaten(p, 4) = 32, -stimme, stimme), NotenMidi(lage), lage, stimme)
                     t = t + CInt(BlattDaten(p, 4))
@@ -97,6 +103,7 @@ Public Class frmZitherblattDekoder
                     ' Taktstrich 103, Wiederholung Anfang 104 / Ende 105 auf der Mittellinie
                     If stimme = ersteStimme Then XML_Zeile(q, zeile, x, NotenPosY(10), CInt(BlattDaten(p, 1)) + 99, 0, 0, 10, 0)
                     strich = True
+                    Array.Clear(kreuz, 0, kreuz.Length)
                 Case 7
                     ' Teil-Nummer 111..114 über der Zeile
                     If stimme = ersteStimme Then XML_Zeile(q, zeile, x, -NotenPosY(0) - 6, CInt(BlattDaten(p, 4)) + 110, 0, 0, 0, 0)

@@ -283,16 +283,19 @@ Public Class ZitherblattTests
         StückZweistimmig()
         Zeichen(110, 111, -56) : Zeichen(112, 104, 0) : Zeichen(280, 112, -56) : Zeichen(360, 105, 0)
         Zeichen(230, 1, NotenPosY(7)) : NotenBild(pNotenBildMax, 7) = 7   ' fis' auf der Saite zwischen f' und g'
+        NotenBild(8, 4) = 4 : Zeichen(250, -2, NotenPosY(7)) : NotenBild(pNotenBildMax, 7) = 7 : Note(260, 4, 7, 1)   ' Eintrag 8 (fis') als Achtel, danach f'
         SubRoutinen.SortierenNotenBild()
         Menü(f.mnuZitherBlattBeideStimmen)
         Menü(f.mnuZitherBlattDekodieren)
         ' Teil und Striche vor dem Platz ihres Takts, Akkorde unter ihrer Note
         Dim Symbole = Enumerable.Range(1, pNotenBildMax).Select(Function(k) Sort(k)).Where(Function(i) NotenBild(i, 5) = 0) _
                       .Select(Function(i) NotenBild(i, 4) & "@" & NotenBild(i, 2)).ToList()
-        Assert.Equal({"111@100", "104@100", "67@120", "1@230", "103@280", "112@280", "71@300", "105@380"}, Symbole)
-        Assert.Equal(10, Enumerable.Range(1, pNotenBildMax).Count(Function(i) NotenBild(i, 5) <> 0))
-        ' Die Note steht auf f' mit dessen Ton, das Kreuz davor erhöht sie
-        Assert.Equal(NotenMidi(7), NotenBild(Enumerable.Range(1, pNotenBildMax).Single(Function(i) NotenBild(i, 5) <> 0 And NotenBild(i, 7) = 7), 6))
+        Assert.Equal({"111@100", "104@100", "67@120", "1@230", "-2@250", "103@280", "112@280", "71@300", "105@380"}, Symbole)
+        Assert.Equal(11, Enumerable.Range(1, pNotenBildMax).Count(Function(i) NotenBild(i, 5) <> 0))
+        ' Beide Noten stehen auf f' mit dessen Ton, das Kreuz erhöht die erste, das Auflösungszeichen nicht die zweite
+        Dim f1 = Enumerable.Range(1, pNotenBildMax).Where(Function(i) NotenBild(i, 5) <> 0 And NotenBild(i, 7) = 7).ToList()
+        Assert.Equal({NotenMidi(7), NotenMidi(7)}, f1.Select(Function(i) NotenBild(i, 6)))
+        Assert.Equal({NotenMidi(7) + 1, NotenMidi(7)}, f1.Select(Function(i) NotenBild(i, 8)))
         Formulare.frmZitherblattDekoder.Close()
     End Sub
 End Class
