@@ -52,7 +52,7 @@ Module ScanKorrekturen
         ' Only asks when at least one counted entry carries voice 3 or higher; answering no leaves
         ' those voices in the table for all later steps.
         If BildAnzahlStimme3Plus > 0 Then
-            If MsgBox(frmZitherSprache.UebersetzenSatz("Es hat mehr als 2 Stimmen") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> Sollen diese Noten entfernt werden?"), vbCritical + vbYesNo + vbQuestion, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = vbYes Then
+            If MsgBox(frmZitherSprache.UebersetzenSatz("Es hat mehr als 2 Stimmen") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> Sollen diese Noten entfernt werden?"), vbYesNo + vbQuestion, frmZitherSprache.UebersetzenWort("Zither-Scanner")) = vbYes Then
                 ' Also moves the accidentals of removed notes onto matching notes of voices 1 and
                 ' 2, appending them as unsorted rows.
                 StimmenReduzieren()
@@ -109,6 +109,7 @@ Module ScanKorrekturen
                 taktende = aktuell
                 zeile1 = 0
                 zeile2 = 0
+                anzahlNoten = 0
                 ' Locates the sorted range of this line: zeile1 is the first live row whose line
                 ' equals aktuell, and zeile2 is the row just before the first live row of a higher
                 ' line, or the last row of the table.
@@ -928,7 +929,7 @@ Module ScanKorrekturen
     ''' Derives a time signature code for each sheet line from its bar totals. At each bar line it
     ''' sums values 2 to 32 in the bar twice, once for voice 1 and once for voice 2, with voice 0
     ''' counted in both. Every nonzero total goes into valeurVect. When a live row lies on a higher
-    ''' line, or the last row is reached, the finished line's totals are sorted into six ranges, and
+    ''' line, or after the last row, the finished line's totals are sorted into six ranges, and
     ''' the most frequent range picks a code for BildTaktart.
     ''' </summary>
     Public Sub TaktArtBestätigen()
@@ -958,10 +959,10 @@ Module ScanKorrekturen
         maximum = False
 
 
-        For zeile1 = 1 To BildNotenBildMax
-            ' At the last row auxi is pushed one past the current line so that the final line is
-            ' evaluated too.
-            If zeile1 = BildNotenBildMax Then maximum = True         'alles in einen Takt bringen
+        ' One pass past the last row: there auxi is pushed one past the current line so that the
+        ' final line is evaluated too, after its last bar was summed.
+        For zeile1 = 1 To BildNotenBildMax + 1
+            If zeile1 = BildNotenBildMax + 1 Then maximum = True         'alles in einen Takt bringen
             If BildNotenBild(BildSort(zeile1), 1) > 0 Or maximum Then
                 If maximum Then                                       'Wenn ENDE erreicht wurde
                     auxi = auxi + 1
@@ -995,8 +996,9 @@ Module ScanKorrekturen
 
                     restoration = 0
                     taktart = 0                   ' Taktart wird festgelegt
+                    resultat = 0
                     ' The strict comparison keeps the lowest range number on ties; with no totals
-                    ' in any range taktart stays 0.
+                    ' in any range taktart and resultat stay 0, and the line gets 11.
                     For ngt = 1 To 6
                         If helpr(ngt) > restoration Then     'Der grösste die ganze Serie muss sein
                             restoration = helpr(ngt)
@@ -1425,7 +1427,11 @@ Module ScanKorrekturen
 
         ' Fixed X used for every inserted line-end bar line.
         xTakt = 690
+        ' Rows deleted by PausenKorrigieren (line 0) sort to the front and are skipped, so they
+        ' neither add to the bar sum nor stand between a line's last row and the next line.
+        SortierenBildNotenBild()
         For zeile1 = 1 To BildNotenBildMax
+            If BildNotenBild(BildSort(zeile1), 1) = 0 Then Continue For
             zeileAktueller = BildNotenBild(BildSort(zeile1), 1)
             note = BildNotenBild(BildSort(zeile1), 4)
             aktuelleStimme = BildNotenBild(BildSort(zeile1), 9)

@@ -295,10 +295,9 @@ Partial Public Class ZitherScanner
     End Sub
     Private Sub mnuAusgabeMusterNeuRand_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabeMusterNeuRand.Click
         Dim RandX As Integer, RandY As Integer
-        ' The InputBox text is converted to Integer implicitly, so an empty or non-numeric entry
-        ' raises a conversion error.
-        RandX = InputBox("xRand eingeben", , "1")
-        RandY = InputBox("yRand eingeben", , "1")
+        ' An empty or non-numeric entry (or Cancel) gives a margin of 0.
+        RandX = CInt(Val(InputBox("xRand eingeben", , "1")))
+        RandY = CInt(Val(InputBox("yRand eingeben", , "1")))
         Call MusterAusgabe(RandX, RandY)
     End Sub
     Private Sub mnuAusgabeMusterDaten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAusgabeMusterDaten.Click
@@ -422,12 +421,12 @@ Partial Public Class ZitherScanner
                 ' as a 1/1 bar.
                 Taktart(x) = 11 : FehlerTaktart = True
             End If
-            ' Only -4 to 4 is copied. Outside that range Tonart(x) is left unchanged here and only
-            ' the warning flag is set.
+            ' Only -4 to 4 is copied. Outside that range the line gets C (0), and the message below
+            ' reports it.
             If BildTonart(x) >= -4 And BildTonart(x) <= 4 Then
                 Tonart(x) = BildTonart(x)
             Else
-                FehlerTonart = True
+                Tonart(x) = 0 : FehlerTonart = True
             End If
         Next x
         If FehlerTaktart = True Then MsgBox(frmZitherSprache.UebersetzenSatz("Taktart ausser dem Bereich vom Zitherprogramm !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> Die Taktart wird auf 1/1-Takt gesetzt"), VB.MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Zither-Scanner"))

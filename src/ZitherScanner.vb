@@ -147,6 +147,7 @@ Partial Public Class ZitherScanner
                 ScannerDateiName = ScannerPfadUndDateiName				'Name für Grafikanalyse und Dateiausgabe jetzt
                 PictureBox1.Location = New Point(0, 0)			 'bei .Net gut für z.B.: 50; 100 (+x;-y)
                 PictureBox1.Image = New Bitmap(ScannerPfadUndDateiName)	'bei .net < 2008 =Image.FromFile(...)
+                If BildNeu IsNot Nothing Then BildNeu.Dispose() 'das vorige Bild gibt seine Datei frei
                 BildNeu = PictureBox1.Image					   '...Bild ist jetzt im Speicher
                 If PictureBox1.Height > Panel1.Height Then
                     ' Gives the number of 50-pixel scroll steps needed to reach the lower edge.
@@ -212,9 +213,9 @@ Partial Public Class ZitherScanner
                 ' counters and flags of the previous picture.
                 Exit Sub
             End Try
+        Else
+            Exit Sub                                'Abbrechen: das bisherige Bild bleibt mit seinen Daten
         End If
-        ' This reset also runs when the dialog is cancelled, so cancelling clears the decoding
-        ' state even though the old picture stays shown.
         BildUntersuchen.ArrayLöschen()	  'alle Bereiche für ein neues Bild zurücksetzen
         BildNotenBildSti1Max = 0				'Anzahl der Noten-Bilder für Stimme 1
         BildNotenBildSti2Max = 0				'Anzahl der Noten-Bilder für Stimme 2
@@ -283,9 +284,8 @@ Partial Public Class ZitherScanner
         End Using
     End Function
     Function ByteArrayToBild(ByVal byteArrayIn() As Byte) As System.Drawing.Image
-        Using ms As New System.IO.MemoryStream(byteArrayIn)
-            Return System.Drawing.Image.FromStream(ms)
-        End Using
+        ' The stream stays open: the image reads from it for as long as it lives.
+        Return System.Drawing.Image.FromStream(New System.IO.MemoryStream(byteArrayIn))
     End Function
     Sub ScannerPfadDateiNameTrennen()			'Komplett-Name in Pfad + Datei-Name trennen
         Dim tmpPos As Integer

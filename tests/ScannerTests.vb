@@ -91,7 +91,7 @@ Public Class ScannerTests
         Return s
     End Function
 
-    ' Mono-Dateidialog: Namen eintragen und mit OK schliessen
+    ' Mono-Dateidialog: Namen eintragen und mit OK schliessen (Nothing: Abbrechen)
     Private Shared Sub Dateidialog(datei As String)
         Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
         AddHandler t.Tick,
@@ -99,6 +99,7 @@ Public Class ScannerTests
                 For Each d As Form In Application.OpenForms.Cast(Of Form)().ToList()
                     If Not d.Modal Then Continue For
                     t.Stop()
+                    If datei Is Nothing Then CType(d.CancelButton, Button).PerformClick() : Exit Sub
                     Dim feld = Controls(d).OfType(Of ComboBox)().First(Function(k) k.GetType() Is GetType(ComboBox) AndAlso k.Text = "")
                     feld.Text = datei
                     CType(d.AcceptButton, Button).PerformClick()
@@ -160,6 +161,10 @@ Public Class ScannerTests
         Dim s = Öffnen(b)
         DialogeBeantworten()
         s.mnuAusgabNotenDatenZeilen123.PerformClick()
+        ' ein abgebrochener Dateidialog lässt das gelesene Bild mit seinen Daten
+        Dateidialog(Nothing)
+        s.mnuDateiÖffnenNeu.PerformClick()
+        Assert.Equal(1, SystemMax)
 
         Assert.Equal(D, CInt(BildUntersuchen.Abstand(1)))
         Assert.Equal(10, BildUntersuchen.Lage(1, Y1 + 2 * D))
@@ -218,6 +223,14 @@ Public Class ScannerTests
         Assert.Equal(2, Enumerable.Range(1, pNotenBildMax).Count(Function(i) NotenBild(i, 4) = 103))
         Assert.Equal(-1, Tonart(1))
         Assert.Equal("ScannerZusammen", StatusSpeichernUnter)
+
+        ' eine Tonart ausserhalb -4 bis 4 wird C, wie die Meldung sagt
+        File.WriteAllText(datei1, File.ReadAllText(datei1).Replace(vbLf & "-1,24", vbLf & "5,24"))
+        ScannerPfadUndDateiName = datei1 : BildStimme = 1 : BildUntersuchen.BildZitherDateiLesen()
+        Dim titel = DialogeBeantworten()
+        s.mnuBearbeitenZusammenfügen.PerformClick()
+        Assert.Equal(0, Tonart(1))
+        Assert.Contains("Zither-Scanner", titel)
     End Sub
 
     ' Eintrag im Notenblatt: Note (art = Spalte 5: Stimme, Ganze negativ) auf der Lage, sonst Zeichen mit Spalte 3 = y
@@ -273,6 +286,29 @@ Public Class ScannerTests
         Warten(300)
         s.mnuBearbeitenAkkordeLöschen.PerformClick()
         Assert.DoesNotContain(Enumerable.Range(1, pNotenBildMax), Function(i) NotenBild(Sort(i), 4) >= 65 And NotenBild(Sort(i), 4) <> 103)
+    End Sub
+
+    ' Eintrag im Bild-Notenblatt: Zeile, x, Wert, Spalte 5 (0 = Pause), Stimme
+    Private Shared Sub BildEintrag(zeile As Integer, x As Integer, wert As Integer, art As Integer, stimme As Integer)
+        BildNotenBildMax += 1
+        BildNotenBild(BildNotenBildMax, 1) = zeile : BildNotenBild(BildNotenBildMax, 2) = x : BildNotenBild(BildNotenBildMax, 4) = wert
+        BildNotenBild(BildNotenBildMax, 5) = art : BildNotenBild(BildNotenBildMax, 9) = stimme
+        BildSort(BildNotenBildMax) = BildNotenBildMax
+    End Sub
+
+    <Fact>
+    Public Sub TaktstrichAmZeilenEndeOhneGelöschtePausen()
+        BildUntersuchen.ArrayLöschen() : BildNotenBildMax = 0
+        BildEintrag(1, 100, 8, 1, 1) : BildEintrag(1, 200, 8, 0, 0) : BildEintrag(1, 201, 8, 0, 0)   'doppelte Pause
+        BildEintrag(2, 100, 16, 1, 1) : BildEintrag(2, 300, 103, 0, 0)
+        BildTaktart(1) = 24 : BildTaktart(2) = 24
+        ScanKorrekturen.SortierenBildNotenBild()
+        ScanKorrekturen.PausenKorrigieren()
+        ScanKorrekturen.TaktstricheAmZeilenEndeEinfügen()
+
+        Assert.Equal(0, BildNotenBild(3, 1))
+        Assert.Equal(6, BildNotenBildMax)
+        Assert.Equal("1/690/103", BildNotenBild(6, 1) & "/" & BildNotenBild(6, 2) & "/" & BildNotenBild(6, 4))
     End Sub
 
     <Fact>
