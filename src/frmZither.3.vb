@@ -284,16 +284,19 @@ Partial Friend Class frmZither
 	End Sub
 	''' <summary>
 	''' Sends the current piece to the recycle bin. If the user cancels the confirmation, DoNothing
-	''' returns without an exception and the piece stays loaded.
+	''' returns without an exception and the piece stays loaded. A piece whose file is already
+	''' gone (or that has no path) is not deleted again; the probe below clears it.
 	''' </summary>
 	Private Sub mnuDateiLöschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDateiLöschen.Click
 		Dim DateiNummer As Short
 
-		My.Computer.FileSystem.DeleteFile(
-		PfadUndDateiName,
-		Microsoft.VisualBasic.FileIO.UIOption.AllDialogs,
-		Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin,
-		Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+		If My.Computer.FileSystem.FileExists(PfadUndDateiName) Then
+			My.Computer.FileSystem.DeleteFile(
+			PfadUndDateiName,
+			Microsoft.VisualBasic.FileIO.UIOption.AllDialogs,
+			Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin,
+			Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+		End If
 
 		' Probes whether the file still exists. Only a failed open, meaning the file is gone,
 		' clears the sheet and the file names.

@@ -73,6 +73,18 @@ Public Class DateiTests
     End Sub
 
     <Fact>
+    Public Sub LöschenZweimalHintereinander()
+        StückFüllen()
+        PfadUndDateiName = Ordner & "\Lied.zit"
+        f.mnuDateiSpeichern_Click(f.mnuDateiSpeichern, EventArgs.Empty)
+        Warten(700)                                         ' der Timer gibt Löschen frei
+        f.mnuDateiLöschen.PerformClick()
+        f.mnuDateiLöschen.PerformClick()                    ' bis zum nächsten Tick noch frei, jetzt ohne Datei
+        Assert.False(File.Exists(Path.Combine(Ordner, "Lied.zit")))
+        Assert.Equal({"", "0"}, {DateiName, CStr(pNotenBildMax)})
+    End Sub
+
+    <Fact>
     Public Sub BildKommtMitDemStückZurück()
         Dim Bilddatei = Ordner & "/bild.jpg"
         Using b As New Bitmap(40, 20)
