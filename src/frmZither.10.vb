@@ -264,7 +264,7 @@ Partial Friend Class frmZither
                         TextMausStatus = "TextBearbeiten"
                     End If
                 Else
-                    TextBox1.Cursor = Cursors.Hand
+                    TextBox2.Cursor = Cursors.Hand
                     TextMausStatus = "TextBearbeiten"
                 End If
 
@@ -360,7 +360,7 @@ Partial Friend Class frmZither
                         TextMausStatus = "TextBearbeiten"
                     End If
                 Else
-                    TextBox1.Cursor = Cursors.Hand
+                    TextBox3.Cursor = Cursors.Hand
                     TextMausStatus = "TextBearbeiten"
                 End If
 
@@ -457,7 +457,7 @@ Partial Friend Class frmZither
                         TextMausStatus = "TextBearbeiten"
                     End If
                 Else
-                    TextBox1.Cursor = Cursors.Hand
+                    TextBox4.Cursor = Cursors.Hand
                     TextMausStatus = "TextBearbeiten"
                 End If
 
@@ -553,7 +553,7 @@ Partial Friend Class frmZither
                         TextMausStatus = "TextBearbeiten"
                     End If
                 Else
-                    TextBox1.Cursor = Cursors.Hand
+                    TextBox5.Cursor = Cursors.Hand
                     TextMausStatus = "TextBearbeiten"
                 End If
 

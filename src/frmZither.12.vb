@@ -79,6 +79,7 @@ Partial Friend Class frmZither
                 TextDrucken(e.Graphics, SearchInfoText, printFont14, printBrush, x, z)
             Catch
             End Try
+            FileClose(ff)
         End If
         ' Row budget per page: 50 rows of 4.5 mm plus nine 3 mm gaps take 252 mm below the header.
         z = z + y * 2
@@ -92,6 +93,7 @@ Partial Friend Class frmZither
             ' Example: for "...\Jodler(2)_A.zit", s3 becomes ".zit" and s2 becomes "Jodler(2)_A".
             pp = s1.LastIndexOfAny("\/".ToCharArray()) ' gibt an bei welchem Zeichen (ab 0) im array pp vorkommt
             ss = s1.LastIndexOf(".")         ' gibt an, bei welchem Zeichen (ab 0) im array ss vorkommt
+            If ss < pp Then ss = Len(s1) ' ohne Endung: s3 bleibt leer, s2 ist der ganze Name
             s3 = s1.Substring(ss, Len(s1) - ss) ' gibt von ss bis Ende aus
             s2 = s1.Substring(pp + 1, ss - pp - 1)     ' gibt Ausgabe von pp+1 aufwärts bis zur Länge ss-pp-1
             m1 = s2.IndexOf("(")  ' sucht ( im string s2
@@ -133,6 +135,7 @@ Partial Friend Class frmZither
                     FileClose()
                 Catch ex As Exception
                     FileClose()
+                    n2 = 0
                 End Try
                 SearchText = frmZitherSuchen.StückInfoText(n2, "A", 0)
                 If StückListeArt = 0 Then
@@ -153,9 +156,9 @@ Partial Friend Class frmZither
                     TextDrucken(e.Graphics, SearchText, printFont, printBrush, x + 135, z)
                     z = z + y
 
-                    ' After every 50th entry the page ends. Exit For keeps n on the current file,
-                    ' so the next page starts at n + 1.
-                    If StückZähler Mod 50 = 0 Then
+                    ' After every 50th entry the page ends, if a later file is still listed. Exit For
+                    ' keeps n on the current file, so the next page starts at n + 1.
+                    If StückZähler Mod 50 = 0 AndAlso files.Skip(n + 1).Any(Function(d) d.EndsWith(".zit") And Directory.GetLastWriteTime(d) >= GrenzdatumStückliste) Then
                         SystemAbwandern = True
                         Exit For
                     End If
@@ -186,7 +189,7 @@ Partial Friend Class frmZither
 
                         z = z + y
 
-                        If StückZähler Mod 50 = 0 Then
+                        If StückZähler Mod 50 = 0 AndAlso files.Skip(n + 1).Any(Function(d) d.EndsWith(".zit") And Directory.GetLastWriteTime(d) >= GrenzdatumStückliste) Then
                             SystemAbwandern = True
                             Exit For
                         End If
@@ -211,6 +214,7 @@ Partial Friend Class frmZither
             StückZähler = 0
             Blatt = 1
         End If
+        printFont.Dispose() : printFont14.Dispose() : printBrush.Dispose()
 
     End Sub
 
@@ -494,7 +498,7 @@ Partial Friend Class frmZither
             Else
                 TextDrucken(e.Graphics, z, SchriftSchwarz, BrushSchwarz, x - 8, y - 2.5)
                 If DruckenFarbig Then e.Graphics.DrawLine(penRot, x, y, x1, y)
-                If Not DruckenFarbig Then e.Graphics.DrawLine(penGrey, x, y, x1 - 5, y)
+                If Not DruckenFarbig Then e.Graphics.DrawLine(penGrey, x, y, x1, y)
             End If
             n = n + 1
         Loop
@@ -506,6 +510,8 @@ Partial Friend Class frmZither
             y1 = RasterArrayY(n + 1)
             e.Graphics.DrawLine(penStärker, x, y, xa, y1)
         Next
+        penRot.Dispose() : penzRot.Dispose() : penGrey.Dispose() : penStärker.Dispose()
+        BrushSchwarz.Dispose() : SchriftSchwarz.Dispose() : SchriftSchwarzFett.Dispose()
 
     End Sub
     Private Sub lblXML_DateiInfo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblXML_DateiInfo.Click

@@ -339,29 +339,36 @@ Partial Friend Class frmZither
 		CommonDialogDateiSave.OverwritePrompt = True
 		If CommonDialogDateiSave.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 			Dateiname = CommonDialogDateiSave.FileName
-			Datei = FreeFile()
-			' Output mode replaces an existing file; OverwritePrompt has already asked the user.
-			FileOpen(Datei, Dateiname, OpenMode.Output)
+			Try
+				Datei = FreeFile()
+				' Output mode replaces an existing file; OverwritePrompt has already asked the user.
+				FileOpen(Datei, Dateiname, OpenMode.Output)
 			
-			WriteLine(Datei, FussZeilePfad)
-			WriteLine(Datei, ZitherLinienBreite, ZitherSchlussLinienArt)
-			WriteLine(Datei, ZitherMarkierungAktiv, ZitherWiederholLinieAktiv, ZitherTeilLinieAktiv)
-			WriteLine(Datei, PfeileEin)
-			' Saved as an offset from the file's chord size, not as an absolute size, e.g. 12 - 10
-			' stores 2.
-			AkkordGrösserKorr = AkkordGrösser - AkkordGrösserDatei
-			WriteLine(Datei, AkkordGrösserKorr)
-			WriteLine(Datei, iVersionSchreiben)
+				WriteLine(Datei, FussZeilePfad)
+				WriteLine(Datei, ZitherLinienBreite, ZitherSchlussLinienArt)
+				WriteLine(Datei, ZitherMarkierungAktiv, ZitherWiederholLinieAktiv, ZitherTeilLinieAktiv)
+				WriteLine(Datei, PfeileEin)
+				' Saved as an offset from the file's chord size, not as an absolute size, e.g. 12 - 10
+				' stores 2.
+				AkkordGrösserKorr = AkkordGrösser - AkkordGrösserDatei
+				WriteLine(Datei, AkkordGrösserKorr)
+				WriteLine(Datei, iVersionSchreiben)
 			
-			WriteLine(Datei, iVersionSchreiben)
+				WriteLine(Datei, iVersionSchreiben)
 			
-			FileClose()
+				FileClose()
 			
-			EinstellungsDateinameTrennen(Dateiname)
+				EinstellungsDateinameTrennen(Dateiname)
 			
-			PersoEinstellungenAktiv = True
+				PersoEinstellungenAktiv = True
 			
-			MsgBox(frmZitherSprache.UebersetzenSatz("Einstellung von ") & "( " & EinstellungVonPersonName & " )" & frmZitherSprache.UebersetzenWort(" gespeichert"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Persönliche Einstellung"))
+				MsgBox(frmZitherSprache.UebersetzenSatz("Einstellung von ") & "( " & EinstellungVonPersonName & " )" & frmZitherSprache.UebersetzenWort(" gespeichert"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Persönliche Einstellung"))
+				
+			Catch ex As Exception
+				FileClose(Datei)
+				MsgBox(frmZitherSprache.UebersetzenSatz("Datei konnte nicht gespeichert werden !"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Speichern-Fehler !"))
+				
+			End Try
 			
 		End If
 	End Sub

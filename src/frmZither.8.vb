@@ -334,6 +334,8 @@ Partial Friend Class frmZither
 				e.Graphics.DrawString(FussZeile, FussFont, FussBrush, xPos, ZeileYDrucker(3) + 1)
 			End If
 		End If
+		RechnenBrush.Dispose() : FussBrush.Dispose() : TaktBrush.Dispose()
+		AkkordFont.Dispose() : FussFont.Dispose() : TaktartFont.Dispose() : AkkoBuchstabenFont.Dispose()
 	End Sub
 
 	Private Sub PrintZitherblatt_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintZitherblatt.PrintPage
@@ -355,7 +357,7 @@ Partial Friend Class frmZither
 		If DatenGeändert = True Then
 			' This compares strings and is true for any non-empty name.
 			If PfadUndDateiName > vbNullString Then
-				ProgrammEnde = CShort(MsgBox(frmZitherSprache.UebersetzenSatz("Sollen die Daten gespeichert werden ?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, frmZitherSprache.UebersetzenSatz("Notenblatt oder Zitherblatt wurde geändert !")))
+				ProgrammEnde = CShort(MsgBox(frmZitherSprache.UebersetzenSatz("Sollen die Daten gespeichert werden ?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, frmZitherSprache.UebersetzenSatz("Notenblatt oder Zitherblatt wurde geändert !")))
 				If ProgrammEnde = vbYes Then
 					' A non-empty StatusSpeichernUnter means a normal save cannot be made, so the
 					' user is sent to "Speichern unter".

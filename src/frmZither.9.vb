@@ -722,13 +722,15 @@ Partial Friend Class frmZither
                 TaktAnfang = Eingabe.Substring(0, TrennerPos)
                 TaktEnde = Eingabe.Substring(TrennerPos + 1, Eingabe.Length - TrennerPos - 1)
 
-                If TaktAnfang <> "" Then
+                ' The start is stored only when the end is a number, and the end only when a start
+                ' is given, so an error keeps the old range.
+                If TaktAnfang <> "" And IsNumeric(TaktEnde) Then
                     ' CInt throws on non-numeric text, which also lands in the Catch below.
                     XML_TaktNummerAnfang = CInt(TaktAnfang)
                 Else
                     FehlerFlag = True
                 End If
-                If TaktEnde <> "" Then
+                If TaktEnde <> "" And TaktAnfang <> "" Then
                     XML_TaktNummerEnde = CInt(TaktEnde)
                 Else
                     FehlerFlag = True
@@ -837,11 +839,11 @@ Partial Friend Class frmZither
     End Sub
 
     Private Sub mnuHörenTempoSchneller_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHörenTempoSchneller.Click
-        ' Above 7 it shrinks by 2, otherwise by 1: 10 → 8 → 6 → 5. With these thresholds, 6 → 8
-        ' slower and 8 → 6 faster retrace each other.
+        ' Above 7 it shrinks by 2, otherwise by 1 down to 2, the fastest: 10 → 8 → 6 → 5. With
+        ' these thresholds, 6 → 8 slower and 8 → 6 faster retrace each other.
         If MidiTempo > 7 Then
             MidiTempo = MidiTempo - 2
-        Else
+        ElseIf MidiTempo > 2 Then
             MidiTempo = MidiTempo - 1
         End If
     End Sub
