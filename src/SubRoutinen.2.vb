@@ -395,7 +395,7 @@ Partial Module SubRoutinen
                 Case -2, -1, 1
                     '--> Töne, die transponiert wurden
                     For k = i + 1 To pNotenBildMax Step 1
-                        If NotenBild(Sort(k), 7) = ZeilenZahlAlt Then
+                        If NotenBild(Sort(k), 5) <> 0 And NotenBild(Sort(k), 7) = ZeilenZahlAlt Then
                             NotenBildStimmeMark(Sort(i)) = NotenBild(Sort(k), 9)
                             Exit For
                         End If

@@ -22,9 +22,9 @@ Partial Module SubRoutinen
         Array.Clear(NotenBildBereich, 0, NotenBildBereich.Length)
         For i = BereichsAnfangPointer To BereichsEndePointer
             ' Copying runs before column 1 is zeroed, so the buffer keeps the original value,
-            ' indexed by Sort(i) like the sheet.
+            ' indexed by the position i in reading order, as NotenBereichClick reads it back.
             For k = 1 To 13
-                NotenBildBereich(Sort(i), k) = NotenBild(Sort(i), k)
+                NotenBildBereich(i, k) = NotenBild(Sort(i), k)
             Next
             NotenBild(Sort(i), 1) = 0
         Next

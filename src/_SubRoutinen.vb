@@ -341,6 +341,8 @@ Partial Module SubRoutinen
         Dim nx, mx, px, py, ob, db, zz, ox, rx As Integer
         Dim zpt As Integer
         Dim Zeile As Integer
+        Dim NotenBildAlt(,) As Integer
+        Dim pNotenBildAlt As Integer
 
         Select Case NotenBereichAktiv
             Case 1  'Anfangszeichen gesetzt
@@ -399,6 +401,9 @@ Partial Module SubRoutinen
                     Exit Select
                 End If
                 BereichLängeXrechnen()
+                ' If the range does not fit, the sheet and pNotenBild are put back as they were.
+                NotenBildAlt = NotenBild.Clone()
+                pNotenBildAlt = pNotenBild
                 'mx Zeile to nachsehen, ob noten schon drauf sind
                 mx = 0
                 ' mx is the first sorted entry right of the click on that row or on any later row.
@@ -445,6 +450,7 @@ Partial Module SubRoutinen
                                 If px > 0 Then
                                     py = py + 1
                                     If py > 9 Then
+                                        System.Array.Copy(NotenBildAlt, NotenBild, NotenBild.Length)
                                         MsgBox(frmZitherSprache.UebersetzenSatz("Zu wenig Platz zum Einfügen"), vbExclamation, frmZitherSprache.UebersetzenWort("Notenblatt bearbeiten"))
                                         Exit Sub
                                     End If
@@ -477,7 +483,7 @@ Partial Module SubRoutinen
                         If dx < 0 Then dx = 30
                         nx += dx
                         If nx > NotenEndeX - 10 Then
-                            Zeile += 1 : If Zeile > 9 Then MsgBox(frmZitherSprache.UebersetzenSatz("Zu wenig Platz zum Einfügen"), vbExclamation, frmZitherSprache.UebersetzenWort("Notenblatt bearbeiten")) : Exit Sub
+                            Zeile += 1 : If Zeile > 9 Then System.Array.Copy(NotenBildAlt, NotenBild, NotenBild.Length) : pNotenBild = pNotenBildAlt : MsgBox(frmZitherSprache.UebersetzenSatz("Zu wenig Platz zum Einfügen"), vbExclamation, frmZitherSprache.UebersetzenWort("Notenblatt bearbeiten")) : Exit Sub
                             nx = NotenAnfangX + 10
                         End If
                     End If

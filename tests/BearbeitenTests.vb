@@ -154,11 +154,14 @@ Public Class BearbeitenTests
 
     <Fact>
     Public Sub ZweiteStimmeEineOktaveHöher()
+        Dim k1 = Zeichen(1, 106, 1, 3)                      ' Doppelkreuz vor der 2. Stimme
+        Dim k2 = Zeichen(1, 112, 1, 3)
         Dim m = Note(1, 120, 9, 8)
         Dim z = Note(1, 120, 3, 8, 2)
         Zeichen(1, 150, 103)
         Wählen(f.mnuTransponieren2StimmeHöher)
         Assert.Equal({9, 10}, {NotenBild(m, 7), NotenBild(z, 7)})
+        Assert.Equal({10, 10}, {NotenBild(k1, 7), NotenBild(k2, 7)})
         Assert.Equal(0, CInt(Tonart(1)))
         Assert.Equal("TransponierenStimme", StatusSpeichernUnter)
     End Sub

@@ -187,6 +187,41 @@ Public Class NotenblattTests
         Assert.True(NotenBildFehler(Kurz) = "")
     End Sub
 
+    ' Bearbeiten -> Noten-Bereich: markieren, ausschneiden, einfügen; passt der Bereich nicht,
+    ' bleibt das Blatt wie es war
+    <Fact>
+    Public Sub NotenBereichAusschneidenUndEinfügen()
+        Dim a = Note(1, 200, 9, 8)
+        Note(1, 230, 7, 8)
+        Note(1, 260, 5, 8)
+        For x = 600 To 720 Step 30
+            Note(9, x, 9, 8)
+        Next
+        Dim Akkord = Zeichen(1, 200, 67)                ' zuletzt angelegt, zu a gehörig
+        pNotenBild = pNotenBildMax + 1
+        NotenblattZeichnen(ObersteZeile)
+        Warten(700)                                     ' der Timer gibt das Menü frei
+        f.MnuNotenblattBearbeitenNotenBereichMarkieren.PerformClick()
+        Maus(NotenBlattLinkerRand + 200, ZeileY(1) + NotenPosY(9) + 1)
+        Maus(NotenBlattLinkerRand + 230, ZeileY(1) + NotenPosY(7) + 1)
+        f.MnuNotenblattBearbeitenNotenBereichAusschneiden.PerformClick()
+        Assert.Equal(6, pNotenBildMax)
+        f.MnuNotenblattBearbeitenNotenBereichEinfügen.PerformClick()
+        f.VScrollBar1.Value = 7
+
+        DialogeBeantworten()
+        Maus(NotenBlattLinkerRand + 580, ZeileY(9))     ' schiebt die Noten über Zeile 9 hinaus
+        Maus(NotenBlattLinkerRand + 725, ZeileY(9))     ' der Bereich reicht über Zeile 9 hinaus
+        Assert.Equal({600, 9, 720, 9}, {NotenBild(2, 2), NotenBild(2, 1), NotenBild(6, 2), NotenBild(6, 1)})
+        Assert.Equal(5, NotenBereichAktiv)
+
+        Maus(NotenBlattLinkerRand + 300, ZeileY(9))
+        Assert.Equal(9, pNotenBildMax)
+        Assert.Equal({300, 300, 330}, {NotenBild(7, 2), NotenBild(8, 2), NotenBild(9, 2)})
+        Assert.Equal({8, 67, 8}, {NotenBild(7, 4), NotenBild(8, 4), NotenBild(9, 4)})
+        Assert.Equal(0, NotenBereichAktiv)
+    End Sub
+
     ' Hilfe -> Info: lblinfo zeigt Zeile, x / y und den Eintrag unter der Maus
     <Fact>
     Public Sub InfoZeigtDenEintragUnterDerMaus()
