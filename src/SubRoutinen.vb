@@ -27,6 +27,9 @@ Partial Module SubRoutinen
             g2.DrawLine(lightGray, x, y - i * NotenLinienAbstand * VGFaktor, NotenLinienLänge * VGFaktor, y - i * NotenLinienAbstand * VGFaktor)
          End If
       Next i
+      g2.Dispose()
+      black.Dispose()
+      lightGray.Dispose()
    End Sub
 
    Public Sub NotenblattZeichnen(ByRef obZeile As Short)
@@ -36,6 +39,7 @@ Partial Module SubRoutinen
       NotenMasseVergrössern()
       ' The panel is cleared before the sheet is redrawn, so no earlier content stays underneath.
       g2.Clear(frmZither.panNotenblatt.BackColor)
+      g2.Dispose()
       NotenBlattGrafik(obZeile)
       frmZitherSprache.SpracheTitelNotenblatt()
       NotenTextAktiv = False
@@ -89,10 +93,9 @@ Partial Module SubRoutinen
          yPos0 = ZeileY(zeile0)
       Next g0
       GrünerStift.DashStyle = Drawing2D.DashStyle.Dash
-      ' Dashed verticals mark where notes start and where the staff lines end. The top y of 80 is
-      ' not scaled.
-      g2.DrawLine(GrünerStift, NotenBlattLinkerRand * VGFaktor + NotenAnfangX * VGFaktor - NoteRadiusX, 80, NotenBlattLinkerRand * VGFaktor + NotenAnfangX * VGFaktor - NoteRadiusX, 421 * VGFaktor)
-      g2.DrawLine(GrünerStift, NotenLinienLänge * VGFaktor, 80, NotenLinienLänge * VGFaktor, 421 * VGFaktor)
+      ' Dashed verticals mark where notes start and where the staff lines end.
+      g2.DrawLine(GrünerStift, NotenBlattLinkerRand * VGFaktor + NotenAnfangX * VGFaktor - NoteRadiusX, 80 * VGFaktor, NotenBlattLinkerRand * VGFaktor + NotenAnfangX * VGFaktor - NoteRadiusX, 421 * VGFaktor)
+      g2.DrawLine(GrünerStift, NotenLinienLänge * VGFaktor, 80 * VGFaktor, NotenLinienLänge * VGFaktor, 421 * VGFaktor)
       SortierenNotenBild()
       VorzeichenStimmeSetzen()
       VorzeichenLogik()
@@ -153,6 +156,7 @@ Partial Module SubRoutinen
                      xZeichen = VergleichNoten(1, g0, 2) + NotenBlattLinkerRand
                      xZeichen = xZeichen + x0
                      yZeichen = VergleichNoten(1, g0, 3) + ZeileMitteY
+                     SchlüsselBild0 = Tonart(zeile0)
                      If VergleichNoten(1, g0, 4) = &H78 Then
                         ZeichenZeichnen(VergleichNoten(1, g0, 4), SchlüsselBild0, VergleichNoten(1, g0, 6))
                      Else
@@ -321,8 +325,8 @@ Partial Module SubRoutinen
                      yPos0 = AkkGeniNotenBildArray(Sort(g0), akkordTonZahl0)
                      If yPos0 <> 0 Then
                         ' Red overrides DarkViolet in mode 8 because it is checked last.
-                        ' MusikBrush is also used for note names and range labels, so the colour
-                        ' set here stays in effect for those.
+                        ' MusikBrush is also used for note names and range labels, so it is set
+                        ' back to DarkRed after the chord.
                         MusikBrush.Color = Color.DarkRed
                         If akkordTonZahl0 = 6 Then
                            If AkkGeniNotenBildArray(Sort(g0), akkordTonZahl0) <> AkkGeniNotenBildArray(Sort(g0), 4) Then
@@ -349,14 +353,14 @@ Partial Module SubRoutinen
                         yPos0 = yPos0 + AkkGeniNotenBildArray(Sort(g0), 3)
                         If yPos0 > 12 Then yPos0 = yPos0 - 12
                         g2.DrawString(AkkordBuchstabenAnzeigeArray(yPos0), NotenNameFont, MusikBrush, (xNote - 8) * VGFaktor, (yNote - ZeileMitteY - 30) * VGFaktor + ZeileMitteY)
+                        MusikBrush.Color = Color.DarkRed
                      End If
                   End If
                End If
                If TaktNummerAnzeige > 0 Then
                   If NotenBildTaktNummer(Sort(g0), 4) = 2 And zeile0 = ObersteZeile Then
                      If NotenBildTaktNummer(Sort(g0), 5) > 0 Then
-                        ' FehlerTextBrush keeps the colour last set in the symbol branch above, or
-                        ' DarkRed if that branch never ran during this call.
+                        FehlerTextBrush.Color = TaktNummerFarbe
                         g2.DrawString(NotenBildTaktNummer(Sort(g0), 5), TaktnummerFont, FehlerTextBrush, (NotenBlattLinkerRand + NotenAnfangX - 5) * VGFaktor, (ZeileY(zeile0) - 42) * VGFaktor)
                      End If
                   End If
@@ -390,6 +394,14 @@ Partial Module SubRoutinen
             g2.DrawString(Notenname0, NotenNameFont, MusikBrush, y0, (ZeileY(3) + 6) * VGFaktor)
          End If
       End If
+      g2.Dispose()
+      MusikBrush.Dispose()
+      FehlerTextBrush.Dispose()
+      NotenNameFont.Dispose()
+      TaktnummerFont.Dispose()
+      TitelFont.Dispose()
+      TonartFont.Dispose()
+      GrünerStift.Dispose()
       NotenBlattAktiv = True
    End Sub
 End Module

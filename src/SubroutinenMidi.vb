@@ -1224,7 +1224,7 @@ Module SubroutinenMidi
                         End Select
                     Next i1
                 End If
-                BegleitTaktartAktuell = NotenBildTaktOffen(Sort(k + 1))
+                BegleitTaktartAktuell = NotenBildTaktOffen(Sort(k))
             Else
                 BegleitTaktartAktuell = Taktart(NotenBild(Sort(k), 1))
             End If

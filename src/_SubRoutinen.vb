@@ -181,8 +181,8 @@ Partial Module SubRoutinen
         If NotenText_Text = "" Then Exit Sub
         NotenTextSchriftSetzen()
         frmZither.ListBox2.Items.Clear()
-        ' Always fills exactly 20 lines. Text after the last CrLf is not shown, and missing lines
-        ' stay empty. For example, "A" CrLf "B" gives "A" followed by 19 empty lines.
+        ' Always fills exactly 20 lines. Text after the last CrLf is the last line, and missing lines
+        ' stay empty. For example, "A" CrLf "B" gives "A", "B" and 18 empty lines.
         For i = 1 To 20
             n = NotenText_Text.IndexOf(vbCrLf, n0)
             If n > -1 Then
@@ -190,7 +190,8 @@ Partial Module SubRoutinen
                 frmZither.ListBox2.Items.Add(s)
                 n0 = n + 2
             Else
-                frmZither.ListBox2.Items.Add("")
+                frmZither.ListBox2.Items.Add(NotenText_Text.Substring(n0))
+                n0 = NotenText_Text.Length
             End If
         Next
         NotenTextNummer = 0
@@ -357,6 +358,7 @@ Partial Module SubRoutinen
                             Exit For
                         End If
                     Next
+                    If i = 0 Then BereichsAnfangPointer = 1
                     BereichsEndePointer = BereichsAnfangPointer
                     BereichFarbeAblegen(BereichsAnfangPointer, BereichsEndePointer)
                     zpt = frmZither.VScrollBar1.Value
@@ -374,6 +376,7 @@ Partial Module SubRoutinen
                             Exit For
                         End If
                     Next
+                    If i > pNotenBildMax Then BereichsEndePointer = pNotenBildMax
                     NotenBereichAktiv = 3
                     BereichFarbeAblegen(BereichsAnfangPointer, BereichsEndePointer)
                     zpt = frmZither.VScrollBar1.Value
