@@ -181,8 +181,8 @@ Partial Module SubRoutinen
         If NotenText_Text = "" Then Exit Sub
         NotenTextSchriftSetzen()
         frmZither.ListBox2.Items.Clear()
-        ' Always fills exactly 20 lines. Text after the last CrLf is not shown, and missing lines
-        ' stay empty. For example, "A" CrLf "B" gives "A" followed by 19 empty lines.
+        ' Always fills exactly 20 lines. Text after the last CrLf is the last line, and missing lines
+        ' stay empty. For example, "A" CrLf "B" gives "A", "B" and 18 empty lines.
         For i = 1 To 20
             n = NotenText_Text.IndexOf(vbCrLf, n0)
             If n > -1 Then
@@ -190,7 +190,8 @@ Partial Module SubRoutinen
                 frmZither.ListBox2.Items.Add(s)
                 n0 = n + 2
             Else
-                frmZither.ListBox2.Items.Add("")
+                frmZither.ListBox2.Items.Add(NotenText_Text.Substring(n0))
+                n0 = NotenText_Text.Length
             End If
         Next
         NotenTextNummer = 0
@@ -341,6 +342,8 @@ Partial Module SubRoutinen
         Dim nx, mx, px, py, ob, db, zz, ox, rx As Integer
         Dim zpt As Integer
         Dim Zeile As Integer
+        Dim NotenBildAlt(,) As Integer
+        Dim pNotenBildAlt As Integer
 
         Select Case NotenBereichAktiv
             Case 1  'Anfangszeichen gesetzt
@@ -355,6 +358,7 @@ Partial Module SubRoutinen
                             Exit For
                         End If
                     Next
+                    If i = 0 Then BereichsAnfangPointer = 1
                     BereichsEndePointer = BereichsAnfangPointer
                     BereichFarbeAblegen(BereichsAnfangPointer, BereichsEndePointer)
                     zpt = frmZither.VScrollBar1.Value
@@ -372,6 +376,7 @@ Partial Module SubRoutinen
                             Exit For
                         End If
                     Next
+                    If i > pNotenBildMax Then BereichsEndePointer = pNotenBildMax
                     NotenBereichAktiv = 3
                     BereichFarbeAblegen(BereichsAnfangPointer, BereichsEndePointer)
                     zpt = frmZither.VScrollBar1.Value
@@ -399,6 +404,9 @@ Partial Module SubRoutinen
                     Exit Select
                 End If
                 BereichLängeXrechnen()
+                ' If the range does not fit, the sheet and pNotenBild are put back as they were.
+                NotenBildAlt = NotenBild.Clone()
+                pNotenBildAlt = pNotenBild
                 'mx Zeile to nachsehen, ob noten schon drauf sind
                 mx = 0
                 ' mx is the first sorted entry right of the click on that row or on any later row.
@@ -445,6 +453,7 @@ Partial Module SubRoutinen
                                 If px > 0 Then
                                     py = py + 1
                                     If py > 9 Then
+                                        System.Array.Copy(NotenBildAlt, NotenBild, NotenBild.Length)
                                         MsgBox(frmZitherSprache.UebersetzenSatz("Zu wenig Platz zum Einfügen"), vbExclamation, frmZitherSprache.UebersetzenWort("Notenblatt bearbeiten"))
                                         Exit Sub
                                     End If
@@ -477,7 +486,7 @@ Partial Module SubRoutinen
                         If dx < 0 Then dx = 30
                         nx += dx
                         If nx > NotenEndeX - 10 Then
-                            Zeile += 1 : If Zeile > 9 Then MsgBox(frmZitherSprache.UebersetzenSatz("Zu wenig Platz zum Einfügen"), vbExclamation, frmZitherSprache.UebersetzenWort("Notenblatt bearbeiten")) : Exit Sub
+                            Zeile += 1 : If Zeile > 9 Then System.Array.Copy(NotenBildAlt, NotenBild, NotenBild.Length) : pNotenBild = pNotenBildAlt : MsgBox(frmZitherSprache.UebersetzenSatz("Zu wenig Platz zum Einfügen"), vbExclamation, frmZitherSprache.UebersetzenWort("Notenblatt bearbeiten")) : Exit Sub
                             nx = NotenAnfangX + 10
                         End If
                     End If
