@@ -259,21 +259,21 @@ Partial Friend Class frmZither
 		Dim n1 As Short
 		Dim Anweisung As String
 		Dim Titel As String
-		Dim Preis As String
+		Dim Eingabe As String
 
 		Anweisung = frmZitherSprache.UebersetzenSatz("Titel eingeben !")
 		Titel = frmZitherSprache.UebersetzenWort("Stückname")
-		Preis = InputBox(Anweisung, Titel, StückName, Me.Left + 100, Me.Top + 100)
+		Eingabe = InputBox(Anweisung, Titel, StückName, Me.Left + 100, Me.Top + 100)
 		' Ein leerer Titel (auch Abbrechen) lässt den Titel wie er ist
-		If Preis = "" Then Exit Sub
-		n1 = CShort(Preis.IndexOf(Chr(34)))
+		If Eingabe = "" Then Exit Sub
+		n1 = CShort(Eingabe.IndexOf(Chr(34)))
 		If n1 >= 0 Then
 			Anweisung = frmZitherSprache.UebersetzenSatz("Anführungszeichen sind nicht gestattet !")
 			Titel = frmZitherSprache.UebersetzenSatz("Unerlaubtes Zeichen !")
 			MsgBox(Anweisung, MsgBoxStyle.Exclamation, Titel)
 			Exit Sub
 		End If
-		StückName = Preis
+		StückName = Eingabe
 		lblTitel.Text = StückName
 		DatenGeändert = True
 	End Sub
@@ -282,41 +282,41 @@ Partial Friend Class frmZither
 		Dim n1 As Short
 		Dim Anweisung As String
 		Dim Titel As String
-		Dim Preis As String
+		Dim Eingabe As String
 
 		Anweisung = frmZitherSprache.UebersetzenSatz("Komponist eingeben !")
 		Titel = frmZitherSprache.UebersetzenWort("Komponist")
-		Preis = "" & InputBox(Anweisung, Titel, Komponist, Me.Left + 100, Me.Top + 100)
+		Eingabe = "" & InputBox(Anweisung, Titel, Komponist, Me.Left + 100, Me.Top + 100)
 		' Leere Eingabe (auch Abbrechen) lässt den Komponisten wie er ist
-		If Preis = "" Then Exit Sub
-		n1 = CShort(Preis.IndexOf(Chr(34)))
+		If Eingabe = "" Then Exit Sub
+		n1 = CShort(Eingabe.IndexOf(Chr(34)))
 		If n1 >= 0 Then
 			Anweisung = frmZitherSprache.UebersetzenSatz("Anführungszeichen sind nicht gestattet !")
 			Titel = frmZitherSprache.UebersetzenSatz("Unerlaubtes Zeichen !")
 			MsgBox(Anweisung, MsgBoxStyle.Exclamation, Titel)
 			Exit Sub
 		End If
-		Komponist = Preis
+		Komponist = Eingabe
 		lblKomponist.Text = Komponist
 		DatenGeändert = True
 	End Sub
 
 	Private Sub mnuStückStimmeBezeichnungStimme1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStückStimmeBezeichnungStimme1.Click
-		Dim Preis As String
+		Dim Eingabe As String
 
-		Preis = StimmeBezeichnungEingeben(StimmeBezeichnung1)
-		If Preis = "" Then Exit Sub
-		StimmeBezeichnung1 = Preis
+		Eingabe = StimmeBezeichnungEingeben(StimmeBezeichnung1)
+		If Eingabe = "" Then Exit Sub
+		StimmeBezeichnung1 = Eingabe
 		DatenGeändert = True
 		NotenblattZeichnen(ObersteZeile)
 	End Sub
 
 	Private Sub mnuStückStimmeBezeichnungStimme2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStückStimmeBezeichnungStimme2.Click
-		Dim Preis As String
+		Dim Eingabe As String
 
-		Preis = StimmeBezeichnungEingeben(StimmeBezeichnung2)
-		If Preis = "" Then Exit Sub
-		StimmeBezeichnung2 = Preis
+		Eingabe = StimmeBezeichnungEingeben(StimmeBezeichnung2)
+		If Eingabe = "" Then Exit Sub
+		StimmeBezeichnung2 = Eingabe
 		DatenGeändert = True
 		NotenblattZeichnen(ObersteZeile)
 	End Sub
@@ -326,20 +326,20 @@ Partial Friend Class frmZither
 		Dim n1 As Short
 		Dim Anweisung As String
 		Dim Titel As String
-		Dim Preis As String
+		Dim Eingabe As String
 
 		Anweisung = frmZitherSprache.UebersetzenSatz("Stimme-Bezeichnung eingeben !")
 		Titel = frmZitherSprache.UebersetzenWort("Stimme-Bezeichnung")
-		Preis = "" & InputBox(Anweisung, Titel, Bezeichnung, Me.Left + 100, Me.Top + 100)
-		If Preis = "" Then Return ""
-		n1 = CShort(Preis.IndexOf(Chr(34)))
+		Eingabe = "" & InputBox(Anweisung, Titel, Bezeichnung, Me.Left + 100, Me.Top + 100)
+		If Eingabe = "" Then Return ""
+		n1 = CShort(Eingabe.IndexOf(Chr(34)))
 		If n1 >= 0 Then
 			Anweisung = frmZitherSprache.UebersetzenSatz("Anführungszeichen sind nicht gestattet !")
 			Titel = frmZitherSprache.UebersetzenSatz("Unerlaubtes Zeichen !")
 			MsgBox(Anweisung, MsgBoxStyle.Exclamation, Titel)
 			Return ""
 		End If
-		Return Preis
+		Return Eingabe
 	End Function
 #End Region
 

@@ -229,7 +229,7 @@ Partial Friend Class frmZither
         Dim antw As Short
         Dim Anweisung As String
         Dim Titel As String
-        Dim Preis As String
+        Dim Eingabe As String
 
         ' The current sheet is cleared first, so cancelling the title prompt below leaves an empty
         ' sheet and not the previous piece.
@@ -241,12 +241,12 @@ Partial Friend Class frmZither
             StückName = ""
             Anweisung = frmZitherSprache.UebersetzenSatz("Titel eingeben !")
             Titel = frmZitherSprache.UebersetzenWort("Stückname")
-            Preis = InputBox(Anweisung, Titel, StückName, Me.Left + 100, Me.Top +
+            Eingabe = InputBox(Anweisung, Titel, StückName, Me.Left + 100, Me.Top +
                              100)
 
             ' InputBox also returns an empty string when its Cancel button is pressed, so that is
             ' handled like a missing title.
-            If Preis = "" Then
+            If Eingabe = "" Then
                 Anweisung = frmZitherSprache.UebersetzenSatz(
                     "Stückname muss eingegeben werden !")
                 Titel = frmZitherSprache.UebersetzenSatz("Eingabe fehlt !")
@@ -258,14 +258,14 @@ Partial Friend Class frmZither
                 End If
             Else
                 ' Chr(34) is the double quote; IndexOf gives -1 when it is absent.
-                n1 = CShort(Preis.IndexOf(Chr(34)))
+                n1 = CShort(Eingabe.IndexOf(Chr(34)))
                 If n1 >= 0 Then
                     Anweisung = frmZitherSprache.UebersetzenSatz(
                         "Anführungszeichen sind nicht gestattet !")
                     Titel = frmZitherSprache.UebersetzenSatz("Unerlaubtes Zeichen !")
                     MsgBox(Anweisung, VB.MsgBoxStyle.Exclamation, Titel)
                 Else
-                    StückName = Preis
+                    StückName = Eingabe
                     lblTitel.Text = StückName
                     mnuTaktart.Enabled = True
                     mnuTonart.Enabled = True
@@ -278,16 +278,16 @@ Partial Friend Class frmZither
         Titel = frmZitherSprache.UebersetzenWort("Komponist")
         ' The composer is optional; a name containing a double quote is rejected once, without
         ' asking again, and the composer stays empty.
-        Preis = "" & InputBox(Anweisung, Titel, Komponist, Me.Left + 100, Me.Top + 100)
-        If Preis > "" Then
-            n1 = CShort(Preis.IndexOf(Chr(34)))
+        Eingabe = "" & InputBox(Anweisung, Titel, Komponist, Me.Left + 100, Me.Top + 100)
+        If Eingabe > "" Then
+            n1 = CShort(Eingabe.IndexOf(Chr(34)))
             If n1 >= 0 Then
                 Anweisung = frmZitherSprache.UebersetzenSatz(
                     "Anführungszeichen sind nicht gestattet !")
                 Titel = frmZitherSprache.UebersetzenSatz("Unerlaubtes Zeichen !")
                 MsgBox(Anweisung, VB.MsgBoxStyle.Exclamation, Titel)
             Else
-                Komponist = Preis
+                Komponist = Eingabe
                 lblKomponist.Text = Komponist
             End If
         End If
