@@ -266,7 +266,7 @@ Partial Friend Class frmZither
 		Eingabe = InputBox(Anweisung, Titel, StückName, Me.Left + 100, Me.Top + 100)
 		' Ein leerer Titel (auch Abbrechen) lässt den Titel wie er ist
 		If Eingabe = "" Then Exit Sub
-		n1 = CShort(Eingabe.IndexOf(Chr(34)))
+		n1 = Eingabe.IndexOf(Chr(34))
 		If n1 >= 0 Then
 			Anweisung = frmZitherSprache.UebersetzenSatz("Anführungszeichen sind nicht gestattet !")
 			Titel = frmZitherSprache.UebersetzenSatz("Unerlaubtes Zeichen !")
@@ -289,7 +289,7 @@ Partial Friend Class frmZither
 		Eingabe = "" & InputBox(Anweisung, Titel, Komponist, Me.Left + 100, Me.Top + 100)
 		' Leere Eingabe (auch Abbrechen) lässt den Komponisten wie er ist
 		If Eingabe = "" Then Exit Sub
-		n1 = CShort(Eingabe.IndexOf(Chr(34)))
+		n1 = Eingabe.IndexOf(Chr(34))
 		If n1 >= 0 Then
 			Anweisung = frmZitherSprache.UebersetzenSatz("Anführungszeichen sind nicht gestattet !")
 			Titel = frmZitherSprache.UebersetzenSatz("Unerlaubtes Zeichen !")
@@ -332,7 +332,7 @@ Partial Friend Class frmZither
 		Titel = frmZitherSprache.UebersetzenWort("Stimme-Bezeichnung")
 		Eingabe = "" & InputBox(Anweisung, Titel, Bezeichnung, Me.Left + 100, Me.Top + 100)
 		If Eingabe = "" Then Return ""
-		n1 = CShort(Eingabe.IndexOf(Chr(34)))
+		n1 = Eingabe.IndexOf(Chr(34))
 		If n1 >= 0 Then
 			Anweisung = frmZitherSprache.UebersetzenSatz("Anführungszeichen sind nicht gestattet !")
 			Titel = frmZitherSprache.UebersetzenSatz("Unerlaubtes Zeichen !")

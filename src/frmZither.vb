@@ -176,7 +176,7 @@ Partial Friend Class frmZither
             Anweisung = frmZitherSprache.UebersetzenSatz("Sollen die Daten gespeichert werden ?")
             Titel = frmZitherSprache.UebersetzenSatz(
                 "Notenblatt oder Zitherblatt wurde geändert !")
-            antwort = CShort(MsgBox(Anweisung, VB.MsgBoxStyle.YesNoCancel + VB.MsgBoxStyle.Exclamation, Titel))
+            antwort = MsgBox(Anweisung, VB.MsgBoxStyle.YesNoCancel + VB.MsgBoxStyle.Exclamation, Titel)
             If antwort = MsgBoxResult.Yes Then
 
                 ' An empty path means the piece was never saved, so nothing is written and closing
@@ -250,15 +250,15 @@ Partial Friend Class frmZither
                 Anweisung = frmZitherSprache.UebersetzenSatz(
                     "Stückname muss eingegeben werden !")
                 Titel = frmZitherSprache.UebersetzenSatz("Eingabe fehlt !")
-                antw = CShort(MsgBox(Anweisung, VB.MsgBoxStyle.OkCancel +
-                                                VB.MsgBoxStyle.Exclamation, Titel))
+                antw = MsgBox(Anweisung, VB.MsgBoxStyle.OkCancel +
+                                                VB.MsgBoxStyle.Exclamation, Titel)
                 ' 2 is the Cancel result of MsgBox; it ends the whole new-piece setup.
                 If antw = 2 Then
                     Exit Sub
                 End If
             Else
                 ' Chr(34) is the double quote; IndexOf gives -1 when it is absent.
-                n1 = CShort(Eingabe.IndexOf(Chr(34)))
+                n1 = Eingabe.IndexOf(Chr(34))
                 If n1 >= 0 Then
                     Anweisung = frmZitherSprache.UebersetzenSatz(
                         "Anführungszeichen sind nicht gestattet !")
@@ -280,7 +280,7 @@ Partial Friend Class frmZither
         ' asking again, and the composer stays empty.
         Eingabe = "" & InputBox(Anweisung, Titel, Komponist, Me.Left + 100, Me.Top + 100)
         If Eingabe > "" Then
-            n1 = CShort(Eingabe.IndexOf(Chr(34)))
+            n1 = Eingabe.IndexOf(Chr(34))
             If n1 >= 0 Then
                 Anweisung = frmZitherSprache.UebersetzenSatz(
                     "Anführungszeichen sind nicht gestattet !")
