@@ -252,8 +252,8 @@ Partial Friend Class frmZither
                 Titel = frmZitherSprache.UebersetzenSatz("Eingabe fehlt !")
                 antw = MsgBox(Anweisung, VB.MsgBoxStyle.OkCancel +
                                                 VB.MsgBoxStyle.Exclamation, Titel)
-                ' 2 is the Cancel result of MsgBox; it ends the whole new-piece setup.
-                If antw = 2 Then
+                ' Cancel ends the whole new-piece setup.
+                If antw = MsgBoxResult.Cancel Then
                     Exit Sub
                 End If
             Else
