@@ -354,7 +354,7 @@ Partial Friend Class frmZither
 		If ZitherBlattAktiv Then ' wenn das ZitherBlatt eingeschalten ist...
 
 			If TaktNummerAnzeige > 0 Then ' wenn die Taktnummmerieung eingeschalten ist..
-				Dim i As String = MsgBox(frmZitherSprache.
+				Dim Antwort As MsgBoxResult = MsgBox(frmZitherSprache.
 										 UebersetzenSatz("Taktnummerierung eingeschalten!"),
 						 MsgBoxStyle.OkCancel +
 						 MsgBoxStyle.Question _
@@ -362,7 +362,7 @@ Partial Friend Class frmZither
 						 frmZitherSprache.
 						 UebersetzenWort("Zitherblatt"))
 				' Cancel here also skips the note and raster sheets.
-				If i = MsgBoxResult.Cancel Then
+				If Antwort = MsgBoxResult.Cancel Then
 					Exit Sub
 				End If
 
