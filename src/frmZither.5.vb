@@ -20,7 +20,7 @@ Partial Friend Class frmZither
 	''' </summary>
 	Private Sub mnuZitherBlattStimme2TiefHoch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZitherBlattStimme2TiefHoch.Click
 		
-		Dim ReferenzSaiteBeiTiefHochEinsNeu As Integer
+		Dim saiteSave As Integer
 		
 		TextBearbeitenAktiv = False
 		TrennLinieBearbeitenAktiv = False
@@ -35,7 +35,7 @@ Partial Friend Class frmZither
 		ReferenzSaiteWahl = ReferenzSaiteWahlTiefHochDoppel
 		' Keeps the starting ReferenzSaiteWahl so a change made while drawing can be detected
 		' below.
-		ReferenzSaiteBeiTiefHochEinsNeu = ReferenzSaiteWahl
+		saiteSave = ReferenzSaiteWahl
 		'nur Akkorde von 3tem Ton; am kleineste Akkord 3er-Moll; 2 tiefer Ton oder 2 Höher mit 2ter Stimme
 		
 		ZitherBlattDurchgang56Aktiv = False
@@ -117,7 +117,7 @@ Partial Friend Class frmZither
 			
 			' ZitherBlattZeichnen chose a different ReferenzSaiteWahl, so both halves are redrawn
 			' and the second half is transposed again with the new choice.
-			If Not ReferenzSaiteBeiTiefHochEinsNeu = ReferenzSaiteWahl Then
+			If Not saiteSave = ReferenzSaiteWahl Then
 				'wenn andere ReferenzSaiteWahl für akzeptablen Akkord gefunden wurde, so wiederhole dies für die übrigen Akkorde
 				Call NotenBlattErstellen()
 				ZitherBlattDurchgang56Aktiv = True
