@@ -233,10 +233,8 @@ Partial Friend Class frmZither
 		Dim Datei As Integer
 		Dim iVersionLesen As Integer
 		Dim Dateiname As String
-		Dim lbl As String
 		'Lesen der Breiten der Zitherlinie, die gestrichelt ausfliessen
 		'Lesen der Ganztaktlinie als durchgehend oder gestrichelt ausfliessen
-		lbl = ""
 		CommonDialogDateiOpen.InitialDirectory = Pfad
 		CommonDialogDateiOpen.FileName = ""
 		'legt fest welche Erweiterungstypen erscheinen
@@ -284,9 +282,9 @@ Partial Friend Class frmZither
 				MsgBox(frmZitherSprache.UebersetzenSatz("Einstellung von ") & "( " & EinstellungVonPersonName & " )" & frmZitherSprache.UebersetzenWort(" eingelesen"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Persönliche Einstellung"))
 				
 			Catch ex As Exception
-				' lbl is always empty here, so the message ends with an empty line.
+				' The message ends with a line break.
 				FileClose(Datei)
-				MsgBox(frmZitherSprache.UebersetzenSatz("Datei konnte nicht gelesen werden !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> falsche oder fehlerhafte Datei !") & vbCrLf & lbl, MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Lese-Fehler !")) 'Text muss übersetzt werden
+				MsgBox(frmZitherSprache.UebersetzenSatz("Datei konnte nicht gelesen werden !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> falsche oder fehlerhafte Datei !") & vbCrLf, MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Lese-Fehler !")) 'Text muss übersetzt werden
 				
 			End Try
 		End If
