@@ -34,8 +34,7 @@ Partial Friend Class frmZither
         Dim pNeuX, pNeuY As Integer
         Dim pNoteAbstand, pZeichenAbstand As Integer
         Dim pZeichen As Short
-        Dim pTransposX As Short
-        Dim wY, pPos, pPosMin As Short
+        Dim wY, pPos As Short
         Dim pNote, pZeile As Short
         Dim MitteY As Integer
         Dim pMitteMin As Boolean
@@ -46,7 +45,6 @@ Partial Friend Class frmZither
         ' line-snapped symbols.
         pNoteAbstand = 1
         pZeichenAbstand = 3
-        pTransposX = 0
         ZeichenErklärungAktiv = False
 
         ' Text and separator editing get the raw MouseEventArgs before unit conversion and before
@@ -337,7 +335,6 @@ Partial Friend Class frmZither
 
                     pNote = 0
                     pZeile = 0
-                    pPosMin = 1000
                     pPos = 1000
 
                     ' Nearest-position search over the three visible lines. The strict < keeps the
@@ -530,7 +527,6 @@ Partial Friend Class frmZither
 
                     pNote = 0
                     pZeile = 0
-                    pPosMin = 1000
                     pPos = 1000
                     pMitteMin = False
 
@@ -756,7 +752,7 @@ Partial Friend Class frmZither
                             NotenBild(pNotenBild, 2) = pPosX
 
                             NotenBild(pNotenBild, 3) = MitteY
-                            NotenBild(pNotenBild, 4) = (ZeichenQuelleWert(pZeichenGefunden) + pTransposX)
+                            NotenBild(pNotenBild, 4) = ZeichenQuelleWert(pZeichenGefunden)
                             ' A 0 in column 5 is what later marks this entry as a symbol, both for
                             ' pick-up and for the note clash test.
                             NotenBild(pNotenBild, 5) = 0
