@@ -388,12 +388,12 @@ Partial Friend Class frmZither
 
 	' Text der TextBox als Notentexte übernehmen: Zeilen mit CrLf, auch die letzte Zeile
 	Private Sub NotenTextÜbernehmen()
-		Dim Text As String
+		Dim NeuerText As String
 
-		Text = TextBox_NotenText.Text.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
-		If Text <> "" And Not Text.EndsWith(vbCrLf) Then Text = Text & vbCrLf
-		If Text <> NotenText_Text Then
-			NotenText_Text = Text
+		NeuerText = TextBox_NotenText.Text.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
+		If NeuerText <> "" And Not NeuerText.EndsWith(vbCrLf) Then NeuerText = NeuerText & vbCrLf
+		If NeuerText <> NotenText_Text Then
+			NotenText_Text = NeuerText
 			DatenGeändert = True
 		End If
 		ListBox2.Items.Clear()
