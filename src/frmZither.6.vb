@@ -12,13 +12,6 @@ Partial Friend Class frmZither
     Public WithEvents optZeichenQuelle As System.Windows.Forms.RadioButton
     Public WithEvents optNotenQuelle As System.Windows.Forms.RadioButton
 
-    ''' <summary>
-    ''' Handles every click on the score sheet. Special editing modes take the click first.
-    ''' Otherwise MausStatus drives a two-step cycle: in "Gefunden" a click picks up a palette item
-    ''' or sheet entry, and the next click places, moves or deletes it. NotenBild columns hold line
-    ''' (1), X (2), Y (3), value (4), direction (5, 0 for symbols), NotenMidi value or text number
-    ''' (6), position index (7) and voice (9).
-    ''' </summary>
     ' Unter X11 stellt kein Fenstersystem das Bild unter einem geschlossenen Dialog wieder her:
     ' das Notenblatt wird neu gezeichnet, wenn das Panel neu gemalt wird.
     Private Sub panNotenblatt_Paint(sender As Object, e As PaintEventArgs) Handles panNotenblatt.Paint
@@ -27,6 +20,13 @@ Partial Friend Class frmZither
         If RasterBlattAktiv Then RasterBlattZeichnen()
     End Sub
 
+    ''' <summary>
+    ''' Handles every click on the score sheet. Special editing modes take the click first.
+    ''' Otherwise MausStatus drives a two-step cycle: in "Gefunden" a click picks up a palette item
+    ''' or sheet entry, and the next click places, moves or deletes it. NotenBild columns hold line
+    ''' (1), X (2), Y (3), value (4), direction (5, 0 for symbols), NotenMidi value or text number
+    ''' (6), position index (7) and voice (9).
+    ''' </summary>
     Private Sub panNotenblatt_MouseClick(sender As Object, e As MouseEventArgs) Handles panNotenblatt.MouseClick
 
         Dim y As Short
