@@ -1,5 +1,5 @@
 ''' <summary>
-''' Kontroll-Fenster zum Zitherblatt (Zitherblatt - Kontrolle, frmZither.5.vb).
+''' Kontroll-Fenster zum Zitherblatt (Zitherblatt - Kontrolle, frmZither.Zitherblatt.vb).
 ''' Erlaubt nur nach Datei öffnen oder Datei speichern (TransponierenErlaubt): dann zeigt
 ''' BlattDaten Spalte 8 noch auf die Zeile der Note in NotenBild.
 ''' Listet jede Note des Zitherblatts mit ihrer Saite. Alle Noten eines Blocks sind um gleich viel

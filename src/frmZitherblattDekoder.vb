@@ -1,5 +1,5 @@
 ''' <summary>
-''' Zitherblatt-Dekoder: Noten aus einem Zitherblatt zurückgewinnen (Zitherblatt - Dekodieren, frmZither.5.vb).
+''' Zitherblatt-Dekoder: Noten aus einem Zitherblatt zurückgewinnen (Zitherblatt - Dekodieren, frmZither.Zitherblatt.vb).
 ''' Aus der Saite jeder Note des gezeigten Zitherblatts (BlattDaten) ihr Ton, aus der Reihenfolge
 ''' der Elemente die Zeit; das Ergebnis ist ein neues Notenblatt (C-Dur, Taktart der ersten Zeile),
 ''' gespeichert wird es mit der Endung "(dec)" (StatusSpeichernUnter "Dekoder").
