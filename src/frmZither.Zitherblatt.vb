@@ -20,7 +20,7 @@ Partial Friend Class frmZither
 	''' </summary>
 	Private Sub mnuZitherBlattStimme2TiefHoch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuZitherBlattStimme2TiefHoch.Click
 		
-		Dim ReferenzSaiteBeiTiefHochEinsNeu As Integer
+		Dim saiteSave As Integer
 		
 		TextBearbeitenAktiv = False
 		TrennLinieBearbeitenAktiv = False
@@ -35,7 +35,7 @@ Partial Friend Class frmZither
 		ReferenzSaiteWahl = ReferenzSaiteWahlTiefHochDoppel
 		' Keeps the starting ReferenzSaiteWahl so a change made while drawing can be detected
 		' below.
-		ReferenzSaiteBeiTiefHochEinsNeu = ReferenzSaiteWahl
+		saiteSave = ReferenzSaiteWahl
 		'nur Akkorde von 3tem Ton; am kleineste Akkord 3er-Moll; 2 tiefer Ton oder 2 Höher mit 2ter Stimme
 		
 		ZitherBlattDurchgang56Aktiv = False
@@ -117,7 +117,7 @@ Partial Friend Class frmZither
 			
 			' ZitherBlattZeichnen chose a different ReferenzSaiteWahl, so both halves are redrawn
 			' and the second half is transposed again with the new choice.
-			If Not ReferenzSaiteBeiTiefHochEinsNeu = ReferenzSaiteWahl Then
+			If Not saiteSave = ReferenzSaiteWahl Then
 				'wenn andere ReferenzSaiteWahl für akzeptablen Akkord gefunden wurde, so wiederhole dies für die übrigen Akkorde
 				Call NotenBlattErstellen()
 				ZitherBlattDurchgang56Aktiv = True
@@ -233,10 +233,8 @@ Partial Friend Class frmZither
 		Dim Datei As Integer
 		Dim iVersionLesen As Integer
 		Dim Dateiname As String
-		Dim lbl As String
 		'Lesen der Breiten der Zitherlinie, die gestrichelt ausfliessen
 		'Lesen der Ganztaktlinie als durchgehend oder gestrichelt ausfliessen
-		lbl = ""
 		CommonDialogDateiOpen.InitialDirectory = Pfad
 		CommonDialogDateiOpen.FileName = ""
 		'legt fest welche Erweiterungstypen erscheinen
@@ -284,9 +282,9 @@ Partial Friend Class frmZither
 				MsgBox(frmZitherSprache.UebersetzenSatz("Einstellung von ") & "( " & EinstellungVonPersonName & " )" & frmZitherSprache.UebersetzenWort(" eingelesen"), MsgBoxStyle.Information, frmZitherSprache.UebersetzenWort("Persönliche Einstellung"))
 				
 			Catch ex As Exception
-				' lbl is always empty here, so the message ends with an empty line.
+				' The message ends with a line break.
 				FileClose(Datei)
-				MsgBox(frmZitherSprache.UebersetzenSatz("Datei konnte nicht gelesen werden !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> falsche oder fehlerhafte Datei !") & vbCrLf & lbl, MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Lese-Fehler !")) 'Text muss übersetzt werden
+				MsgBox(frmZitherSprache.UebersetzenSatz("Datei konnte nicht gelesen werden !") & vbCrLf & frmZitherSprache.UebersetzenSatz("--> falsche oder fehlerhafte Datei !") & vbCrLf, MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Lese-Fehler !")) 'Text muss übersetzt werden
 				
 			End Try
 		End If
