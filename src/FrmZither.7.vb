@@ -382,7 +382,7 @@ Partial Friend Class frmZither
 		End If
 		
 		' At 6 the Normal item is disabled. Faster is disabled below 3 and slower above 16.
-		If MidiTempo = 6 Then
+		If MidiTempo = MidiTempoNormal Then
 			mnuHörenTempoNormal.Enabled = False
 		Else
 			mnuHörenTempoNormal.Enabled = True
