@@ -214,7 +214,7 @@ Partial Friend Class frmZither
 		End If
 		' With "ja", the single-voice and Tief/Hoch items are disabled here. The "nein" block
 		' below re-enables the Tief/Hoch items only for "nein".
-		If AnzahlNotenStimme1 > 1 And AnzahlNotenStimme2 > 1 And CShort(AnzahlNotenStimme1 + AnzahlNotenStimme2) < MaxNotenBeideStimmen Then
+		If AnzahlNotenStimme1 > 1 And AnzahlNotenStimme2 > 1 And AnzahlNotenStimme1 + AnzahlNotenStimme2 < MaxNotenBeideStimmen Then
 			If ZitherBeideStimmen = "nein" Or ZitherBeideStimmen = "ja" Then mnuZitherBlattBeideStimmen.Enabled = True
 			If ZitherBeideStimmen = "ja" Then
 				mnuZitherBlattErsteStimme.Enabled = False
@@ -226,14 +226,14 @@ Partial Friend Class frmZither
 		Else
 			mnuZitherBlattBeideStimmen.Enabled = False
 		End If
-		If AnzahlNotenStimme1 > 1 And AnzahlNotenStimme2 > 1 And CShort(AnzahlNotenStimme1 + AnzahlNotenStimme2) < MaxNotenZweiStimmig Then
+		If AnzahlNotenStimme1 > 1 And AnzahlNotenStimme2 > 1 And AnzahlNotenStimme1 + AnzahlNotenStimme2 < MaxNotenZweiStimmig Then
 			' With "ja", the ZweiStimmig item stays disabled from the block above because this
 			' branch is skipped.
 			If ZitherBeideStimmen = "nein" Or ZitherBeideStimmen = "zwei" Then
 				' The voices count as balanced when their difference is below a quarter of their
 				' sum. For example, 50 and 40 give 10 < 22.5, so the item is enabled; 60 and 20
 				' give 40 > 20, so it is disabled.
-				If CShort(Math.Abs(AnzahlNotenStimme1 - AnzahlNotenStimme2)) < (AnzahlNotenStimme1 + AnzahlNotenStimme2) / 4 Then
+				If Math.Abs(AnzahlNotenStimme1 - AnzahlNotenStimme2) < (AnzahlNotenStimme1 + AnzahlNotenStimme2) / 4 Then
 					mnuZitherBlattZweiStimmig.Enabled = True
 				Else
 					mnuZitherBlattZweiStimmig.Enabled = False
