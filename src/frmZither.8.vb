@@ -111,7 +111,7 @@ Partial Friend Class frmZither
 								If VScrollBar1.Value <> ZeileNeu - 1 Then
 									VScrollBar1.Value = ZeileNeu - 1 'Neuzeichnen unter Ereignis VScrollBar1_Change()
 								Else 'Neuzeichnen hier weil VScrollBar eventuel nicht auslöst
-									ObersteZeile = CShort(ZeileNeu - 1)
+									ObersteZeile = ZeileNeu - 1
 									SubRoutinen.NotenblattZeichnen(ObersteZeile)
 								End If
 							Else
@@ -128,7 +128,7 @@ Partial Friend Class frmZither
 										If VScrollBar1.Value <> ZeilenZahl - 2 Then
 											VScrollBar1.Value = ZeilenZahl - 2 'Neuzeichnen unter Ereignis VScrollBar1_Change()
 										Else 'Neuzeichnen hier weil VScrollBar eventuel nicht auslöst
-											ObersteZeile = CShort(ZeilenZahl - 2)
+											ObersteZeile = ZeilenZahl - 2
 											SubRoutinen.NotenblattZeichnen(ObersteZeile)
 										End If
 
@@ -176,14 +176,14 @@ Partial Friend Class frmZither
 		e.Graphics.PageUnit = Drawing.GraphicsUnit.Display
 		' The global top row is set to 1 and stays 1 after printing.
 		ObersteZeile = 1 : Dim ZeileZaehler As Short = ObersteZeile
-		Zeile = CInt(ZeileYDrucker(ZeileZaehler))
+		Zeile = ZeileYDrucker(ZeileZaehler)
 		Dim I As Short
 		' After the last row, ZeileYDrucker(ZeilenZahl + 1) is still read, so that entry must
 		' exist.
 		For I = ZeileZaehler To ZeilenZahl
 			SubroutinenDrucken.NotenlinienDrucken(Zeile, e)
-			ZeileZaehler = CShort(ZeileZaehler + 1)
-			Zeile = CInt(ZeileYDrucker(ZeileZaehler))
+			ZeileZaehler = ZeileZaehler + 1
+			Zeile = ZeileYDrucker(ZeileZaehler)
 		Next I
 		SubroutinenDrucken.TitelDrucken(e)
 		SubroutinenDrucken.VorzeichenDrucken(e)
@@ -198,28 +198,28 @@ Partial Friend Class frmZither
 			' entries.
 			If VergleichNotenMax2 > VergleichNotenMax1 Then Differenz = VergleichNotenMax2 - pNotenBildMax
 		End If
-		NotenblattMaxDrucken = CShort(pNotenBildMax + Differenz)
+		NotenblattMaxDrucken = pNotenBildMax + Differenz
 		For I = 1 To NotenblattMaxDrucken
 			If VergleichenAktiv = True Then
 				' Entries marked -1 are drawn 5 units right in the error colour: as a note when
 				' column 5 is non-zero, otherwise as a sign.
 				If VergleichNotenFehler(1, I) = -1 Then
 					Taktverschiebung = 5
-					ZeileZaehler = CShort(VergleichNoten(1, I, 1))
-					ZeileMitteY = CInt(ZeileY(ZeileZaehler) * VGFaktor)
+					ZeileZaehler = VergleichNoten(1, I, 1)
+					ZeileMitteY = ZeileY(ZeileZaehler) * VGFaktor
 					If VergleichNoten(1, I, 5) <> 0 Then
 						NotenFarbe = VergleichFehlerFarbe
-						xNote = CInt(VergleichNoten(1, I, 2)) + NotenBlattLinkerRand
+						xNote = VergleichNoten(1, I, 2) + NotenBlattLinkerRand
 						xNote += Taktverschiebung
 						yNote = VergleichNoten(1, I, 3) + ZeileYDrucker(ZeileZaehler)
-						Dim NotenAnzeigeCode As Short = CShort(VergleichNoten(1, I, 7))
+						Dim NotenAnzeigeCode As Short = VergleichNoten(1, I, 7)
 						SubroutinenDrucken.NoteDrucken(VergleichNoten(1, I, 4), VergleichNoten(1, I, 5), NotenAnzeigeCode, e)
 					Else
 						ZeichenFarbe = VergleichFehlerFarbe
-						xZeichen = CInt(VergleichNoten(1, I, 2)) + NotenBlattLinkerRand
+						xZeichen = VergleichNoten(1, I, 2) + NotenBlattLinkerRand
 						xZeichen += Taktverschiebung
 						yZeichen = VergleichNoten(1, I, 3) + ZeileYDrucker(ZeileZaehler)
-						If VergleichNoten(1, I, 4) = 120 Then SubroutinenDrucken.ZeichenDrucken(VergleichNoten(1, I, 4), e, NotenStartAnzeige, CShort(VergleichNoten(1, I, 6))) Else SubroutinenDrucken.ZeichenDrucken(VergleichNoten(1, I, 4), e, NotenStartAnzeige, 0)
+						If VergleichNoten(1, I, 4) = 120 Then SubroutinenDrucken.ZeichenDrucken(VergleichNoten(1, I, 4), e, NotenStartAnzeige, VergleichNoten(1, I, 6)) Else SubroutinenDrucken.ZeichenDrucken(VergleichNoten(1, I, 4), e, NotenStartAnzeige, 0)
 					End If
 				End If
 			End If
@@ -232,10 +232,10 @@ Partial Friend Class frmZither
 			NotenStartAnzeige = Tonart(NotenBild(Sort(I), 1))
 			If Ansicht = 0 Then
 				If NotenBildFehler(Sort(I)) <> "" Then ZeichenFarbe = FehlerFarbe Else ZeichenFarbe = Color.Black
-				xZeichen = CInt(NotenBild(Sort(I), 2)) + NotenBlattLinkerRand
+				xZeichen = NotenBild(Sort(I), 2) + NotenBlattLinkerRand
 				yZeichen = NotenBild(Sort(I), 3) + ZeileYDrucker(Zeile)
 				If NotenBildZeichenStimme(Sort(I)) = 0 Then
-					If ObjectWert = 120 Then SubroutinenDrucken.ZeichenDrucken(ObjectWert, e, NotenStartAnzeige, CShort(NotenBild(Sort(I), 6))) Else SubroutinenDrucken.ZeichenDrucken(ObjectWert, e, NotenStartAnzeige, 0)
+					If ObjectWert = 120 Then SubroutinenDrucken.ZeichenDrucken(ObjectWert, e, NotenStartAnzeige, NotenBild(Sort(I), 6)) Else SubroutinenDrucken.ZeichenDrucken(ObjectWert, e, NotenStartAnzeige, 0)
 				Else
 					If NotenBildZeichenStimme(Sort(I)) = 1 And AnsichtErsteStimme = True Then SubroutinenDrucken.ZeichenDrucken(ObjectWert, e, NotenStartAnzeige, 0)
 					If NotenBildZeichenStimme(Sort(I)) = 2 And AnsichtZweiteStimme = True Then SubroutinenDrucken.ZeichenDrucken(ObjectWert, e, NotenStartAnzeige, 0)
@@ -257,9 +257,9 @@ Partial Friend Class frmZither
 					End If
 				End If
 			Else
-				xNote = CInt(NotenBild(Sort(I), 2)) + NotenBlattLinkerRand
+				xNote = NotenBild(Sort(I), 2) + NotenBlattLinkerRand
 				yNote = NotenBild(Sort(I), 3) + ZeileYDrucker(Zeile)
-				Dim NotenAnzeigeCode As Short = CShort(NotenBild(Sort(I), 7))
+				Dim NotenAnzeigeCode As Short = NotenBild(Sort(I), 7)
 				' The Else binds to the inner If. With AnsichtNotenGerecht off, Ansicht keeps its
 				' column 5 value; with it on, a code above 9 gives 2 and anything else gives 1.
 				If AnsichtNotenGerecht = True Then If NotenAnzeigeCode > 9 Then Ansicht = 2 Else Ansicht = 1
@@ -321,7 +321,7 @@ Partial Friend Class frmZither
 		If ProgrammierNotenBlattAktiv = True Then
 			If DruckenFarbig = True Then FussBrush.Color = Color.DarkRed Else FussBrush.Color = Color.Black
 			' Example: 12 chords give 580 - 240 = 340.
-			Dim xPos As Integer = CInt(580 - (Floor(AnzahlAkkorde(10)) * 20))
+			Dim xPos As Integer = 580 - (Floor(AnzahlAkkorde(10)) * 20)
 			If ZweiBereiche = True Then
 				FussZeile = CStr(1) & " <---  " & frmZitherSprache.UebersetzenWort("Melodie-Saiten") & "  ---> " & CStr(Bereich2EndeSaite(10))
 				e.Graphics.DrawString(FussZeile, FussFont, FussBrush, 280, ZeileYDrucker(1) - 49)
