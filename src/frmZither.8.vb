@@ -350,15 +350,15 @@ Partial Friend Class frmZither
 	''' frmZitherblattDekoder.
 	''' </summary>
 	Private Sub frmZither_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-		Dim ProgrammEnde As Short
+		Dim Antwort As Short
 		' Settings are written before the save question, on every close.
 		SubRoutinen.EinstellungenSpeichern(ZitherEinstellungen)
 		SubRoutinen.EinstellungenSpeichern(Pfad & ZitherEinstellungenAlt)
 		If DatenGeändert = True Then
 			' This compares strings and is true for any non-empty name.
 			If PfadUndDateiName > vbNullString Then
-				ProgrammEnde = CShort(MsgBox(frmZitherSprache.UebersetzenSatz("Sollen die Daten gespeichert werden ?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, frmZitherSprache.UebersetzenSatz("Notenblatt oder Zitherblatt wurde geändert !")))
-				If ProgrammEnde = vbYes Then
+				Antwort = MsgBox(frmZitherSprache.UebersetzenSatz("Sollen die Daten gespeichert werden ?"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, frmZitherSprache.UebersetzenSatz("Notenblatt oder Zitherblatt wurde geändert !"))
+				If Antwort = vbYes Then
 					' A non-empty StatusSpeichernUnter means a normal save cannot be made, so the
 					' user is sent to "Speichern unter".
 					If StatusSpeichernUnter <> vbNullString Then
@@ -368,7 +368,7 @@ Partial Friend Class frmZither
 						SubRoutinen.DateiSpeichern()
 					End If
 				End If
-				If ProgrammEnde = vbNo Then Exit Sub
+				If Antwort = vbNo Then Exit Sub
 			Else
 				' Changes to an unnamed sheet are only warned about, not saved.
 				MsgBox(frmZitherSprache.UebersetzenSatz("Diese Datei hat keinen Namen und die Daten sind jetzt leider verloren !!") & vbNewLine & frmZitherSprache.UebersetzenSatz("Wichtig!! --> immer mit <Datei - Beenden> schliessen !"), MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenSatz("Notenblatt oder Zitherblatt wurde geändert !"))
