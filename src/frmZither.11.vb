@@ -194,7 +194,7 @@ Partial Friend Class frmZither
 
         If ZitherBlattAktiv Then
             ' A larger scroll value gives a more negative offset, which shifts the drawing left.
-            ' With GrafikHScrollNull 50, Value 53 and increment 10, xOffset is -30.
+            ' With GrafikHScrollNull 1, Value 4 and increment 50, xOffset is -150.
             xOffset = (GrafikHScrollNull - HScrollBar1.Value) * GrafikScrollInkrement
             ZitherGrafikZeichnen(True)
         End If

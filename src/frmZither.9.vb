@@ -342,7 +342,7 @@ Partial Friend Class frmZither
         'Scrollbar Zither / Quer
         If ZitherBlattAktiv = True Then
             ' One bar serves three views. For the graphic views, Value 2 is the zero position:
-            ' with an increment of 20 and yOffsetQuer 0, Value 5 gives yOffset 60. The zither view
+            ' with an increment of 50 and yOffsetQuer 0, Value 5 gives yOffset 150. The zither view
             ' also subtracts yOffsetQuer.
             yOffset = ((VScrollBar1.Value - 2) * GrafikScrollInkrement) - yOffsetQuer
             ZitherGrafikZeichnen(True)
