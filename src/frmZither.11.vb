@@ -6,11 +6,11 @@ Partial Friend Class frmZither
         ' positions are stored in.
         Dim XNormal As Single = e.X / PixelProMillimeter
         Dim YNormal As Single = e.Y / PixelProMillimeter
-        ' Zeile takes TextStimme as it is before the two-voice check below may set it to 2.
-        Dim Zeile As Short = TextStimme
+        ' Stimme takes TextStimme as it is before the two-voice check below may set it to 2.
+        Dim Stimme As Short = TextStimme
         TextFeldNummer = 3
-        ' Spalte is always 3 here, because this box is text field (2, 3).
-        Dim Spalte As Short = TextFeldNummer
+        ' TF is always 3 here, because this box is text field (2, 3).
+        Dim TF As Short = TextFeldNummer
 
         TextBearbeitenAktiv = True
         TrennLinieBearbeitenAktiv = False
@@ -37,9 +37,9 @@ Partial Friend Class frmZither
                 ' The width never drops below TextFeldMinimum, so a click left of the minimum
                 ' still gives a field of minimum width.
                 If XNormal > TextFeldMinimum Then
-                    TextFeldBreite(Zeile, Spalte) = XNormal
+                    TextFeldBreite(Stimme, TF) = XNormal
                 Else
-                    TextFeldBreite(Zeile, Spalte) = TextFeldMinimum
+                    TextFeldBreite(Stimme, TF) = TextFeldMinimum
                 End If
                 TextFeldSetzen()
                 panNotenblatt.Cursor = Cursors.Default
@@ -49,9 +49,9 @@ Partial Friend Class frmZither
             Case "HöheSetzen"
                 ' Same clamp as for the width, using the vertical click position.
                 If YNormal > TextFeldMinimum Then
-                    TextFeldHöhe(Zeile, Spalte) = YNormal
+                    TextFeldHöhe(Stimme, TF) = YNormal
                 Else
-                    TextFeldHöhe(Zeile, Spalte) = TextFeldMinimum
+                    TextFeldHöhe(Stimme, TF) = TextFeldMinimum
                 End If
                 TextFeldSetzen()
                 panNotenblatt.Cursor = Cursors.Default
@@ -61,8 +61,8 @@ Partial Friend Class frmZither
             Case "TextAbBlatt"
                 ' The click position is relative to the box, so it is added to the stored
                 ' position. With XPos 50 mm and a click 12 mm into the box, XPos becomes 62.
-                TextFeldXPos(Zeile, Spalte) = TextFeldXPos(Zeile, Spalte) + XNormal
-                TextFeldYPos(Zeile, Spalte) = TextFeldYPos(Zeile, Spalte) + YNormal
+                TextFeldXPos(Stimme, TF) = TextFeldXPos(Stimme, TF) + XNormal
+                TextFeldYPos(Stimme, TF) = TextFeldYPos(Stimme, TF) + YNormal
                 TextFeldSetzen()
                 TextBox6.Cursor = Cursors.Default
                 DatenGeändert = True
