@@ -30,7 +30,7 @@ Partial Friend Class frmZither
         Dim ZeichenZahl As Integer
         Dim SystemAbwandern As Boolean
         Dim printFont As New Font("Arial", 10, FontStyle.Regular)
-        Dim printFont14 As New Font("Arial", 12, FontStyle.Regular)
+        Dim printFont12 As New Font("Arial", 12, FontStyle.Regular)
         Dim printBrush As New SolidBrush(Color.Black)
         Dim TitelName As String = ""
         Dim TitelName_alt As String = ""
@@ -56,9 +56,9 @@ Partial Friend Class frmZither
         files = Directory.GetFiles(Pfad)              'file list reads from directory
         s = files.Length - 1                          'Systemzahl bis zur höchsten Dateinummer
         If StückListeMonate = 1000 Then
-            TextDrucken(e.Graphics, frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") + Pfad + "  " + frmZitherSprache.UebersetzenWort("Alles"), printFont14, printBrush, x, z)
+            TextDrucken(e.Graphics, frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") + Pfad + "  " + frmZitherSprache.UebersetzenWort("Alles"), printFont12, printBrush, x, z)
         Else
-            TextDrucken(e.Graphics, frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") + Pfad + "  " & StückListeMonate & " " & frmZitherSprache.UebersetzenWort("Monate"), printFont14, printBrush, x, z)
+            TextDrucken(e.Graphics, frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") + Pfad + "  " & StückListeMonate & " " & frmZitherSprache.UebersetzenWort("Monate"), printFont12, printBrush, x, z)
         End If
         z = z + y
         If StückListeArt = 0 Then
@@ -76,7 +76,7 @@ Partial Friend Class frmZither
                 FileOpen(ff, Pfad & "\SearchInfo.txt", OpenMode.Input)
                 Input(ff, SearchInfoText)
                 z = z + y
-                TextDrucken(e.Graphics, SearchInfoText, printFont14, printBrush, x, z)
+                TextDrucken(e.Graphics, SearchInfoText, printFont12, printBrush, x, z)
             Catch
             End Try
             FileClose(ff)
@@ -214,7 +214,7 @@ Partial Friend Class frmZither
             StückZähler = 0
             Blatt = 1
         End If
-        printFont.Dispose() : printFont14.Dispose() : printBrush.Dispose()
+        printFont.Dispose() : printFont12.Dispose() : printBrush.Dispose()
 
     End Sub
 
