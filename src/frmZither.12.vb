@@ -465,8 +465,8 @@ Partial Friend Class frmZither
         Dim n As Integer
         Dim x, x1, xa, y, y1 As Single
         Dim z As String
-        Dim penRot As New Pen(Color.Green, 0.3F)
-        Dim penzRot As New Pen(Color.Red, 0.4F)
+        Dim penGrün As New Pen(Color.Green, 0.3F)
+        Dim penRot As New Pen(Color.Red, 0.4F)
         Dim penGrey As New Pen(Color.DarkGray, 0.4F)
         Dim penStärker As New Pen(Color.Black, 0.6F)
         Dim BrushSchwarz As New SolidBrush(Color.Black)
@@ -492,12 +492,12 @@ Partial Friend Class frmZither
             If n = 1 Then
                 TextDrucken(e.Graphics, z, SchriftSchwarzFett, BrushSchwarz, x - 8, y - 2.5)
                 TextDrucken(e.Graphics, z, SchriftSchwarzFett, BrushSchwarz, x1 - 4, y - 2.5)
-                If DruckenFarbig Then e.Graphics.DrawLine(penzRot, x, y, x1 - 5, y)
+                If DruckenFarbig Then e.Graphics.DrawLine(penRot, x, y, x1 - 5, y)
                 If Not DruckenFarbig Then e.Graphics.DrawLine(penGrey, x, y, x1 - 5, y)
 
             Else
                 TextDrucken(e.Graphics, z, SchriftSchwarz, BrushSchwarz, x - 8, y - 2.5)
-                If DruckenFarbig Then e.Graphics.DrawLine(penRot, x, y, x1, y)
+                If DruckenFarbig Then e.Graphics.DrawLine(penGrün, x, y, x1, y)
                 If Not DruckenFarbig Then e.Graphics.DrawLine(penGrey, x, y, x1, y)
             End If
             n = n + 1
@@ -510,7 +510,7 @@ Partial Friend Class frmZither
             y1 = RasterArrayY(n + 1)
             e.Graphics.DrawLine(penStärker, x, y, xa, y1)
         Next
-        penRot.Dispose() : penzRot.Dispose() : penGrey.Dispose() : penStärker.Dispose()
+        penGrün.Dispose() : penRot.Dispose() : penGrey.Dispose() : penStärker.Dispose()
         BrushSchwarz.Dispose() : SchriftSchwarz.Dispose() : SchriftSchwarzFett.Dispose()
 
     End Sub
