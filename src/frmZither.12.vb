@@ -304,7 +304,7 @@ Partial Friend Class frmZither
         InstrumentEinstellungAktiv = True
     End Sub
     Private Sub mnuNeuesInstrumentProgrammieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNeuesInstrumentProgrammieren.Click
-        Dim nb As MsgBoxResult
+        Dim Antwort As MsgBoxResult
         ' The dimensions window is closed first and playback stopped before the sheet is replaced.
         If ZitherMasseOffen Then
             frmZitherMasse.Close()
@@ -314,12 +314,12 @@ Partial Friend Class frmZither
         ' Cancel leaves everything unchanged. Yes saves before programming. No discards the
         ' changes.
         If DatenGeändert Then
-            nb = MsgBox(frmZitherSprache.UebersetzenSatz("Sollen die Daten gespeichert werden ?"), MsgBoxStyle.YesNoCancel, frmZitherSprache.UebersetzenSatz("Notenblatt oder Zitherblatt wurde geändert !"))
-            If nb = MsgBoxResult.Yes Then
+            Antwort = MsgBox(frmZitherSprache.UebersetzenSatz("Sollen die Daten gespeichert werden ?"), MsgBoxStyle.YesNoCancel, frmZitherSprache.UebersetzenSatz("Notenblatt oder Zitherblatt wurde geändert !"))
+            If Antwort = MsgBoxResult.Yes Then
                 DateiSpeichern()
                 ZitherInstrumentProgrammieren()
             End If
-            If nb = MsgBoxResult.No Then
+            If Antwort = MsgBoxResult.No Then
                 DatenGeändert = False
                 ZitherInstrumentProgrammieren()
             End If
