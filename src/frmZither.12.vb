@@ -370,10 +370,10 @@ Partial Friend Class frmZither
         End If
     End Sub
     Private Sub tmrZeichenErklärung_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrZeichenErklärung.Tick
-        Dim p As Integer
+        Dim Grösse As Integer
         If ZeichenErklärungAktiv Then
             ' Example: VGFaktor 1.5 gives a font size of 13.
-            p = System.Math.Floor(9 * VGFaktor)
+            Grösse = System.Math.Floor(9 * VGFaktor)
             ' When the timer is at zero it is armed with 10. The label appears only after ten more
             ' ticks of staying active, which gives the tooltip its delay.
             If ZeichenErklärungZeit = 0 Then
@@ -381,7 +381,7 @@ Partial Friend Class frmZither
             Else
                 ZeichenErklärungZeit = ZeichenErklärungZeit - 1
                 If ZeichenErklärungZeit = 0 Then
-                    lblZeichenErklärung.Font = New Font(lblZeichenErklärung.Font.Name, p, FontStyle.Regular)
+                    lblZeichenErklärung.Font = New Font(lblZeichenErklärung.Font.Name, Grösse, FontStyle.Regular)
                     lblZeichenErklärung.Text = frmZitherSprache.UebersetzenWort(ZeichenErklärungText(ZeichenPosition))
                     ' The label is placed 30 px left of the sign and 20 px above it, with the sign
                     ' position scaled by VGFaktor.
