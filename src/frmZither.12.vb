@@ -576,17 +576,17 @@ Partial Friend Class frmZither
     End Sub
     Private Sub TextBox_NotenText_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox_NotenText.TextChanged
         Dim n, i, j As Integer
-        Dim Param As String = ""
-        Dim Text As String = ""
+        Dim ErsteZeilen As String = ""
+        Dim Zeile As String = ""
         If TextBox_NotenText.Text <> "" Then
             n = 0
             ' Counts only lines ended by CRLF. Text after the last line break is not counted and
-            ' is not kept in Param. Blank lines count as lines.
+            ' is not kept in ErsteZeilen. Blank lines count as lines.
             Do
                 j = TextBox_NotenText.Text.IndexOf(vbNewLine, i)
                 If j > -1 Then
-                    Text = TextBox_NotenText.Text.Substring(i, j - i)
-                    If n < 20 Then Param = Param + Text + vbNewLine
+                    Zeile = TextBox_NotenText.Text.Substring(i, j - i)
+                    If n < 20 Then ErsteZeilen = ErsteZeilen + Zeile + vbNewLine
                     i = j + 2
                     n += 1
                 End If
@@ -598,7 +598,7 @@ Partial Friend Class frmZither
               frmZitherSprache.UebersetzenSatz("--> Achtung! Auch Leerzeilen werden gezählt"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Noten-Text Fehler"))
                 ' Setting Text raises this event again. That pass counts exactly 20 lines and
                 ' changes nothing, so it does not loop.
-                TextBox_NotenText.Text = Param
+                TextBox_NotenText.Text = ErsteZeilen
             End If
         End If
     End Sub
