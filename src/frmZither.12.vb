@@ -28,7 +28,7 @@ Partial Friend Class frmZither
         Dim s2 As String
         Dim s3 As String
         Dim ZeichenZahl As Integer
-        Dim SystemAbwandern As Boolean
+        Dim WeitereSeite As Boolean
         Dim printFont As New Font("Arial", 10, FontStyle.Regular)
         Dim printFont12 As New Font("Arial", 12, FontStyle.Regular)
         Dim printBrush As New SolidBrush(Color.Black)
@@ -48,7 +48,7 @@ Partial Friend Class frmZither
         y = 4.5
         x = 16
         z = 10
-        SystemAbwandern = False
+        WeitereSeite = False
         frmZitherSuchen.SuchTextKategorieFüllen()
         frmZitherSuchen.SuchTextLandFüllen()
         frmZitherSuchen.SuchTextRegionFüllen()
@@ -159,7 +159,7 @@ Partial Friend Class frmZither
                     ' After every 50th entry the page ends, if a later file is still listed. Exit For
                     ' keeps n on the current file, so the next page starts at n + 1.
                     If StückZähler Mod 50 = 0 AndAlso files.Skip(n + 1).Any(Function(d) d.EndsWith(".zit") And Directory.GetLastWriteTime(d) >= GrenzdatumStückliste) Then
-                        SystemAbwandern = True
+                        WeitereSeite = True
                         Exit For
                     End If
                     ' An extra 3 mm gap after every fifth row groups the list visually.
@@ -190,7 +190,7 @@ Partial Friend Class frmZither
                         z = z + y
 
                         If StückZähler Mod 50 = 0 AndAlso files.Skip(n + 1).Any(Function(d) d.EndsWith(".zit") And Directory.GetLastWriteTime(d) >= GrenzdatumStückliste) Then
-                            SystemAbwandern = True
+                            WeitereSeite = True
                             Exit For
                         End If
                         If StückZähler Mod 5 = 0 Then
@@ -204,7 +204,7 @@ Partial Friend Class frmZither
         Next n
 
         ' HasMorePages makes the print framework call this method again for the next sheet.
-        If SystemAbwandern = True Then
+        If WeitereSeite = True Then
             pStückListe = n + 1
             e.HasMorePages = True
             Blatt = Blatt + 1
