@@ -17,7 +17,7 @@ Partial Friend Class frmZither
         Dim GrenzdatumStückliste As Date = New Date
         Dim ff, n, pp, s, ss As Integer
         Dim n1 As Integer
-        Dim n2 As Integer
+        Dim SuchBits As Integer
         Dim m1 As Integer
         Dim m2 As Integer
         Dim x As Single
@@ -130,14 +130,14 @@ Partial Friend Class frmZither
                     For n1 = 1 To 14
                         Input(ff, xa)
                     Next
-                    Input(ff, n2)
+                    Input(ff, SuchBits)
                     ' FileClose without arguments closes every file opened with FileOpen.
                     FileClose()
                 Catch ex As Exception
                     FileClose()
-                    n2 = 0
+                    SuchBits = 0
                 End Try
-                SearchText = frmZitherSuchen.StückInfoText(n2, "A", 0)
+                SearchText = frmZitherSuchen.StückInfoText(SuchBits, "A", 0)
                 If StückListeArt = 0 Then
                     StückZähler = StückZähler + 1
                     ' Shifting by 4, 2 or 0 mm right-aligns one-, two- and three-digit counters in
