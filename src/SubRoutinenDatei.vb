@@ -4,7 +4,7 @@ Partial Module SubRoutinen
     ' Dateien: Stück-Datei (.zit) lesen, speichern, anfügen; Bild lesen; Notenblatt löschen
     '
     ' Aufbau der .zit-Datei (FileOpen / WriteLine / Input, Felder durch Komma getrennt):
-    '  1. Kopf, 17 Felder (die Stückliste liest sie, frmZither.12.vb):
+    '  1. Kopf, 17 Felder (die Stückliste liest sie, frmZither.StückListeInstrumente.vb):
     '     StückName, Komponist,
     '     14 Zahlen: InstrumentNummer, ZBLinkerRand, ZBUntererRand, ZBNotenAbstand1,
     '       ZBNotenAbstand2, ZBNotenHöhe1, ZBNotenHöhe2, TextMitRahmen, ReferenzSaiteWahl,

@@ -359,7 +359,7 @@ Module ZitherBlatt
 
 
     ' Globale Werte in die Steuerelemente von gbxZitherblatt übertragen
-    ' (Umkehrung der Handler in frmZither.8/9/11/12; nur bei ZitherBlattAktiv = False aufrufen,
+    ' (Umkehrung der Handler in frmZither.Ereignisse/Menüs/TextHörenHilfe/StückListeInstrumente; nur bei ZitherBlattAktiv = False aufrufen,
     ' dann setzen die CheckedChanged-Handler weder Werte noch DatenGeändert)
     Public Sub ZitherBlattEinstellungenSetzen()
         With frmZither

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Zeigt den druckbaren Bereich und die Ränder des Druckers (gelesen von DruckbereichLesen).
-''' Wird von Drucken - Druckbereich anzeigen geöffnet (frmZither.11.vb).
+''' Wird von Drucken - Druckbereich anzeigen geöffnet (frmZither.TextHörenHilfe.vb).
 ''' </summary>
 Public Class frmZitherDruckbereich
 

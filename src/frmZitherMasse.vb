@@ -1,5 +1,5 @@
 ''' <summary>
-''' Masse vom Instrument beim Instrument-Programmieren (Zurück zum Zither-Bild, frmZither.12.vb).
+''' Masse vom Instrument beim Instrument-Programmieren (Zurück zum Zither-Bild, frmZither.StückListeInstrumente.vb).
 ''' </summary>
 Public Class frmZitherMasse
 

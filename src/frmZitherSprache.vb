@@ -207,7 +207,7 @@ Public Class frmZitherSprache
 #End Region
 
 #Region "Menüs mit Auswahl"
-    ' Menü-Texte und aktive Auswahl, bei jedem Timer-Tick aufgerufen (FrmZither.7.vb).
+    ' Menü-Texte und aktive Auswahl, bei jedem Timer-Tick aufgerufen (frmZither.Bedienung.vb).
     ' Gesetzt wird nur, was sich ändert.
 
     ' Text in der eingestellten Sprache (aus dem gemerkten deutschen Text)

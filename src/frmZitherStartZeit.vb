@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Count-down der Startverzögerung beim Hören: lblStartZeit zeigt die verbleibenden Sekunden.
-''' tmrCursor_Tick (frmZither.8.vb) schreibt lblStartZeit und schliesst das Formular.
+''' tmrCursor_Tick (frmZither.Ereignisse.vb) schreibt lblStartZeit und schliesst das Formular.
 ''' </summary>
 Public Class frmZitherStartZeit
 

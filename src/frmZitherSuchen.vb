@@ -84,7 +84,7 @@ Public Class frmZitherSuchen
 
     ''' <summary>Lesbarer Text der Such-Bits eines Stücks (DiverseFunktionen), z.B. für die Stück-Liste.</summary>
     ''' <remarks>
-    ''' Gesehen wird nur Art = "A" und n = 0 (frmZither.12.vb): der Text aller vier Listen,
+    ''' Gesehen wird nur Art = "A" und n = 0 (frmZither.StückListeInstrumente.vb): der Text aller vier Listen,
     ''' z.B. "Walzer, Ländler / Österreich / Tirol / Hochzeit". Leere Listen fallen weg.
     ''' Die Texttabellen müssen vorher gefüllt sein (SuchText...Füllen).
     ''' </remarks>
