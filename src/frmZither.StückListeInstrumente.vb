@@ -17,7 +17,7 @@ Partial Friend Class frmZither
         Dim GrenzdatumStückliste As Date = New Date
         Dim ff, n, pp, s, ss As Integer
         Dim n1 As Integer
-        Dim n2 As Integer
+        Dim SuchBits As Integer
         Dim m1 As Integer
         Dim m2 As Integer
         Dim x As Single
@@ -28,9 +28,9 @@ Partial Friend Class frmZither
         Dim s2 As String
         Dim s3 As String
         Dim ZeichenZahl As Integer
-        Dim SystemAbwandern As Boolean
+        Dim WeitereSeite As Boolean
         Dim printFont As New Font("Arial", 10, FontStyle.Regular)
-        Dim printFont14 As New Font("Arial", 12, FontStyle.Regular)
+        Dim printFont12 As New Font("Arial", 12, FontStyle.Regular)
         Dim printBrush As New SolidBrush(Color.Black)
         Dim TitelName As String = ""
         Dim TitelName_alt As String = ""
@@ -48,7 +48,7 @@ Partial Friend Class frmZither
         y = 4.5
         x = 16
         z = 10
-        SystemAbwandern = False
+        WeitereSeite = False
         frmZitherSuchen.SuchTextKategorieFüllen()
         frmZitherSuchen.SuchTextLandFüllen()
         frmZitherSuchen.SuchTextRegionFüllen()
@@ -56,9 +56,9 @@ Partial Friend Class frmZither
         files = Directory.GetFiles(Pfad)              'file list reads from directory
         s = files.Length - 1                          'Systemzahl bis zur höchsten Dateinummer
         If StückListeMonate = 1000 Then
-            TextDrucken(e.Graphics, frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") + Pfad + "  " + frmZitherSprache.UebersetzenWort("Alles"), printFont14, printBrush, x, z)
+            TextDrucken(e.Graphics, frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") + Pfad + "  " + frmZitherSprache.UebersetzenWort("Alles"), printFont12, printBrush, x, z)
         Else
-            TextDrucken(e.Graphics, frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") + Pfad + "  " & StückListeMonate & " " & frmZitherSprache.UebersetzenWort("Monate"), printFont14, printBrush, x, z)
+            TextDrucken(e.Graphics, frmZitherSprache.UebersetzenSatz("Stückliste vom Ordner:  ") + Pfad + "  " & StückListeMonate & " " & frmZitherSprache.UebersetzenWort("Monate"), printFont12, printBrush, x, z)
         End If
         z = z + y
         If StückListeArt = 0 Then
@@ -76,7 +76,7 @@ Partial Friend Class frmZither
                 FileOpen(ff, Pfad & "\SearchInfo.txt", OpenMode.Input)
                 Input(ff, SearchInfoText)
                 z = z + y
-                TextDrucken(e.Graphics, SearchInfoText, printFont14, printBrush, x, z)
+                TextDrucken(e.Graphics, SearchInfoText, printFont12, printBrush, x, z)
             Catch
             End Try
             FileClose(ff)
@@ -130,14 +130,14 @@ Partial Friend Class frmZither
                     For n1 = 1 To 14
                         Input(ff, xa)
                     Next
-                    Input(ff, n2)
+                    Input(ff, SuchBits)
                     ' FileClose without arguments closes every file opened with FileOpen.
                     FileClose()
                 Catch ex As Exception
                     FileClose()
-                    n2 = 0
+                    SuchBits = 0
                 End Try
-                SearchText = frmZitherSuchen.StückInfoText(n2, "A", 0)
+                SearchText = frmZitherSuchen.StückInfoText(SuchBits, "A", 0)
                 If StückListeArt = 0 Then
                     StückZähler = StückZähler + 1
                     ' Shifting by 4, 2 or 0 mm right-aligns one-, two- and three-digit counters in
@@ -159,7 +159,7 @@ Partial Friend Class frmZither
                     ' After every 50th entry the page ends, if a later file is still listed. Exit For
                     ' keeps n on the current file, so the next page starts at n + 1.
                     If StückZähler Mod 50 = 0 AndAlso files.Skip(n + 1).Any(Function(d) d.EndsWith(".zit") And Directory.GetLastWriteTime(d) >= GrenzdatumStückliste) Then
-                        SystemAbwandern = True
+                        WeitereSeite = True
                         Exit For
                     End If
                     ' An extra 3 mm gap after every fifth row groups the list visually.
@@ -190,7 +190,7 @@ Partial Friend Class frmZither
                         z = z + y
 
                         If StückZähler Mod 50 = 0 AndAlso files.Skip(n + 1).Any(Function(d) d.EndsWith(".zit") And Directory.GetLastWriteTime(d) >= GrenzdatumStückliste) Then
-                            SystemAbwandern = True
+                            WeitereSeite = True
                             Exit For
                         End If
                         If StückZähler Mod 5 = 0 Then
@@ -204,7 +204,7 @@ Partial Friend Class frmZither
         Next n
 
         ' HasMorePages makes the print framework call this method again for the next sheet.
-        If SystemAbwandern = True Then
+        If WeitereSeite = True Then
             pStückListe = n + 1
             e.HasMorePages = True
             Blatt = Blatt + 1
@@ -214,7 +214,7 @@ Partial Friend Class frmZither
             StückZähler = 0
             Blatt = 1
         End If
-        printFont.Dispose() : printFont14.Dispose() : printBrush.Dispose()
+        printFont.Dispose() : printFont12.Dispose() : printBrush.Dispose()
 
     End Sub
 
@@ -304,7 +304,7 @@ Partial Friend Class frmZither
         InstrumentEinstellungAktiv = True
     End Sub
     Private Sub mnuNeuesInstrumentProgrammieren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNeuesInstrumentProgrammieren.Click
-        Dim nb As MsgBoxResult
+        Dim Antwort As MsgBoxResult
         ' The dimensions window is closed first and playback stopped before the sheet is replaced.
         If ZitherMasseOffen Then
             frmZitherMasse.Close()
@@ -314,12 +314,12 @@ Partial Friend Class frmZither
         ' Cancel leaves everything unchanged. Yes saves before programming. No discards the
         ' changes.
         If DatenGeändert Then
-            nb = MsgBox(frmZitherSprache.UebersetzenSatz("Sollen die Daten gespeichert werden ?"), MsgBoxStyle.YesNoCancel, frmZitherSprache.UebersetzenSatz("Notenblatt oder Zitherblatt wurde geändert !"))
-            If nb = MsgBoxResult.Yes Then
+            Antwort = MsgBox(frmZitherSprache.UebersetzenSatz("Sollen die Daten gespeichert werden ?"), MsgBoxStyle.YesNoCancel, frmZitherSprache.UebersetzenSatz("Notenblatt oder Zitherblatt wurde geändert !"))
+            If Antwort = MsgBoxResult.Yes Then
                 DateiSpeichern()
                 ZitherInstrumentProgrammieren()
             End If
-            If nb = MsgBoxResult.No Then
+            If Antwort = MsgBoxResult.No Then
                 DatenGeändert = False
                 ZitherInstrumentProgrammieren()
             End If
@@ -370,10 +370,10 @@ Partial Friend Class frmZither
         End If
     End Sub
     Private Sub tmrZeichenErklärung_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrZeichenErklärung.Tick
-        Dim p As Integer
+        Dim Grösse As Integer
         If ZeichenErklärungAktiv Then
             ' Example: VGFaktor 1.5 gives a font size of 13.
-            p = System.Math.Floor(9 * VGFaktor)
+            Grösse = System.Math.Floor(9 * VGFaktor)
             ' When the timer is at zero it is armed with 10. The label appears only after ten more
             ' ticks of staying active, which gives the tooltip its delay.
             If ZeichenErklärungZeit = 0 Then
@@ -381,7 +381,7 @@ Partial Friend Class frmZither
             Else
                 ZeichenErklärungZeit = ZeichenErklärungZeit - 1
                 If ZeichenErklärungZeit = 0 Then
-                    lblZeichenErklärung.Font = New Font(lblZeichenErklärung.Font.Name, p, FontStyle.Regular)
+                    lblZeichenErklärung.Font = New Font(lblZeichenErklärung.Font.Name, Grösse, FontStyle.Regular)
                     lblZeichenErklärung.Text = frmZitherSprache.UebersetzenWort(ZeichenErklärungText(ZeichenPosition))
                     ' The label is placed 30 px left of the sign and 20 px above it, with the sign
                     ' position scaled by VGFaktor.
@@ -465,8 +465,8 @@ Partial Friend Class frmZither
         Dim n As Integer
         Dim x, x1, xa, y, y1 As Single
         Dim z As String
-        Dim penRot As New Pen(Color.Green, 0.3F)
-        Dim penzRot As New Pen(Color.Red, 0.4F)
+        Dim penGrün As New Pen(Color.Green, 0.3F)
+        Dim penRot As New Pen(Color.Red, 0.4F)
         Dim penGrey As New Pen(Color.DarkGray, 0.4F)
         Dim penStärker As New Pen(Color.Black, 0.6F)
         Dim BrushSchwarz As New SolidBrush(Color.Black)
@@ -492,12 +492,12 @@ Partial Friend Class frmZither
             If n = 1 Then
                 TextDrucken(e.Graphics, z, SchriftSchwarzFett, BrushSchwarz, x - 8, y - 2.5)
                 TextDrucken(e.Graphics, z, SchriftSchwarzFett, BrushSchwarz, x1 - 4, y - 2.5)
-                If DruckenFarbig Then e.Graphics.DrawLine(penzRot, x, y, x1 - 5, y)
+                If DruckenFarbig Then e.Graphics.DrawLine(penRot, x, y, x1 - 5, y)
                 If Not DruckenFarbig Then e.Graphics.DrawLine(penGrey, x, y, x1 - 5, y)
 
             Else
                 TextDrucken(e.Graphics, z, SchriftSchwarz, BrushSchwarz, x - 8, y - 2.5)
-                If DruckenFarbig Then e.Graphics.DrawLine(penRot, x, y, x1, y)
+                If DruckenFarbig Then e.Graphics.DrawLine(penGrün, x, y, x1, y)
                 If Not DruckenFarbig Then e.Graphics.DrawLine(penGrey, x, y, x1, y)
             End If
             n = n + 1
@@ -510,7 +510,7 @@ Partial Friend Class frmZither
             y1 = RasterArrayY(n + 1)
             e.Graphics.DrawLine(penStärker, x, y, xa, y1)
         Next
-        penRot.Dispose() : penzRot.Dispose() : penGrey.Dispose() : penStärker.Dispose()
+        penGrün.Dispose() : penRot.Dispose() : penGrey.Dispose() : penStärker.Dispose()
         BrushSchwarz.Dispose() : SchriftSchwarz.Dispose() : SchriftSchwarzFett.Dispose()
 
     End Sub
@@ -576,17 +576,17 @@ Partial Friend Class frmZither
     End Sub
     Private Sub TextBox_NotenText_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox_NotenText.TextChanged
         Dim n, i, j As Integer
-        Dim Param As String = ""
-        Dim Text As String = ""
+        Dim ErsteZeilen As String = ""
+        Dim Zeile As String = ""
         If TextBox_NotenText.Text <> "" Then
             n = 0
             ' Counts only lines ended by CRLF. Text after the last line break is not counted and
-            ' is not kept in Param. Blank lines count as lines.
+            ' is not kept in ErsteZeilen. Blank lines count as lines.
             Do
                 j = TextBox_NotenText.Text.IndexOf(vbNewLine, i)
                 If j > -1 Then
-                    Text = TextBox_NotenText.Text.Substring(i, j - i)
-                    If n < 20 Then Param = Param + Text + vbNewLine
+                    Zeile = TextBox_NotenText.Text.Substring(i, j - i)
+                    If n < 20 Then ErsteZeilen = ErsteZeilen + Zeile + vbNewLine
                     i = j + 2
                     n += 1
                 End If
@@ -598,7 +598,7 @@ Partial Friend Class frmZither
               frmZitherSprache.UebersetzenSatz("--> Achtung! Auch Leerzeilen werden gezählt"), MsgBoxStyle.Exclamation, frmZitherSprache.UebersetzenWort("Noten-Text Fehler"))
                 ' Setting Text raises this event again. That pass counts exactly 20 lines and
                 ' changes nothing, so it does not loop.
-                TextBox_NotenText.Text = Param
+                TextBox_NotenText.Text = ErsteZeilen
             End If
         End If
     End Sub
