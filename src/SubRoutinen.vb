@@ -47,7 +47,7 @@ Partial Module SubRoutinen
 
    Public Sub NotenBlattGrafik(ByRef obZeile As Short)
       Dim g0 As Short
-      Dim y0 As Integer
+      Dim xAkkorde As Integer
       Dim x0 As Integer
       Dim yPos0 As Integer
       Dim zeile0 As Short
@@ -58,7 +58,7 @@ Partial Module SubRoutinen
       Dim verschiebungY0 As Short
       Dim NotenNamenhöhe As Short
       Dim Notenname0 As String
-      Dim akkordTonZahl0 As Integer
+      Dim akkordSpalte As Integer
       Dim g2 As System.Drawing.Graphics = frmZither.panNotenblatt.CreateGraphics()
       Dim MusikBrush As New SolidBrush(Color.DarkRed)
       Dim FehlerTextBrush As New SolidBrush(Color.DarkRed)
@@ -308,45 +308,45 @@ Partial Module SubRoutinen
                ' The display mode selects column 4, 6 or 8 of AkkGeniNotenBildArray. The column
                ' after it holds the small number drawn above the chord. Only first-voice notes get
                ' chord markings.
-               akkordTonZahl0 = 0
+               akkordSpalte = 0
                If AkkordGeneratorAnzeige = 1 Then               ' nur Erste Stimme (Melodie)
-                  akkordTonZahl0 = 4
+                  akkordSpalte = 4
                End If
                If AkkordGeneratorAnzeige = 2 Then               ' nur Zweite Stimme (4-stg)
-                  akkordTonZahl0 = 6
+                  akkordSpalte = 6
                End If
                If AkkordGeneratorAnzeige = 3 Then               ' beide Stimmen anzeigen
-                  akkordTonZahl0 = 8
+                  akkordSpalte = 8
                End If
-               If akkordTonZahl0 > 0 Then
+               If akkordSpalte > 0 Then
                   If NotenBild(Sort(g0), 9) = 1 Then
                      ' yPos0 now holds the chord value: 0 means no chord, and a negative value
                      ' means minor, marked with "m" and then made positive.
-                     yPos0 = AkkGeniNotenBildArray(Sort(g0), akkordTonZahl0)
+                     yPos0 = AkkGeniNotenBildArray(Sort(g0), akkordSpalte)
                      If yPos0 <> 0 Then
                         ' Red overrides DarkViolet in mode 8 because it is checked last.
                         ' MusikBrush is also used for note names and range labels, so it is set
                         ' back to DarkRed after the chord.
                         MusikBrush.Color = Color.DarkRed
-                        If akkordTonZahl0 = 6 Then
-                           If AkkGeniNotenBildArray(Sort(g0), akkordTonZahl0) <> AkkGeniNotenBildArray(Sort(g0), 4) Then
+                        If akkordSpalte = 6 Then
+                           If AkkGeniNotenBildArray(Sort(g0), akkordSpalte) <> AkkGeniNotenBildArray(Sort(g0), 4) Then
                               MusikBrush.Color = Color.Red
                            End If
                         End If
-                        If akkordTonZahl0 = 8 Then
+                        If akkordSpalte = 8 Then
                            If AkkGeniNotenBildArray(Sort(g0), 4) <> AkkGeniNotenBildArray(Sort(g0), 6) Then
                               MusikBrush.Color = Color.DarkViolet
                            End If
-                           If AkkGeniNotenBildArray(Sort(g0), akkordTonZahl0) <> AkkGeniNotenBildArray(Sort(g0), 6) Then
+                           If AkkGeniNotenBildArray(Sort(g0), akkordSpalte) <> AkkGeniNotenBildArray(Sort(g0), 6) Then
                               MusikBrush.Color = Color.Red
                            End If
                         End If
                         If yPos0 < 0 Then                         ' Moll
                            g2.DrawString("m", NotenNameFont, MusikBrush, (xNote - 10) * VGFaktor, (yNote - ZeileMitteY - 42) * VGFaktor + ZeileMitteY)
                            yPos0 = Math.Abs(yPos0)
-                           g2.DrawString(CStr(AkkGeniNotenBildArray(Sort(g0), akkordTonZahl0 + 1)), TonartFont, MusikBrush, (xNote - 9) * VGFaktor, (yNote - ZeileMitteY - 48) * VGFaktor + ZeileMitteY)
+                           g2.DrawString(CStr(AkkGeniNotenBildArray(Sort(g0), akkordSpalte + 1)), TonartFont, MusikBrush, (xNote - 9) * VGFaktor, (yNote - ZeileMitteY - 48) * VGFaktor + ZeileMitteY)
                         Else
-                           g2.DrawString(CStr(AkkGeniNotenBildArray(Sort(g0), akkordTonZahl0 + 1)), TonartFont, MusikBrush, (xNote - 9) * VGFaktor, (yNote - ZeileMitteY - 40) * VGFaktor + ZeileMitteY)
+                           g2.DrawString(CStr(AkkGeniNotenBildArray(Sort(g0), akkordSpalte + 1)), TonartFont, MusikBrush, (xNote - 9) * VGFaktor, (yNote - ZeileMitteY - 40) * VGFaktor + ZeileMitteY)
                         End If
                         ' Adds column 3 and wraps once into 1 to 12, e.g. 10 + 5 = 15 becomes 3.
                         ' Sums above 24 are not brought into range.
@@ -375,9 +375,9 @@ Partial Module SubRoutinen
          End If
       Next g0
       If ProgrammierNotenBlattAktiv Then
-         ' Despite its name, y0 is used as the x position of the chord labels. For example, 5
+         ' xAkkorde is the x position of the chord labels. For example, 5
          ' chords give (580 - 100) * VGFaktor = 480 * VGFaktor.
-         y0 = (580 - Math.Floor(AnzahlAkkorde(10)) * 20) * VGFaktor
+         xAkkorde = (580 - Math.Floor(AnzahlAkkorde(10)) * 20) * VGFaktor
          If ZweiBereiche Then
             Notenname0 = "1 <---  " & frmZitherSprache.UebersetzenWort("Melodie-Saiten") & "  ---> " & Bereich2EndeSaite(10)
             g2.DrawString((Notenname0), TitelFont, MusikBrush, (280) * VGFaktor, (ZeileY(1) - 49) * VGFaktor)
@@ -389,9 +389,9 @@ Partial Module SubRoutinen
          ' 0.
          If AnzahlAkkorde(10) > 0 Then
             Notenname0 = Math.Floor(AnzahlAkkorde(10)) & " <---  " & frmZitherSprache.UebersetzenWort("Akkorde") & "  ---> 1"
-            g2.DrawString(Notenname0, TitelFont, MusikBrush, y0, (ZeileY(3) - 19) * VGFaktor)
+            g2.DrawString(Notenname0, TitelFont, MusikBrush, xAkkorde, (ZeileY(3) - 19) * VGFaktor)
             Notenname0 = frmZitherSprache.UebersetzenSatz("Es=D#, As=G# (rechte Maustaste!)")
-            g2.DrawString(Notenname0, NotenNameFont, MusikBrush, y0, (ZeileY(3) + 6) * VGFaktor)
+            g2.DrawString(Notenname0, NotenNameFont, MusikBrush, xAkkorde, (ZeileY(3) + 6) * VGFaktor)
          End If
       End If
       g2.Dispose()
