@@ -213,7 +213,7 @@ Partial Module SubRoutinen
     End Sub
     '-----------------------------------------------------------------------------------------
     Public Sub VorzeichenStimmeSetzen()
-        Dim i, k, OktaveAlt As Integer
+        Dim i, k, Wert As Integer
 
         Array.Clear(NotenBildZeichenStimme, 0, NotenBildZeichenStimme.Length)
 
@@ -224,11 +224,11 @@ Partial Module SubRoutinen
                     '--> Schlaginstrument
                 Case Else
 
-                    OktaveAlt = NotenBild(Sort(i), 4)
-                    Select Case OktaveAlt
+                    Wert = NotenBild(Sort(i), 4)
+                    Select Case Wert
                         Case -2, -1, 1
                             ' The search starts at i, but entry i itself has column 5 = 0, so only
-                            ' a later percussion entry with the same column 7 can match. Entries
+                            ' a later note with the same column 7 can match. Entries
                             ' without a match keep the cleared value 0.
                             For k = i To pNotenBildMax Step 1
 
@@ -383,25 +383,25 @@ Partial Module SubRoutinen
     End Sub
     '-----------------------------------------------------------------------------------------
     Public Sub TransponierenStimmeMarkieren()
-        Dim i, k, OktaveAlt As Integer
-        Dim ZeilenZahlAlt As Integer
+        Dim i, k, Wert As Integer
+        Dim Lage As Integer
 
         For i = 1 To pNotenBildMax Step 1
 
-            OktaveAlt = NotenBild(Sort(i), 4)
-            ZeilenZahlAlt = NotenBild(Sort(i), 7)
-            Select Case OktaveAlt
+            Wert = NotenBild(Sort(i), 4)
+            Lage = NotenBild(Sort(i), 7)
+            Select Case Wert
 
                 Case -2, -1, 1
                     '--> Töne, die transponiert wurden
                     For k = i + 1 To pNotenBildMax Step 1
-                        If NotenBild(Sort(k), 5) <> 0 And NotenBild(Sort(k), 7) = ZeilenZahlAlt Then
+                        If NotenBild(Sort(k), 5) <> 0 And NotenBild(Sort(k), 7) = Lage Then
                             NotenBildStimmeMark(Sort(i)) = NotenBild(Sort(k), 9)
                             Exit For
                         End If
                     Next
 
-                ' Percussion entries in octaves 2 to 32 carry their own column 9 as the mark.
+                ' Notes of value 2 to 32 carry their own column 9 as the mark.
                 Case 2 To 32
                     '--> Schlaginstrument
                     If NotenBild(Sort(i), 5) <> 0 Then
