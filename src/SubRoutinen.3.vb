@@ -10,12 +10,12 @@ Partial Module SubRoutinen
 
     Public Sub TransponierenOktave()
         Dim i As Integer
-        Dim Ly As Integer
-        Dim OLy As Integer
+        Dim Wert As Integer
+        Dim Lage As Integer
         Dim iSave As Integer
         Dim OktaveAktiv As Integer
         Dim ZeileAktiv As Integer
-        Dim YVersatz As Single
+        Dim XVersatz As Single
 
         ZeileAktiv = 0
         OktaveAktiv = 0
@@ -23,8 +23,8 @@ Partial Module SubRoutinen
         ' The For end value is read once. Marker entries appended at pNotenBild during the loop
         ' are not visited, and the count is raised after the loop.
         For i = 1 To pNotenBildMax
-            Ly = NotenBild(Sort(i), 4)
-            OLy = NotenBild(Sort(i), 7)
+            Wert = NotenBild(Sort(i), 4)
+            Lage = NotenBild(Sort(i), 7)
             'nächste Zeile finden
             If NotenBild(Sort(i), 1) > ZeileAktiv Then
                 ' iSave is reset on each new line, so a marker is never placed from an entry of an
@@ -37,11 +37,11 @@ Partial Module SubRoutinen
                 OktaveAktiv = 1
                 NotenBild(pNotenBild, 1) = NotenBild(Sort(i), 1)
                 If iSave > 0 Then
-                    YVersatz = NotenBild(Sort(iSave), 2) + 4  'Vers. = Anacrusic
+                    XVersatz = NotenBild(Sort(iSave), 2) + 4  'Vers. = Anacrusic
                 Else
-                    YVersatz = NotenAnfangX - 2
+                    XVersatz = NotenAnfangX - 2
                 End If
-                NotenBild(pNotenBild, 2) = YVersatz
+                NotenBild(pNotenBild, 2) = XVersatz
                 NotenBild(pNotenBild, 3) = NotenPosY(2)
                 NotenBild(pNotenBild, 4) = 56
                 NotenBild(pNotenBild, 5) = 0
@@ -61,7 +61,7 @@ Partial Module SubRoutinen
                 End If
             End If
             ' The -1 mark is consumed: column 1 is set to 0 and the mark is cleared, so a later
-            ' pass does not act on it again. The downward shift then lasts until an entry with Ly
+            ' pass does not act on it again. The downward shift then lasts until an entry with Wert
             ' 103.
             If NotenBildOktaveTaktMark(Sort(i)) = -1 Then
                 OktaveAktiv = -1
@@ -71,46 +71,46 @@ Partial Module SubRoutinen
 
             If NotenBild(Sort(i), 5) = 0 Then
                 If OktaveAktiv = 1 Then
-                    ' Only Ly -2, -1 and 1 are shifted here, by 7 table positions and without a
+                    ' Only Wert -2, -1 and 1 are shifted here, by 7 table positions and without a
                     ' range check. All other values are left unchanged.
-                    If Ly <> -2 And Ly <> -1 And Ly <> 1 Then
+                    If Wert <> -2 And Wert <> -1 And Wert <> 1 Then
                     Else
-                        OLy = OLy + 7
-                        NotenBild(Sort(i), 7) = OLy
-                        NotenBild(Sort(i), 3) = NotenPosY(OLy)
-                        NotenBild(Sort(i), 6) = NotenMidi(OLy)
+                        Lage = Lage + 7
+                        NotenBild(Sort(i), 7) = Lage
+                        NotenBild(Sort(i), 3) = NotenPosY(Lage)
+                        NotenBild(Sort(i), 6) = NotenMidi(Lage)
                     End If
                 End If
                 If OktaveAktiv = -1 Then
-                    If Ly <> -2 And Ly <> -1 And Ly <> 1 Then
+                    If Wert <> -2 And Wert <> -1 And Wert <> 1 Then
                     Else
-                        OLy = OLy - 7
-                        NotenBild(Sort(i), 7) = OLy
-                        NotenBild(Sort(i), 3) = NotenPosY(OLy)
-                        NotenBild(Sort(i), 6) = NotenMidi(OLy)
+                        Lage = Lage - 7
+                        NotenBild(Sort(i), 7) = Lage
+                        NotenBild(Sort(i), 3) = NotenPosY(Lage)
+                        NotenBild(Sort(i), 6) = NotenMidi(Lage)
                     End If
                 End If
-                ' An entry with Ly 103 ends the shift. Its index is kept, and its column 2 places
+                ' An entry with Wert 103 ends the shift. Its index is kept, and its column 2 places
                 ' the next marker entry on this line.
-                If Ly = 103 Then
+                If Wert = 103 Then
                     iSave = i
                     OktaveAktiv = 0
                 End If
             Else
                 If OktaveAktiv = 1 Then
 
-                    Select Case Ly
+                    Select Case Wert
 
                         Case 2 To 32
-                            OLy = OLy + 7
+                            Lage = Lage + 7
                             ' In a single-line If, every statement after Then runs only when the
                             ' value is out of range, including the error text and
-                            ' TransponierenMisslungen. Example: OLy = NotenPosMax - 3 gives
+                            ' TransponierenMisslungen. Example: Lage = NotenPosMax - 3 gives
                             ' NotenPosMax + 4, which is stored as NotenPosMax and flagged.
-                            If OLy > NotenPosMax Then OLy = NotenPosMax : NotenBildFehler(Sort(i)) = "Ausser Bereich" : NotenBildFehlerZeile(Sort(i)) = NotenBild(Sort(i), 1) : TransponierenMisslungen = True
-                            NotenBild(Sort(i), 7) = OLy
-                            NotenBild(Sort(i), 3) = NotenPosY(OLy) + 1
-                            NotenBild(Sort(i), 6) = NotenMidi(OLy)
+                            If Lage > NotenPosMax Then Lage = NotenPosMax : NotenBildFehler(Sort(i)) = "Ausser Bereich" : NotenBildFehlerZeile(Sort(i)) = NotenBild(Sort(i), 1) : TransponierenMisslungen = True
+                            NotenBild(Sort(i), 7) = Lage
+                            NotenBild(Sort(i), 3) = NotenPosY(Lage) + 1
+                            NotenBild(Sort(i), 6) = NotenMidi(Lage)
 
                     End Select
 
@@ -118,16 +118,16 @@ Partial Module SubRoutinen
                 End If
                 If OktaveAktiv = -1 Then
 
-                    Select Case Ly
+                    Select Case Wert
 
                         Case 2 To 32
-                            OLy = OLy - 7
-                            ' Same clamp at the low end: OLy = 3 gives -4, which is stored as 1
+                            Lage = Lage - 7
+                            ' Same clamp at the low end: Lage = 3 gives -4, which is stored as 1
                             ' and flagged.
-                            If OLy < 1 Then OLy = 1 : NotenBildFehler(Sort(i)) = "Ausser Bereich" : NotenBildFehlerZeile(Sort(i)) = NotenBild(Sort(i), 1) : TransponierenMisslungen = True
-                            NotenBild(Sort(i), 7) = OLy
-                            NotenBild(Sort(i), 3) = NotenPosY(OLy) + 1
-                            NotenBild(Sort(i), 6) = NotenMidi(OLy)
+                            If Lage < 1 Then Lage = 1 : NotenBildFehler(Sort(i)) = "Ausser Bereich" : NotenBildFehlerZeile(Sort(i)) = NotenBild(Sort(i), 1) : TransponierenMisslungen = True
+                            NotenBild(Sort(i), 7) = Lage
+                            NotenBild(Sort(i), 3) = NotenPosY(Lage) + 1
+                            NotenBild(Sort(i), 6) = NotenMidi(Lage)
 
                     End Select
 
