@@ -200,7 +200,7 @@ Module SubroutinenMidi
     ''' </summary>
     Public Sub MidiDaten(ByRef nr As Short)
         Dim i, zt As Short
-        Dim MidiNoteMark, MidiNoteCode, Wdh, Kanal As Short
+        Dim MidiNoteMark, Anschlag, NotenNr, Kanal As Short
         Dim PreZeitTakt, NextZt As Short
         Dim DeltaTimeValue, v1, v2, v3 As Short
         Dim ErsteNote As Boolean
@@ -241,7 +241,7 @@ Module SubroutinenMidi
             If ErsteNote = True Then
                 MidiNoteMark = 128
                 PreZeitTakt = 0
-                Wdh = 36
+                NotenNr = 36
                 ErsteNote = False
             Else
                 KleinsterZeitTaktMidi(i, zt)
@@ -255,7 +255,7 @@ Module SubroutinenMidi
                     MidiNoteMark = 128
                     PreZeitTakt = NotenAus(i)
                 End If
-                Wdh = Noten(i, 3)
+                NotenNr = Noten(i, 3)
                 If MidiNoteMark = 144 Then NotenMark(i) = 1
                 If MidiNoteMark = 128 Then NotenMark(i) = -1
             End If
@@ -265,15 +265,15 @@ Module SubroutinenMidi
             If Noten(i, 2) < 4 Then Kanal = 0 Else Kanal = 1
             FilePut(nr, Chr(MidiNoteMark + Kanal))
             Charz = Charz + 1
-            FilePut(nr, Chr(Wdh))
+            FilePut(nr, Chr(NotenNr))
             Charz = Charz + 1
 
             If MidiNoteMark = 144 Then
-                MidiNoteCode = MidiLautstärke(Noten(i, 5))  'Lautstärke
+                Anschlag = MidiLautstärke(Noten(i, 5))  'Lautstärke
             Else
-                MidiNoteCode = 0
+                Anschlag = 0
             End If
-            FilePut(nr, Chr(MidiNoteCode))
+            FilePut(nr, Chr(Anschlag))
             Charz = Charz + 1
             ' Looks ahead only to find the next event's time for this event's trailing delta. The
             ' same row is chosen again at the top of the next pass.
@@ -354,10 +354,7 @@ Module SubroutinenMidi
     ''' </summary>
     Public Sub MidiKopf(ByRef cz As Integer, ByRef nr As Short)
         Dim Code, i As Short
-        Dim MyTempo1 As Short
-        Dim TempoByte2, Länge2, Länge4 As Short
-
-        MyTempo1 = Tempo
+        Dim DeltaZeit, TaktZähler, Marke As Short
 
         i = 1
         Code = MKD(i)
@@ -371,49 +368,48 @@ Module SubroutinenMidi
                 Case &HE5 '= Instrument Melodie
                     ' The repeated marker byte is skipped, and the byte after it becomes the zero
                     ' delta-time written after the program change.
-                    Länge4 = MKD(i)
+                    Marke = MKD(i)
                     i = (i + 1)
-                    TempoByte2 = MKD(i)
+                    DeltaZeit = MKD(i)
                     i = (i + 1)
                     FilePut(nr, Chr(192))
                     Charz = Charz + 1
                     ' MIDI program numbers are zero-based, so code 26 is written as 25.
                     FilePut(nr, Chr(InstrumentMelodie - 1)) 'Instrument
                     Charz = Charz + 1
-                    FilePut(nr, Chr(TempoByte2)) 'Delta-Time
+                    FilePut(nr, Chr(DeltaZeit)) 'Delta-Time
                     Charz = Charz + 1
                 Case &HE8 '= Instrument Begleitung
-                    Länge4 = MKD(i)
+                    Marke = MKD(i)
                     i = (i + 1)
-                    TempoByte2 = MKD(i)
+                    DeltaZeit = MKD(i)
                     i = (i + 1)
                     FilePut(nr, Chr(193))
                     Charz = Charz + 1
                     FilePut(nr, Chr(InstrumentBegleitung - 1)) 'Instrument
                     Charz = Charz + 1
-                    FilePut(nr, Chr(TempoByte2)) 'Delta-Time
+                    FilePut(nr, Chr(DeltaZeit)) 'Delta-Time
                     Charz = Charz + 1
                 Case &HE7
                     ' Only the high byte of the microseconds-per-quarter value varies. With the
                     ' fixed A1 20 after it, Tempo 7 gives 7 × 65536 + 41248 = 500000 µs, which is
                     ' 120 quarters per minute. Chr needs Tempo between 0 and 255.
-                    FilePut(nr, Chr(MyTempo1))
+                    FilePut(nr, Chr(Tempo))
                     Charz = Charz + 1
                 Case &HE6
                     ' The numerator byte is always 4, with denominator exponent 2 from MKD(35),
                     ' whatever Taktart holds.
-                    Länge2 = 4  '=2/4-Takt
-                    FilePut(nr, Chr(Länge2))
+                    TaktZähler = 4  '=2/4-Takt
+                    FilePut(nr, Chr(TaktZähler))
                     Charz = Charz + 1
                 Case &HE4 'Name der Spur
                     Dim ZeigeName As String
-                    Dim Long1, i1 As Short
+                    Dim i1 As Short
                     ZeigeName = MidiDateiName
                     ' The name length is written as a single byte.
                     FilePut(nr, Chr(Len(ZeigeName)))
                     Charz = Charz + 1
-                    Long1 = CShort(Len(ZeigeName))
-                    For i1 = 1 To Long1
+                    For i1 = 1 To Len(ZeigeName)
                         Code = Asc(Mid(ZeigeName, i1, 1))
                         FilePut(nr, Chr(Code))
                         Charz = Charz + 1
