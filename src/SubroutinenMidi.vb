@@ -622,12 +622,12 @@ Module SubroutinenMidi
         Dim RestLänge As Short = 0
         Dim MelodieLautstärke As Short = 0
         Dim Diff, Zt, WdhVersatz As Integer
-        Dim LautstärkeCount As Integer
+        Dim WdhEbene As Integer
         Dim SchlussSprung, StartSprung As Integer
         Dim Schluss1 As Boolean
-        Dim VorLautstärke(3) As Integer
-        Dim ZwischenLautstärke(3) As Integer
-        Dim LautstärkeMerker(3) As Integer
+        Dim WdhAnfang(3) As Integer
+        Dim WdhEnde(3) As Integer
+        Dim WdhMerker(3) As Integer
 
         ' Every stored note is raised by 12 semitones.
         Dim NotenZeile As Short = 12
@@ -715,9 +715,9 @@ Module SubroutinenMidi
         ' WdhVersatz becomes 256 and the second pass starts at 280.
         For Wh0 = 1 To Wiederholungen + 1
 
-            LautstärkeCount = 0
-            Array.Clear(VorLautstärke, 0, VorLautstärke.Length)
-            Array.Clear(ZwischenLautstärke, 0, ZwischenLautstärke.Length)
+            WdhEbene = 0
+            Array.Clear(WdhAnfang, 0, WdhAnfang.Length)
+            Array.Clear(WdhEnde, 0, WdhEnde.Length)
 
             Wh2 = 0
             Wh1 = 0
@@ -824,21 +824,21 @@ Module SubroutinenMidi
                         ' again. Diff moves the replay behind the first playthrough by the span
                         ' between the marks; for example, 104 at 32 and 105 at 96 add 64. Reaching
                         ' the 105 again closes the level. Up to three levels nest, and a 105 with
-                        ' no open 104 is ignored because VorLautstärke(0) stays 0.
+                        ' no open 104 is ignored because WdhAnfang(0) stays 0.
                         Case 104    'h
-                            If LautstärkeCount < 3 Then LautstärkeCount = LautstärkeCount + 1
-                            VorLautstärke(LautstärkeCount) = k
+                            If WdhEbene < 3 Then WdhEbene = WdhEbene + 1
+                            WdhAnfang(WdhEbene) = k
                         Case 105    'H
-                            If VorLautstärke(LautstärkeCount) > 0 Then
-                                If ZwischenLautstärke(LautstärkeCount) = 0 Then
-                                    ZwischenLautstärke(LautstärkeCount) = k
-                                    k = VorLautstärke(LautstärkeCount)
-                                    Diff = Diff + ZeitTaktArray(Sort(ZwischenLautstärke(LautstärkeCount))) _
-                                                - ZeitTaktArray(Sort(VorLautstärke(LautstärkeCount)))
+                            If WdhAnfang(WdhEbene) > 0 Then
+                                If WdhEnde(WdhEbene) = 0 Then
+                                    WdhEnde(WdhEbene) = k
+                                    k = WdhAnfang(WdhEbene)
+                                    Diff = Diff + ZeitTaktArray(Sort(WdhEnde(WdhEbene))) _
+                                                - ZeitTaktArray(Sort(WdhAnfang(WdhEbene)))
                                 Else
-                                    VorLautstärke(LautstärkeCount) = 0
-                                    ZwischenLautstärke(LautstärkeCount) = 0
-                                    If LautstärkeCount > 0 Then LautstärkeCount = LautstärkeCount - 1
+                                    WdhAnfang(WdhEbene) = 0
+                                    WdhEnde(WdhEbene) = 0
+                                    If WdhEbene > 0 Then WdhEbene = WdhEbene - 1
                                 End If
                             End If
                         ' Volume indices 2–4 (70, 95, 120). Each pass starts at 3.
@@ -871,9 +871,9 @@ Module SubroutinenMidi
                             k = StartSprung - 1
                             StartSprung = 0
                             Schluss1 = False
-                            VorLautstärke(LautstärkeCount) = 0
-                            ZwischenLautstärke(LautstärkeCount) = 0
-                            If LautstärkeCount > 0 Then LautstärkeCount = LautstärkeCount - 1
+                            WdhAnfang(WdhEbene) = 0
+                            WdhEnde(WdhEbene) = 0
+                            If WdhEbene > 0 Then WdhEbene = WdhEbene - 1
                         End If
                     End If
                 End If
@@ -896,9 +896,9 @@ Module SubroutinenMidi
         '2.Sequenz Akkorde (Begleitung)
         For Wh0 = 1 To Wiederholungen + 1
 
-            LautstärkeCount = 0
-            Array.Clear(VorLautstärke, 0, VorLautstärke.Length)
-            Array.Clear(ZwischenLautstärke, 0, ZwischenLautstärke.Length)
+            WdhEbene = 0
+            Array.Clear(WdhAnfang, 0, WdhAnfang.Length)
+            Array.Clear(WdhEnde, 0, WdhEnde.Length)
 
             Zt = WdhVersatz + vz
             BassLänge = 16
@@ -932,42 +932,42 @@ Module SubroutinenMidi
                 ' second opens a new level there.
                 Select Case Begleitung(k, 7)
                     Case 104
-                        If LautstärkeCount < 3 Then LautstärkeCount = LautstärkeCount + 1
-                        If k > LautstärkeMerker(LautstärkeCount) Then VorLautstärke(LautstärkeCount) = k
+                        If WdhEbene < 3 Then WdhEbene = WdhEbene + 1
+                        If k > WdhMerker(WdhEbene) Then WdhAnfang(WdhEbene) = k
                     Case 105
-                        If VorLautstärke(LautstärkeCount) > 0 Then
-                            If ZwischenLautstärke(LautstärkeCount) = 0 Then
-                                ZwischenLautstärke(LautstärkeCount) = k
-                                k = VorLautstärke(LautstärkeCount)
-                                LautstärkeMerker(LautstärkeCount) = VorLautstärke(LautstärkeCount)
-                                Diff = Diff + Begleitung(ZwischenLautstärke(LautstärkeCount), 1) _
-                                            - Begleitung(VorLautstärke(LautstärkeCount), 1)
+                        If WdhAnfang(WdhEbene) > 0 Then
+                            If WdhEnde(WdhEbene) = 0 Then
+                                WdhEnde(WdhEbene) = k
+                                k = WdhAnfang(WdhEbene)
+                                WdhMerker(WdhEbene) = WdhAnfang(WdhEbene)
+                                Diff = Diff + Begleitung(WdhEnde(WdhEbene), 1) _
+                                            - Begleitung(WdhAnfang(WdhEbene), 1)
                             Else
-                                VorLautstärke(LautstärkeCount) = 0
-                                LautstärkeMerker(LautstärkeCount) = VorLautstärke(LautstärkeCount)
-                                ZwischenLautstärke(LautstärkeCount) = 0
-                                If LautstärkeCount > 0 Then LautstärkeCount = LautstärkeCount - 1
+                                WdhAnfang(WdhEbene) = 0
+                                WdhMerker(WdhEbene) = WdhAnfang(WdhEbene)
+                                WdhEnde(WdhEbene) = 0
+                                If WdhEbene > 0 Then WdhEbene = WdhEbene - 1
                             End If
                         End If
                     Case 209
                         BogenZähler = BogenZähler + 1
                         If BogenZähler = 1 Then
-                            If VorLautstärke(LautstärkeCount) > 0 Then
-                                ZwischenLautstärke(LautstärkeCount) = k
-                                k = VorLautstärke(LautstärkeCount)
-                                LautstärkeMerker(LautstärkeCount) = VorLautstärke(LautstärkeCount)
-                                Diff = Diff + Begleitung(ZwischenLautstärke(LautstärkeCount), 1) _
-                                            - Begleitung(VorLautstärke(LautstärkeCount), 1)
-                                VorLautstärke(LautstärkeCount) = 0
-                                If LautstärkeCount > 0 Then LautstärkeCount = LautstärkeCount - 1
+                            If WdhAnfang(WdhEbene) > 0 Then
+                                WdhEnde(WdhEbene) = k
+                                k = WdhAnfang(WdhEbene)
+                                WdhMerker(WdhEbene) = WdhAnfang(WdhEbene)
+                                Diff = Diff + Begleitung(WdhEnde(WdhEbene), 1) _
+                                            - Begleitung(WdhAnfang(WdhEbene), 1)
+                                WdhAnfang(WdhEbene) = 0
+                                If WdhEbene > 0 Then WdhEbene = WdhEbene - 1
                             End If
                         End If
                         If BogenZähler = 2 Then
                             BogenZähler = 0
-                            If LautstärkeCount < 3 Then LautstärkeCount = LautstärkeCount + 1
-                            If k > LautstärkeMerker(LautstärkeCount) Then
-                                VorLautstärke(LautstärkeCount) = k
-                                ZwischenLautstärke(LautstärkeCount) = 0
+                            If WdhEbene < 3 Then WdhEbene = WdhEbene + 1
+                            If k > WdhMerker(WdhEbene) Then
+                                WdhAnfang(WdhEbene) = k
+                                WdhEnde(WdhEbene) = 0
                             End If
                         End If
                 End Select
@@ -988,10 +988,10 @@ Module SubroutinenMidi
                             StartSprung = 0
                             Schluss1 = False
 
-                            VorLautstärke(LautstärkeCount) = 0
-                            LautstärkeMerker(LautstärkeCount) = VorLautstärke(LautstärkeCount)
-                            ZwischenLautstärke(LautstärkeCount) = 0
-                            If LautstärkeCount > 0 Then LautstärkeCount = LautstärkeCount - 1
+                            WdhAnfang(WdhEbene) = 0
+                            WdhMerker(WdhEbene) = WdhAnfang(WdhEbene)
+                            WdhEnde(WdhEbene) = 0
+                            If WdhEbene > 0 Then WdhEbene = WdhEbene - 1
                         End If
                     End If
                 End If
