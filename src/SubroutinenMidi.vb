@@ -612,12 +612,12 @@ Module SubroutinenMidi
     Public Sub MidiArrayFüllen()
         Dim m, i, k, n, r, Z As Integer
         Dim l, vz, wdh, Wh, Wh0, Wh1, Wh2, Wh_von0, Wh_von1, Wh_von2 As Integer
-        Dim BeatPos, BeatFaktor, VorLänge, PreZt, AuftaktZähler As Integer
+        Dim BeatPos, BeatFaktor, VorLänge, TaktartAktuell, AuftaktZähler As Integer
         Dim s, x, MidiTemp As Short
         Dim Begleit1, Begleit2, BegleitMoll, BegleitStatic As Short
         Dim BassLänge, AkkordLänge As Short
         Dim Bogen As String
-        Dim BogenLänge, BogenZähler As Short
+        Dim BogenLänge, WdhDoppelZähler As Short
         Dim FaktorStrich As Short = 0
         Dim RestLänge As Short = 0
         Dim MelodieLautstärke As Short = 0
@@ -630,7 +630,7 @@ Module SubroutinenMidi
         Dim WdhMerker(3) As Integer
 
         ' Every stored note is raised by 12 semitones.
-        Dim NotenZeile As Short = 12
+        Dim Oktavversatz As Short = 12
 
         'Noten auslesen -> Vorschläge vorne einfügen!
         Array.Clear(Noten, 0, Noten.Length)
@@ -643,15 +643,15 @@ Module SubroutinenMidi
         vz = 0
 
         If TaktartOffen = True Then
-            PreZt = NotenBildTaktOffen(1)
+            TaktartAktuell = NotenBildTaktOffen(1)
         Else
-            PreZt = Taktart(1)
+            TaktartAktuell = Taktart(1)
         End If
 
         '1. Sequenz Vorschläge und Auftaktnote
         If StartVerzögerung > 0 Then
             ' Count-in beat in units per meter code. Any other code leaves VorLänge at 0.
-            Select Case PreZt
+            Select Case TaktartAktuell
                 Case 34, 68
                     VorLänge = 24
                 Case 14, 24, 44
@@ -694,7 +694,7 @@ Module SubroutinenMidi
                 ' With both views on, the count-in goes to voice 2.
                 If AnsichtErsteStimme = True Then Noten(n, 2) = 1
                 If AnsichtZweiteStimme = True Then Noten(n, 2) = 2
-                Noten(n, 3) = 36 + NotenZeile '36=MiddleC
+                Noten(n, 3) = 36 + Oktavversatz '36=MiddleC
                 Noten(n, 4) = 4  'Notenlänge
                 Noten(n, 5) = 3 'Lautstärke
                 Noten(n, 6) = 1 'ZeilenNummer
@@ -732,13 +732,13 @@ Module SubroutinenMidi
                 If NotenBild(Sort(k), 5) <> 0 Then
 
                     If TaktartOffen = True Then
-                        PreZt = NotenBildTaktOffen(Sort(k))
+                        TaktartAktuell = NotenBildTaktOffen(Sort(k))
                     Else
-                        PreZt = Taktart(NotenBild(Sort(k), 1))
+                        TaktartAktuell = Taktart(NotenBild(Sort(k), 1))
                     End If
                     ' Note length = value × FaktorStrich. Any other meter code keeps the previous
                     ' factor, which starts at 0.
-                    Select Case PreZt
+                    Select Case TaktartAktuell
                         Case 14, 34, 44
                             FaktorStrich = 1
                         Case 24, 38, 68, 98
@@ -758,7 +758,7 @@ Module SubroutinenMidi
                                 'Stimme
                                 Noten(n, 2) = NotenBild(Sort(k), 9)
                                 'MiddleC-Notenwert
-                                Noten(n, 3) = NotenBild(Sort(k), 8) + NotenZeile
+                                Noten(n, 3) = NotenBild(Sort(k), 8) + Oktavversatz
                                 'Lautstärke (MelodieLautstärke)
                                 Noten(n, 5) = MelodieLautstärke
                                 'ZeilenNummer
@@ -787,7 +787,7 @@ Module SubroutinenMidi
                                 n = n + 1
                                 Noten(n, 1) = ZeitTaktArray(Sort(k)) + Zt + Diff
                                 Noten(n, 2) = NotenBild(Sort(k), 9)
-                                Noten(n, 3) = NotenBild(Sort(k), 8) + NotenZeile
+                                Noten(n, 3) = NotenBild(Sort(k), 8) + Oktavversatz
                                 Noten(n, 5) = MelodieLautstärke
                                 Noten(n, 6) = NotenBild(Sort(k), 1)
                                 Noten(n, 7) = NotenBildFermate(Sort(k))
@@ -908,7 +908,7 @@ Module SubroutinenMidi
             Wh1 = 0
             Diff = 0
             Wh_von2 = 0
-            BogenZähler = 0
+            WdhDoppelZähler = 0
             Schluss1 = False 'Mehrfachsprünge 121 nur vorwärts
 
             If BegleitStatus = "" Then
@@ -950,8 +950,8 @@ Module SubroutinenMidi
                             End If
                         End If
                     Case 209
-                        BogenZähler = BogenZähler + 1
-                        If BogenZähler = 1 Then
+                        WdhDoppelZähler = WdhDoppelZähler + 1
+                        If WdhDoppelZähler = 1 Then
                             If WdhAnfang(WdhEbene) > 0 Then
                                 WdhEnde(WdhEbene) = k
                                 k = WdhAnfang(WdhEbene)
@@ -962,8 +962,8 @@ Module SubroutinenMidi
                                 If WdhEbene > 0 Then WdhEbene = WdhEbene - 1
                             End If
                         End If
-                        If BogenZähler = 2 Then
-                            BogenZähler = 0
+                        If WdhDoppelZähler = 2 Then
+                            WdhDoppelZähler = 0
                             If WdhEbene < 3 Then WdhEbene = WdhEbene + 1
                             If k > WdhMerker(WdhEbene) Then
                                 WdhAnfang(WdhEbene) = k
@@ -1026,7 +1026,7 @@ Module SubroutinenMidi
 
                 If Begleitung(k, 5) > 0 Then
                     'Taktart auslesen
-                    PreZt = Begleitung(k, 5)
+                    TaktartAktuell = Begleitung(k, 5)
                 End If
 
                 Wh = 1
@@ -1040,7 +1040,7 @@ Module SubroutinenMidi
                     BeatPos = 1
                     If Begleitung(k, 6) = 106 Then BeatFaktor = 1
                     If Begleitung(k, 6) = 107 Then
-                        If PreZt = 98 Then
+                        If TaktartAktuell = 98 Then
                             BeatFaktor = 8
                             Wh = 2
                         Else
@@ -1065,7 +1065,7 @@ Module SubroutinenMidi
                         ' The bass is voice 4 and the chord notes are voices 5–7, so each
                         ' accompaniment line keeps its own row sequence.
                         Noten(n, 2) = BegleitStimme                         'MidiStimme
-                        Noten(n, 3) = (AkkTöne(1) + NotenZeile) + BegleitStatic 'MidiNote
+                        Noten(n, 3) = (AkkTöne(1) + Oktavversatz) + BegleitStatic 'MidiNote
                         Noten(n, 4) = BassLänge 'Dauer
                         Noten(n, 5) = MelodieLautstärke
                         Noten(n, 6) = Begleitung(k, 8) 'ZeilenNummer
@@ -1079,7 +1079,7 @@ Module SubroutinenMidi
                             n = n + 1
                             Noten(n, 1) = Begleitung(k, 1) + ((i - BeatPos) * BeatFaktor) + Zt + Diff + wdh 'ZeitTakt
                             Noten(n, 2) = BegleitStimme + (i - 1) 'StimmeIndex
-                            Noten(n, 3) = (AkkTöne(i) + NotenZeile) + BegleitStatic 'MidiNote
+                            Noten(n, 3) = (AkkTöne(i) + Oktavversatz) + BegleitStatic 'MidiNote
                             Noten(n, 4) = AkkordLänge 'Dauer
                             Noten(n, 5) = MelodieLautstärke
                             Noten(n, 6) = Begleitung(k, 8)    'ZeilenNummer
@@ -1090,14 +1090,14 @@ Module SubroutinenMidi
                         ' In meter codes 34, 38 and 68 a spread chord adds two more notes at 4 and
                         ' 5 times the factor, e.g. 16 and 20 units with factor 4.
                         If BeatFaktor > 1 Then
-                            If PreZt = 34 Or PreZt = 38 Or PreZt = 68 Then
+                            If TaktartAktuell = 34 Or TaktartAktuell = 38 Or TaktartAktuell = 68 Then
                                 For i = 2 To 3
                                     AkkordKonstruktion(MidiNummer(Begleit2), BegleitMoll)
 
                                     n = n + 1
                                     Noten(n, 1) = Begleitung(k, 1) + ((i + 2) * BeatFaktor) + Zt + Diff + wdh 'ZeitTakt
                                     Noten(n, 2) = BegleitStimme + (i - 1) 'StimmeIndex
-                                    Noten(n, 3) = (AkkTöne(i) + NotenZeile) + BegleitStatic 'MidiNote
+                                    Noten(n, 3) = (AkkTöne(i) + Oktavversatz) + BegleitStatic 'MidiNote
                                     Noten(n, 4) = AkkordLänge 'Dauer
                                     Noten(n, 5) = MelodieLautstärke
                                     Noten(n, 6) = Begleitung(k, 8)    'ZeilenNummer
