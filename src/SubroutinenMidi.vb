@@ -1163,10 +1163,10 @@ Module SubroutinenMidi
     Private Sub MidiBegleitung()
         Dim i, k, i1 As Short
         Dim BegleitTemp, Offset, TonartTemp As Short
-        Dim BegleitNr, BegleitMidiNoteKey, BegleitTonangabe, BegleitTaktart, BegleitMidiBogen As Short
+        Dim BegleitNr, BegleitMidiNoteKey, BegleitTonangabe, BegleitMoll, BegleitMidiBogen As Short
         Dim BegleitRes, Vt, MidiTemp, BegleitTaktartAktuell, TonartZähler, MaxKey1, BeginnPos As Short
         Dim SchlussSprung As Short
-        Dim AnfangStakkato As Integer
+        Dim RasterBreite As Integer
         Dim BeatPos, BeatFaktor, taktpos As Integer
         Dim ersteBegleitung As Boolean
         Dim Melodie1 As Boolean
@@ -1185,7 +1185,7 @@ Module SubroutinenMidi
         ' Offset is the first chord's position within its slot, and every generated slot time
         ' keeps it. For example, first chord at 20 gives Offset 4, and slot 5 then lies at 36.
         Offset = -1 'Startpunkt initialisieren
-        AnfangStakkato = 8
+        RasterBreite = 8
 
         'Akkorde ablegen
         ZitherBlatt.BegleitungStoppen(1)
@@ -1210,7 +1210,7 @@ Module SubroutinenMidi
 
                                     If BegleitNr > 0 Then
                                         Vt = ZeitTaktArray(Sort(k))
-                                        BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                                        BegleitRes = Floor(Vt / RasterBreite) + 1
                                         BegleitungTaktStrich(BegleitRes) = 103
                                         MidiTemp = BegleitNr
                                         BegleitNr = 0
@@ -1229,10 +1229,10 @@ Module SubroutinenMidi
                 Case 65 To 72, 75 To 82 'Akkord
                     'Akkordnummer wird vorgemerkt
                     BegleitNr = MidiTemp
-                    If Offset = -1 Then Offset = ZeitTaktArray(Sort(k)) Mod AnfangStakkato
+                    If Offset = -1 Then Offset = ZeitTaktArray(Sort(k)) Mod RasterBreite
                     Vt = ZeitTaktArray(Sort(k))
                     ' Slot number = time \ 8 + 1, e.g. time 20 → slot 3.
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     Begleitung(BegleitRes, 3) = MidiTemp 'Akkord wird markiert
                     Begleitung(BegleitRes, 5) = BegleitTaktartAktuell 'Taktart merken
@@ -1240,55 +1240,55 @@ Module SubroutinenMidi
                     Begleitung(BegleitRes, 10) = NotenBildBegleitungStop(Sort(k))
                 Case 109 'moll
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     Begleitung(BegleitRes, 4) = MidiTemp 'moll wird markiert
 
                 Case 106, 107
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     Begleitung(BegleitRes, 6) = MidiTemp
                 Case 103 'Taktstrich
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     'für Taktstrich-Darstellung
                     BegleitungTaktStrich(BegleitRes) = MidiTemp
                 Case 104
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     Begleitung(BegleitRes, 7) = Begleitung(BegleitRes, 7) + MidiTemp
                 Case 105
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     Begleitung(BegleitRes, 7) = Begleitung(BegleitRes, 7) + MidiTemp
                 Case 121
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     BegleitungSchluss(BegleitRes) = MidiTemp
                     'SchlussSprung bis Schluss121 Zielpunkt 122
                     SchlussSprung = BegleitRes
                 Case 122
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     BegleitungSchluss(BegleitRes) = MidiTemp
                     BegleitungSchlussSprung(SchlussSprung, 1) = SchlussSprung
                     BegleitungSchlussSprung(SchlussSprung, 2) = BegleitRes
                 Case 116
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     BegleitungLautstärke(BegleitRes) = 1
                 Case 117
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     BegleitungLautstärke(BegleitRes) = 2
                 Case 118
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     BegleitungLautstärke(BegleitRes) = 3
             End Select
 
@@ -1306,7 +1306,7 @@ Module SubroutinenMidi
 
         Next k
 
-        pBegleitungMax = CShort(Floor(BeginnPos / AnfangStakkato))
+        pBegleitungMax = Floor(BeginnPos / RasterBreite)
 
         ersteBegleitung = False
         Melodie1 = False
@@ -1351,12 +1351,12 @@ Module SubroutinenMidi
             ' chord, a 106 slot without a chord, or a stop flag clears it.
             If BegleitMidiNoteKey > 0 Then
                 BegleitTemp = BegleitMidiNoteKey
-                BegleitTaktart = BegleitTonangabe
+                BegleitMoll = BegleitTonangabe
             End If
 
             If BegleitMidiBogen = 106 And BegleitMidiNoteKey = 0 Then
                 BegleitTemp = 0
-                BegleitTaktart = 0
+                BegleitMoll = 0
             End If
 
             ' Melodie1 puts bass and chord together on the main beats. It is set by 106, or by 107
@@ -1381,24 +1381,24 @@ Module SubroutinenMidi
                     If Melodie1 = True Then
                         Select Case BeatPos
                             Case 1, 3
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     Else
                         Select Case BeatPos
                             Case 1, 3
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = 0
                                 BegleitungTonart(i) = TonartZähler
                             Case 2, 4
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = 0
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     End If
@@ -1408,39 +1408,39 @@ Module SubroutinenMidi
                     If Melodie1 = True Then
                         Select Case BeatPos
                             Case 1
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     Else
                         If BegleitStatus = "1+3" Then
                             Select Case BeatPos
                                 Case 1
-                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = BegleitTemp  'base part
                                     Begleitung(i, 3) = 0  'melody part
                                     BegleitungTonart(i) = TonartZähler
                                 Case 3
-                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = 0
                                     Begleitung(i, 3) = BegleitTemp
-                                    Begleitung(i, 4) = BegleitTaktart
+                                    Begleitung(i, 4) = BegleitMoll
                                     BegleitungTonart(i) = TonartZähler
                             End Select
                         Else
                             Select Case BeatPos
                                 Case 1
-                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = BegleitTemp
                                     Begleitung(i, 3) = 0
                                     BegleitungTonart(i) = TonartZähler
                                 Case 2, 3
-                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = 0
                                     Begleitung(i, 3) = BegleitTemp
-                                    Begleitung(i, 4) = BegleitTaktart
+                                    Begleitung(i, 4) = BegleitMoll
                                     BegleitungTonart(i) = TonartZähler
                             End Select
                         End If
@@ -1455,19 +1455,19 @@ Module SubroutinenMidi
                     If Melodie1 = True Then
                         Select Case BeatPos
                             Case 1
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     Else
                         Select Case BeatPos
                             Case 1
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = 0
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     End If
@@ -1477,19 +1477,19 @@ Module SubroutinenMidi
                     If Melodie1 = True Then
                         Select Case BeatPos
                             Case 1
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     Else
                         Select Case BeatPos
                             Case 1
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = 0
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     End If
@@ -1535,7 +1535,7 @@ Module SubroutinenMidi
 
             If Begleitung(i, 10) = 1 Then
                 BegleitTemp = 0
-                BegleitTaktart = 0
+                BegleitMoll = 0
             End If
 
         Next i
