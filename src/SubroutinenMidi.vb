@@ -1548,7 +1548,7 @@ Module SubroutinenMidi
     Public Sub CursorPosVorbereitung()
         Dim i, i1, AnzahlZeilen As Short
         Dim j As Integer
-        Dim Wäl As Short
+        Dim iNächste As Short
 
         'CursorPosArray( ,1) = Zeile
         'CursorPosArray( ,2) = AnfangsPos
@@ -1572,7 +1572,7 @@ Module SubroutinenMidi
                     CursorPosArray(AnzahlZeilen, 2) = Noten(i, 8) 'AnfangsPos
                     CursorPosArray(AnzahlZeilen, 4) = Noten(i, 1)
                     i1 = i
-                    Wäl = 0
+                    iNächste = 0
                     Do
                         i1 = i1 + 1
                         ' Takes the first later first-voice note row; notes starting at the same
@@ -1580,20 +1580,20 @@ Module SubroutinenMidi
                         If Noten(i1, 9) > 1 And Noten(i1, 9) < 33 Then
                             If Noten(i1, 2) = 1 Then
                                 If Noten(i1, 1) > Noten(i, 1) Then
-                                    Wäl = i1
+                                    iNächste = i1
                                     Exit Do
                                 End If
                             End If
                         End If
                     Loop Until i1 >= pNotenMax
 
-                    If Wäl > 0 Then
-                        If Noten(Wäl, 6) = Noten(i, 6) Then 'noch innerhalb der Zeile
-                            CursorPosArray(AnzahlZeilen, 5) = Noten(Wäl, 1) - Noten(i, 1)
-                            CursorPosArray(AnzahlZeilen, 3) = Noten(Wäl, 8) - Noten(i, 8)
+                    If iNächste > 0 Then
+                        If Noten(iNächste, 6) = Noten(i, 6) Then 'noch innerhalb der Zeile
+                            CursorPosArray(AnzahlZeilen, 5) = Noten(iNächste, 1) - Noten(i, 1)
+                            CursorPosArray(AnzahlZeilen, 3) = Noten(iNächste, 8) - Noten(i, 8)
                             If CursorPosArray(AnzahlZeilen, 3) < 0 Then CursorPosArray(AnzahlZeilen, 3) = j
                         Else
-                            CursorPosArray(AnzahlZeilen, 5) = (Noten(Wäl, 1) - Noten(i, 1))
+                            CursorPosArray(AnzahlZeilen, 5) = (Noten(iNächste, 1) - Noten(i, 1))
                             ' Across a line break the distance runs to the end of the line, at
                             ' most j.
                             CursorPosArray(AnzahlZeilen, 3) = NotenLinienLänge - NotenBlattLinkerRand - Noten(i, 8)
