@@ -200,7 +200,7 @@ Module SubroutinenMidi
     ''' </summary>
     Public Sub MidiDaten(ByRef nr As Short)
         Dim i, zt As Short
-        Dim MidiNoteMark, MidiNoteCode, Wdh, Kanal As Short
+        Dim MidiNoteMark, Anschlag, NotenNr, Kanal As Short
         Dim PreZeitTakt, NextZt As Short
         Dim DeltaTimeValue, v1, v2, v3 As Short
         Dim ErsteNote As Boolean
@@ -241,7 +241,7 @@ Module SubroutinenMidi
             If ErsteNote = True Then
                 MidiNoteMark = 128
                 PreZeitTakt = 0
-                Wdh = 36
+                NotenNr = 36
                 ErsteNote = False
             Else
                 KleinsterZeitTaktMidi(i, zt)
@@ -255,7 +255,7 @@ Module SubroutinenMidi
                     MidiNoteMark = 128
                     PreZeitTakt = NotenAus(i)
                 End If
-                Wdh = Noten(i, 3)
+                NotenNr = Noten(i, 3)
                 If MidiNoteMark = 144 Then NotenMark(i) = 1
                 If MidiNoteMark = 128 Then NotenMark(i) = -1
             End If
@@ -265,15 +265,15 @@ Module SubroutinenMidi
             If Noten(i, 2) < 4 Then Kanal = 0 Else Kanal = 1
             FilePut(nr, Chr(MidiNoteMark + Kanal))
             Charz = Charz + 1
-            FilePut(nr, Chr(Wdh))
+            FilePut(nr, Chr(NotenNr))
             Charz = Charz + 1
 
             If MidiNoteMark = 144 Then
-                MidiNoteCode = MidiLautstärke(Noten(i, 5))  'Lautstärke
+                Anschlag = MidiLautstärke(Noten(i, 5))  'Lautstärke
             Else
-                MidiNoteCode = 0
+                Anschlag = 0
             End If
-            FilePut(nr, Chr(MidiNoteCode))
+            FilePut(nr, Chr(Anschlag))
             Charz = Charz + 1
             ' Looks ahead only to find the next event's time for this event's trailing delta. The
             ' same row is chosen again at the top of the next pass.
@@ -354,10 +354,7 @@ Module SubroutinenMidi
     ''' </summary>
     Public Sub MidiKopf(ByRef cz As Integer, ByRef nr As Short)
         Dim Code, i As Short
-        Dim MyTempo1 As Short
-        Dim TempoByte2, Länge2, Länge4 As Short
-
-        MyTempo1 = Tempo
+        Dim DeltaZeit, TaktZähler, Marke As Short
 
         i = 1
         Code = MKD(i)
@@ -371,49 +368,48 @@ Module SubroutinenMidi
                 Case &HE5 '= Instrument Melodie
                     ' The repeated marker byte is skipped, and the byte after it becomes the zero
                     ' delta-time written after the program change.
-                    Länge4 = MKD(i)
+                    Marke = MKD(i)
                     i = (i + 1)
-                    TempoByte2 = MKD(i)
+                    DeltaZeit = MKD(i)
                     i = (i + 1)
                     FilePut(nr, Chr(192))
                     Charz = Charz + 1
                     ' MIDI program numbers are zero-based, so code 26 is written as 25.
                     FilePut(nr, Chr(InstrumentMelodie - 1)) 'Instrument
                     Charz = Charz + 1
-                    FilePut(nr, Chr(TempoByte2)) 'Delta-Time
+                    FilePut(nr, Chr(DeltaZeit)) 'Delta-Time
                     Charz = Charz + 1
                 Case &HE8 '= Instrument Begleitung
-                    Länge4 = MKD(i)
+                    Marke = MKD(i)
                     i = (i + 1)
-                    TempoByte2 = MKD(i)
+                    DeltaZeit = MKD(i)
                     i = (i + 1)
                     FilePut(nr, Chr(193))
                     Charz = Charz + 1
                     FilePut(nr, Chr(InstrumentBegleitung - 1)) 'Instrument
                     Charz = Charz + 1
-                    FilePut(nr, Chr(TempoByte2)) 'Delta-Time
+                    FilePut(nr, Chr(DeltaZeit)) 'Delta-Time
                     Charz = Charz + 1
                 Case &HE7
                     ' Only the high byte of the microseconds-per-quarter value varies. With the
                     ' fixed A1 20 after it, Tempo 7 gives 7 × 65536 + 41248 = 500000 µs, which is
                     ' 120 quarters per minute. Chr needs Tempo between 0 and 255.
-                    FilePut(nr, Chr(MyTempo1))
+                    FilePut(nr, Chr(Tempo))
                     Charz = Charz + 1
                 Case &HE6
                     ' The numerator byte is always 4, with denominator exponent 2 from MKD(35),
                     ' whatever Taktart holds.
-                    Länge2 = 4  '=2/4-Takt
-                    FilePut(nr, Chr(Länge2))
+                    TaktZähler = 4  '=2/4-Takt
+                    FilePut(nr, Chr(TaktZähler))
                     Charz = Charz + 1
                 Case &HE4 'Name der Spur
                     Dim ZeigeName As String
-                    Dim Long1, i1 As Short
+                    Dim i1 As Short
                     ZeigeName = MidiDateiName
                     ' The name length is written as a single byte.
                     FilePut(nr, Chr(Len(ZeigeName)))
                     Charz = Charz + 1
-                    Long1 = CShort(Len(ZeigeName))
-                    For i1 = 1 To Long1
+                    For i1 = 1 To Len(ZeigeName)
                         Code = Asc(Mid(ZeigeName, i1, 1))
                         FilePut(nr, Chr(Code))
                         Charz = Charz + 1
@@ -616,25 +612,25 @@ Module SubroutinenMidi
     Public Sub MidiArrayFüllen()
         Dim m, i, k, n, r, Z As Integer
         Dim l, vz, wdh, Wh, Wh0, Wh1, Wh2, Wh_von0, Wh_von1, Wh_von2 As Integer
-        Dim BeatPos, BeatFaktor, VorLänge, PreZt, AuftaktZähler As Integer
+        Dim BeatPos, BeatFaktor, VorLänge, TaktartAktuell, AuftaktZähler As Integer
         Dim s, x, MidiTemp As Short
         Dim Begleit1, Begleit2, BegleitMoll, BegleitStatic As Short
         Dim BassLänge, AkkordLänge As Short
         Dim Bogen As String
-        Dim BogenLänge, BogenZähler As Short
+        Dim BogenLänge, WdhDoppelZähler As Short
         Dim FaktorStrich As Short = 0
         Dim RestLänge As Short = 0
         Dim MelodieLautstärke As Short = 0
         Dim Diff, Zt, WdhVersatz As Integer
-        Dim LautstärkeCount As Integer
+        Dim WdhEbene As Integer
         Dim SchlussSprung, StartSprung As Integer
         Dim Schluss1 As Boolean
-        Dim VorLautstärke(3) As Integer
-        Dim ZwischenLautstärke(3) As Integer
-        Dim LautstärkeMerker(3) As Integer
+        Dim WdhAnfang(3) As Integer
+        Dim WdhEnde(3) As Integer
+        Dim WdhMerker(3) As Integer
 
         ' Every stored note is raised by 12 semitones.
-        Dim NotenZeile As Short = 12
+        Dim Oktavversatz As Short = 12
 
         'Noten auslesen -> Vorschläge vorne einfügen!
         Array.Clear(Noten, 0, Noten.Length)
@@ -647,15 +643,15 @@ Module SubroutinenMidi
         vz = 0
 
         If TaktartOffen = True Then
-            PreZt = NotenBildTaktOffen(1)
+            TaktartAktuell = NotenBildTaktOffen(1)
         Else
-            PreZt = Taktart(1)
+            TaktartAktuell = Taktart(1)
         End If
 
         '1. Sequenz Vorschläge und Auftaktnote
         If StartVerzögerung > 0 Then
             ' Count-in beat in units per meter code. Any other code leaves VorLänge at 0.
-            Select Case PreZt
+            Select Case TaktartAktuell
                 Case 34, 68
                     VorLänge = 24
                 Case 14, 24, 44
@@ -698,7 +694,7 @@ Module SubroutinenMidi
                 ' With both views on, the count-in goes to voice 2.
                 If AnsichtErsteStimme = True Then Noten(n, 2) = 1
                 If AnsichtZweiteStimme = True Then Noten(n, 2) = 2
-                Noten(n, 3) = 36 + NotenZeile '36=MiddleC
+                Noten(n, 3) = 36 + Oktavversatz '36=MiddleC
                 Noten(n, 4) = 4  'Notenlänge
                 Noten(n, 5) = 3 'Lautstärke
                 Noten(n, 6) = 1 'ZeilenNummer
@@ -719,9 +715,9 @@ Module SubroutinenMidi
         ' WdhVersatz becomes 256 and the second pass starts at 280.
         For Wh0 = 1 To Wiederholungen + 1
 
-            LautstärkeCount = 0
-            Array.Clear(VorLautstärke, 0, VorLautstärke.Length)
-            Array.Clear(ZwischenLautstärke, 0, ZwischenLautstärke.Length)
+            WdhEbene = 0
+            Array.Clear(WdhAnfang, 0, WdhAnfang.Length)
+            Array.Clear(WdhEnde, 0, WdhEnde.Length)
 
             Wh2 = 0
             Wh1 = 0
@@ -736,13 +732,13 @@ Module SubroutinenMidi
                 If NotenBild(Sort(k), 5) <> 0 Then
 
                     If TaktartOffen = True Then
-                        PreZt = NotenBildTaktOffen(Sort(k))
+                        TaktartAktuell = NotenBildTaktOffen(Sort(k))
                     Else
-                        PreZt = Taktart(NotenBild(Sort(k), 1))
+                        TaktartAktuell = Taktart(NotenBild(Sort(k), 1))
                     End If
                     ' Note length = value × FaktorStrich. Any other meter code keeps the previous
                     ' factor, which starts at 0.
-                    Select Case PreZt
+                    Select Case TaktartAktuell
                         Case 14, 34, 44
                             FaktorStrich = 1
                         Case 24, 38, 68, 98
@@ -762,7 +758,7 @@ Module SubroutinenMidi
                                 'Stimme
                                 Noten(n, 2) = NotenBild(Sort(k), 9)
                                 'MiddleC-Notenwert
-                                Noten(n, 3) = NotenBild(Sort(k), 8) + NotenZeile
+                                Noten(n, 3) = NotenBild(Sort(k), 8) + Oktavversatz
                                 'Lautstärke (MelodieLautstärke)
                                 Noten(n, 5) = MelodieLautstärke
                                 'ZeilenNummer
@@ -791,7 +787,7 @@ Module SubroutinenMidi
                                 n = n + 1
                                 Noten(n, 1) = ZeitTaktArray(Sort(k)) + Zt + Diff
                                 Noten(n, 2) = NotenBild(Sort(k), 9)
-                                Noten(n, 3) = NotenBild(Sort(k), 8) + NotenZeile
+                                Noten(n, 3) = NotenBild(Sort(k), 8) + Oktavversatz
                                 Noten(n, 5) = MelodieLautstärke
                                 Noten(n, 6) = NotenBild(Sort(k), 1)
                                 Noten(n, 7) = NotenBildFermate(Sort(k))
@@ -828,21 +824,21 @@ Module SubroutinenMidi
                         ' again. Diff moves the replay behind the first playthrough by the span
                         ' between the marks; for example, 104 at 32 and 105 at 96 add 64. Reaching
                         ' the 105 again closes the level. Up to three levels nest, and a 105 with
-                        ' no open 104 is ignored because VorLautstärke(0) stays 0.
+                        ' no open 104 is ignored because WdhAnfang(0) stays 0.
                         Case 104    'h
-                            If LautstärkeCount < 3 Then LautstärkeCount = LautstärkeCount + 1
-                            VorLautstärke(LautstärkeCount) = k
+                            If WdhEbene < 3 Then WdhEbene = WdhEbene + 1
+                            WdhAnfang(WdhEbene) = k
                         Case 105    'H
-                            If VorLautstärke(LautstärkeCount) > 0 Then
-                                If ZwischenLautstärke(LautstärkeCount) = 0 Then
-                                    ZwischenLautstärke(LautstärkeCount) = k
-                                    k = VorLautstärke(LautstärkeCount)
-                                    Diff = Diff + ZeitTaktArray(Sort(ZwischenLautstärke(LautstärkeCount))) _
-                                                - ZeitTaktArray(Sort(VorLautstärke(LautstärkeCount)))
+                            If WdhAnfang(WdhEbene) > 0 Then
+                                If WdhEnde(WdhEbene) = 0 Then
+                                    WdhEnde(WdhEbene) = k
+                                    k = WdhAnfang(WdhEbene)
+                                    Diff = Diff + ZeitTaktArray(Sort(WdhEnde(WdhEbene))) _
+                                                - ZeitTaktArray(Sort(WdhAnfang(WdhEbene)))
                                 Else
-                                    VorLautstärke(LautstärkeCount) = 0
-                                    ZwischenLautstärke(LautstärkeCount) = 0
-                                    If LautstärkeCount > 0 Then LautstärkeCount = LautstärkeCount - 1
+                                    WdhAnfang(WdhEbene) = 0
+                                    WdhEnde(WdhEbene) = 0
+                                    If WdhEbene > 0 Then WdhEbene = WdhEbene - 1
                                 End If
                             End If
                         ' Volume indices 2–4 (70, 95, 120). Each pass starts at 3.
@@ -875,9 +871,9 @@ Module SubroutinenMidi
                             k = StartSprung - 1
                             StartSprung = 0
                             Schluss1 = False
-                            VorLautstärke(LautstärkeCount) = 0
-                            ZwischenLautstärke(LautstärkeCount) = 0
-                            If LautstärkeCount > 0 Then LautstärkeCount = LautstärkeCount - 1
+                            WdhAnfang(WdhEbene) = 0
+                            WdhEnde(WdhEbene) = 0
+                            If WdhEbene > 0 Then WdhEbene = WdhEbene - 1
                         End If
                     End If
                 End If
@@ -900,9 +896,9 @@ Module SubroutinenMidi
         '2.Sequenz Akkorde (Begleitung)
         For Wh0 = 1 To Wiederholungen + 1
 
-            LautstärkeCount = 0
-            Array.Clear(VorLautstärke, 0, VorLautstärke.Length)
-            Array.Clear(ZwischenLautstärke, 0, ZwischenLautstärke.Length)
+            WdhEbene = 0
+            Array.Clear(WdhAnfang, 0, WdhAnfang.Length)
+            Array.Clear(WdhEnde, 0, WdhEnde.Length)
 
             Zt = WdhVersatz + vz
             BassLänge = 16
@@ -912,7 +908,7 @@ Module SubroutinenMidi
             Wh1 = 0
             Diff = 0
             Wh_von2 = 0
-            BogenZähler = 0
+            WdhDoppelZähler = 0
             Schluss1 = False 'Mehrfachsprünge 121 nur vorwärts
 
             If BegleitStatus = "" Then
@@ -936,42 +932,42 @@ Module SubroutinenMidi
                 ' second opens a new level there.
                 Select Case Begleitung(k, 7)
                     Case 104
-                        If LautstärkeCount < 3 Then LautstärkeCount = LautstärkeCount + 1
-                        If k > LautstärkeMerker(LautstärkeCount) Then VorLautstärke(LautstärkeCount) = k
+                        If WdhEbene < 3 Then WdhEbene = WdhEbene + 1
+                        If k > WdhMerker(WdhEbene) Then WdhAnfang(WdhEbene) = k
                     Case 105
-                        If VorLautstärke(LautstärkeCount) > 0 Then
-                            If ZwischenLautstärke(LautstärkeCount) = 0 Then
-                                ZwischenLautstärke(LautstärkeCount) = k
-                                k = VorLautstärke(LautstärkeCount)
-                                LautstärkeMerker(LautstärkeCount) = VorLautstärke(LautstärkeCount)
-                                Diff = Diff + Begleitung(ZwischenLautstärke(LautstärkeCount), 1) _
-                                            - Begleitung(VorLautstärke(LautstärkeCount), 1)
+                        If WdhAnfang(WdhEbene) > 0 Then
+                            If WdhEnde(WdhEbene) = 0 Then
+                                WdhEnde(WdhEbene) = k
+                                k = WdhAnfang(WdhEbene)
+                                WdhMerker(WdhEbene) = WdhAnfang(WdhEbene)
+                                Diff = Diff + Begleitung(WdhEnde(WdhEbene), 1) _
+                                            - Begleitung(WdhAnfang(WdhEbene), 1)
                             Else
-                                VorLautstärke(LautstärkeCount) = 0
-                                LautstärkeMerker(LautstärkeCount) = VorLautstärke(LautstärkeCount)
-                                ZwischenLautstärke(LautstärkeCount) = 0
-                                If LautstärkeCount > 0 Then LautstärkeCount = LautstärkeCount - 1
+                                WdhAnfang(WdhEbene) = 0
+                                WdhMerker(WdhEbene) = WdhAnfang(WdhEbene)
+                                WdhEnde(WdhEbene) = 0
+                                If WdhEbene > 0 Then WdhEbene = WdhEbene - 1
                             End If
                         End If
                     Case 209
-                        BogenZähler = BogenZähler + 1
-                        If BogenZähler = 1 Then
-                            If VorLautstärke(LautstärkeCount) > 0 Then
-                                ZwischenLautstärke(LautstärkeCount) = k
-                                k = VorLautstärke(LautstärkeCount)
-                                LautstärkeMerker(LautstärkeCount) = VorLautstärke(LautstärkeCount)
-                                Diff = Diff + Begleitung(ZwischenLautstärke(LautstärkeCount), 1) _
-                                            - Begleitung(VorLautstärke(LautstärkeCount), 1)
-                                VorLautstärke(LautstärkeCount) = 0
-                                If LautstärkeCount > 0 Then LautstärkeCount = LautstärkeCount - 1
+                        WdhDoppelZähler = WdhDoppelZähler + 1
+                        If WdhDoppelZähler = 1 Then
+                            If WdhAnfang(WdhEbene) > 0 Then
+                                WdhEnde(WdhEbene) = k
+                                k = WdhAnfang(WdhEbene)
+                                WdhMerker(WdhEbene) = WdhAnfang(WdhEbene)
+                                Diff = Diff + Begleitung(WdhEnde(WdhEbene), 1) _
+                                            - Begleitung(WdhAnfang(WdhEbene), 1)
+                                WdhAnfang(WdhEbene) = 0
+                                If WdhEbene > 0 Then WdhEbene = WdhEbene - 1
                             End If
                         End If
-                        If BogenZähler = 2 Then
-                            BogenZähler = 0
-                            If LautstärkeCount < 3 Then LautstärkeCount = LautstärkeCount + 1
-                            If k > LautstärkeMerker(LautstärkeCount) Then
-                                VorLautstärke(LautstärkeCount) = k
-                                ZwischenLautstärke(LautstärkeCount) = 0
+                        If WdhDoppelZähler = 2 Then
+                            WdhDoppelZähler = 0
+                            If WdhEbene < 3 Then WdhEbene = WdhEbene + 1
+                            If k > WdhMerker(WdhEbene) Then
+                                WdhAnfang(WdhEbene) = k
+                                WdhEnde(WdhEbene) = 0
                             End If
                         End If
                 End Select
@@ -992,10 +988,10 @@ Module SubroutinenMidi
                             StartSprung = 0
                             Schluss1 = False
 
-                            VorLautstärke(LautstärkeCount) = 0
-                            LautstärkeMerker(LautstärkeCount) = VorLautstärke(LautstärkeCount)
-                            ZwischenLautstärke(LautstärkeCount) = 0
-                            If LautstärkeCount > 0 Then LautstärkeCount = LautstärkeCount - 1
+                            WdhAnfang(WdhEbene) = 0
+                            WdhMerker(WdhEbene) = WdhAnfang(WdhEbene)
+                            WdhEnde(WdhEbene) = 0
+                            If WdhEbene > 0 Then WdhEbene = WdhEbene - 1
                         End If
                     End If
                 End If
@@ -1030,7 +1026,7 @@ Module SubroutinenMidi
 
                 If Begleitung(k, 5) > 0 Then
                     'Taktart auslesen
-                    PreZt = Begleitung(k, 5)
+                    TaktartAktuell = Begleitung(k, 5)
                 End If
 
                 Wh = 1
@@ -1044,7 +1040,7 @@ Module SubroutinenMidi
                     BeatPos = 1
                     If Begleitung(k, 6) = 106 Then BeatFaktor = 1
                     If Begleitung(k, 6) = 107 Then
-                        If PreZt = 98 Then
+                        If TaktartAktuell = 98 Then
                             BeatFaktor = 8
                             Wh = 2
                         Else
@@ -1069,7 +1065,7 @@ Module SubroutinenMidi
                         ' The bass is voice 4 and the chord notes are voices 5–7, so each
                         ' accompaniment line keeps its own row sequence.
                         Noten(n, 2) = BegleitStimme                         'MidiStimme
-                        Noten(n, 3) = (AkkTöne(1) + NotenZeile) + BegleitStatic 'MidiNote
+                        Noten(n, 3) = (AkkTöne(1) + Oktavversatz) + BegleitStatic 'MidiNote
                         Noten(n, 4) = BassLänge 'Dauer
                         Noten(n, 5) = MelodieLautstärke
                         Noten(n, 6) = Begleitung(k, 8) 'ZeilenNummer
@@ -1083,7 +1079,7 @@ Module SubroutinenMidi
                             n = n + 1
                             Noten(n, 1) = Begleitung(k, 1) + ((i - BeatPos) * BeatFaktor) + Zt + Diff + wdh 'ZeitTakt
                             Noten(n, 2) = BegleitStimme + (i - 1) 'StimmeIndex
-                            Noten(n, 3) = (AkkTöne(i) + NotenZeile) + BegleitStatic 'MidiNote
+                            Noten(n, 3) = (AkkTöne(i) + Oktavversatz) + BegleitStatic 'MidiNote
                             Noten(n, 4) = AkkordLänge 'Dauer
                             Noten(n, 5) = MelodieLautstärke
                             Noten(n, 6) = Begleitung(k, 8)    'ZeilenNummer
@@ -1094,14 +1090,14 @@ Module SubroutinenMidi
                         ' In meter codes 34, 38 and 68 a spread chord adds two more notes at 4 and
                         ' 5 times the factor, e.g. 16 and 20 units with factor 4.
                         If BeatFaktor > 1 Then
-                            If PreZt = 34 Or PreZt = 38 Or PreZt = 68 Then
+                            If TaktartAktuell = 34 Or TaktartAktuell = 38 Or TaktartAktuell = 68 Then
                                 For i = 2 To 3
                                     AkkordKonstruktion(MidiNummer(Begleit2), BegleitMoll)
 
                                     n = n + 1
                                     Noten(n, 1) = Begleitung(k, 1) + ((i + 2) * BeatFaktor) + Zt + Diff + wdh 'ZeitTakt
                                     Noten(n, 2) = BegleitStimme + (i - 1) 'StimmeIndex
-                                    Noten(n, 3) = (AkkTöne(i) + NotenZeile) + BegleitStatic 'MidiNote
+                                    Noten(n, 3) = (AkkTöne(i) + Oktavversatz) + BegleitStatic 'MidiNote
                                     Noten(n, 4) = AkkordLänge 'Dauer
                                     Noten(n, 5) = MelodieLautstärke
                                     Noten(n, 6) = Begleitung(k, 8)    'ZeilenNummer
@@ -1167,10 +1163,10 @@ Module SubroutinenMidi
     Private Sub MidiBegleitung()
         Dim i, k, i1 As Short
         Dim BegleitTemp, Offset, TonartTemp As Short
-        Dim BegleitNr, BegleitMidiNoteKey, BegleitTonangabe, BegleitTaktart, BegleitMidiBogen As Short
+        Dim BegleitNr, BegleitMidiNoteKey, BegleitTonangabe, BegleitMoll, BegleitMidiBogen As Short
         Dim BegleitRes, Vt, MidiTemp, BegleitTaktartAktuell, TonartZähler, MaxKey1, BeginnPos As Short
         Dim SchlussSprung As Short
-        Dim AnfangStakkato As Integer
+        Dim RasterBreite As Integer
         Dim BeatPos, BeatFaktor, taktpos As Integer
         Dim ersteBegleitung As Boolean
         Dim Melodie1 As Boolean
@@ -1189,7 +1185,7 @@ Module SubroutinenMidi
         ' Offset is the first chord's position within its slot, and every generated slot time
         ' keeps it. For example, first chord at 20 gives Offset 4, and slot 5 then lies at 36.
         Offset = -1 'Startpunkt initialisieren
-        AnfangStakkato = 8
+        RasterBreite = 8
 
         'Akkorde ablegen
         ZitherBlatt.BegleitungStoppen(1)
@@ -1214,7 +1210,7 @@ Module SubroutinenMidi
 
                                     If BegleitNr > 0 Then
                                         Vt = ZeitTaktArray(Sort(k))
-                                        BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                                        BegleitRes = Floor(Vt / RasterBreite) + 1
                                         BegleitungTaktStrich(BegleitRes) = 103
                                         MidiTemp = BegleitNr
                                         BegleitNr = 0
@@ -1233,10 +1229,10 @@ Module SubroutinenMidi
                 Case 65 To 72, 75 To 82 'Akkord
                     'Akkordnummer wird vorgemerkt
                     BegleitNr = MidiTemp
-                    If Offset = -1 Then Offset = ZeitTaktArray(Sort(k)) Mod AnfangStakkato
+                    If Offset = -1 Then Offset = ZeitTaktArray(Sort(k)) Mod RasterBreite
                     Vt = ZeitTaktArray(Sort(k))
                     ' Slot number = time \ 8 + 1, e.g. time 20 → slot 3.
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     Begleitung(BegleitRes, 3) = MidiTemp 'Akkord wird markiert
                     Begleitung(BegleitRes, 5) = BegleitTaktartAktuell 'Taktart merken
@@ -1244,55 +1240,55 @@ Module SubroutinenMidi
                     Begleitung(BegleitRes, 10) = NotenBildBegleitungStop(Sort(k))
                 Case 109 'moll
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     Begleitung(BegleitRes, 4) = MidiTemp 'moll wird markiert
 
                 Case 106, 107
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     Begleitung(BegleitRes, 6) = MidiTemp
                 Case 103 'Taktstrich
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     'für Taktstrich-Darstellung
                     BegleitungTaktStrich(BegleitRes) = MidiTemp
                 Case 104
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     Begleitung(BegleitRes, 7) = Begleitung(BegleitRes, 7) + MidiTemp
                 Case 105
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     Begleitung(BegleitRes, 7) = Begleitung(BegleitRes, 7) + MidiTemp
                 Case 121
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     BegleitungSchluss(BegleitRes) = MidiTemp
                     'SchlussSprung bis Schluss121 Zielpunkt 122
                     SchlussSprung = BegleitRes
                 Case 122
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     Begleitung(BegleitRes, 1) = Vt
                     BegleitungSchluss(BegleitRes) = MidiTemp
                     BegleitungSchlussSprung(SchlussSprung, 1) = SchlussSprung
                     BegleitungSchlussSprung(SchlussSprung, 2) = BegleitRes
                 Case 116
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     BegleitungLautstärke(BegleitRes) = 1
                 Case 117
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     BegleitungLautstärke(BegleitRes) = 2
                 Case 118
                     Vt = ZeitTaktArray(Sort(k))
-                    BegleitRes = CShort(Floor(Vt / AnfangStakkato) + 1)
+                    BegleitRes = Floor(Vt / RasterBreite) + 1
                     BegleitungLautstärke(BegleitRes) = 3
             End Select
 
@@ -1310,7 +1306,7 @@ Module SubroutinenMidi
 
         Next k
 
-        pBegleitungMax = CShort(Floor(BeginnPos / AnfangStakkato))
+        pBegleitungMax = Floor(BeginnPos / RasterBreite)
 
         ersteBegleitung = False
         Melodie1 = False
@@ -1355,12 +1351,12 @@ Module SubroutinenMidi
             ' chord, a 106 slot without a chord, or a stop flag clears it.
             If BegleitMidiNoteKey > 0 Then
                 BegleitTemp = BegleitMidiNoteKey
-                BegleitTaktart = BegleitTonangabe
+                BegleitMoll = BegleitTonangabe
             End If
 
             If BegleitMidiBogen = 106 And BegleitMidiNoteKey = 0 Then
                 BegleitTemp = 0
-                BegleitTaktart = 0
+                BegleitMoll = 0
             End If
 
             ' Melodie1 puts bass and chord together on the main beats. It is set by 106, or by 107
@@ -1385,24 +1381,24 @@ Module SubroutinenMidi
                     If Melodie1 = True Then
                         Select Case BeatPos
                             Case 1, 3
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     Else
                         Select Case BeatPos
                             Case 1, 3
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = 0
                                 BegleitungTonart(i) = TonartZähler
                             Case 2, 4
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = 0
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     End If
@@ -1412,39 +1408,39 @@ Module SubroutinenMidi
                     If Melodie1 = True Then
                         Select Case BeatPos
                             Case 1
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     Else
                         If BegleitStatus = "1+3" Then
                             Select Case BeatPos
                                 Case 1
-                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = BegleitTemp  'base part
                                     Begleitung(i, 3) = 0  'melody part
                                     BegleitungTonart(i) = TonartZähler
                                 Case 3
-                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = 0
                                     Begleitung(i, 3) = BegleitTemp
-                                    Begleitung(i, 4) = BegleitTaktart
+                                    Begleitung(i, 4) = BegleitMoll
                                     BegleitungTonart(i) = TonartZähler
                             End Select
                         Else
                             Select Case BeatPos
                                 Case 1
-                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = BegleitTemp
                                     Begleitung(i, 3) = 0
                                     BegleitungTonart(i) = TonartZähler
                                 Case 2, 3
-                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                    Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = 0
                                     Begleitung(i, 3) = BegleitTemp
-                                    Begleitung(i, 4) = BegleitTaktart
+                                    Begleitung(i, 4) = BegleitMoll
                                     BegleitungTonart(i) = TonartZähler
                             End Select
                         End If
@@ -1459,19 +1455,19 @@ Module SubroutinenMidi
                     If Melodie1 = True Then
                         Select Case BeatPos
                             Case 1
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     Else
                         Select Case BeatPos
                             Case 1
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = 0
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     End If
@@ -1481,19 +1477,19 @@ Module SubroutinenMidi
                     If Melodie1 = True Then
                         Select Case BeatPos
                             Case 1
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     Else
                         Select Case BeatPos
                             Case 1
-                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * AnfangStakkato))
+                                Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = 0
                                 Begleitung(i, 3) = BegleitTemp
-                                Begleitung(i, 4) = BegleitTaktart
+                                Begleitung(i, 4) = BegleitMoll
                                 BegleitungTonart(i) = TonartZähler
                         End Select
                     End If
@@ -1539,7 +1535,7 @@ Module SubroutinenMidi
 
             If Begleitung(i, 10) = 1 Then
                 BegleitTemp = 0
-                BegleitTaktart = 0
+                BegleitMoll = 0
             End If
 
         Next i
@@ -1552,7 +1548,7 @@ Module SubroutinenMidi
     Public Sub CursorPosVorbereitung()
         Dim i, i1, AnzahlZeilen As Short
         Dim j As Integer
-        Dim Wäl As Short
+        Dim iNächste As Short
 
         'CursorPosArray( ,1) = Zeile
         'CursorPosArray( ,2) = AnfangsPos
@@ -1576,7 +1572,7 @@ Module SubroutinenMidi
                     CursorPosArray(AnzahlZeilen, 2) = Noten(i, 8) 'AnfangsPos
                     CursorPosArray(AnzahlZeilen, 4) = Noten(i, 1)
                     i1 = i
-                    Wäl = 0
+                    iNächste = 0
                     Do
                         i1 = i1 + 1
                         ' Takes the first later first-voice note row; notes starting at the same
@@ -1584,20 +1580,20 @@ Module SubroutinenMidi
                         If Noten(i1, 9) > 1 And Noten(i1, 9) < 33 Then
                             If Noten(i1, 2) = 1 Then
                                 If Noten(i1, 1) > Noten(i, 1) Then
-                                    Wäl = i1
+                                    iNächste = i1
                                     Exit Do
                                 End If
                             End If
                         End If
                     Loop Until i1 >= pNotenMax
 
-                    If Wäl > 0 Then
-                        If Noten(Wäl, 6) = Noten(i, 6) Then 'noch innerhalb der Zeile
-                            CursorPosArray(AnzahlZeilen, 5) = Noten(Wäl, 1) - Noten(i, 1)
-                            CursorPosArray(AnzahlZeilen, 3) = Noten(Wäl, 8) - Noten(i, 8)
+                    If iNächste > 0 Then
+                        If Noten(iNächste, 6) = Noten(i, 6) Then 'noch innerhalb der Zeile
+                            CursorPosArray(AnzahlZeilen, 5) = Noten(iNächste, 1) - Noten(i, 1)
+                            CursorPosArray(AnzahlZeilen, 3) = Noten(iNächste, 8) - Noten(i, 8)
                             If CursorPosArray(AnzahlZeilen, 3) < 0 Then CursorPosArray(AnzahlZeilen, 3) = j
                         Else
-                            CursorPosArray(AnzahlZeilen, 5) = (Noten(Wäl, 1) - Noten(i, 1))
+                            CursorPosArray(AnzahlZeilen, 5) = (Noten(iNächste, 1) - Noten(i, 1))
                             ' Across a line break the distance runs to the end of the line, at
                             ' most j.
                             CursorPosArray(AnzahlZeilen, 3) = NotenLinienLänge - NotenBlattLinkerRand - Noten(i, 8)
