@@ -390,12 +390,12 @@ Partial Public Class ZitherScanner
 
 #Region "AusgabeZither, Notendaten an Zither übergeben"
     Public Sub AusgabeZither()
-        Dim x As Integer, y As Integer, Akkord As Integer, Schwärzung As Integer
-        Dim Blattart As String
-        Dim OriginalDatei As String, ZeilenAusgabeText As String
+        Dim x As Integer, y As Integer, Spalte As Integer, Schwärzung As Integer
+        Dim ZeilenBereichText As String
+        Dim Trennzeichen As String, ZeilenAusgabeText As String
         Dim FehlerTaktart As Boolean, FehlerTonart As Boolean, FehlerNotenBereich As Boolean
         Dim FehlerNotenBereich2 As Boolean
-        Blattart = "" : OriginalDatei = "" : ZeilenAusgabeText = ""
+        ZeilenBereichText = "" : Trennzeichen = "" : ZeilenAusgabeText = ""
         ' The target arrays are emptied first so that notes and error marks from an earlier
         ' hand-over cannot remain behind the new ones.
         Array.Clear(NotenBild, 0, NotenBild.Length)
@@ -404,9 +404,9 @@ Partial Public Class ZitherScanner
         Array.Clear(NotenBildFehlerZeile, 0, NotenBildFehlerZeile.Length)
         If ZeilenAusgabe > 0 Then
             ' Row choice 123 is the default and adds nothing to the file name.
-            If ZeilenAusgabe <> 123 Then ZeilenAusgabeText = "(" & ZeilenAusgabe & ")" : OriginalDatei = "_"
+            If ZeilenAusgabe <> 123 Then ZeilenAusgabeText = "(" & ZeilenAusgabe & ")" : Trennzeichen = "_"
         End If
-        If ZeilenAusgabeVon > 0 And ZeilenAusgabeBis > 0 Then Blattart = "(L" & ZeilenAusgabeVon & "-" & ZeilenAusgabeBis & ")" : OriginalDatei = "_"
+        If ZeilenAusgabeVon > 0 And ZeilenAusgabeBis > 0 Then ZeilenBereichText = "(L" & ZeilenAusgabeVon & "-" & ZeilenAusgabeBis & ")" : Trennzeichen = "_"
         StückName = BildStückName : Komponist = BildKomponist : ZitherBeideStimmen = "nein"
         ZBLinkerRand = ZitherBlattLinkerRand : ZBUntererRand = ZitherBlattUntererRand
         ZBNotenAbstand1 = ZitherBlattNotenabstand : ZBNotenAbstand2 = ZitherBlattNotenabstand
@@ -449,9 +449,9 @@ Partial Public Class ZitherScanner
                     If x < 850 Then x = x + 1
                     ' Only columns 1 to 7 and 9 are filled; every other column stays zero from the
                     ' clearing above.
-                    For Akkord = 1 To 7
-                        NotenBild(x, Akkord) = BildNotenBild(BildSort(y), Akkord)
-                    Next Akkord
+                    For Spalte = 1 To 7
+                        NotenBild(x, Spalte) = BildNotenBild(BildSort(y), Spalte)
+                    Next Spalte
                     NotenBild(x, 9) = Schwärzung
                     If BildNotenBild(BildSort(y), 12) > 0 And BildNotenBild(BildSort(y), 12) < 10 Then
                         NotenBildFehlerZeile(x) = BildNotenBild(BildSort(y), 12)  'Zeile 1 - 9
@@ -486,12 +486,12 @@ Partial Public Class ZitherScanner
         Else
             StatusSpeichernUnter = "ScannerDatei"
         End If
-        PfadUndDateiName = ScannerPfad & ScannerDateiNameOhneExt & OriginalDatei & ZeilenAusgabeText & Blattart & ".zit"
+        PfadUndDateiName = ScannerPfad & ScannerDateiNameOhneExt & Trennzeichen & ZeilenAusgabeText & ZeilenBereichText & ".zit"
         Call PfadDateiNameTrennen()
         If BildStimme = 12 Then
             ' For merged voices the name after the split comes from BildDateiName1 when it is
             ' non-empty, still with the same suffixes.
-            If BildDateiName1 > "" Then DateiNameOhneExt = BildDateiName1 & OriginalDatei & ZeilenAusgabeText & Blattart
+            If BildDateiName1 > "" Then DateiNameOhneExt = BildDateiName1 & Trennzeichen & ZeilenAusgabeText & ZeilenBereichText
         End If
         Call TitelSchreiben()
         Call AnsichtOriginalEinschalten()
