@@ -195,11 +195,11 @@ Module ScanKorrekturen
                 End If
             End If
             aktuell = aktuell + 1
-        Loop While aktuell <= 9
+        Loop While aktuell <= ZeilenMax
 
         ' Any line still coded 64, because no live rows were found for it, is relabelled too, so
         ' no 64 code survives this routine.
-        For zähler = 1 To 9
+        For zähler = 1 To ZeilenMax
             If BildTaktart(zähler) = 64 Then BildTaktart(zähler) = 34
         Next
 
@@ -1105,7 +1105,7 @@ Module ScanKorrekturen
             End If
         Next
 
-        For zeile1 = 2 To 9              'Zeile 1 bis 9 dürfen keine freie Taktart haben
+        For zeile1 = 2 To ZeilenMax              'Zeile 1 bis 9 dürfen keine freie Taktart haben
             If BildTaktart(zeile1) = 0 Then BildTaktart(zeile1) = BildTaktart(zeile1 - 1)
         Next
     End Sub

@@ -413,7 +413,7 @@ Partial Public Class ZitherScanner
         ZBNotenHöhe1 = ZitherBlattNotenHöhe : ZBNotenHöhe2 = ZitherBlattNotenHöhe : DiverseFunktionen = 0 : SuchBitIstwert = 0
         Array.Clear(TextFeldBelegt, 0, TextFeldBelegt.Length)
         Call TextFeldArrayInit()
-        For x = 1 To 9
+        For x = 1 To ZeilenMax
             If BildTaktart(x) > 0 Then
                 Taktart(x) = BildTaktart(x)
             Else
