@@ -93,10 +93,10 @@ Module ScanKorrekturen
         Dim zähler2 As Integer
         Dim zeile1 As Integer
         Dim zeile2 As Integer
-        Dim notenÜ As Integer
-        Dim oktavAnfangsZeile As Integer
-        Dim oktavEndZeile As Integer
-        Dim taktwert, taktende, anzahlNoten, neuerTaktwert As Integer
+        Dim wert As Integer
+        Dim taktAnfangsZeile As Integer
+        Dim taktEndZeile As Integer
+        Dim taktwert, notenSumme, taktstrichX As Integer
 
         ' 48 is the bar total this routine expects for code 64, the same figure
         ' TaktWertFehlerKorrigieren uses for codes 32 and 64.
@@ -106,20 +106,19 @@ Module ScanKorrekturen
 
         Do
             If BildTaktart(aktuell) = 64 Then
-                taktende = aktuell
                 zeile1 = 0
                 zeile2 = 0
-                anzahlNoten = 0
+                notenSumme = 0
                 ' Locates the sorted range of this line: zeile1 is the first live row whose line
                 ' equals aktuell, and zeile2 is the row just before the first live row of a higher
                 ' line, or the last row of the table.
                 For zähler = 1 To BildNotenBildMax
                     If BildNotenBild(BildSort(zähler), 1) > 0 Then
-                        notenÜ = BildNotenBild(BildSort(zähler), 1)
-                        If notenÜ = taktende Then
+                        wert = BildNotenBild(BildSort(zähler), 1)
+                        If wert = aktuell Then
                             If zeile1 = 0 Then zeile1 = zähler    'Ausgangszeile wird festgelegt
                         End If
-                        If notenÜ > taktende Then             'Wenn Note grösser als Taktende ist die Suche abbrechen
+                        If wert > aktuell Then             'Wenn Notenzeile grösser als aktuell ist die Suche abbrechen
                             zeile2 = zähler - 1
                             Exit For
                         End If
@@ -130,35 +129,35 @@ Module ScanKorrekturen
                 ' If the line has no live rows, zeile1 stays 0 and the line is left to the
                 ' relabelling after the loop.
                 If zeile1 > 0 And zeile2 > 0 Then  'Wenn beide Zeilen identifiziert sind
-                    ' oktavAnfangsZeile marks where the current bar starts; the first bar starts
+                    ' taktAnfangsZeile marks where the current bar starts; the first bar starts
                     ' at the line's first row.
-                    oktavAnfangsZeile = zeile1     'Beginn der Taktnote (Achtel/ 8 / Viertel / 4 etc.)
+                    taktAnfangsZeile = zeile1     'Beginn der Taktnote (Achtel/ 8 / Viertel / 4 etc.)
                     ' VB evaluates For bounds once, so reassigning zeile1 and zeile2 in the bar
                     ' handling below does not change the range of this scan.
                     For zähler = zeile1 To zeile2  'Alle Zeilen scannen
                         If BildNotenBild(BildSort(zähler), 1) > 0 Then 'keine gelöschte Note
-                            notenÜ = BildNotenBild(BildSort(zähler), 4)
-                            Select Case notenÜ
+                            wert = BildNotenBild(BildSort(zähler), 4)
+                            Select Case wert
                                 Case 103     'Takstrich
-                                    oktavEndZeile = zähler
+                                    taktEndZeile = zähler
                                     ' A bar qualifies when its first-voice sum lies within 4 of
                                     ' 48, that is 44 to 52. Example: six values of 8 give 48 and
                                     ' the bar is split.
-                                    If Math.Abs(taktwert - anzahlNoten) < 5 Then
+                                    If Math.Abs(taktwert - notenSumme) < 5 Then
                                         zeile1 = 0
                                         zeile2 = 0
-                                        anzahlNoten = 0
+                                        notenSumme = 0
                                         ' Recounts the bar from its start. zeile1 tracks the last
                                         ' first-voice note while the running sum is at most 24,
                                         ' and zeile2 the note that pushes it past 24. With six 8s
                                         ' the sums are 8, 16, 24, 32, so zeile1 is the third note
                                         ' and zeile2 the fourth.
-                                        For zähler2 = oktavAnfangsZeile To oktavEndZeile
+                                        For zähler2 = taktAnfangsZeile To taktEndZeile
                                             If BildNotenBild(BildSort(zähler2), 1) > 0 Then
                                                 If BildNotenBild(BildSort(zähler2), 9) < 2 Then                 '1. Stimme
                                                     If BildNotenBild(BildSort(zähler2), 4) >= 2 And BildNotenBild(BildSort(zähler2), 4) <= 32 Then
-                                                        anzahlNoten = anzahlNoten + BildNotenBild(BildSort(zähler2), 4)
-                                                        If anzahlNoten <= (taktwert / 2) Then
+                                                        notenSumme = notenSumme + BildNotenBild(BildSort(zähler2), 4)
+                                                        If notenSumme <= (taktwert / 2) Then
                                                             zeile1 = zähler2
                                                         Else
                                                             zeile2 = zähler2
@@ -167,8 +166,8 @@ Module ScanKorrekturen
                                                             ' at X 320. The appended row lies outside the fixed
                                                             ' bounds of the running scans and stays unsorted
                                                             ' until the next sort.
-                                                            neuerTaktwert = CInt((BildNotenBild(BildSort(zeile1), 2) + BildNotenBild(BildSort(zeile2), 2)) / 2)
-                                                            TaktstrichEinfügen(taktende, neuerTaktwert)
+                                                            taktstrichX = CInt((BildNotenBild(BildSort(zeile1), 2) + BildNotenBild(BildSort(zeile2), 2)) / 2)
+                                                            TaktstrichEinfügen(aktuell, taktstrichX)
                                                             Exit For
                                                         End If
                                                     End If
@@ -178,14 +177,14 @@ Module ScanKorrekturen
                                     End If
                                     ' Reset at every bar line, whether or not the bar was split,
                                     ' so each bar is measured on its own.
-                                    anzahlNoten = 0
+                                    notenSumme = 0
                                     ' The bar-line row itself has value 103, outside 2 to 32, so
                                     ' it never enters the next sum.
-                                    oktavAnfangsZeile = zähler 'neuer Startpunkt, zähler entspricht dem Takstrich. Die vorige Takart rechnen wir nicht aus
+                                    taktAnfangsZeile = zähler 'neuer Startpunkt, zähler entspricht dem Takstrich. Die vorige Takart rechnen wir nicht aus
                                 Case 2 To 32
                                     'übrige Noten zusätzlich zählen
                                     If BildNotenBild(BildSort(zähler), 9) < 2 Then 'keine 2. + Stimme
-                                        anzahlNoten = anzahlNoten + BildNotenBild(BildSort(zähler), 4) ' auf Anzahl Notenwert aufzählen
+                                        notenSumme = notenSumme + BildNotenBild(BildSort(zähler), 4) ' auf Anzahl Notenwert aufzählen
                                     End If
                             End Select
                         End If
