@@ -214,7 +214,7 @@ Module ScanKorrekturen
     Public Sub OktaveKorrektur()
         Dim aktuell As Integer
         Dim zähler As Integer
-        Dim nächsterTakt As Integer
+        Dim taktZeile As Integer
         Dim notenLage As Integer
         Dim zeichenX As Integer
         Dim taktAnfang As Integer
@@ -249,11 +249,11 @@ Module ScanKorrekturen
                         ' line, it goes 3 units right of it.
                         If taktAnfang = 0 Then             'Kein Takstrich vorhanden (oder alle gelöscht!)
                             zeichenX = BildNotenBild(BildSort(1), 2) - 5
-                            nächsterTakt = BildNotenBild(BildSort(1), 1)
+                            taktZeile = BildNotenBild(BildSort(1), 1)
                             taktAnfang = 1
                         Else
                             zeichenX = BildNotenBild(BildSort(taktAnfang), 2) + 3
-                            nächsterTakt = BildNotenBild(BildSort(taktAnfang), 1)
+                            taktZeile = BildNotenBild(BildSort(taktAnfang), 1)
                         End If
                         ' The bar ends at the next live bar line, or at the last row when that row
                         ' is live.
@@ -316,7 +316,7 @@ Module ScanKorrekturen
                                             ' Example: 18 + 7 = 25 becomes 21.
                                             If notenLage > 21 Then
                                                 notenLage = 21
-                                                BildNotenBild(BildSort(zähler), 12) = nächsterTakt
+                                                BildNotenBild(BildSort(zähler), 12) = taktZeile
                                             End If
                                             ' Entries with nonzero column 5 get the table Y plus
                                             ' 1; those in the other branch get the table Y itself.
@@ -335,7 +335,7 @@ Module ScanKorrekturen
                                             notenLage = notenLage + 7
                                             If notenLage > 21 Then
                                                 notenLage = 21
-                                                BildNotenBild(BildSort(zähler), 12) = nächsterTakt
+                                                BildNotenBild(BildSort(zähler), 12) = taktZeile
                                             End If
                                             BildNotenBild(BildSort(zähler), 3) = CInt(BildNotenPosY(notenLage))
                                             BildNotenBild(BildSort(zähler), 6) = BildNotenMidi(notenLage)
@@ -353,7 +353,7 @@ Module ScanKorrekturen
                             ' neueZeile stops growing at 2000, so from there on further markers
                             ' overwrite that row.
                             If neueZeile < 2000 Then neueZeile = neueZeile + 1
-                            BildNotenBild(neueZeile, 1) = nächsterTakt
+                            BildNotenBild(neueZeile, 1) = taktZeile
                             BildNotenBild(neueZeile, 2) = zeichenX
                             BildNotenBild(neueZeile, 3) = 40
                             BildNotenBild(neueZeile, 4) = 56
