@@ -314,8 +314,8 @@ Module ScanKorrekturen
                                             ' here for BildNotenPosY and BildNotenMidi, and a
                                             ' capped entry gets its line number in column 12.
                                             ' Example: 18 + 7 = 25 becomes 21.
-                                            If notenLage > 21 Then
-                                                notenLage = 21
+                                            If notenLage > NotenPosMax Then
+                                                notenLage = NotenPosMax
                                                 BildNotenBild(BildSort(zähler), 12) = taktZeile
                                             End If
                                             ' Entries with nonzero column 5 get the table Y plus
@@ -333,8 +333,8 @@ Module ScanKorrekturen
                                         ' keep their place.
                                         If BildNotenBild(BildSort(zähler), 4) <= 1 And BildNotenBild(BildSort(zähler), 4) >= -2 Then       'normale Note, keine triolische
                                             notenLage = notenLage + 7
-                                            If notenLage > 21 Then
-                                                notenLage = 21
+                                            If notenLage > NotenPosMax Then
+                                                notenLage = NotenPosMax
                                                 BildNotenBild(BildSort(zähler), 12) = taktZeile
                                             End If
                                             BildNotenBild(BildSort(zähler), 3) = CInt(BildNotenPosY(notenLage))
