@@ -608,16 +608,16 @@ Module ScanKorrekturen
     Public Sub StimmenBestimmen()
         Dim zeile1 As Integer
         Dim zeile2 As Integer
-        Dim zeile2OK2 As Integer
+        Dim stapelEnde As Integer
         Dim max As Integer
         Dim maxLag As Integer
-        Dim unVariable As Integer
+        Dim xAbstand As Integer
         Dim Rasterwert As Integer
         Dim ergebnis As Boolean
         Dim aktuell As Integer
         Dim ueber As Integer
         Dim lage As Integer
-        Dim tStimme As Integer
+        Dim stapelX As Integer
 
         Rasterwert = 5
 
@@ -634,7 +634,7 @@ Module ScanKorrekturen
 
         'Doppelnoten Lage untereinander (Count KomponentenTriolen Achtel 2-3-4 Stimmen mit Trio 3)
         For zeile1 = 1 To BildNotenBildMax
-            tStimme = BildNotenBild(BildSort(zeile1), 2)
+            stapelX = BildNotenBild(BildSort(zeile1), 2)
             If BildNotenBild(BildSort(zeile1), 1) > 0 Then
                 If BildNotenBild(BildSort(zeile1), 5) <> 0 Then
                     If BildNotenBild(BildSort(zeile1), 4) > 1 And BildNotenBild(BildSort(zeile1), 4) < 33 Then
@@ -642,18 +642,18 @@ Module ScanKorrekturen
                             ergebnis = False
                             ' The stack scan starts at the entry itself and stops at the first
                             ' live row with column 5 at 0. Entries farther than 5 units away are
-                            ' skipped without ending it, and zeile2OK2 ends at the last matching
+                            ' skipped without ending it, and stapelEnde ends at the last matching
                             ' row.
                             For zeile2 = zeile1 To BildNotenBildMax + 1
                                 If BildNotenBild(BildSort(zeile2), 1) > 0 Then
                                     If BildNotenBild(BildSort(zeile2), 5) <> 0 Then
-                                        unVariable = Math.Abs(BildNotenBild(BildSort(zeile2), 2) - tStimme)
+                                        xAbstand = Math.Abs(BildNotenBild(BildSort(zeile2), 2) - stapelX)
                                         ' Example: entries at X 300, 302 and 304 all lie within 5
                                         ' of 300 and form one stack; an entry at X 306 does not
                                         ' join it.
-                                        If unVariable <= Rasterwert Then          'Rasterwert
+                                        If xAbstand <= Rasterwert Then          'Rasterwert
                                             BildNotenBild(BildSort(zeile2), 10) = -1
-                                            zeile2OK2 = zeile2
+                                            stapelEnde = zeile2
                                             ergebnis = True
                                         End If
                                     Else
@@ -670,7 +670,7 @@ Module ScanKorrekturen
                                 Do                     'Höchste Note in der Notenstimme finden
                                     maxLag = 0
                                     ueber = 0
-                                    For zeile2 = zeile1 To zeile2OK2
+                                    For zeile2 = zeile1 To stapelEnde
                                         If BildNotenBild(BildSort(zeile2), 10) = -1 Then
                                             lage = BildNotenBild(BildSort(zeile2), 7)
                                             If lage > maxLag Then
@@ -712,9 +712,9 @@ Module ScanKorrekturen
                                 ' member, skipped ones included. When it is above 1, every row in
                                 ' that span is marked with it, which stops them from starting a
                                 ' new stack; a single entry keeps the 1 written above.
-                                max = zeile2OK2 - zeile1 + 1
+                                max = stapelEnde - zeile1 + 1
                                 If max > 1 Then
-                                    For zeile2 = zeile1 To zeile2OK2
+                                    For zeile2 = zeile1 To stapelEnde
                                         BildNotenBild(BildSort(zeile2), 10) = max
                                     Next
                                 End If
