@@ -734,18 +734,18 @@ Module ScanKorrekturen
     ''' totals replace the previous ones.
     ''' </summary>
     Public Sub StimmenZählen()
-        Dim zOpt As Integer
+        Dim zeile1 As Integer
         Dim aktuell As Integer
 
         BildAnzahlStimme1 = 0
         BildAnzahlStimme2 = 0
         BildAnzahlStimme3Plus = 0
 
-        For zOpt = 1 To BildNotenBildMax
-            If BildNotenBild(BildSort(zOpt), 1) > 0 Then
-                If BildNotenBild(BildSort(zOpt), 5) <> 0 Then
-                    If BildNotenBild(BildSort(zOpt), 4) > 1 And BildNotenBild(BildSort(zOpt), 4) < 33 Then
-                        aktuell = BildNotenBild(BildSort(zOpt), 9)
+        For zeile1 = 1 To BildNotenBildMax
+            If BildNotenBild(BildSort(zeile1), 1) > 0 Then
+                If BildNotenBild(BildSort(zeile1), 5) <> 0 Then
+                    If BildNotenBild(BildSort(zeile1), 4) > 1 And BildNotenBild(BildSort(zeile1), 4) < 33 Then
+                        aktuell = BildNotenBild(BildSort(zeile1), 9)
                         Select Case aktuell
                             Case 1
                                 BildAnzahlStimme1 = BildAnzahlStimme1 + 1
