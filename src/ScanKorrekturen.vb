@@ -771,7 +771,7 @@ Module ScanKorrekturen
         Dim zeile1 As Integer
         Dim zeile2 As Integer
         Dim aktuell As Integer
-        Dim akk As Integer
+        Dim vorzeichenWert As Integer
         Dim zwischen As Integer
         Dim lage As Integer
         Dim aktuell2 As Integer
@@ -779,7 +779,7 @@ Module ScanKorrekturen
         ' Rows 1 to 20 of neuerinhalt hold the line, X, value code and staff position of each
         ' re-created entry.
         Dim neuerinhalt(20, 4) As Integer  ' bis zu 20 Akkorde und 4 Inhalten
-        Dim goH As Integer
+        Dim notenLage As Integer
 
         'Höhere Noten bis zu 2 Stimmen bis Takstrich wegnehmen (Reduzierung bei normalen und dekadischen)
         For zeile2 = 1 To BildNotenBildMax
@@ -795,8 +795,8 @@ Module ScanKorrekturen
                                 If BildNotenBild(BildSort(aktuell), 4) >= -2 And BildNotenBild(BildSort(aktuell), 4) <= 1 Then
                                     If BildNotenBild(BildSort(aktuell), 7) = BildNotenBild(BildSort(zeile2), 7) Then
                                         If Math.Abs(BildNotenBild(BildSort(aktuell), 2) - BildNotenBild(BildSort(zeile2), 2)) < 20 Then
-                                            goH = BildNotenBild(BildSort(aktuell), 7)
-                                            akk = BildNotenBild(BildSort(aktuell), 4)
+                                            notenLage = BildNotenBild(BildSort(aktuell), 7)
+                                            vorzeichenWert = BildNotenBild(BildSort(aktuell), 4)
                                             BildNotenBild(BildSort(aktuell), 1) = 0
                                             ' Searches forward for the next live voice 1 or 2
                                             ' entry at the same position. A live row with column 5
@@ -806,7 +806,7 @@ Module ScanKorrekturen
                                                 If BildNotenBild(BildSort(zeile1), 1) > 0 Then
                                                     If BildNotenBild(BildSort(zeile1), 5) <> 0 Then     'triolische Note
                                                         If BildNotenBild(BildSort(zeile1), 9) <= 2 Then
-                                                            If BildNotenBild(BildSort(zeile1), 7) = goH Then
+                                                            If BildNotenBild(BildSort(zeile1), 7) = notenLage Then
                                                                 lage = BildNotenBild(BildSort(zeile1), 2)
                                                                 ' anzahl stops at 20, so any further entry
                                                                 ' overwrites record 20.
@@ -815,8 +815,8 @@ Module ScanKorrekturen
                                                                 ' Placed 12 units left of the receiving note: a note
                                                                 ' at X 260 gets the value at X 248.
                                                                 neuerinhalt(anzahl, 2) = lage - 12
-                                                                neuerinhalt(anzahl, 3) = akk
-                                                                neuerinhalt(anzahl, 4) = goH
+                                                                neuerinhalt(anzahl, 3) = vorzeichenWert
+                                                                neuerinhalt(anzahl, 4) = notenLage
                                                                 Exit For
                                                             End If
                                                         End If
@@ -847,14 +847,14 @@ Module ScanKorrekturen
                 ' are visited after all sorted rows until the next sort. Y comes from
                 ' ScannerNotenPosY for the staff position, and the voice is 0.
                 aktuell2 = BildNotenBildMax + aktuell                  'Akzidentierte Note übernehmen
-                goH = neuerinhalt(aktuell, 4)
+                notenLage = neuerinhalt(aktuell, 4)
                 BildNotenBild(aktuell2, 1) = neuerinhalt(aktuell, 1)
                 BildNotenBild(aktuell2, 2) = neuerinhalt(aktuell, 2)
-                BildNotenBild(aktuell2, 3) = ScannerNotenPosY(goH)
+                BildNotenBild(aktuell2, 3) = ScannerNotenPosY(notenLage)
                 BildNotenBild(aktuell2, 4) = neuerinhalt(aktuell, 3)
                 BildNotenBild(aktuell2, 5) = 0
                 BildNotenBild(aktuell2, 6) = 0
-                BildNotenBild(aktuell2, 7) = goH
+                BildNotenBild(aktuell2, 7) = notenLage
                 BildNotenBild(aktuell2, 9) = 0
                 BildSort(aktuell2) = aktuell2
             Next
