@@ -562,7 +562,7 @@ Module ScanKorrekturen
         Dim zeile2 As Integer
         Dim zähler As Integer
         Dim raster As Integer
-        Dim vorzeichenU As Boolean = False
+        Dim noteGefunden As Boolean = False
 
         ' Example: an accidental at X 200, position 8, stays when a note at position 8 sits at X
         ' 222, 22 away. With the note at X 235, 35 away, it is deleted.
@@ -573,7 +573,7 @@ Module ScanKorrekturen
                 If BildNotenBild(BildSort(zeile2), 5) = 0 Then 'Keine triolische Note
                     Select Case BildNotenBild(BildSort(zeile2), 4)
                         Case -2, -1, 1            'Vorzeichen
-                            vorzeichenU = False
+                            noteGefunden = False
                             ' The look-ahead window is fixed at four sorted rows and does not
                             ' check deletion or line of those rows.
                             For zähler = zeile2 + 1 To zeile2 + 4
@@ -582,14 +582,14 @@ Module ScanKorrekturen
                                         Case 2 To 32
                                             If Math.Abs(BildNotenBild(BildSort(zeile2), 2) - BildNotenBild(BildSort(zähler), 2)) < raster Then
                                                 If BildNotenBild(BildSort(zeile2), 7) = BildNotenBild(BildSort(zähler), 7) Then
-                                                    vorzeichenU = True
+                                                    noteGefunden = True
                                                 End If
                                             End If
                                     End Select
                                 End If
                             Next
                             ' Deleting means setting column 1 to 0; every pass skips such rows.
-                            If Not vorzeichenU Then BildNotenBild(BildSort(zeile2), 1) = 0
+                            If Not noteGefunden Then BildNotenBild(BildSort(zeile2), 1) = 0
                     End Select
                 End If
             End If
