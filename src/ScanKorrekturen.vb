@@ -927,7 +927,7 @@ Module ScanKorrekturen
     ''' <summary>
     ''' Derives a time signature code for each sheet line from its bar totals. At each bar line it
     ''' sums values 2 to 32 in the bar twice, once for voice 1 and once for voice 2, with voice 0
-    ''' counted in both. Every nonzero total goes into valeurVect. When a live row lies on a higher
+    ''' counted in both. Every nonzero total goes into taktSummen. When a live row lies on a higher
     ''' line, or after the last row, the finished line's totals are sorted into six ranges, and
     ''' the most frequent range picks a code for BildTaktart.
     ''' </summary>
@@ -937,70 +937,70 @@ Module ScanKorrekturen
         Dim zeileAktuell As Integer
         Dim zeileBis As Integer
         Dim zeile2 As Integer
-        Dim restoration As Integer
-        Dim helpr(6) As Integer
-        Dim valeurVect(40) As Integer
+        Dim höchsteAnzahl As Integer
+        Dim bereichAnzahl(6) As Integer
+        Dim taktSummen(40) As Integer
         Dim taktart As Integer
         Dim aktuellerWert As Integer
         Dim alter As Integer
         Dim neuer As Integer
-        Dim auxi As Integer
+        Dim zeileNr As Integer
         Dim tempi As Integer
         Dim resultat As Integer
         Dim taktAnsich As Boolean
-        Dim maximum As Boolean
+        Dim tabellenEnde As Boolean
 
         ' alter is the line being collected, neuer the first row of the current bar, and zeile2
-        ' the next free slot in valeurVect.
+        ' the next free slot in taktSummen.
         alter = 1
         neuer = 1
         zeile2 = 1
-        maximum = False
+        tabellenEnde = False
 
 
-        ' One pass past the last row: there auxi is pushed one past the current line so that the
+        ' One pass past the last row: there zeileNr is pushed one past the current line so that the
         ' final line is evaluated too, after its last bar was summed.
         For zeile1 = 1 To BildNotenBildMax + 1
-            If zeile1 = BildNotenBildMax + 1 Then maximum = True         'alles in einen Takt bringen
-            If BildNotenBild(BildSort(zeile1), 1) > 0 Or maximum Then
-                If maximum Then                                       'Wenn ENDE erreicht wurde
-                    auxi = auxi + 1
+            If zeile1 = BildNotenBildMax + 1 Then tabellenEnde = True         'alles in einen Takt bringen
+            If BildNotenBild(BildSort(zeile1), 1) > 0 Or tabellenEnde Then
+                If tabellenEnde Then                                       'Wenn ENDE erreicht wurde
+                    zeileNr = zeileNr + 1
                 Else                                                  'wenn nicht ENDE
-                    auxi = BildNotenBild(BildSort(zeile1), 1)
+                    zeileNr = BildNotenBild(BildSort(zeile1), 1)
                 End If
-                If auxi > alter Then
-                    Array.Clear(helpr, 0, helpr.Length)
+                If zeileNr > alter Then
+                    Array.Clear(bereichAnzahl, 0, bereichAnzahl.Length)
                     taktAnsich = False
                     ' zeile2 is one past the last stored total, so the extra slot holds 0 and
                     ' falls in no range.
                     For tempi = 1 To zeile2
-                        ngt = valeurVect(tempi)
+                        ngt = taktSummen(tempi)
                         Select Case ngt
                             ' Select Case takes the first matching range, so a total of 34 counts
                             ' for range 3 and never for range 5, which in effect covers 35 to 38.
                             Case 15 To 17
-                                helpr(1) = helpr(1) + 1            'Takt (4)
+                                bereichAnzahl(1) = bereichAnzahl(1) + 1            'Takt (4)
                             Case 22 To 26
-                                helpr(2) = helpr(2) + 1            'Takt (8)
+                                bereichAnzahl(2) = bereichAnzahl(2) + 1            'Takt (8)
                             Case 30 To 34
-                                helpr(3) = helpr(3) + 1            'Takt (12)
+                                bereichAnzahl(3) = bereichAnzahl(3) + 1            'Takt (12)
                             Case 11 To 13
-                                helpr(4) = helpr(4) + 1            'Takt (3)
+                                bereichAnzahl(4) = bereichAnzahl(4) + 1            'Takt (3)
                             Case 34 To 38
-                                helpr(5) = helpr(5) + 1            'Takt (9)
+                                bereichAnzahl(5) = bereichAnzahl(5) + 1            'Takt (9)
                             Case 42 To 56
-                                helpr(6) = helpr(6) + 1            'Takt (15)
+                                bereichAnzahl(6) = bereichAnzahl(6) + 1            'Takt (15)
                         End Select
                     Next
 
-                    restoration = 0
+                    höchsteAnzahl = 0
                     taktart = 0                   ' Taktart wird festgelegt
                     resultat = 0
                     ' The strict comparison keeps the lowest range number on ties; with no totals
                     ' in any range taktart and resultat stay 0, and the line gets 11.
                     For ngt = 1 To 6
-                        If helpr(ngt) > restoration Then     'Der grösste die ganze Serie muss sein
-                            restoration = helpr(ngt)
+                        If bereichAnzahl(ngt) > höchsteAnzahl Then     'Der grösste die ganze Serie muss sein
+                            höchsteAnzahl = bereichAnzahl(ngt)
                             taktart = ngt
                         End If
                     Next
@@ -1045,7 +1045,7 @@ Module ScanKorrekturen
                         ' 100, so a good enough match stores 11. The match is good enough when the
                         ' winning range holds about half the slots or more. Example: three totals
                         ' of 24 give zeile2 4, and |4 - 3| = 1 is within 2.
-                        If Math.Abs(zeile2 - helpr(taktart)) <= zeile2 / 2 Then            'Vergleich von aktuellem Takt mit der richtigen Taktart
+                        If Math.Abs(zeile2 - bereichAnzahl(taktart)) <= zeile2 / 2 Then            'Vergleich von aktuellem Takt mit der richtigen Taktart
                             If resultat < 100 Then
                                 BildTaktart(alter) = resultat
                             Else
@@ -1070,9 +1070,9 @@ Module ScanKorrekturen
 
                     ' Totals are cleared so the next line starts empty. neuer is not reset, so
                     ' notes after a line's last bar line count toward the next bar.
-                    Array.Clear(valeurVect, 0, valeurVect.Length)
+                    Array.Clear(taktSummen, 0, taktSummen.Length)
 
-                    alter = auxi
+                    alter = zeileNr
                     zeile2 = 1
                 End If
                 ' Only bar lines close a bar; zeileBis is the bar line's row in both branches.
@@ -1091,13 +1091,13 @@ Module ScanKorrekturen
                             If BildNotenBild(BildSort(zeileAktuell), 1) > 0 Then
                                 If BildNotenBild(BildSort(zeileAktuell), 4) > 1 And BildNotenBild(BildSort(zeileAktuell), 4) < 33 Then    'nur Noten und Pausen
                                     If BildNotenBild(BildSort(zeileAktuell), 9) = 0 Or BildNotenBild(BildSort(zeileAktuell), 9) = aktuellerWert Then      'Notenstimme
-                                        valeurVect(zeile2) = valeurVect(zeile2) + BildNotenBild(BildSort(zeileAktuell), 4)
+                                        taktSummen(zeile2) = taktSummen(zeile2) + BildNotenBild(BildSort(zeileAktuell), 4)
                                     End If
 
                                 End If
                             End If
                         Next
-                        If valeurVect(zeile2) > 0 Then zeile2 = zeile2 + 1
+                        If taktSummen(zeile2) > 0 Then zeile2 = zeile2 + 1
                     Next aktuellerWert
                     neuer = zeileBis + 1
                 End If
