@@ -932,7 +932,7 @@ Module ScanKorrekturen
     ''' the most frequent range picks a code for BildTaktart.
     ''' </summary>
     Public Sub TaktArtBestätigen()
-        Dim ngt As Integer
+        Dim bereich As Integer
         Dim zeile1 As Integer
         Dim zeileAktuell As Integer
         Dim zeileBis As Integer
@@ -974,8 +974,7 @@ Module ScanKorrekturen
                     ' zeile2 is one past the last stored total, so the extra slot holds 0 and
                     ' falls in no range.
                     For tempi = 1 To zeile2
-                        ngt = taktSummen(tempi)
-                        Select Case ngt
+                        Select Case taktSummen(tempi)
                             ' Select Case takes the first matching range, so a total of 34 counts
                             ' for range 3 and never for range 5, which in effect covers 35 to 38.
                             Case 15 To 17
@@ -998,10 +997,10 @@ Module ScanKorrekturen
                     resultat = 0
                     ' The strict comparison keeps the lowest range number on ties; with no totals
                     ' in any range taktart and resultat stay 0, and the line gets 11.
-                    For ngt = 1 To 6
-                        If bereichAnzahl(ngt) > höchsteAnzahl Then     'Der grösste die ganze Serie muss sein
-                            höchsteAnzahl = bereichAnzahl(ngt)
-                            taktart = ngt
+                    For bereich = 1 To 6
+                        If bereichAnzahl(bereich) > höchsteAnzahl Then     'Der grösste die ganze Serie muss sein
+                            höchsteAnzahl = bereichAnzahl(bereich)
+                            taktart = bereich
                         End If
                     Next
 
