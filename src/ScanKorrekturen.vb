@@ -1210,8 +1210,7 @@ Module ScanKorrekturen
             If BildNotenBild(BildSort(zeile1), 1) > 0 Then
                 If BildNotenBild(BildSort(zeile1), 5) <> 0 Then
                     aktuell = BildNotenBild(BildSort(zeile1), 1)
-                    ' Codes without a case keep the limit 32. 34 + 34 is 68, which therefore
-                    ' shares the limit 24 with 34.
+                    ' Codes without a case keep the limit 32. 68 shares the limit 24 with 34.
                     obergrenze = 32
                     Select Case BildTaktart(aktuell)
                         Case 24
@@ -1220,7 +1219,7 @@ Module ScanKorrekturen
                             obergrenze = 24
                         Case 38
                             obergrenze = 12
-                        Case 34 + 34
+                        Case 68
                             obergrenze = 24
                     End Select
                     If BildNotenBild(BildSort(zeile1), 4) > obergrenze Then    'TaktWert ist erreicht/ überschritten !!!
