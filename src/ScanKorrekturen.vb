@@ -1245,7 +1245,7 @@ Module ScanKorrekturen
         Dim zeileLetzter As Integer
         Dim zeileAktuller As Integer
         Dim taktwertGemessen As Integer
-        Dim taktwertWing As Integer
+        Dim taktwertSoll As Integer
         Dim zählerNoteAnzahlStimme As Integer
         Dim spcParameter(30, 2) As Integer
         Dim spcAfter(30) As Integer
@@ -1269,25 +1269,25 @@ Module ScanKorrekturen
                         aktuellNoteParamet = BildTaktart(BildNotenBild(BildSort(zeile1), 1))
                         Select Case aktuellNoteParamet
                             Case 38
-                                taktwertWing = 12
+                                taktwertSoll = 12
                             Case 24
-                                taktwertWing = 16
+                                taktwertSoll = 16
                             Case 34, 68
-                                taktwertWing = 24
+                                taktwertSoll = 24
                             Case 44
-                                taktwertWing = 32
+                                taktwertSoll = 32
                             Case 98
-                                taktwertWing = 36
+                                taktwertSoll = 36
                             Case 32, 64
-                                taktwertWing = 48
+                                taktwertSoll = 48
                             Case 11
-                                taktwertWing = 100
+                                taktwertSoll = 100
                         End Select
                     ' A bar line closes the bar, and unterschied is the measured total minus the
                     ' expected one.
                     Case 103
                         zeileAktuller = zeile1
-                        unterschied = taktwertGemessen - taktwertWing
+                        unterschied = taktwertGemessen - taktwertSoll
                         ' A bar whose range starts at row 1 is left unchanged, because
                         ' zeileLetzter is still 1 there.
                         If zeileLetzter > 1 And unterschied <> 0 Then
