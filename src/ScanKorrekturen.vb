@@ -1418,7 +1418,7 @@ Module ScanKorrekturen
         Dim zeileAktueller As Integer
         Dim note As Integer
         Dim aktuelleStimme As Integer
-        Dim letztStimmeIn As Integer
+        Dim taktSumme As Integer
         Dim taktwert As Integer
         Dim xTakt As Integer
 
@@ -1435,10 +1435,10 @@ Module ScanKorrekturen
             Select Case note
                 Case 2 To 32                                                     'Noten und Pausen
                     If aktuelleStimme < 2 Then                                  '1.+ Stimme
-                        letztStimmeIn = letztStimmeIn + note
+                        taktSumme = taktSumme + note
                     End If
                 Case 103
-                    letztStimmeIn = 0
+                    taktSumme = 0
             End Select
             ' The current row is the last on its line when the next sorted row has a higher line
             ' number.
@@ -1462,9 +1462,9 @@ Module ScanKorrekturen
                 End Select
                 ' Example: on a code 34 line, 8, 8, 8 after the last bar line total 24, so a bar
                 ' line is added at X 690.
-                If letztStimmeIn = taktwert Then
+                If taktSumme = taktwert Then
                     TaktstrichEinfügen(zeileAktueller, xTakt)
-                    letztStimmeIn = 0
+                    taktSumme = 0
                 End If
             End If
         Next
