@@ -1120,13 +1120,13 @@ Module ScanKorrekturen
         Dim zeile3 As Integer
         Dim zeileLetzter As Integer
         Dim zeileAktueller As Integer
-        Dim vorheParNote(3) As Integer
-        Dim dauerNotenparameter(3) As Integer
-        Dim lage(3) As Integer
-        Dim goMa(3) As Integer
+        Dim anzahl(3) As Integer
+        Dim tiefsteLage(3) As Integer
+        Dim höchsteLage(3) As Integer
+        Dim summe(3) As Integer
         Dim durchschnitt(3) As Integer
-        Dim gesamtgoMi As Integer
-        Dim gesamtNotenparameter As Integer
+        Dim gesamtDurchschnitt As Integer
+        Dim gesamtAnzahl As Integer
         Dim rastervarieusProzent As Single = 1.6
 
         zeileLetzter = 1
@@ -1137,15 +1137,15 @@ Module ScanKorrekturen
                 If BildNotenBild(BildSort(zeile1), 4) = 103 Or zeile1 = BildNotenBildMax Then 'Neuer Takt jetzt!!
                     zeileAktueller = zeile1         'nicht überschreiten !!
 
-                    Array.Clear(vorheParNote, 0, vorheParNote.Length)        'Zählen der Anzahl
-                    Array.Clear(goMa, 0, goMa.Length)        'Summe
+                    Array.Clear(anzahl, 0, anzahl.Length)        'Zählen der Anzahl
+                    Array.Clear(summe, 0, summe.Length)        'Summe
                     Array.Clear(durchschnitt, 0, durchschnitt.Length)        'Durchschnitt
-                    Array.Clear(lage, 0, lage.Length)        'Ober
+                    Array.Clear(höchsteLage, 0, höchsteLage.Length)        'Ober
 
                     ' Lowest positions start at 100 so that the first entry in a class replaces
                     ' them.
                     For zeile2 = 1 To 3
-                        dauerNotenparameter(zeile2) = 100        'Unter
+                        tiefsteLage(zeile2) = 100        'Unter
                     Next
 
                     For zeile2 = zeileLetzter To zeileAktueller
@@ -1163,10 +1163,10 @@ Module ScanKorrekturen
                                         zeile3 = 3
                                 End Select
                                 If zeile3 > 0 Then
-                                    vorheParNote(zeile3) = vorheParNote(zeile3) + 1
-                                    goMa(zeile3) = goMa(zeile3) + BildNotenBild(BildSort(zeile2), 7)
-                                    If BildNotenBild(BildSort(zeile2), 7) < dauerNotenparameter(zeile3) Then dauerNotenparameter(zeile3) = BildNotenBild(BildSort(zeile2), 7)
-                                    If BildNotenBild(BildSort(zeile2), 7) > lage(zeile3) Then lage(zeile3) = BildNotenBild(BildSort(zeile2), 7)
+                                    anzahl(zeile3) = anzahl(zeile3) + 1
+                                    summe(zeile3) = summe(zeile3) + BildNotenBild(BildSort(zeile2), 7)
+                                    If BildNotenBild(BildSort(zeile2), 7) < tiefsteLage(zeile3) Then tiefsteLage(zeile3) = BildNotenBild(BildSort(zeile2), 7)
+                                    If BildNotenBild(BildSort(zeile2), 7) > höchsteLage(zeile3) Then höchsteLage(zeile3) = BildNotenBild(BildSort(zeile2), 7)
                                 End If
                             End If
                         End If
@@ -1174,14 +1174,14 @@ Module ScanKorrekturen
                     For zeile2 = 1 To 3
                         ' CInt rounds halves to the even neighbour: positions 7 and 8 average 7.5
                         ' and give 8, while positions 6 and 7 give 6.
-                        If vorheParNote(zeile2) > 0 Then durchschnitt(zeile2) = CInt(goMa(zeile2) / vorheParNote(zeile2))
+                        If anzahl(zeile2) > 0 Then durchschnitt(zeile2) = CInt(summe(zeile2) / anzahl(zeile2))
                     Next
 
-                    gesamtgoMi = 0
-                    gesamtNotenparameter = vorheParNote(1) + vorheParNote(2) + vorheParNote(3)
+                    gesamtDurchschnitt = 0
+                    gesamtAnzahl = anzahl(1) + anzahl(2) + anzahl(3)
                     ' Guarded so that a bar with no counted entry leaves the overall average at 0
                     ' instead of dividing by zero.
-                    If gesamtNotenparameter > 0 Then gesamtgoMi = CInt((goMa(1) + goMa(2) + goMa(3)) / gesamtNotenparameter)
+                    If gesamtAnzahl > 0 Then gesamtDurchschnitt = CInt((summe(1) + summe(2) + summe(3)) / gesamtAnzahl)
 
                     For zeile2 = zeileLetzter To zeileAktueller
                         If BildNotenBild(BildSort(zeile1), 1) > 0 Then
