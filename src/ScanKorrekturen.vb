@@ -1127,7 +1127,6 @@ Module ScanKorrekturen
         Dim durchschnitt(3) As Integer
         Dim gesamtDurchschnitt As Integer
         Dim gesamtAnzahl As Integer
-        Dim rastervarieusProzent As Single = 1.6
 
         zeileLetzter = 1
 
