@@ -183,8 +183,8 @@ Partial Public Class ZitherScanner
             Else
                 ' Converts the screen pixel into an image pixel. For example, at zoom 4 with e.X =
                 ' 200 and BildOffsetX = 100 the result is 150.
-                MausPositionX = CSng((e.X / Lupe) + BildOffsetX)
-                MausPositionY = CSng((e.Y / Lupe) + BildOffsetY)
+                MausPositionX = (e.X / Lupe) + BildOffsetX
+                MausPositionY = (e.Y / Lupe) + BildOffsetY
             End If
             If BildBereit = True Then
                 x = CInt(MausPositionX)
