@@ -93,10 +93,10 @@ Module ScanKorrekturen
         Dim zähler2 As Integer
         Dim zeile1 As Integer
         Dim zeile2 As Integer
-        Dim notenÜ As Integer
-        Dim oktavAnfangsZeile As Integer
-        Dim oktavEndZeile As Integer
-        Dim taktwert, taktende, anzahlNoten, neuerTaktwert As Integer
+        Dim wert As Integer
+        Dim taktAnfangsZeile As Integer
+        Dim taktEndZeile As Integer
+        Dim taktwert, notenSumme, taktstrichX As Integer
 
         ' 48 is the bar total this routine expects for code 64, the same figure
         ' TaktWertFehlerKorrigieren uses for codes 32 and 64.
@@ -106,20 +106,19 @@ Module ScanKorrekturen
 
         Do
             If BildTaktart(aktuell) = 64 Then
-                taktende = aktuell
                 zeile1 = 0
                 zeile2 = 0
-                anzahlNoten = 0
+                notenSumme = 0
                 ' Locates the sorted range of this line: zeile1 is the first live row whose line
                 ' equals aktuell, and zeile2 is the row just before the first live row of a higher
                 ' line, or the last row of the table.
                 For zähler = 1 To BildNotenBildMax
                     If BildNotenBild(BildSort(zähler), 1) > 0 Then
-                        notenÜ = BildNotenBild(BildSort(zähler), 1)
-                        If notenÜ = taktende Then
+                        wert = BildNotenBild(BildSort(zähler), 1)
+                        If wert = aktuell Then
                             If zeile1 = 0 Then zeile1 = zähler    'Ausgangszeile wird festgelegt
                         End If
-                        If notenÜ > taktende Then             'Wenn Note grösser als Taktende ist die Suche abbrechen
+                        If wert > aktuell Then             'Wenn Notenzeile grösser als aktuell ist die Suche abbrechen
                             zeile2 = zähler - 1
                             Exit For
                         End If
@@ -130,35 +129,35 @@ Module ScanKorrekturen
                 ' If the line has no live rows, zeile1 stays 0 and the line is left to the
                 ' relabelling after the loop.
                 If zeile1 > 0 And zeile2 > 0 Then  'Wenn beide Zeilen identifiziert sind
-                    ' oktavAnfangsZeile marks where the current bar starts; the first bar starts
+                    ' taktAnfangsZeile marks where the current bar starts; the first bar starts
                     ' at the line's first row.
-                    oktavAnfangsZeile = zeile1     'Beginn der Taktnote (Achtel/ 8 / Viertel / 4 etc.)
+                    taktAnfangsZeile = zeile1     'Beginn der Taktnote (Achtel/ 8 / Viertel / 4 etc.)
                     ' VB evaluates For bounds once, so reassigning zeile1 and zeile2 in the bar
                     ' handling below does not change the range of this scan.
                     For zähler = zeile1 To zeile2  'Alle Zeilen scannen
                         If BildNotenBild(BildSort(zähler), 1) > 0 Then 'keine gelöschte Note
-                            notenÜ = BildNotenBild(BildSort(zähler), 4)
-                            Select Case notenÜ
+                            wert = BildNotenBild(BildSort(zähler), 4)
+                            Select Case wert
                                 Case 103     'Takstrich
-                                    oktavEndZeile = zähler
+                                    taktEndZeile = zähler
                                     ' A bar qualifies when its first-voice sum lies within 4 of
                                     ' 48, that is 44 to 52. Example: six values of 8 give 48 and
                                     ' the bar is split.
-                                    If Math.Abs(taktwert - anzahlNoten) < 5 Then
+                                    If Math.Abs(taktwert - notenSumme) < 5 Then
                                         zeile1 = 0
                                         zeile2 = 0
-                                        anzahlNoten = 0
+                                        notenSumme = 0
                                         ' Recounts the bar from its start. zeile1 tracks the last
                                         ' first-voice note while the running sum is at most 24,
                                         ' and zeile2 the note that pushes it past 24. With six 8s
                                         ' the sums are 8, 16, 24, 32, so zeile1 is the third note
                                         ' and zeile2 the fourth.
-                                        For zähler2 = oktavAnfangsZeile To oktavEndZeile
+                                        For zähler2 = taktAnfangsZeile To taktEndZeile
                                             If BildNotenBild(BildSort(zähler2), 1) > 0 Then
                                                 If BildNotenBild(BildSort(zähler2), 9) < 2 Then                 '1. Stimme
                                                     If BildNotenBild(BildSort(zähler2), 4) >= 2 And BildNotenBild(BildSort(zähler2), 4) <= 32 Then
-                                                        anzahlNoten = anzahlNoten + BildNotenBild(BildSort(zähler2), 4)
-                                                        If anzahlNoten <= (taktwert / 2) Then
+                                                        notenSumme = notenSumme + BildNotenBild(BildSort(zähler2), 4)
+                                                        If notenSumme <= (taktwert / 2) Then
                                                             zeile1 = zähler2
                                                         Else
                                                             zeile2 = zähler2
@@ -167,8 +166,8 @@ Module ScanKorrekturen
                                                             ' at X 320. The appended row lies outside the fixed
                                                             ' bounds of the running scans and stays unsorted
                                                             ' until the next sort.
-                                                            neuerTaktwert = CInt((BildNotenBild(BildSort(zeile1), 2) + BildNotenBild(BildSort(zeile2), 2)) / 2)
-                                                            TaktstrichEinfügen(taktende, neuerTaktwert)
+                                                            taktstrichX = CInt((BildNotenBild(BildSort(zeile1), 2) + BildNotenBild(BildSort(zeile2), 2)) / 2)
+                                                            TaktstrichEinfügen(aktuell, taktstrichX)
                                                             Exit For
                                                         End If
                                                     End If
@@ -178,14 +177,14 @@ Module ScanKorrekturen
                                     End If
                                     ' Reset at every bar line, whether or not the bar was split,
                                     ' so each bar is measured on its own.
-                                    anzahlNoten = 0
+                                    notenSumme = 0
                                     ' The bar-line row itself has value 103, outside 2 to 32, so
                                     ' it never enters the next sum.
-                                    oktavAnfangsZeile = zähler 'neuer Startpunkt, zähler entspricht dem Takstrich. Die vorige Takart rechnen wir nicht aus
+                                    taktAnfangsZeile = zähler 'neuer Startpunkt, zähler entspricht dem Takstrich. Die vorige Takart rechnen wir nicht aus
                                 Case 2 To 32
                                     'übrige Noten zusätzlich zählen
                                     If BildNotenBild(BildSort(zähler), 9) < 2 Then 'keine 2. + Stimme
-                                        anzahlNoten = anzahlNoten + BildNotenBild(BildSort(zähler), 4) ' auf Anzahl Notenwert aufzählen
+                                        notenSumme = notenSumme + BildNotenBild(BildSort(zähler), 4) ' auf Anzahl Notenwert aufzählen
                                     End If
                             End Select
                         End If
@@ -195,11 +194,11 @@ Module ScanKorrekturen
                 End If
             End If
             aktuell = aktuell + 1
-        Loop While aktuell <= 9
+        Loop While aktuell <= ZeilenMax
 
         ' Any line still coded 64, because no live rows were found for it, is relabelled too, so
         ' no 64 code survives this routine.
-        For zähler = 1 To 9
+        For zähler = 1 To ZeilenMax
             If BildTaktart(zähler) = 64 Then BildTaktart(zähler) = 34
         Next
 
@@ -215,7 +214,7 @@ Module ScanKorrekturen
     Public Sub OktaveKorrektur()
         Dim aktuell As Integer
         Dim zähler As Integer
-        Dim nächsterTakt As Integer
+        Dim taktZeile As Integer
         Dim notenLage As Integer
         Dim zeichenX As Integer
         Dim taktAnfang As Integer
@@ -250,11 +249,11 @@ Module ScanKorrekturen
                         ' line, it goes 3 units right of it.
                         If taktAnfang = 0 Then             'Kein Takstrich vorhanden (oder alle gelöscht!)
                             zeichenX = BildNotenBild(BildSort(1), 2) - 5
-                            nächsterTakt = BildNotenBild(BildSort(1), 1)
+                            taktZeile = BildNotenBild(BildSort(1), 1)
                             taktAnfang = 1
                         Else
                             zeichenX = BildNotenBild(BildSort(taktAnfang), 2) + 3
-                            nächsterTakt = BildNotenBild(BildSort(taktAnfang), 1)
+                            taktZeile = BildNotenBild(BildSort(taktAnfang), 1)
                         End If
                         ' The bar ends at the next live bar line, or at the last row when that row
                         ' is live.
@@ -315,9 +314,9 @@ Module ScanKorrekturen
                                             ' here for BildNotenPosY and BildNotenMidi, and a
                                             ' capped entry gets its line number in column 12.
                                             ' Example: 18 + 7 = 25 becomes 21.
-                                            If notenLage > 21 Then
-                                                notenLage = 21
-                                                BildNotenBild(BildSort(zähler), 12) = nächsterTakt
+                                            If notenLage > NotenPosMax Then
+                                                notenLage = NotenPosMax
+                                                BildNotenBild(BildSort(zähler), 12) = taktZeile
                                             End If
                                             ' Entries with nonzero column 5 get the table Y plus
                                             ' 1; those in the other branch get the table Y itself.
@@ -334,9 +333,9 @@ Module ScanKorrekturen
                                         ' keep their place.
                                         If BildNotenBild(BildSort(zähler), 4) <= 1 And BildNotenBild(BildSort(zähler), 4) >= -2 Then       'normale Note, keine triolische
                                             notenLage = notenLage + 7
-                                            If notenLage > 21 Then
-                                                notenLage = 21
-                                                BildNotenBild(BildSort(zähler), 12) = nächsterTakt
+                                            If notenLage > NotenPosMax Then
+                                                notenLage = NotenPosMax
+                                                BildNotenBild(BildSort(zähler), 12) = taktZeile
                                             End If
                                             BildNotenBild(BildSort(zähler), 3) = CInt(BildNotenPosY(notenLage))
                                             BildNotenBild(BildSort(zähler), 6) = BildNotenMidi(notenLage)
@@ -354,7 +353,7 @@ Module ScanKorrekturen
                             ' neueZeile stops growing at 2000, so from there on further markers
                             ' overwrite that row.
                             If neueZeile < 2000 Then neueZeile = neueZeile + 1
-                            BildNotenBild(neueZeile, 1) = nächsterTakt
+                            BildNotenBild(neueZeile, 1) = taktZeile
                             BildNotenBild(neueZeile, 2) = zeichenX
                             BildNotenBild(neueZeile, 3) = 40
                             BildNotenBild(neueZeile, 4) = 56
@@ -563,7 +562,7 @@ Module ScanKorrekturen
         Dim zeile2 As Integer
         Dim zähler As Integer
         Dim raster As Integer
-        Dim vorzeichenU As Boolean = False
+        Dim noteGefunden As Boolean = False
 
         ' Example: an accidental at X 200, position 8, stays when a note at position 8 sits at X
         ' 222, 22 away. With the note at X 235, 35 away, it is deleted.
@@ -574,7 +573,7 @@ Module ScanKorrekturen
                 If BildNotenBild(BildSort(zeile2), 5) = 0 Then 'Keine triolische Note
                     Select Case BildNotenBild(BildSort(zeile2), 4)
                         Case -2, -1, 1            'Vorzeichen
-                            vorzeichenU = False
+                            noteGefunden = False
                             ' The look-ahead window is fixed at four sorted rows and does not
                             ' check deletion or line of those rows.
                             For zähler = zeile2 + 1 To zeile2 + 4
@@ -583,14 +582,14 @@ Module ScanKorrekturen
                                         Case 2 To 32
                                             If Math.Abs(BildNotenBild(BildSort(zeile2), 2) - BildNotenBild(BildSort(zähler), 2)) < raster Then
                                                 If BildNotenBild(BildSort(zeile2), 7) = BildNotenBild(BildSort(zähler), 7) Then
-                                                    vorzeichenU = True
+                                                    noteGefunden = True
                                                 End If
                                             End If
                                     End Select
                                 End If
                             Next
                             ' Deleting means setting column 1 to 0; every pass skips such rows.
-                            If Not vorzeichenU Then BildNotenBild(BildSort(zeile2), 1) = 0
+                            If Not noteGefunden Then BildNotenBild(BildSort(zeile2), 1) = 0
                     End Select
                 End If
             End If
@@ -609,16 +608,16 @@ Module ScanKorrekturen
     Public Sub StimmenBestimmen()
         Dim zeile1 As Integer
         Dim zeile2 As Integer
-        Dim zeile2OK2 As Integer
+        Dim stapelEnde As Integer
         Dim max As Integer
         Dim maxLag As Integer
-        Dim unVariable As Integer
+        Dim xAbstand As Integer
         Dim Rasterwert As Integer
         Dim ergebnis As Boolean
         Dim aktuell As Integer
         Dim ueber As Integer
         Dim lage As Integer
-        Dim tStimme As Integer
+        Dim stapelX As Integer
 
         Rasterwert = 5
 
@@ -635,7 +634,7 @@ Module ScanKorrekturen
 
         'Doppelnoten Lage untereinander (Count KomponentenTriolen Achtel 2-3-4 Stimmen mit Trio 3)
         For zeile1 = 1 To BildNotenBildMax
-            tStimme = BildNotenBild(BildSort(zeile1), 2)
+            stapelX = BildNotenBild(BildSort(zeile1), 2)
             If BildNotenBild(BildSort(zeile1), 1) > 0 Then
                 If BildNotenBild(BildSort(zeile1), 5) <> 0 Then
                     If BildNotenBild(BildSort(zeile1), 4) > 1 And BildNotenBild(BildSort(zeile1), 4) < 33 Then
@@ -643,18 +642,18 @@ Module ScanKorrekturen
                             ergebnis = False
                             ' The stack scan starts at the entry itself and stops at the first
                             ' live row with column 5 at 0. Entries farther than 5 units away are
-                            ' skipped without ending it, and zeile2OK2 ends at the last matching
+                            ' skipped without ending it, and stapelEnde ends at the last matching
                             ' row.
                             For zeile2 = zeile1 To BildNotenBildMax + 1
                                 If BildNotenBild(BildSort(zeile2), 1) > 0 Then
                                     If BildNotenBild(BildSort(zeile2), 5) <> 0 Then
-                                        unVariable = Math.Abs(BildNotenBild(BildSort(zeile2), 2) - tStimme)
+                                        xAbstand = Math.Abs(BildNotenBild(BildSort(zeile2), 2) - stapelX)
                                         ' Example: entries at X 300, 302 and 304 all lie within 5
                                         ' of 300 and form one stack; an entry at X 306 does not
                                         ' join it.
-                                        If unVariable <= Rasterwert Then          'Rasterwert
+                                        If xAbstand <= Rasterwert Then          'Rasterwert
                                             BildNotenBild(BildSort(zeile2), 10) = -1
-                                            zeile2OK2 = zeile2
+                                            stapelEnde = zeile2
                                             ergebnis = True
                                         End If
                                     Else
@@ -671,7 +670,7 @@ Module ScanKorrekturen
                                 Do                     'Höchste Note in der Notenstimme finden
                                     maxLag = 0
                                     ueber = 0
-                                    For zeile2 = zeile1 To zeile2OK2
+                                    For zeile2 = zeile1 To stapelEnde
                                         If BildNotenBild(BildSort(zeile2), 10) = -1 Then
                                             lage = BildNotenBild(BildSort(zeile2), 7)
                                             If lage > maxLag Then
@@ -713,9 +712,9 @@ Module ScanKorrekturen
                                 ' member, skipped ones included. When it is above 1, every row in
                                 ' that span is marked with it, which stops them from starting a
                                 ' new stack; a single entry keeps the 1 written above.
-                                max = zeile2OK2 - zeile1 + 1
+                                max = stapelEnde - zeile1 + 1
                                 If max > 1 Then
-                                    For zeile2 = zeile1 To zeile2OK2
+                                    For zeile2 = zeile1 To stapelEnde
                                         BildNotenBild(BildSort(zeile2), 10) = max
                                     Next
                                 End If
@@ -735,18 +734,18 @@ Module ScanKorrekturen
     ''' totals replace the previous ones.
     ''' </summary>
     Public Sub StimmenZählen()
-        Dim zOpt As Integer
+        Dim zeile1 As Integer
         Dim aktuell As Integer
 
         BildAnzahlStimme1 = 0
         BildAnzahlStimme2 = 0
         BildAnzahlStimme3Plus = 0
 
-        For zOpt = 1 To BildNotenBildMax
-            If BildNotenBild(BildSort(zOpt), 1) > 0 Then
-                If BildNotenBild(BildSort(zOpt), 5) <> 0 Then
-                    If BildNotenBild(BildSort(zOpt), 4) > 1 And BildNotenBild(BildSort(zOpt), 4) < 33 Then
-                        aktuell = BildNotenBild(BildSort(zOpt), 9)
+        For zeile1 = 1 To BildNotenBildMax
+            If BildNotenBild(BildSort(zeile1), 1) > 0 Then
+                If BildNotenBild(BildSort(zeile1), 5) <> 0 Then
+                    If BildNotenBild(BildSort(zeile1), 4) > 1 And BildNotenBild(BildSort(zeile1), 4) < 33 Then
+                        aktuell = BildNotenBild(BildSort(zeile1), 9)
                         Select Case aktuell
                             Case 1
                                 BildAnzahlStimme1 = BildAnzahlStimme1 + 1
@@ -772,7 +771,7 @@ Module ScanKorrekturen
         Dim zeile1 As Integer
         Dim zeile2 As Integer
         Dim aktuell As Integer
-        Dim akk As Integer
+        Dim vorzeichenWert As Integer
         Dim zwischen As Integer
         Dim lage As Integer
         Dim aktuell2 As Integer
@@ -780,7 +779,7 @@ Module ScanKorrekturen
         ' Rows 1 to 20 of neuerinhalt hold the line, X, value code and staff position of each
         ' re-created entry.
         Dim neuerinhalt(20, 4) As Integer  ' bis zu 20 Akkorde und 4 Inhalten
-        Dim goH As Integer
+        Dim notenLage As Integer
 
         'Höhere Noten bis zu 2 Stimmen bis Takstrich wegnehmen (Reduzierung bei normalen und dekadischen)
         For zeile2 = 1 To BildNotenBildMax
@@ -796,8 +795,8 @@ Module ScanKorrekturen
                                 If BildNotenBild(BildSort(aktuell), 4) >= -2 And BildNotenBild(BildSort(aktuell), 4) <= 1 Then
                                     If BildNotenBild(BildSort(aktuell), 7) = BildNotenBild(BildSort(zeile2), 7) Then
                                         If Math.Abs(BildNotenBild(BildSort(aktuell), 2) - BildNotenBild(BildSort(zeile2), 2)) < 20 Then
-                                            goH = BildNotenBild(BildSort(aktuell), 7)
-                                            akk = BildNotenBild(BildSort(aktuell), 4)
+                                            notenLage = BildNotenBild(BildSort(aktuell), 7)
+                                            vorzeichenWert = BildNotenBild(BildSort(aktuell), 4)
                                             BildNotenBild(BildSort(aktuell), 1) = 0
                                             ' Searches forward for the next live voice 1 or 2
                                             ' entry at the same position. A live row with column 5
@@ -807,7 +806,7 @@ Module ScanKorrekturen
                                                 If BildNotenBild(BildSort(zeile1), 1) > 0 Then
                                                     If BildNotenBild(BildSort(zeile1), 5) <> 0 Then     'triolische Note
                                                         If BildNotenBild(BildSort(zeile1), 9) <= 2 Then
-                                                            If BildNotenBild(BildSort(zeile1), 7) = goH Then
+                                                            If BildNotenBild(BildSort(zeile1), 7) = notenLage Then
                                                                 lage = BildNotenBild(BildSort(zeile1), 2)
                                                                 ' anzahl stops at 20, so any further entry
                                                                 ' overwrites record 20.
@@ -816,8 +815,8 @@ Module ScanKorrekturen
                                                                 ' Placed 12 units left of the receiving note: a note
                                                                 ' at X 260 gets the value at X 248.
                                                                 neuerinhalt(anzahl, 2) = lage - 12
-                                                                neuerinhalt(anzahl, 3) = akk
-                                                                neuerinhalt(anzahl, 4) = goH
+                                                                neuerinhalt(anzahl, 3) = vorzeichenWert
+                                                                neuerinhalt(anzahl, 4) = notenLage
                                                                 Exit For
                                                             End If
                                                         End If
@@ -848,14 +847,14 @@ Module ScanKorrekturen
                 ' are visited after all sorted rows until the next sort. Y comes from
                 ' ScannerNotenPosY for the staff position, and the voice is 0.
                 aktuell2 = BildNotenBildMax + aktuell                  'Akzidentierte Note übernehmen
-                goH = neuerinhalt(aktuell, 4)
+                notenLage = neuerinhalt(aktuell, 4)
                 BildNotenBild(aktuell2, 1) = neuerinhalt(aktuell, 1)
                 BildNotenBild(aktuell2, 2) = neuerinhalt(aktuell, 2)
-                BildNotenBild(aktuell2, 3) = ScannerNotenPosY(goH)
+                BildNotenBild(aktuell2, 3) = ScannerNotenPosY(notenLage)
                 BildNotenBild(aktuell2, 4) = neuerinhalt(aktuell, 3)
                 BildNotenBild(aktuell2, 5) = 0
                 BildNotenBild(aktuell2, 6) = 0
-                BildNotenBild(aktuell2, 7) = goH
+                BildNotenBild(aktuell2, 7) = notenLage
                 BildNotenBild(aktuell2, 9) = 0
                 BildSort(aktuell2) = aktuell2
             Next
@@ -928,81 +927,80 @@ Module ScanKorrekturen
     ''' <summary>
     ''' Derives a time signature code for each sheet line from its bar totals. At each bar line it
     ''' sums values 2 to 32 in the bar twice, once for voice 1 and once for voice 2, with voice 0
-    ''' counted in both. Every nonzero total goes into valeurVect. When a live row lies on a higher
+    ''' counted in both. Every nonzero total goes into taktSummen. When a live row lies on a higher
     ''' line, or after the last row, the finished line's totals are sorted into six ranges, and
     ''' the most frequent range picks a code for BildTaktart.
     ''' </summary>
     Public Sub TaktArtBestätigen()
-        Dim ngt As Integer
+        Dim bereich As Integer
         Dim zeile1 As Integer
         Dim zeileAktuell As Integer
         Dim zeileBis As Integer
         Dim zeile2 As Integer
-        Dim restoration As Integer
-        Dim helpr(6) As Integer
-        Dim valeurVect(40) As Integer
+        Dim höchsteAnzahl As Integer
+        Dim bereichAnzahl(6) As Integer
+        Dim taktSummen(40) As Integer
         Dim taktart As Integer
         Dim aktuellerWert As Integer
         Dim alter As Integer
         Dim neuer As Integer
-        Dim auxi As Integer
+        Dim zeileNr As Integer
         Dim tempi As Integer
         Dim resultat As Integer
         Dim taktAnsich As Boolean
-        Dim maximum As Boolean
+        Dim tabellenEnde As Boolean
 
         ' alter is the line being collected, neuer the first row of the current bar, and zeile2
-        ' the next free slot in valeurVect.
+        ' the next free slot in taktSummen.
         alter = 1
         neuer = 1
         zeile2 = 1
-        maximum = False
+        tabellenEnde = False
 
 
-        ' One pass past the last row: there auxi is pushed one past the current line so that the
+        ' One pass past the last row: there zeileNr is pushed one past the current line so that the
         ' final line is evaluated too, after its last bar was summed.
         For zeile1 = 1 To BildNotenBildMax + 1
-            If zeile1 = BildNotenBildMax + 1 Then maximum = True         'alles in einen Takt bringen
-            If BildNotenBild(BildSort(zeile1), 1) > 0 Or maximum Then
-                If maximum Then                                       'Wenn ENDE erreicht wurde
-                    auxi = auxi + 1
+            If zeile1 = BildNotenBildMax + 1 Then tabellenEnde = True         'alles in einen Takt bringen
+            If BildNotenBild(BildSort(zeile1), 1) > 0 Or tabellenEnde Then
+                If tabellenEnde Then                                       'Wenn ENDE erreicht wurde
+                    zeileNr = zeileNr + 1
                 Else                                                  'wenn nicht ENDE
-                    auxi = BildNotenBild(BildSort(zeile1), 1)
+                    zeileNr = BildNotenBild(BildSort(zeile1), 1)
                 End If
-                If auxi > alter Then
-                    Array.Clear(helpr, 0, helpr.Length)
+                If zeileNr > alter Then
+                    Array.Clear(bereichAnzahl, 0, bereichAnzahl.Length)
                     taktAnsich = False
                     ' zeile2 is one past the last stored total, so the extra slot holds 0 and
                     ' falls in no range.
                     For tempi = 1 To zeile2
-                        ngt = valeurVect(tempi)
-                        Select Case ngt
+                        Select Case taktSummen(tempi)
                             ' Select Case takes the first matching range, so a total of 34 counts
                             ' for range 3 and never for range 5, which in effect covers 35 to 38.
                             Case 15 To 17
-                                helpr(1) = helpr(1) + 1            'Takt (4)
+                                bereichAnzahl(1) = bereichAnzahl(1) + 1            'Takt (4)
                             Case 22 To 26
-                                helpr(2) = helpr(2) + 1            'Takt (8)
+                                bereichAnzahl(2) = bereichAnzahl(2) + 1            'Takt (8)
                             Case 30 To 34
-                                helpr(3) = helpr(3) + 1            'Takt (12)
+                                bereichAnzahl(3) = bereichAnzahl(3) + 1            'Takt (12)
                             Case 11 To 13
-                                helpr(4) = helpr(4) + 1            'Takt (3)
+                                bereichAnzahl(4) = bereichAnzahl(4) + 1            'Takt (3)
                             Case 34 To 38
-                                helpr(5) = helpr(5) + 1            'Takt (9)
+                                bereichAnzahl(5) = bereichAnzahl(5) + 1            'Takt (9)
                             Case 42 To 56
-                                helpr(6) = helpr(6) + 1            'Takt (15)
+                                bereichAnzahl(6) = bereichAnzahl(6) + 1            'Takt (15)
                         End Select
                     Next
 
-                    restoration = 0
+                    höchsteAnzahl = 0
                     taktart = 0                   ' Taktart wird festgelegt
                     resultat = 0
                     ' The strict comparison keeps the lowest range number on ties; with no totals
                     ' in any range taktart and resultat stay 0, and the line gets 11.
-                    For ngt = 1 To 6
-                        If helpr(ngt) > restoration Then     'Der grösste die ganze Serie muss sein
-                            restoration = helpr(ngt)
-                            taktart = ngt
+                    For bereich = 1 To 6
+                        If bereichAnzahl(bereich) > höchsteAnzahl Then     'Der grösste die ganze Serie muss sein
+                            höchsteAnzahl = bereichAnzahl(bereich)
+                            taktart = bereich
                         End If
                     Next
 
@@ -1046,7 +1044,7 @@ Module ScanKorrekturen
                         ' 100, so a good enough match stores 11. The match is good enough when the
                         ' winning range holds about half the slots or more. Example: three totals
                         ' of 24 give zeile2 4, and |4 - 3| = 1 is within 2.
-                        If Math.Abs(zeile2 - helpr(taktart)) <= zeile2 / 2 Then            'Vergleich von aktuellem Takt mit der richtigen Taktart
+                        If Math.Abs(zeile2 - bereichAnzahl(taktart)) <= zeile2 / 2 Then            'Vergleich von aktuellem Takt mit der richtigen Taktart
                             If resultat < 100 Then
                                 BildTaktart(alter) = resultat
                             Else
@@ -1071,9 +1069,9 @@ Module ScanKorrekturen
 
                     ' Totals are cleared so the next line starts empty. neuer is not reset, so
                     ' notes after a line's last bar line count toward the next bar.
-                    Array.Clear(valeurVect, 0, valeurVect.Length)
+                    Array.Clear(taktSummen, 0, taktSummen.Length)
 
-                    alter = auxi
+                    alter = zeileNr
                     zeile2 = 1
                 End If
                 ' Only bar lines close a bar; zeileBis is the bar line's row in both branches.
@@ -1092,20 +1090,20 @@ Module ScanKorrekturen
                             If BildNotenBild(BildSort(zeileAktuell), 1) > 0 Then
                                 If BildNotenBild(BildSort(zeileAktuell), 4) > 1 And BildNotenBild(BildSort(zeileAktuell), 4) < 33 Then    'nur Noten und Pausen
                                     If BildNotenBild(BildSort(zeileAktuell), 9) = 0 Or BildNotenBild(BildSort(zeileAktuell), 9) = aktuellerWert Then      'Notenstimme
-                                        valeurVect(zeile2) = valeurVect(zeile2) + BildNotenBild(BildSort(zeileAktuell), 4)
+                                        taktSummen(zeile2) = taktSummen(zeile2) + BildNotenBild(BildSort(zeileAktuell), 4)
                                     End If
 
                                 End If
                             End If
                         Next
-                        If valeurVect(zeile2) > 0 Then zeile2 = zeile2 + 1
+                        If taktSummen(zeile2) > 0 Then zeile2 = zeile2 + 1
                     Next aktuellerWert
                     neuer = zeileBis + 1
                 End If
             End If
         Next
 
-        For zeile1 = 2 To 9              'Zeile 1 bis 9 dürfen keine freie Taktart haben
+        For zeile1 = 2 To ZeilenMax              'Zeile 1 bis 9 dürfen keine freie Taktart haben
             If BildTaktart(zeile1) = 0 Then BildTaktart(zeile1) = BildTaktart(zeile1 - 1)
         Next
     End Sub
@@ -1122,14 +1120,13 @@ Module ScanKorrekturen
         Dim zeile3 As Integer
         Dim zeileLetzter As Integer
         Dim zeileAktueller As Integer
-        Dim vorheParNote(3) As Integer
-        Dim dauerNotenparameter(3) As Integer
-        Dim lage(3) As Integer
-        Dim goMa(3) As Integer
+        Dim anzahl(3) As Integer
+        Dim tiefsteLage(3) As Integer
+        Dim höchsteLage(3) As Integer
+        Dim summe(3) As Integer
         Dim durchschnitt(3) As Integer
-        Dim gesamtgoMi As Integer
-        Dim gesamtNotenparameter As Integer
-        Dim rastervarieusProzent As Single = 1.6
+        Dim gesamtDurchschnitt As Integer
+        Dim gesamtAnzahl As Integer
 
         zeileLetzter = 1
 
@@ -1139,15 +1136,15 @@ Module ScanKorrekturen
                 If BildNotenBild(BildSort(zeile1), 4) = 103 Or zeile1 = BildNotenBildMax Then 'Neuer Takt jetzt!!
                     zeileAktueller = zeile1         'nicht überschreiten !!
 
-                    Array.Clear(vorheParNote, 0, vorheParNote.Length)        'Zählen der Anzahl
-                    Array.Clear(goMa, 0, goMa.Length)        'Summe
+                    Array.Clear(anzahl, 0, anzahl.Length)        'Zählen der Anzahl
+                    Array.Clear(summe, 0, summe.Length)        'Summe
                     Array.Clear(durchschnitt, 0, durchschnitt.Length)        'Durchschnitt
-                    Array.Clear(lage, 0, lage.Length)        'Ober
+                    Array.Clear(höchsteLage, 0, höchsteLage.Length)        'Ober
 
                     ' Lowest positions start at 100 so that the first entry in a class replaces
                     ' them.
                     For zeile2 = 1 To 3
-                        dauerNotenparameter(zeile2) = 100        'Unter
+                        tiefsteLage(zeile2) = 100        'Unter
                     Next
 
                     For zeile2 = zeileLetzter To zeileAktueller
@@ -1165,10 +1162,10 @@ Module ScanKorrekturen
                                         zeile3 = 3
                                 End Select
                                 If zeile3 > 0 Then
-                                    vorheParNote(zeile3) = vorheParNote(zeile3) + 1
-                                    goMa(zeile3) = goMa(zeile3) + BildNotenBild(BildSort(zeile2), 7)
-                                    If BildNotenBild(BildSort(zeile2), 7) < dauerNotenparameter(zeile3) Then dauerNotenparameter(zeile3) = BildNotenBild(BildSort(zeile2), 7)
-                                    If BildNotenBild(BildSort(zeile2), 7) > lage(zeile3) Then lage(zeile3) = BildNotenBild(BildSort(zeile2), 7)
+                                    anzahl(zeile3) = anzahl(zeile3) + 1
+                                    summe(zeile3) = summe(zeile3) + BildNotenBild(BildSort(zeile2), 7)
+                                    If BildNotenBild(BildSort(zeile2), 7) < tiefsteLage(zeile3) Then tiefsteLage(zeile3) = BildNotenBild(BildSort(zeile2), 7)
+                                    If BildNotenBild(BildSort(zeile2), 7) > höchsteLage(zeile3) Then höchsteLage(zeile3) = BildNotenBild(BildSort(zeile2), 7)
                                 End If
                             End If
                         End If
@@ -1176,14 +1173,14 @@ Module ScanKorrekturen
                     For zeile2 = 1 To 3
                         ' CInt rounds halves to the even neighbour: positions 7 and 8 average 7.5
                         ' and give 8, while positions 6 and 7 give 6.
-                        If vorheParNote(zeile2) > 0 Then durchschnitt(zeile2) = CInt(goMa(zeile2) / vorheParNote(zeile2))
+                        If anzahl(zeile2) > 0 Then durchschnitt(zeile2) = CInt(summe(zeile2) / anzahl(zeile2))
                     Next
 
-                    gesamtgoMi = 0
-                    gesamtNotenparameter = vorheParNote(1) + vorheParNote(2) + vorheParNote(3)
+                    gesamtDurchschnitt = 0
+                    gesamtAnzahl = anzahl(1) + anzahl(2) + anzahl(3)
                     ' Guarded so that a bar with no counted entry leaves the overall average at 0
                     ' instead of dividing by zero.
-                    If gesamtNotenparameter > 0 Then gesamtgoMi = CInt((goMa(1) + goMa(2) + goMa(3)) / gesamtNotenparameter)
+                    If gesamtAnzahl > 0 Then gesamtDurchschnitt = CInt((summe(1) + summe(2) + summe(3)) / gesamtAnzahl)
 
                     For zeile2 = zeileLetzter To zeileAktueller
                         If BildNotenBild(BildSort(zeile1), 1) > 0 Then
@@ -1212,8 +1209,7 @@ Module ScanKorrekturen
             If BildNotenBild(BildSort(zeile1), 1) > 0 Then
                 If BildNotenBild(BildSort(zeile1), 5) <> 0 Then
                     aktuell = BildNotenBild(BildSort(zeile1), 1)
-                    ' Codes without a case keep the limit 32. 34 + 34 is 68, which therefore
-                    ' shares the limit 24 with 34.
+                    ' Codes without a case keep the limit 32. 68 shares the limit 24 with 34.
                     obergrenze = 32
                     Select Case BildTaktart(aktuell)
                         Case 24
@@ -1222,7 +1218,7 @@ Module ScanKorrekturen
                             obergrenze = 24
                         Case 38
                             obergrenze = 12
-                        Case 34 + 34
+                        Case 68
                             obergrenze = 24
                     End Select
                     If BildNotenBild(BildSort(zeile1), 4) > obergrenze Then    'TaktWert ist erreicht/ überschritten !!!
@@ -1248,7 +1244,7 @@ Module ScanKorrekturen
         Dim zeileLetzter As Integer
         Dim zeileAktuller As Integer
         Dim taktwertGemessen As Integer
-        Dim taktwertWing As Integer
+        Dim taktwertSoll As Integer
         Dim zählerNoteAnzahlStimme As Integer
         Dim spcParameter(30, 2) As Integer
         Dim spcAfter(30) As Integer
@@ -1272,25 +1268,25 @@ Module ScanKorrekturen
                         aktuellNoteParamet = BildTaktart(BildNotenBild(BildSort(zeile1), 1))
                         Select Case aktuellNoteParamet
                             Case 38
-                                taktwertWing = 12
+                                taktwertSoll = 12
                             Case 24
-                                taktwertWing = 16
+                                taktwertSoll = 16
                             Case 34, 68
-                                taktwertWing = 24
+                                taktwertSoll = 24
                             Case 44
-                                taktwertWing = 32
+                                taktwertSoll = 32
                             Case 98
-                                taktwertWing = 36
+                                taktwertSoll = 36
                             Case 32, 64
-                                taktwertWing = 48
+                                taktwertSoll = 48
                             Case 11
-                                taktwertWing = 100
+                                taktwertSoll = 100
                         End Select
                     ' A bar line closes the bar, and unterschied is the measured total minus the
                     ' expected one.
                     Case 103
                         zeileAktuller = zeile1
-                        unterschied = taktwertGemessen - taktwertWing
+                        unterschied = taktwertGemessen - taktwertSoll
                         ' A bar whose range starts at row 1 is left unchanged, because
                         ' zeileLetzter is still 1 there.
                         If zeileLetzter > 1 And unterschied <> 0 Then
@@ -1421,7 +1417,7 @@ Module ScanKorrekturen
         Dim zeileAktueller As Integer
         Dim note As Integer
         Dim aktuelleStimme As Integer
-        Dim letztStimmeIn As Integer
+        Dim taktSumme As Integer
         Dim taktwert As Integer
         Dim xTakt As Integer
 
@@ -1438,10 +1434,10 @@ Module ScanKorrekturen
             Select Case note
                 Case 2 To 32                                                     'Noten und Pausen
                     If aktuelleStimme < 2 Then                                  '1.+ Stimme
-                        letztStimmeIn = letztStimmeIn + note
+                        taktSumme = taktSumme + note
                     End If
                 Case 103
-                    letztStimmeIn = 0
+                    taktSumme = 0
             End Select
             ' The current row is the last on its line when the next sorted row has a higher line
             ' number.
@@ -1465,9 +1461,9 @@ Module ScanKorrekturen
                 End Select
                 ' Example: on a code 34 line, 8, 8, 8 after the last bar line total 24, so a bar
                 ' line is added at X 690.
-                If letztStimmeIn = taktwert Then
+                If taktSumme = taktwert Then
                     TaktstrichEinfügen(zeileAktueller, xTakt)
-                    letztStimmeIn = 0
+                    taktSumme = 0
                 End If
             End If
         Next
