@@ -442,10 +442,10 @@ Partial Friend Class frmZither
 		Dim NotenFeldAufZeiger_y As Integer
 		Dim z As Integer
 		Dim RasterZeile As Integer
-		Dim RasterZeileAbstand As Integer
-		Dim RasterZeileAktuell As Integer
+		Dim FangAbstand As Integer
+		Dim AbstandMin As Integer
 		
-		RasterZeileAbstand = 10
+		FangAbstand = 10
 		' Converts panel pixels to sheet units, e.g. X 250 with VGFaktor 2 and margin 20 gives
 		' 105.
 		NotenFeldAufZeiger_x = CInt(e.X / VGFaktor - NotenBlattLinkerRand)
@@ -453,22 +453,22 @@ Partial Friend Class frmZither
 		
 		' Any of the three rows closer than 1000 wins, so the nearest visible row is always
 		' picked.
-		RasterZeileAktuell = 1000
+		AbstandMin = 1000
 		
 		If pBildGefunden > 0 Then
 			
 			' Only the three rows from ObersteZeile are searched.
 			For z = ObersteZeile To ObersteZeile + 2
-				If System.Math.Abs(ZeileY(z) - NotenFeldAufZeiger_y) < RasterZeileAktuell Then
-					RasterZeileAktuell = System.Math.Abs(ZeileY(z) - NotenFeldAufZeiger_y)
+				If System.Math.Abs(ZeileY(z) - NotenFeldAufZeiger_y) < AbstandMin Then
+					AbstandMin = System.Math.Abs(ZeileY(z) - NotenFeldAufZeiger_y)
 					RasterZeile = z
 				End If
 			Next z
 			
-			If System.Math.Abs(NotenFeldAufZeiger_x - NotenBild(pBildGefunden, 2)) < RasterZeileAbstand Then
+			If System.Math.Abs(NotenFeldAufZeiger_x - NotenBild(pBildGefunden, 2)) < FangAbstand Then
 				' The note's stored y is relative to its row, so the row's Y is added before
 				' comparing.
-				If System.Math.Abs(NotenBild(pBildGefunden, 3) + ZeileY(RasterZeile) - NotenFeldAufZeiger_y) < RasterZeileAbstand Then
+				If System.Math.Abs(NotenBild(pBildGefunden, 3) + ZeileY(RasterZeile) - NotenFeldAufZeiger_y) < FangAbstand Then
 					NotenBild(pBildGefunden, 1) = 0
 					Call NotenbildGelöschtesEntfernen()
 					' Reset because the index is no longer valid after the deleted entry is
