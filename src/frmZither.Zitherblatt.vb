@@ -448,8 +448,8 @@ Partial Friend Class frmZither
 		FangAbstand = 10
 		' Converts panel pixels to sheet units, e.g. X 250 with VGFaktor 2 and margin 20 gives
 		' 105.
-		NotenFeldAufZeiger_x = CInt(e.X / VGFaktor - NotenBlattLinkerRand)
-		NotenFeldAufZeiger_y = CInt(e.Y / VGFaktor)
+		NotenFeldAufZeiger_x = e.X / VGFaktor - NotenBlattLinkerRand
+		NotenFeldAufZeiger_y = e.Y / VGFaktor
 		
 		' Any of the three rows closer than 1000 wins, so the nearest visible row is always
 		' picked.
