@@ -37,7 +37,7 @@ Partial Friend Class frmZither
         Dim wY, pPos As Short
         Dim pNote, pZeile As Short
         Dim MitteY As Integer
-        Dim pMitteMin As Boolean
+        Dim PositionGefunden As Boolean
         Dim NotenEinfügen As Boolean
 
 
@@ -528,7 +528,7 @@ Partial Friend Class frmZither
                     pNote = 0
                     pZeile = 0
                     pPos = 1000
-                    pMitteMin = False
+                    PositionGefunden = False
 
                     If pZeichenGefunden > 0 Then pZeichen = ZeichenQuelleWert(pZeichenGefunden)
                     ' If both a palette symbol and a sheet entry are set, the sheet entry's value
@@ -555,7 +555,7 @@ Partial Friend Class frmZither
                                 pZeile = wY
 
                                 If pPos < NotenLinienAbstand / 2 Then
-                                    pMitteMin = True
+                                    PositionGefunden = True
                                     MitteY = NotenPosY(pNote)
                                     ' Exit For leaves only the position loop. Because pPos carries
                                     ' over, a later line can still replace the match if it is
@@ -579,7 +579,7 @@ Partial Friend Class frmZither
 
                                     MitteY = NotenPosY(10)
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -590,7 +590,7 @@ Partial Friend Class frmZither
 
                                     MitteY = -NotenPosY(0) + 3
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -601,7 +601,7 @@ Partial Friend Class frmZither
 
                                     MitteY = NotenPosY(0)
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -612,7 +612,7 @@ Partial Friend Class frmZither
 
                                     MitteY = NotenPosY(0) + 8
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -623,7 +623,7 @@ Partial Friend Class frmZither
 
                                     MitteY = NotenPosY(0) + 8
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -635,7 +635,7 @@ Partial Friend Class frmZither
 
                                     MitteY = -NotenPosY(0) - 6
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -646,7 +646,7 @@ Partial Friend Class frmZither
 
                                     MitteY = -NotenPosY(0)
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -657,7 +657,7 @@ Partial Friend Class frmZither
 
                                     MitteY = NotenPosY(0)
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -668,7 +668,7 @@ Partial Friend Class frmZither
 
                                     MitteY = NotenPosY(0) + 19
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -681,7 +681,7 @@ Partial Friend Class frmZither
                                     ' Integer rounds halves to even, e.g. -20 - 4.5 becomes -24.
                                     MitteY = -NotenPosY(0) - NotenLinienAbstand / 2
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -692,7 +692,7 @@ Partial Friend Class frmZither
 
                                     MitteY = -NotenPosY(0) - NotenLinienAbstand / 2
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -703,7 +703,7 @@ Partial Friend Class frmZither
 
                                     MitteY = -NotenPosY(0) + 5
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -714,7 +714,7 @@ Partial Friend Class frmZither
 
                                     MitteY = -NotenPosY(0) - NotenLinienAbstand / 2
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -727,7 +727,7 @@ Partial Friend Class frmZither
                                     ' anywhere within six line spacings.
                                     MitteY = pPosY - ZeileY(wY)
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -742,7 +742,7 @@ Partial Friend Class frmZither
 
                     If pZeichenGefunden > 0 Then
 
-                        If pMitteMin Then
+                        If PositionGefunden Then
 
                             NotenBild(pNotenBild, 1) = pZeile
                             ' Symbols are clamped to the line but, unlike notes, not snapped to
@@ -815,7 +815,7 @@ Partial Friend Class frmZither
 
                         Else
 
-                            If pMitteMin Then
+                            If PositionGefunden Then
 
                                 NotenBild(pBildGefunden, 1) = pZeile
                                 If pPosX + 2 > NotenLinienLänge - NotenBlattLinkerRand Then pPosX = NotenLinienLänge - NotenBlattLinkerRand - 1
