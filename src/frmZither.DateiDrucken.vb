@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports System.Drawing.Printing
-Imports System.Windows.Forms.Keys
 Partial Friend Class frmZither
 	Inherits System.Windows.Forms.Form
 
