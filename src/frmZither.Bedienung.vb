@@ -1,8 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports VB = Microsoft.VisualBasic
-Imports System.Drawing.Printing
-Imports System.Drawing.Drawing2D
 Partial Friend Class frmZither
 	Inherits System.Windows.Forms.Form
 

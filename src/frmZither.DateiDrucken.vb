@@ -1,7 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports VB = Microsoft.VisualBasic
-Imports System.Drawing.Printing
 Partial Friend Class frmZither
 	Inherits System.Windows.Forms.Form
 

@@ -1,12 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports VB = Microsoft.VisualBasic
-Imports System.Drawing.Drawing2D
-Imports System.Drawing.Imaging
-Imports System.Drawing.Printing
-Imports System.IO
-
 Partial Friend Class frmZither
 	Inherits System.Windows.Forms.Form
     Public WithEvents panNotenblatt As System.Windows.Forms.Panel

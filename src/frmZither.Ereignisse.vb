@@ -1,5 +1,4 @@
 Imports System.Math
-Imports WMPLib
 
 Partial Friend Class frmZither
 	Inherits System.Windows.Forms.Form

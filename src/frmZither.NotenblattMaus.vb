@@ -1,9 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System
-
-Imports System.Resources
 Imports System.Math
 
 Partial Friend Class frmZither

@@ -1,7 +1,4 @@
 Imports System.IO
-Imports System.Drawing.Drawing2D
-Imports System.Drawing.Printing
-Imports System.Math
 Partial Friend Class frmZither
     Inherits System.Windows.Forms.Form
 

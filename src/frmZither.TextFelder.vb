@@ -1,8 +1,3 @@
-Imports System.Math
-Imports System.IO.File
-Imports Microsoft.VisualBasic.FileIO
-
-
 Partial Friend Class frmZither
     Inherits System.Windows.Forms.Form
 

@@ -1,11 +1,4 @@
 Imports VB = Microsoft.VisualBasic
-Imports Microsoft.VisualBasic.FileIO
-Imports System.IO.Path
-Imports System.Drawing.Drawing2D
-Imports System.Drawing.Image
-Imports System.Drawing.Imaging
-Imports System.Drawing.Printing
-Imports System.Media
 Partial Friend Class frmZither
     Inherits System.Windows.Forms.Form
 

@@ -1,15 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports PdfSharp
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
-Imports AxWMPLib
-
-Imports System.Drawing.Text
-Imports System.Drawing.Drawing2D
-
-
 Partial Friend Class frmZither
 	Inherits System.Windows.Forms.Form
 
