@@ -279,7 +279,7 @@ ZitherBlattErsteStimme_:
     ''' when coming from "nein", so values set in a two-voice layout survive a redraw.
     ''' </summary>
     Private Sub mnuZitherBlattBeideStimmen_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuZitherBlattBeideStimmen.Click
-        Dim Zeile As Integer, saiteSave As Integer
+        Dim TF As Integer, saiteSave As Integer
 
         TextBearbeitenAktiv = False
         TrennLinieBearbeitenAktiv = False
@@ -316,15 +316,15 @@ ZitherBlattErsteStimme_:
         ' would read voice 2's last row instead.
         BeideStimmenyMitte = BlattDaten(pBlattDatenMax, 6) + AbstandStimme1Stimme2
         lblTitelStimme.Text = StimmeBezeichnung1 & "  *  " & TonartText & "  *  " & TaktartText & "  *  " & AkkordeUmschaltText & "  *  " & InstrumentNameZeile1(InstrumentNummer) & " " & InstrumentNameZeile2(InstrumentNummer)
-        ' A mode that differs from the file's clears the three text fields of row 1 to their
+        ' A mode that differs from the file's clears the three text fields of voice 1 to their
         ' default text and marks the file for saving under a new name. A matching mode clears that
         ' mark. A redraw from the panel controls (ZitherblattNeuAnordnen, no sender) keeps the
         ' placed text fields.
         If ZitherBeideStimmen <> ZitherBeideStimmenDatei Then
             If sender IsNot Nothing Then
-                For Zeile = 1 To 3
-                    TextFeldBelegt(1, Zeile) = 0
-                    TextFeldText(1, Zeile) = FeldStandartText(1, Zeile)
+                For TF = 1 To 3
+                    TextFeldBelegt(1, TF) = 0
+                    TextFeldText(1, TF) = FeldStandartText(1, TF)
                 Next
                 TextfelderRuhePosition()
             End If
