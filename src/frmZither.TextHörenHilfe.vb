@@ -108,8 +108,8 @@ Partial Friend Class frmZither
 
     Private Sub TextBox1_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TextBox1.TextChanged
         If ZitherBlattAktiv Then
-            ' Text is stored only while the zither sheet is active. TextBox1 to 3 fill row 1,
-            ' columns 1 to 3, and TextBox4 to 6 fill row 2.
+            ' Text is stored only while the zither sheet is active. TextBox1 to 3 fill voice 1,
+            ' fields 1 to 3, and TextBox4 to 6 fill voice 2.
             TextFeldText(1, 1) = TextBox1.Text
             DatenGeändert = True
         End If
