@@ -24,7 +24,6 @@ Partial Friend Class frmZither
         Dim s1 As String
         Dim s2 As String
         Dim s3 As String
-        Dim ZeichenZahl As Integer
         Dim WeitereSeite As Boolean
         Dim printFont As New Font("Arial", 10, FontStyle.Regular)
         Dim printFont12 As New Font("Arial", 12, FontStyle.Regular)
@@ -41,7 +40,6 @@ Partial Friend Class frmZither
         ' Only files written within the last StückListeMonate months are listed. The value 1000
         ' prints the header as "all".
         GrenzdatumStückliste = Dateidatum.AddMonths(-StückListeMonate)
-        ZeichenZahl = 49
         y = 4.5
         x = 16
         z = 10
