@@ -31,7 +31,7 @@ Partial Friend Class frmZither
         Dim pNeuX, pNeuY As Integer
         Dim pNoteAbstand, pZeichenAbstand As Integer
         Dim pZeichen As Short
-        Dim wY, pPos As Short
+        Dim wY, AbstandMin As Short
         Dim pNote, pZeile As Short
         Dim MitteY As Integer
         Dim PositionGefunden As Boolean
@@ -332,19 +332,19 @@ Partial Friend Class frmZither
 
                     pNote = 0
                     pZeile = 0
-                    pPos = 1000
+                    AbstandMin = 1000
 
                     ' Nearest-position search over the three visible lines. The strict < keeps the
-                    ' first of equal distances, that is the upper line and the lower index. pPos
+                    ' first of equal distances, that is the upper line and the lower index. AbstandMin
                     ' starts at 1000, so a click far from every line fails the half-spacing test
                     ' below.
                     For wY = ObersteZeile To ObersteZeile + 2
 
                         For y = 1 To NotenPosMax
 
-                            If Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pNoteAbstand) < pPos Then
+                            If Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pNoteAbstand) < AbstandMin Then
 
-                                pPos = Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pNoteAbstand)
+                                AbstandMin = Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pNoteAbstand)
                                 pNote = y
                                 pZeile = wY
 
@@ -358,7 +358,7 @@ Partial Friend Class frmZither
 
                         ' Only a click closer than half the line spacing snaps. The division is
                         ' floating, so a spacing of 9 accepts distances up to 4.
-                        If pPos < NotenLinienAbstand / 2 Then
+                        If AbstandMin < NotenLinienAbstand / 2 Then
 
                             If pPosX + NoteRadiusX + 2 > NotenLinienLänge - NotenBlattLinkerRand Then pPosX = NotenLinienLänge - NotenBlattLinkerRand - NoteRadiusX - 1
                             If pPosX < NotenAnfangX Then pPosX = NotenAnfangX
@@ -457,7 +457,7 @@ Partial Friend Class frmZither
                             NotenBild(pBildGefunden, 1) = 0
                             Call NotenbildGelöschtesEntfernen()
 
-                        ElseIf pPos < NotenLinienAbstand / 2 Then
+                        ElseIf AbstandMin < NotenLinienAbstand / 2 Then
 
                             If pPosX + NoteRadiusX + 2 > NotenLinienLänge - NotenBlattLinkerRand Then pPosX = NotenLinienLänge - NotenBlattLinkerRand - NoteRadiusX - 1
                             If pPosX < NotenAnfangX Then pPosX = NotenAnfangX
@@ -524,7 +524,7 @@ Partial Friend Class frmZither
 
                     pNote = 0
                     pZeile = 0
-                    pPos = 1000
+                    AbstandMin = 1000
                     PositionGefunden = False
 
                     If pZeichenGefunden > 0 Then pZeichen = ZeichenQuelleWert(pZeichenGefunden)
@@ -545,16 +545,16 @@ Partial Friend Class frmZither
                                     Continue For
                             End Select
 
-                            If Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pZeichenAbstand) < pPos Then
+                            If Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pZeichenAbstand) < AbstandMin Then
 
-                                pPos = Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pZeichenAbstand)
+                                AbstandMin = Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pZeichenAbstand)
                                 pNote = y
                                 pZeile = wY
 
-                                If pPos < NotenLinienAbstand / 2 Then
+                                If AbstandMin < NotenLinienAbstand / 2 Then
                                     PositionGefunden = True
                                     MitteY = NotenPosY(pNote)
-                                    ' Exit For leaves only the position loop. Because pPos carries
+                                    ' Exit For leaves only the position loop. Because AbstandMin carries
                                     ' over, a later line can still replace the match if it is
                                     ' closer.
                                     Exit For
