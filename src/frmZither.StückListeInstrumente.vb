@@ -323,16 +323,16 @@ Partial Friend Class frmZither
         End If
     End Sub
     Private Sub mnuNeuesInstrumentSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNeuesInstrumentSpeichern.Click
-        Dim s1 As String = ""
+        Dim DateiNameVorschlag As String = ""
         MausStatus = "Ruhe"
         panNotenblatt.Cursor = Cursors.Default
 
         ' The name is built from entry 10, which the slot lists above (1 to 9) never show.
-        s1 = "ZitherInstrumentDatei-3_" + InstrumentNameZeile1(10) + "_" + InstrumentNameZeile2(10)
+        DateiNameVorschlag = "ZitherInstrumentDatei-3_" + InstrumentNameZeile1(10) + "_" + InstrumentNameZeile2(10)
         ' If the proposed name equals the loaded file, "(1)" is appended so the default choice
         ' does not replace it. Other name clashes are still caught by the overwrite prompt.
-        If s1 = InstrumentDateiNameOhneExt Then s1 = s1 + "(1)"
-        CommonDialogDateiSave.FileName = s1
+        If DateiNameVorschlag = InstrumentDateiNameOhneExt Then DateiNameVorschlag = DateiNameVorschlag + "(1)"
+        CommonDialogDateiSave.FileName = DateiNameVorschlag
         CommonDialogDateiSave.InitialDirectory = Pfad
         CommonDialogDateiSave.Filter = "Zither-Instrument-Dateien (*.txt)|*.txt|Alle Dateien (*.*)|*.*"
         CommonDialogDateiSave.OverwritePrompt = True
