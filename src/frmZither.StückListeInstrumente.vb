@@ -21,9 +21,9 @@ Partial Friend Class frmZither
         Dim xa As Single
         Dim y As Single
         Dim z As Single
-        Dim s1 As String
-        Dim s2 As String
-        Dim s3 As String
+        Dim DateiPfad As String
+        Dim NameOhneEndung As String
+        Dim Endung As String
         Dim WeitereSeite As Boolean
         Dim printFont As New Font("Arial", 10, FontStyle.Regular)
         Dim printFont12 As New Font("Arial", 12, FontStyle.Regular)
@@ -82,30 +82,31 @@ Partial Friend Class frmZither
         ' Starts at the file index saved by the previous page, or at 0 on the first page.
         For n = pStückListe To s 'bis zur Anzahl Dateien
 
-            s1 = files(n)                  ' gibt .zit oder wav aus
-            Dateidatum = Directory.GetLastWriteTime(s1)
+            DateiPfad = files(n)                  ' gibt .zit oder wav aus
+            Dateidatum = Directory.GetLastWriteTime(DateiPfad)
             DateidatumLetztesSpeichern = Dateidatum
-            ' Example: for "...\Jodler(2)_A.zit", s3 becomes ".zit" and s2 becomes "Jodler(2)_A".
-            pp = s1.LastIndexOfAny("\/".ToCharArray()) ' gibt an bei welchem Zeichen (ab 0) im array pp vorkommt
-            ss = s1.LastIndexOf(".")         ' gibt an, bei welchem Zeichen (ab 0) im array ss vorkommt
-            If ss < pp Then ss = Len(s1) ' ohne Endung: s3 bleibt leer, s2 ist der ganze Name
-            s3 = s1.Substring(ss, Len(s1) - ss) ' gibt von ss bis Ende aus
-            s2 = s1.Substring(pp + 1, ss - pp - 1)     ' gibt Ausgabe von pp+1 aufwärts bis zur Länge ss-pp-1
-            m1 = s2.IndexOf("(")  ' sucht ( im string s2
-            m2 = s2.IndexOf("_")  ' sucht _ im string s2
+            ' Example: for "...\Jodler(2)_A.zit", Endung becomes ".zit" and NameOhneEndung becomes
+            ' "Jodler(2)_A".
+            pp = DateiPfad.LastIndexOfAny("\/".ToCharArray()) ' gibt an bei welchem Zeichen (ab 0) im array pp vorkommt
+            ss = DateiPfad.LastIndexOf(".")         ' gibt an, bei welchem Zeichen (ab 0) im array ss vorkommt
+            If ss < pp Then ss = Len(DateiPfad) ' ohne Endung: Endung bleibt leer, NameOhneEndung ist der ganze Name
+            Endung = DateiPfad.Substring(ss, Len(DateiPfad) - ss) ' gibt von ss bis Ende aus
+            NameOhneEndung = DateiPfad.Substring(pp + 1, ss - pp - 1)     ' gibt Ausgabe von pp+1 aufwärts bis zur Länge ss-pp-1
+            m1 = NameOhneEndung.IndexOf("(")  ' sucht ( im string NameOhneEndung
+            m2 = NameOhneEndung.IndexOf("_")  ' sucht _ im string NameOhneEndung
 
-            ' TitelName is s2 cut at whichever of "(" or "_" comes first, so "Jodler(2)_A" gives
-            ' "Jodler".
+            ' TitelName is NameOhneEndung cut at whichever of "(" or "_" comes first, so
+            ' "Jodler(2)_A" gives "Jodler".
             If m1 < 0 And m2 < 0 Then
-                TitelName = s2
+                TitelName = NameOhneEndung
             Else
-                If m1 > 0 And m2 = -1 Then TitelName = s2.Substring(0, m1)
-                If m1 = -1 And m2 > 0 Then TitelName = s2.Substring(0, m2)
+                If m1 > 0 And m2 = -1 Then TitelName = NameOhneEndung.Substring(0, m1)
+                If m1 = -1 And m2 > 0 Then TitelName = NameOhneEndung.Substring(0, m2)
                 If m1 > 0 And m2 > 0 Then
                     If m1 < m2 Then
-                        TitelName = s2.Substring(0, m1)
+                        TitelName = NameOhneEndung.Substring(0, m1)
                     Else
-                        TitelName = s2.Substring(0, m2)
+                        TitelName = NameOhneEndung.Substring(0, m2)
                     End If
 
                 End If
@@ -114,10 +115,10 @@ Partial Friend Class frmZither
 
             ' The comparison is case-sensitive, so only files ending in lowercase ".zit" are
             ' listed.
-            If s3 = ".zit" And DateidatumLetztesSpeichern >= GrenzdatumStückliste Then    ' falls zit und innerhalb vom Drucktoleranzdatum
+            If Endung = ".zit" And DateidatumLetztesSpeichern >= GrenzdatumStückliste Then    ' falls zit und innerhalb vom Drucktoleranzdatum
                 Try
                     ff = FreeFile()
-                    FileOpen(ff, s1, OpenMode.Input)
+                    FileOpen(ff, DateiPfad, OpenMode.Input)
                     ' File layout: title, subtitle, 14 values that are skipped, then the number
                     ' handed to StückInfoText.
                     Input(ff, TitelName_alt)
@@ -146,7 +147,7 @@ Partial Friend Class frmZither
                             TextDrucken(e.Graphics, StückZähler, printFont, printBrush, x, z)
                     End Select
 
-                    TextDrucken(e.Graphics, s2, printFont, printBrush, x + 15, z)
+                    TextDrucken(e.Graphics, NameOhneEndung, printFont, printBrush, x + 15, z)
                     TextDrucken(e.Graphics, Dateidatum.Date, printFont, printBrush, x + 110, z)
                     TextDrucken(e.Graphics, SearchText, printFont, printBrush, x + 135, z)
                     z = z + y
