@@ -460,7 +460,7 @@ Partial Friend Class frmZither
     Private Sub PrintRasterblatt_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintRasterblatt.PrintPage
         Dim n As Integer
         Dim x, x1, xa, y, y1 As Single
-        Dim z As String
+        Dim Beschriftung As String
         Dim penGrün As New Pen(Color.Green, 0.3F)
         Dim penRot As New Pen(Color.Red, 0.4F)
         Dim penGrey As New Pen(Color.DarkGray, 0.4F)
@@ -482,17 +482,17 @@ Partial Friend Class frmZither
             x = RasterArrayXa(n)
             x1 = RasterArrayXe(n)
             y = RasterArrayY(n)
-            z = RasterArrayText(n)
+            Beschriftung = RasterArrayText(n)
             ' Row 1 is bold, is labelled at both ends, and its line stops 5 mm short to leave room
             ' for the right label.
             If n = 1 Then
-                TextDrucken(e.Graphics, z, SchriftSchwarzFett, BrushSchwarz, x - 8, y - 2.5)
-                TextDrucken(e.Graphics, z, SchriftSchwarzFett, BrushSchwarz, x1 - 4, y - 2.5)
+                TextDrucken(e.Graphics, Beschriftung, SchriftSchwarzFett, BrushSchwarz, x - 8, y - 2.5)
+                TextDrucken(e.Graphics, Beschriftung, SchriftSchwarzFett, BrushSchwarz, x1 - 4, y - 2.5)
                 If DruckenFarbig Then e.Graphics.DrawLine(penRot, x, y, x1 - 5, y)
                 If Not DruckenFarbig Then e.Graphics.DrawLine(penGrey, x, y, x1 - 5, y)
 
             Else
-                TextDrucken(e.Graphics, z, SchriftSchwarz, BrushSchwarz, x - 8, y - 2.5)
+                TextDrucken(e.Graphics, Beschriftung, SchriftSchwarz, BrushSchwarz, x - 8, y - 2.5)
                 If DruckenFarbig Then e.Graphics.DrawLine(penGrün, x, y, x1, y)
                 If Not DruckenFarbig Then e.Graphics.DrawLine(penGrey, x, y, x1, y)
             End If
