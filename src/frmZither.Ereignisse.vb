@@ -55,8 +55,8 @@ Partial Friend Class frmZither
 			' The position is read 0.5% later than reported. Example: 60 s becomes 60.3 s.
 			PlayerLaufendePosition = (Player.Ctlcontrols.currentPosition * HorizontalKorrektur)
 			' This maps seconds onto time ticks. Example: StückLänge 960, duration 120 s, position
-			' 30 s × 1.005 = 30.15 gives CInt(8 × 30.15) = 241.
-			AktuellerZeitTakt = CInt((StückLänge / PlayerStückDauer) * PlayerLaufendePosition)
+			' 30 s × 1.005 = 30.15 gives 8 × 30.15 = 241.2, rounded to 241.
+			AktuellerZeitTakt = (StückLänge / PlayerStückDauer) * PlayerLaufendePosition
 			SekundenProZeittakt = PlayerStückDauer / StückLänge
 		End If
 		' On each change into playing, the -100 forces the next found position to count as new, so
