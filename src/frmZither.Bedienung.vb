@@ -148,13 +148,13 @@ Partial Friend Class frmZither
 			If AkkordGrösserKorr <> 0 Then
 				lblAkkordGrösserWert.ForeColor = System.Drawing.Color.Red
 				If AkkordGrösserKorr >= 0 Then
-					lblAkkordGrösserWert.Text = CStr(AkkordGrösser) & "+" & CStr(System.Math.Abs(AkkordGrösserKorr))
+					lblAkkordGrösserWert.Text = AkkordGrösser & "+" & System.Math.Abs(AkkordGrösserKorr)
 				Else
-					lblAkkordGrösserWert.Text = CStr(AkkordGrösser) & "-" & CStr(System.Math.Abs(AkkordGrösserKorr))
+					lblAkkordGrösserWert.Text = AkkordGrösser & "-" & System.Math.Abs(AkkordGrösserKorr)
 				End If
 			Else
 				lblAkkordGrösserWert.ForeColor = System.Drawing.Color.Black
-				lblAkkordGrösserWert.Text = CStr(AkkordGrösser)
+				lblAkkordGrösserWert.Text = AkkordGrösser
 			End If
 		Else
 			mnuDruckenPDF.Enabled = False
