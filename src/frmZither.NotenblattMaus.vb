@@ -1,9 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System
-
-Imports System.Resources
 Imports System.Math
 
 Partial Friend Class frmZither
@@ -34,10 +31,10 @@ Partial Friend Class frmZither
         Dim pNeuX, pNeuY As Integer
         Dim pNoteAbstand, pZeichenAbstand As Integer
         Dim pZeichen As Short
-        Dim wY, pPos As Short
+        Dim wY, AbstandMin As Short
         Dim pNote, pZeile As Short
         Dim MitteY As Integer
-        Dim pMitteMin As Boolean
+        Dim PositionGefunden As Boolean
         Dim NotenEinfügen As Boolean
 
 
@@ -335,19 +332,19 @@ Partial Friend Class frmZither
 
                     pNote = 0
                     pZeile = 0
-                    pPos = 1000
+                    AbstandMin = 1000
 
                     ' Nearest-position search over the three visible lines. The strict < keeps the
-                    ' first of equal distances, that is the upper line and the lower index. pPos
+                    ' first of equal distances, that is the upper line and the lower index. AbstandMin
                     ' starts at 1000, so a click far from every line fails the half-spacing test
                     ' below.
                     For wY = ObersteZeile To ObersteZeile + 2
 
                         For y = 1 To NotenPosMax
 
-                            If Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pNoteAbstand) < pPos Then
+                            If Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pNoteAbstand) < AbstandMin Then
 
-                                pPos = Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pNoteAbstand)
+                                AbstandMin = Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pNoteAbstand)
                                 pNote = y
                                 pZeile = wY
 
@@ -361,7 +358,7 @@ Partial Friend Class frmZither
 
                         ' Only a click closer than half the line spacing snaps. The division is
                         ' floating, so a spacing of 9 accepts distances up to 4.
-                        If pPos < NotenLinienAbstand / 2 Then
+                        If AbstandMin < NotenLinienAbstand / 2 Then
 
                             If pPosX + NoteRadiusX + 2 > NotenLinienLänge - NotenBlattLinkerRand Then pPosX = NotenLinienLänge - NotenBlattLinkerRand - NoteRadiusX - 1
                             If pPosX < NotenAnfangX Then pPosX = NotenAnfangX
@@ -460,7 +457,7 @@ Partial Friend Class frmZither
                             NotenBild(pBildGefunden, 1) = 0
                             Call NotenbildGelöschtesEntfernen()
 
-                        ElseIf pPos < NotenLinienAbstand / 2 Then
+                        ElseIf AbstandMin < NotenLinienAbstand / 2 Then
 
                             If pPosX + NoteRadiusX + 2 > NotenLinienLänge - NotenBlattLinkerRand Then pPosX = NotenLinienLänge - NotenBlattLinkerRand - NoteRadiusX - 1
                             If pPosX < NotenAnfangX Then pPosX = NotenAnfangX
@@ -527,8 +524,8 @@ Partial Friend Class frmZither
 
                     pNote = 0
                     pZeile = 0
-                    pPos = 1000
-                    pMitteMin = False
+                    AbstandMin = 1000
+                    PositionGefunden = False
 
                     If pZeichenGefunden > 0 Then pZeichen = ZeichenQuelleWert(pZeichenGefunden)
                     ' If both a palette symbol and a sheet entry are set, the sheet entry's value
@@ -548,16 +545,16 @@ Partial Friend Class frmZither
                                     Continue For
                             End Select
 
-                            If Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pZeichenAbstand) < pPos Then
+                            If Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pZeichenAbstand) < AbstandMin Then
 
-                                pPos = Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pZeichenAbstand)
+                                AbstandMin = Abs(NotenPosY(y) + ZeileY(wY) - pPosY + pZeichenAbstand)
                                 pNote = y
                                 pZeile = wY
 
-                                If pPos < NotenLinienAbstand / 2 Then
-                                    pMitteMin = True
+                                If AbstandMin < NotenLinienAbstand / 2 Then
+                                    PositionGefunden = True
                                     MitteY = NotenPosY(pNote)
-                                    ' Exit For leaves only the position loop. Because pPos carries
+                                    ' Exit For leaves only the position loop. Because AbstandMin carries
                                     ' over, a later line can still replace the match if it is
                                     ' closer.
                                     Exit For
@@ -579,7 +576,7 @@ Partial Friend Class frmZither
 
                                     MitteY = NotenPosY(10)
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -590,7 +587,7 @@ Partial Friend Class frmZither
 
                                     MitteY = -NotenPosY(0) + 3
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -601,7 +598,7 @@ Partial Friend Class frmZither
 
                                     MitteY = NotenPosY(0)
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -612,7 +609,7 @@ Partial Friend Class frmZither
 
                                     MitteY = NotenPosY(0) + 8
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -623,7 +620,7 @@ Partial Friend Class frmZither
 
                                     MitteY = NotenPosY(0) + 8
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -635,7 +632,7 @@ Partial Friend Class frmZither
 
                                     MitteY = -NotenPosY(0) - 6
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -646,7 +643,7 @@ Partial Friend Class frmZither
 
                                     MitteY = -NotenPosY(0)
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -657,7 +654,7 @@ Partial Friend Class frmZither
 
                                     MitteY = NotenPosY(0)
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -668,7 +665,7 @@ Partial Friend Class frmZither
 
                                     MitteY = NotenPosY(0) + 19
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -681,7 +678,7 @@ Partial Friend Class frmZither
                                     ' Integer rounds halves to even, e.g. -20 - 4.5 becomes -24.
                                     MitteY = -NotenPosY(0) - NotenLinienAbstand / 2
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -692,7 +689,7 @@ Partial Friend Class frmZither
 
                                     MitteY = -NotenPosY(0) - NotenLinienAbstand / 2
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -703,7 +700,7 @@ Partial Friend Class frmZither
 
                                     MitteY = -NotenPosY(0) + 5
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -714,7 +711,7 @@ Partial Friend Class frmZither
 
                                     MitteY = -NotenPosY(0) - NotenLinienAbstand / 2
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -727,7 +724,7 @@ Partial Friend Class frmZither
                                     ' anywhere within six line spacings.
                                     MitteY = pPosY - ZeileY(wY)
                                     pZeile = wY
-                                    pMitteMin = True
+                                    PositionGefunden = True
 
                                 End If
 
@@ -742,7 +739,7 @@ Partial Friend Class frmZither
 
                     If pZeichenGefunden > 0 Then
 
-                        If pMitteMin Then
+                        If PositionGefunden Then
 
                             NotenBild(pNotenBild, 1) = pZeile
                             ' Symbols are clamped to the line but, unlike notes, not snapped to
@@ -815,7 +812,7 @@ Partial Friend Class frmZither
 
                         Else
 
-                            If pMitteMin Then
+                            If PositionGefunden Then
 
                                 NotenBild(pBildGefunden, 1) = pZeile
                                 If pPosX + 2 > NotenLinienLänge - NotenBlattLinkerRand Then pPosX = NotenLinienLänge - NotenBlattLinkerRand - 1
