@@ -1163,8 +1163,8 @@ Module SubroutinenMidi
     Private Sub MidiBegleitung()
         Dim i, k, i1 As Short
         Dim BegleitTemp, Offset, TonartTemp As Short
-        Dim BegleitNr, BegleitMidiNoteKey, BegleitTonangabe, BegleitMoll, BegleitMidiBogen As Short
-        Dim BegleitRes, Vt, MidiTemp, BegleitTaktartAktuell, TonartZähler, MaxKey1, BeginnPos As Short
+        Dim BegleitNr, BegleitAkkord, BegleitTonangabe, BegleitMoll, BegleitAkkordArt As Short
+        Dim BegleitRes, Vt, MidiTemp, BegleitTaktartAktuell, TonartAktuell, TaktGruppe, BeginnPos As Short
         Dim SchlussSprung As Short
         Dim RasterBreite As Integer
         Dim BeatPos, BeatFaktor, taktpos As Integer
@@ -1313,11 +1313,11 @@ Module SubroutinenMidi
         TonartTemp = 0
 
         For i = 1 To pBegleitungMax
-            ' TonartZähler carries the last key found, so slots between chords keep it.
+            ' TonartAktuell carries the last key found, so slots between chords keep it.
             If BegleitungTonart(i) > 0 Then
-                TonartZähler = BegleitungTonart(i)
-                If TonartTemp <> TonartZähler Then
-                    TonartTemp = TonartZähler
+                TonartAktuell = BegleitungTonart(i)
+                If TonartTemp <> TonartAktuell Then
+                    TonartTemp = TonartAktuell
                 End If
             End If
 
@@ -1325,18 +1325,18 @@ Module SubroutinenMidi
             ' Group 2 counts beats 1–4, group 3 counts 1–3.
             Select Case BegleitTaktartAktuell
                 Case 14, 24, 44
-                    MaxKey1 = 2
+                    TaktGruppe = 2
                 Case 34, 38, 68, 98
-                    MaxKey1 = 3
+                    TaktGruppe = 3
             End Select
 
-            BegleitMidiNoteKey = Begleitung(i, 3) 'Midiwert
+            BegleitAkkord = Begleitung(i, 3) 'Midiwert
             BegleitTonangabe = Begleitung(i, 4) 'moll od. nicht leer(dur)
-            BegleitMidiBogen = Begleitung(i, 6)
+            BegleitAkkordArt = Begleitung(i, 6)
             MidiTemp = Begleitung(i, 8)
 
             If ersteBegleitung = False Then
-                If BegleitMidiNoteKey > 0 Then
+                If BegleitAkkord > 0 Then
                     ersteBegleitung = True
                     BeatPos = 1
                 End If
@@ -1349,23 +1349,23 @@ Module SubroutinenMidi
 
             ' The last chord stays in BegleitTemp and repeats on the following beats until a new
             ' chord, a 106 slot without a chord, or a stop flag clears it.
-            If BegleitMidiNoteKey > 0 Then
-                BegleitTemp = BegleitMidiNoteKey
+            If BegleitAkkord > 0 Then
+                BegleitTemp = BegleitAkkord
                 BegleitMoll = BegleitTonangabe
             End If
 
-            If BegleitMidiBogen = 106 And BegleitMidiNoteKey = 0 Then
+            If BegleitAkkordArt = 106 And BegleitAkkord = 0 Then
                 BegleitTemp = 0
                 BegleitMoll = 0
             End If
 
             ' Melodie1 puts bass and chord together on the main beats. It is set by 106, or by 107
             ' with a chord, and cleared by a plain chord or a stop flag.
-            If (BegleitMidiBogen = 106) Or (BegleitMidiBogen = 107 And BegleitMidiNoteKey > 0) Then
+            If (BegleitAkkordArt = 106) Or (BegleitAkkordArt = 107 And BegleitAkkord > 0) Then
                 Melodie1 = True
             End If
 
-            If BegleitMidiNoteKey > 0 And BegleitMidiBogen = 0 Then
+            If BegleitAkkord > 0 And BegleitAkkordArt = 0 Then
                 Melodie1 = False
             End If
 
@@ -1377,7 +1377,7 @@ Module SubroutinenMidi
             ' or on 3 only with "1+3". With Melodie1 both sound on 1, and also on 3 in group 2.
             If BegleitStatus = "n" Or BegleitStatus = "" Or BegleitStatus = "1+3" Then
 
-                If MaxKey1 = 2 Then
+                If TaktGruppe = 2 Then
                     If Melodie1 = True Then
                         Select Case BeatPos
                             Case 1, 3
@@ -1385,7 +1385,7 @@ Module SubroutinenMidi
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     Else
                         Select Case BeatPos
@@ -1393,18 +1393,18 @@ Module SubroutinenMidi
                                 Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = 0
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                             Case 2, 4
                                 Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = 0
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     End If
                 End If
 
-                If MaxKey1 = 3 Then
+                If TaktGruppe = 3 Then
                     If Melodie1 = True Then
                         Select Case BeatPos
                             Case 1
@@ -1412,7 +1412,7 @@ Module SubroutinenMidi
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     Else
                         If BegleitStatus = "1+3" Then
@@ -1421,13 +1421,13 @@ Module SubroutinenMidi
                                     Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = BegleitTemp  'base part
                                     Begleitung(i, 3) = 0  'melody part
-                                    BegleitungTonart(i) = TonartZähler
+                                    BegleitungTonart(i) = TonartAktuell
                                 Case 3
                                     Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = 0
                                     Begleitung(i, 3) = BegleitTemp
                                     Begleitung(i, 4) = BegleitMoll
-                                    BegleitungTonart(i) = TonartZähler
+                                    BegleitungTonart(i) = TonartAktuell
                             End Select
                         Else
                             Select Case BeatPos
@@ -1435,13 +1435,13 @@ Module SubroutinenMidi
                                     Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = BegleitTemp
                                     Begleitung(i, 3) = 0
-                                    BegleitungTonart(i) = TonartZähler
+                                    BegleitungTonart(i) = TonartAktuell
                                 Case 2, 3
                                     Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = 0
                                     Begleitung(i, 3) = BegleitTemp
                                     Begleitung(i, 4) = BegleitMoll
-                                    BegleitungTonart(i) = TonartZähler
+                                    BegleitungTonart(i) = TonartAktuell
                             End Select
                         End If
                     End If
@@ -1451,7 +1451,7 @@ Module SubroutinenMidi
 
             ' "es" fills only beat 1: chord alone, or bass and chord under Melodie1.
             If BegleitStatus = "es" Then
-                If MaxKey1 = 2 Then
+                If TaktGruppe = 2 Then
                     If Melodie1 = True Then
                         Select Case BeatPos
                             Case 1
@@ -1459,7 +1459,7 @@ Module SubroutinenMidi
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     Else
                         Select Case BeatPos
@@ -1468,12 +1468,12 @@ Module SubroutinenMidi
                                 Begleitung(i, 2) = 0
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     End If
                 End If
 
-                If MaxKey1 = 3 Then
+                If TaktGruppe = 3 Then
                     If Melodie1 = True Then
                         Select Case BeatPos
                             Case 1
@@ -1481,7 +1481,7 @@ Module SubroutinenMidi
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     Else
                         Select Case BeatPos
@@ -1490,7 +1490,7 @@ Module SubroutinenMidi
                                 Begleitung(i, 2) = 0
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     End If
                 End If
@@ -1519,14 +1519,14 @@ Module SubroutinenMidi
                 taktpos = BeatPos
             End If
 
-            If MaxKey1 = 2 Then
+            If TaktGruppe = 2 Then
                 If BeatPos > 4 Then
                     BeatPos = 1
                     taktpos = BeatPos
                 End If
             End If
 
-            If MaxKey1 = 3 Then
+            If TaktGruppe = 3 Then
                 If BeatPos > 3 Then
                     BeatPos = 1
                     taktpos = BeatPos
