@@ -1546,7 +1546,7 @@ Module SubroutinenMidi
     ''' and time until it, used to move the cursor during playback.
     ''' </summary>
     Public Sub CursorPosVorbereitung()
-        Dim i, i1, AnzahlZeilen As Short
+        Dim i, i1, pCursorPos As Short
         Dim j As Integer
         Dim iNächste As Short
 
@@ -1556,7 +1556,7 @@ Module SubroutinenMidi
         'CursorPosArray( ,4) = zt
         'CursorPosArray( ,5) = ztDiff
 
-        AnzahlZeilen = 0
+        pCursorPos = 0
 
         For i = 1 To pNotenMax
 
@@ -1567,10 +1567,10 @@ Module SubroutinenMidi
                     ' for a backward x step, and caps the distance to the end of the line.
                     j = Noten(i, 4) * 2 'Verdoppelung des Abstands
 
-                    AnzahlZeilen = AnzahlZeilen + 1
-                    CursorPosArray(AnzahlZeilen, 1) = Noten(i, 6) 'Zeile
-                    CursorPosArray(AnzahlZeilen, 2) = Noten(i, 8) 'AnfangsPos
-                    CursorPosArray(AnzahlZeilen, 4) = Noten(i, 1)
+                    pCursorPos = pCursorPos + 1
+                    CursorPosArray(pCursorPos, 1) = Noten(i, 6) 'Zeile
+                    CursorPosArray(pCursorPos, 2) = Noten(i, 8) 'AnfangsPos
+                    CursorPosArray(pCursorPos, 4) = Noten(i, 1)
                     i1 = i
                     iNächste = 0
                     Do
@@ -1589,25 +1589,25 @@ Module SubroutinenMidi
 
                     If iNächste > 0 Then
                         If Noten(iNächste, 6) = Noten(i, 6) Then 'noch innerhalb der Zeile
-                            CursorPosArray(AnzahlZeilen, 5) = Noten(iNächste, 1) - Noten(i, 1)
-                            CursorPosArray(AnzahlZeilen, 3) = Noten(iNächste, 8) - Noten(i, 8)
-                            If CursorPosArray(AnzahlZeilen, 3) < 0 Then CursorPosArray(AnzahlZeilen, 3) = j
+                            CursorPosArray(pCursorPos, 5) = Noten(iNächste, 1) - Noten(i, 1)
+                            CursorPosArray(pCursorPos, 3) = Noten(iNächste, 8) - Noten(i, 8)
+                            If CursorPosArray(pCursorPos, 3) < 0 Then CursorPosArray(pCursorPos, 3) = j
                         Else
-                            CursorPosArray(AnzahlZeilen, 5) = (Noten(iNächste, 1) - Noten(i, 1))
+                            CursorPosArray(pCursorPos, 5) = (Noten(iNächste, 1) - Noten(i, 1))
                             ' Across a line break the distance runs to the end of the line, at
                             ' most j.
-                            CursorPosArray(AnzahlZeilen, 3) = NotenLinienLänge - NotenBlattLinkerRand - Noten(i, 8)
-                            If CursorPosArray(AnzahlZeilen, 3) > j Then
-                                CursorPosArray(AnzahlZeilen, 3) = j
+                            CursorPosArray(pCursorPos, 3) = NotenLinienLänge - NotenBlattLinkerRand - Noten(i, 8)
+                            If CursorPosArray(pCursorPos, 3) > j Then
+                                CursorPosArray(pCursorPos, 3) = j
                             End If
                         End If
                     Else 'für die letzte Note
                         'XDiff
-                        CursorPosArray(AnzahlZeilen, 3) = j
+                        CursorPosArray(pCursorPos, 3) = j
                         'zt
-                        CursorPosArray(AnzahlZeilen, 4) = Noten(i, 1)
+                        CursorPosArray(pCursorPos, 4) = Noten(i, 1)
                         'ztDiff
-                        CursorPosArray(AnzahlZeilen, 5) = Noten(i, 4)
+                        CursorPosArray(pCursorPos, 5) = Noten(i, 4)
                     End If
 
 
@@ -1617,13 +1617,13 @@ Module SubroutinenMidi
         Next i
 
         'letzte Note addieren
-        AnzahlZeilen = AnzahlZeilen + 1
+        pCursorPos = pCursorPos + 1
         ' Closing entry at the terminator time. It reuses the last j.
-        CursorPosArray(AnzahlZeilen, 3) = j  'xDiff
-        CursorPosArray(AnzahlZeilen, 4) = Noten(pNotenMax, 1) 'zt
-        CursorPosArray(AnzahlZeilen, 5) = CursorPosArray(AnzahlZeilen, 4) -
-                                          CursorPosArray(AnzahlZeilen - 1, 4)
-        pCursorPosMax = AnzahlZeilen
+        CursorPosArray(pCursorPos, 3) = j  'xDiff
+        CursorPosArray(pCursorPos, 4) = Noten(pNotenMax, 1) 'zt
+        CursorPosArray(pCursorPos, 5) = CursorPosArray(pCursorPos, 4) -
+                                          CursorPosArray(pCursorPos - 1, 4)
+        pCursorPosMax = pCursorPos
     End Sub 'GraficNoten positionen (CursorPos)
     ''' <summary>
     ''' Lengthens notes marked 119 and shifts later events by the extra time accumulated so far.
