@@ -611,7 +611,7 @@ Module SubroutinenMidi
     ''' </summary>
     Public Sub MidiArrayFüllen()
         Dim m, i, k, n, r, Z As Integer
-        Dim l, vz, wdh, Wh, Wh0, Wh1, Wh2, Wh_von0, Wh_von1, Wh_von2 As Integer
+        Dim l, vz, wdh, Wh, Wh0, Wh_von0 As Integer
         Dim BeatPos, BeatFaktor, VorLänge, TaktartAktuell, AuftaktZähler As Integer
         Dim s, x, MidiTemp As Short
         Dim Begleit1, Begleit2, BegleitMoll, BegleitStatic As Short
@@ -707,9 +707,6 @@ Module SubroutinenMidi
 
         End If
 
-        Wh_von1 = 0
-        Wh_von2 = 0
-
         ' One pass per repeat. Each pass starts Wh_von0 − vz after the previous one, where Wh_von0
         ' is the first pass's end including the count-in. For example, vz 24 and first end 280:
         ' WdhVersatz becomes 256 and the second pass starts at 280.
@@ -719,8 +716,6 @@ Module SubroutinenMidi
             Array.Clear(WdhAnfang, 0, WdhAnfang.Length)
             Array.Clear(WdhEnde, 0, WdhEnde.Length)
 
-            Wh2 = 0
-            Wh1 = 0
             Diff = 0
 
             Zt = WdhVersatz + vz
@@ -904,10 +899,7 @@ Module SubroutinenMidi
             BassLänge = 16
             AkkordLänge = 16
 
-            Wh2 = 0
-            Wh1 = 0
             Diff = 0
-            Wh_von2 = 0
             WdhDoppelZähler = 0
             Schluss1 = False 'Mehrfachsprünge 121 nur vorwärts
 
