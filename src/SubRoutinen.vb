@@ -1,8 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports PdfSharp
-Imports System.Drawing.Drawing2D
-
 
 Partial Module SubRoutinen
 

@@ -1,17 +1,3 @@
-#Region "Imports"
-
-Imports System
-Imports System.Net.NetworkInformation
-Imports Microsoft.VisualBasic.FileIO.FileSystem
-Imports System.Reflection
-Imports System.Drawing.Printing
-Imports PdfSharp
-Imports PdfSharp.Pdf
-Imports PdfSharp.Fonts
-Imports PdfSharp.Drawing
-
-#End Region
-
 Partial Module SubRoutinen
     Private dx As Integer
 

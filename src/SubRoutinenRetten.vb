@@ -1,10 +1,3 @@
-Imports System.Xml.Serialization
-Imports Zither.Global_Renamed
-Imports WMPLib
-Imports PdfSharp
-Imports PdfSharp.Pdf
-Imports PdfSharp.Drawing
-
 Partial Module SubRoutinen
 
 
