@@ -4,12 +4,9 @@ Partial Module SubRoutinen
 #Region "Arraytest"
     Public Sub ArrayTestAusschreiben(dateiName As String)
         Dim i, j As Integer
-        Dim s1, s2, s3, s4, s5, s6, s7, s8, s9 As String
         Dim NummerFile As Integer = FreeFile()
         FileOpen(NummerFile, Pfad & dateiName & ".txt", OpenMode.Output)
         For i = 1 To pBlattDatenMax
-            s1 = ""
-            s2 = ""
         Next
         For i = 1 To 12
         Next
@@ -321,9 +318,8 @@ Partial Module SubRoutinen
     End Sub
 
     Public Sub NotenBereichClick(xMaus As Integer, yMaus As Integer)
-        Dim i, j As Integer
+        Dim i As Integer
         Dim pas As Integer = 5
-        Dim bsp As Integer = 25
         Dim we As Integer = 30
         Dim nx, mx, px, py, ob, db, zz, ox, rx As Integer
         Dim zpt As Integer
