@@ -58,7 +58,7 @@ Partial Module SubRoutinen
       Dim akkordSpalte As Integer
       Dim g2 As System.Drawing.Graphics = frmZither.panNotenblatt.CreateGraphics()
       Dim MusikBrush As New SolidBrush(Color.DarkRed)
-      Dim FehlerTextBrush As New SolidBrush(Color.DarkRed)
+      Dim TaktnummerBrush As New SolidBrush(Color.DarkRed)
       Dim NotenNameFont As New System.Drawing.Font("Arial", 11 * VGFaktor, FontStyle.Bold)
       Dim TaktnummerFont As New System.Drawing.Font("Arial", 13 * VGFaktor, FontStyle.Bold)
       Dim TitelFont As New System.Drawing.Font("Arial", 15 * VGFaktor, FontStyle.Bold)
@@ -203,16 +203,16 @@ Partial Module SubRoutinen
                End If
                If TaktNummerAnzeige > 0 Then
                   If NotenBildTaktNummer(Sort(g0), 3) > 0 Then
-                     FehlerTextBrush.Color = TaktNummerFarbe
+                     TaktnummerBrush.Color = TaktNummerFarbe
                      ' Column 4 = 1 puts the bar number at the start of the following row. It is
                      ' only drawn when that row is still on screen, i.e. zeile0 is not the last of
                      ' the three rows.
                      If NotenBildTaktNummer(Sort(g0), 4) = 1 Then                 ' Position der Taktnummer 
                         If zeile0 <= ObersteZeile + 1 Then
-                           g2.DrawString(NotenBildTaktNummer(Sort(g0), 3), TaktnummerFont, FehlerTextBrush, (NotenBlattLinkerRand + NotenAnfangX - 5) * VGFaktor, (ZeileY(zeile0 + 1) - 42) * VGFaktor)
+                           g2.DrawString(NotenBildTaktNummer(Sort(g0), 3), TaktnummerFont, TaktnummerBrush, (NotenBlattLinkerRand + NotenAnfangX - 5) * VGFaktor, (ZeileY(zeile0 + 1) - 42) * VGFaktor)
                         End If
                      Else
-                        g2.DrawString(NotenBildTaktNummer(Sort(g0), 3), TaktnummerFont, FehlerTextBrush, (xZeichen - 5) * VGFaktor, (ZeileY(zeile0) - 42) * VGFaktor)
+                        g2.DrawString(NotenBildTaktNummer(Sort(g0), 3), TaktnummerFont, TaktnummerBrush, (xZeichen - 5) * VGFaktor, (ZeileY(zeile0) - 42) * VGFaktor)
                      End If
                   End If
                End If
@@ -357,8 +357,8 @@ Partial Module SubRoutinen
                If TaktNummerAnzeige > 0 Then
                   If NotenBildTaktNummer(Sort(g0), 4) = 2 And zeile0 = ObersteZeile Then
                      If NotenBildTaktNummer(Sort(g0), 5) > 0 Then
-                        FehlerTextBrush.Color = TaktNummerFarbe
-                        g2.DrawString(NotenBildTaktNummer(Sort(g0), 5), TaktnummerFont, FehlerTextBrush, (NotenBlattLinkerRand + NotenAnfangX - 5) * VGFaktor, (ZeileY(zeile0) - 42) * VGFaktor)
+                        TaktnummerBrush.Color = TaktNummerFarbe
+                        g2.DrawString(NotenBildTaktNummer(Sort(g0), 5), TaktnummerFont, TaktnummerBrush, (NotenBlattLinkerRand + NotenAnfangX - 5) * VGFaktor, (ZeileY(zeile0) - 42) * VGFaktor)
                      End If
                   End If
                End If
@@ -393,7 +393,7 @@ Partial Module SubRoutinen
       End If
       g2.Dispose()
       MusikBrush.Dispose()
-      FehlerTextBrush.Dispose()
+      TaktnummerBrush.Dispose()
       NotenNameFont.Dispose()
       TaktnummerFont.Dispose()
       TitelFont.Dispose()
