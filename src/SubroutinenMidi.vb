@@ -1161,7 +1161,7 @@ Module SubroutinenMidi
         Dim RasterBreite As Integer
         Dim BeatPos, BeatFaktor, taktpos As Integer
         Dim ersteBegleitung As Boolean
-        Dim Melodie1 As Boolean
+        Dim BassMitAkkord As Boolean
 
         Array.Clear(Begleitung, 0, Begleitung.Length)
         Array.Clear(BegleitungTonart, 0, BegleitungTonart.Length)
@@ -1301,7 +1301,7 @@ Module SubroutinenMidi
         pBegleitungMax = Floor(BeginnPos / RasterBreite)
 
         ersteBegleitung = False
-        Melodie1 = False
+        BassMitAkkord = False
         TonartTemp = 0
 
         For i = 1 To pBegleitungMax
@@ -1351,26 +1351,26 @@ Module SubroutinenMidi
                 BegleitMoll = 0
             End If
 
-            ' Melodie1 puts bass and chord together on the main beats. It is set by 106, or by 107
+            ' BassMitAkkord puts bass and chord together on the main beats. It is set by 106, or by 107
             ' with a chord, and cleared by a plain chord or a stop flag.
             If (BegleitAkkordArt = 106) Or (BegleitAkkordArt = 107 And BegleitAkkord > 0) Then
-                Melodie1 = True
+                BassMitAkkord = True
             End If
 
             If BegleitAkkord > 0 And BegleitAkkordArt = 0 Then
-                Melodie1 = False
+                BassMitAkkord = False
             End If
 
             If Begleitung(i, 10) = 1 Then 'StopSyncAkkord
-                Melodie1 = False
+                BassMitAkkord = False
             End If
 
             ' Group 2: bass on 1 and 3, chord on 2 and 4. Group 3: bass on 1 and chord on 2 and 3,
-            ' or on 3 only with "1+3". With Melodie1 both sound on 1, and also on 3 in group 2.
+            ' or on 3 only with "1+3". With BassMitAkkord both sound on 1, and also on 3 in group 2.
             If BegleitStatus = "n" Or BegleitStatus = "" Or BegleitStatus = "1+3" Then
 
                 If TaktGruppe = 2 Then
-                    If Melodie1 = True Then
+                    If BassMitAkkord = True Then
                         Select Case BeatPos
                             Case 1, 3
                                 Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
@@ -1397,7 +1397,7 @@ Module SubroutinenMidi
                 End If
 
                 If TaktGruppe = 3 Then
-                    If Melodie1 = True Then
+                    If BassMitAkkord = True Then
                         Select Case BeatPos
                             Case 1
                                 Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
@@ -1441,10 +1441,10 @@ Module SubroutinenMidi
 
             End If
 
-            ' "es" fills only beat 1: chord alone, or bass and chord under Melodie1.
+            ' "es" fills only beat 1: chord alone, or bass and chord under BassMitAkkord.
             If BegleitStatus = "es" Then
                 If TaktGruppe = 2 Then
-                    If Melodie1 = True Then
+                    If BassMitAkkord = True Then
                         Select Case BeatPos
                             Case 1
                                 Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
@@ -1466,7 +1466,7 @@ Module SubroutinenMidi
                 End If
 
                 If TaktGruppe = 3 Then
-                    If Melodie1 = True Then
+                    If BassMitAkkord = True Then
                         Select Case BeatPos
                             Case 1
                                 Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
