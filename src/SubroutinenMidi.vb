@@ -1156,10 +1156,10 @@ Module SubroutinenMidi
         Dim i, k, i1 As Short
         Dim BegleitTemp, Offset, TonartTemp As Short
         Dim BegleitNr, BegleitAkkord, BegleitTonangabe, BegleitMoll, BegleitAkkordArt As Short
-        Dim BegleitRes, Vt, MidiTemp, BegleitTaktartAktuell, TonartAktuell, TaktGruppe, BeginnPos As Short
+        Dim BegleitRes, Vt, MidiTemp, BegleitTaktartAktuell, TonartAktuell, TaktGruppe, EndePos As Short
         Dim SchlussSprung As Short
         Dim RasterBreite As Integer
-        Dim BeatPos, BeatFaktor, taktpos As Integer
+        Dim BeatPos, RasterZähler, taktpos As Integer
         Dim ersteBegleitung As Boolean
         Dim BassMitAkkord As Boolean
 
@@ -1288,17 +1288,17 @@ Module SubroutinenMidi
 
             If NotenBild(Sort(k), 4) > 1 And NotenBild(Sort(k), 4) < 33 Then
                 If BegleitTaktartAktuell = 24 Or BegleitTaktartAktuell = 38 Or BegleitTaktartAktuell = 68 Or BegleitTaktartAktuell = 98 Then
-                    ' BeginnPos is the end of the last note in sorted order, doubled for meters
+                    ' EndePos is the end of the last note in sorted order, doubled for meters
                     ' 24, 38, 68 and 98 as in FaktorStrich. It sets the number of slots.
-                    BeginnPos = CShort((ZeitTaktArray(Sort(k)) + (NotenBild(Sort(k), 4) * 2)))
+                    EndePos = ZeitTaktArray(Sort(k)) + (NotenBild(Sort(k), 4) * 2)
                 Else
-                    BeginnPos = CShort((ZeitTaktArray(Sort(k)) + (NotenBild(Sort(k), 4))))
+                    EndePos = ZeitTaktArray(Sort(k)) + NotenBild(Sort(k), 4)
                 End If
             End If
 
         Next k
 
-        pBegleitungMax = Floor(BeginnPos / RasterBreite)
+        pBegleitungMax = Floor(EndePos / RasterBreite)
 
         ersteBegleitung = False
         BassMitAkkord = False
@@ -1491,18 +1491,18 @@ Module SubroutinenMidi
             Begleitung(i, 8) = MidiTemp
             'BeatPos = (Taktweiterschaltung)
             If BeatPos = 1 Then
-                BeatFaktor = 0
+                RasterZähler = 0
                 taktpos = BeatPos
             End If
 
             ' In meter 98, BeatPos advances once every three slots and is 0 in between, so those
             ' slots get no pattern.
             If BegleitTaktartAktuell = 98 Then
-                BeatFaktor = BeatFaktor + 1
-                If BeatFaktor = 3 Then
+                RasterZähler = RasterZähler + 1
+                If RasterZähler = 3 Then
                     BeatPos = taktpos + 1
                     taktpos = BeatPos
-                    BeatFaktor = 0
+                    RasterZähler = 0
                 Else
                     BeatPos = 0
                 End If
