@@ -1623,7 +1623,7 @@ Module SubroutinenMidi
     Public Sub MidiFermate()
         Dim MteFa(,) As Integer
         Dim Res, i, k, c, d, y As Integer
-        Dim KZT, ZTN As Integer
+        Dim ZTN As Integer
         Dim FaktorBlatt As Single = 1
 
         ' Slot 31 holds the upper bound after at most 30 fermata times.
@@ -1642,9 +1642,8 @@ Module SubroutinenMidi
             ' 0.
             If Noten(k, 1) > ZTN Then
                 ZTN = Noten(k, 1)
-                KZT = k
                 If Noten(k, 7) = 119 Then
-                    For i = KZT To pNotenMax
+                    For i = k To pNotenMax
                         If Noten(i, 1) <> ZTN Then Exit For
                         'alle Noten zum gleichen ZeitTakt als Fermate markieren
                         If Noten(i, 7) = 0 And Noten(i, 9) > 1 Then Noten(i, 7) = 119
