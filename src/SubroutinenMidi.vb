@@ -620,7 +620,7 @@ Module SubroutinenMidi
         Dim BogenLänge, WdhDoppelZähler As Short
         Dim FaktorStrich As Short = 0
         Dim RestLänge As Short = 0
-        Dim MelodieLautstärke As Short = 0
+        Dim Lautstärke As Short = 0
         Dim Diff, Zt, WdhVersatz As Integer
         Dim WdhEbene As Integer
         Dim SchlussSprung, StartSprung As Integer
@@ -719,7 +719,7 @@ Module SubroutinenMidi
             Diff = 0
 
             Zt = WdhVersatz + vz
-            If MelodieHörbar = True Then MelodieLautstärke = 3 Else MelodieLautstärke = 0
+            If MelodieHörbar = True Then Lautstärke = 3 Else Lautstärke = 0
             Schluss1 = False
 
             For k = 1 To pNotenBildMax
@@ -754,8 +754,8 @@ Module SubroutinenMidi
                                 Noten(n, 2) = NotenBild(Sort(k), 9)
                                 'MiddleC-Notenwert
                                 Noten(n, 3) = NotenBild(Sort(k), 8) + Oktavversatz
-                                'Lautstärke (MelodieLautstärke)
-                                Noten(n, 5) = MelodieLautstärke
+                                'Lautstärke
+                                Noten(n, 5) = Lautstärke
                                 'ZeilenNummer
                                 Noten(n, 6) = NotenBild(Sort(k), 1)
                                 'Fermate_Noten()
@@ -783,7 +783,7 @@ Module SubroutinenMidi
                                 Noten(n, 1) = ZeitTaktArray(Sort(k)) + Zt + Diff
                                 Noten(n, 2) = NotenBild(Sort(k), 9)
                                 Noten(n, 3) = NotenBild(Sort(k), 8) + Oktavversatz
-                                Noten(n, 5) = MelodieLautstärke
+                                Noten(n, 5) = Lautstärke
                                 Noten(n, 6) = NotenBild(Sort(k), 1)
                                 Noten(n, 7) = NotenBildFermate(Sort(k))
                                 Noten(n, 8) = NotenBild(Sort(k), 2)
@@ -838,16 +838,16 @@ Module SubroutinenMidi
                             End If
                         ' Volume indices 2–4 (70, 95, 120). Each pass starts at 3.
                         Case 116
-                            MelodieLautstärke = 2
+                            Lautstärke = 2
                         Case 117
-                            MelodieLautstärke = 3
+                            Lautstärke = 3
                         Case 118
-                            MelodieLautstärke = 4
+                            Lautstärke = 4
                     End Select
 
                     ' An inaudible melody keeps its rows with volume index 0, so its timing and
                     ' cursor data stay in place.
-                    If MelodieHörbar = False Then MelodieLautstärke = 0
+                    If MelodieHörbar = False Then Lautstärke = 0
 
                 End If
 
@@ -904,18 +904,18 @@ Module SubroutinenMidi
             Schluss1 = False 'Mehrfachsprünge 121 nur vorwärts
 
             If BegleitStatus = "" Then
-                MelodieLautstärke = 0
+                Lautstärke = 0
             Else
-                MelodieLautstärke = 2
+                Lautstärke = 2
             End If
 
             For k = 1 To pBegleitungMax + 1
 
                 If BegleitStatus = "" Then
-                    MelodieLautstärke = 0
+                    Lautstärke = 0
                 Else
                     If BegleitungLautstärke(k) > 0 Then
-                        MelodieLautstärke = CShort(BegleitungLautstärke(k))
+                        Lautstärke = BegleitungLautstärke(k)
                     End If
                 End If
 
@@ -1059,7 +1059,7 @@ Module SubroutinenMidi
                         Noten(n, 2) = BegleitStimme                         'MidiStimme
                         Noten(n, 3) = (AkkTöne(1) + Oktavversatz) + BegleitStatic 'MidiNote
                         Noten(n, 4) = BassLänge 'Dauer
-                        Noten(n, 5) = MelodieLautstärke
+                        Noten(n, 5) = Lautstärke
                         Noten(n, 6) = Begleitung(k, 8) 'ZeilenNummer
                         Noten(n, 7) = 0
                     End If
@@ -1073,7 +1073,7 @@ Module SubroutinenMidi
                             Noten(n, 2) = BegleitStimme + (i - 1) 'StimmeIndex
                             Noten(n, 3) = (AkkTöne(i) + Oktavversatz) + BegleitStatic 'MidiNote
                             Noten(n, 4) = AkkordLänge 'Dauer
-                            Noten(n, 5) = MelodieLautstärke
+                            Noten(n, 5) = Lautstärke
                             Noten(n, 6) = Begleitung(k, 8)    'ZeilenNummer
                             Noten(n, 7) = 0
 
@@ -1091,7 +1091,7 @@ Module SubroutinenMidi
                                     Noten(n, 2) = BegleitStimme + (i - 1) 'StimmeIndex
                                     Noten(n, 3) = (AkkTöne(i) + Oktavversatz) + BegleitStatic 'MidiNote
                                     Noten(n, 4) = AkkordLänge 'Dauer
-                                    Noten(n, 5) = MelodieLautstärke
+                                    Noten(n, 5) = Lautstärke
                                     Noten(n, 6) = Begleitung(k, 8)    'ZeilenNummer
                                     Noten(n, 7) = 0
 
