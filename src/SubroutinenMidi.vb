@@ -611,7 +611,7 @@ Module SubroutinenMidi
     ''' </summary>
     Public Sub MidiArrayFüllen()
         Dim m, i, k, n, r, Z As Integer
-        Dim l, vz, wdh, Wh, Wh0, Wh1, Wh2, Wh_von0, Wh_von1, Wh_von2 As Integer
+        Dim l, vz, wdh, Wh, Wh0, Wh_von0 As Integer
         Dim BeatPos, BeatFaktor, VorLänge, TaktartAktuell, AuftaktZähler As Integer
         Dim s, x, MidiTemp As Short
         Dim Begleit1, Begleit2, BegleitMoll, BegleitStatic As Short
@@ -620,7 +620,7 @@ Module SubroutinenMidi
         Dim BogenLänge, WdhDoppelZähler As Short
         Dim FaktorStrich As Short = 0
         Dim RestLänge As Short = 0
-        Dim MelodieLautstärke As Short = 0
+        Dim Lautstärke As Short = 0
         Dim Diff, Zt, WdhVersatz As Integer
         Dim WdhEbene As Integer
         Dim SchlussSprung, StartSprung As Integer
@@ -707,9 +707,6 @@ Module SubroutinenMidi
 
         End If
 
-        Wh_von1 = 0
-        Wh_von2 = 0
-
         ' One pass per repeat. Each pass starts Wh_von0 − vz after the previous one, where Wh_von0
         ' is the first pass's end including the count-in. For example, vz 24 and first end 280:
         ' WdhVersatz becomes 256 and the second pass starts at 280.
@@ -719,12 +716,10 @@ Module SubroutinenMidi
             Array.Clear(WdhAnfang, 0, WdhAnfang.Length)
             Array.Clear(WdhEnde, 0, WdhEnde.Length)
 
-            Wh2 = 0
-            Wh1 = 0
             Diff = 0
 
             Zt = WdhVersatz + vz
-            If MelodieHörbar = True Then MelodieLautstärke = 3 Else MelodieLautstärke = 0
+            If MelodieHörbar = True Then Lautstärke = 3 Else Lautstärke = 0
             Schluss1 = False
 
             For k = 1 To pNotenBildMax
@@ -759,8 +754,8 @@ Module SubroutinenMidi
                                 Noten(n, 2) = NotenBild(Sort(k), 9)
                                 'MiddleC-Notenwert
                                 Noten(n, 3) = NotenBild(Sort(k), 8) + Oktavversatz
-                                'Lautstärke (MelodieLautstärke)
-                                Noten(n, 5) = MelodieLautstärke
+                                'Lautstärke
+                                Noten(n, 5) = Lautstärke
                                 'ZeilenNummer
                                 Noten(n, 6) = NotenBild(Sort(k), 1)
                                 'Fermate_Noten()
@@ -788,7 +783,7 @@ Module SubroutinenMidi
                                 Noten(n, 1) = ZeitTaktArray(Sort(k)) + Zt + Diff
                                 Noten(n, 2) = NotenBild(Sort(k), 9)
                                 Noten(n, 3) = NotenBild(Sort(k), 8) + Oktavversatz
-                                Noten(n, 5) = MelodieLautstärke
+                                Noten(n, 5) = Lautstärke
                                 Noten(n, 6) = NotenBild(Sort(k), 1)
                                 Noten(n, 7) = NotenBildFermate(Sort(k))
                                 Noten(n, 8) = NotenBild(Sort(k), 2)
@@ -843,16 +838,16 @@ Module SubroutinenMidi
                             End If
                         ' Volume indices 2–4 (70, 95, 120). Each pass starts at 3.
                         Case 116
-                            MelodieLautstärke = 2
+                            Lautstärke = 2
                         Case 117
-                            MelodieLautstärke = 3
+                            Lautstärke = 3
                         Case 118
-                            MelodieLautstärke = 4
+                            Lautstärke = 4
                     End Select
 
                     ' An inaudible melody keeps its rows with volume index 0, so its timing and
                     ' cursor data stay in place.
-                    If MelodieHörbar = False Then MelodieLautstärke = 0
+                    If MelodieHörbar = False Then Lautstärke = 0
 
                 End If
 
@@ -904,26 +899,23 @@ Module SubroutinenMidi
             BassLänge = 16
             AkkordLänge = 16
 
-            Wh2 = 0
-            Wh1 = 0
             Diff = 0
-            Wh_von2 = 0
             WdhDoppelZähler = 0
             Schluss1 = False 'Mehrfachsprünge 121 nur vorwärts
 
             If BegleitStatus = "" Then
-                MelodieLautstärke = 0
+                Lautstärke = 0
             Else
-                MelodieLautstärke = 2
+                Lautstärke = 2
             End If
 
             For k = 1 To pBegleitungMax + 1
 
                 If BegleitStatus = "" Then
-                    MelodieLautstärke = 0
+                    Lautstärke = 0
                 Else
                     If BegleitungLautstärke(k) > 0 Then
-                        MelodieLautstärke = CShort(BegleitungLautstärke(k))
+                        Lautstärke = BegleitungLautstärke(k)
                     End If
                 End If
 
@@ -1067,7 +1059,7 @@ Module SubroutinenMidi
                         Noten(n, 2) = BegleitStimme                         'MidiStimme
                         Noten(n, 3) = (AkkTöne(1) + Oktavversatz) + BegleitStatic 'MidiNote
                         Noten(n, 4) = BassLänge 'Dauer
-                        Noten(n, 5) = MelodieLautstärke
+                        Noten(n, 5) = Lautstärke
                         Noten(n, 6) = Begleitung(k, 8) 'ZeilenNummer
                         Noten(n, 7) = 0
                     End If
@@ -1081,7 +1073,7 @@ Module SubroutinenMidi
                             Noten(n, 2) = BegleitStimme + (i - 1) 'StimmeIndex
                             Noten(n, 3) = (AkkTöne(i) + Oktavversatz) + BegleitStatic 'MidiNote
                             Noten(n, 4) = AkkordLänge 'Dauer
-                            Noten(n, 5) = MelodieLautstärke
+                            Noten(n, 5) = Lautstärke
                             Noten(n, 6) = Begleitung(k, 8)    'ZeilenNummer
                             Noten(n, 7) = 0
 
@@ -1099,7 +1091,7 @@ Module SubroutinenMidi
                                     Noten(n, 2) = BegleitStimme + (i - 1) 'StimmeIndex
                                     Noten(n, 3) = (AkkTöne(i) + Oktavversatz) + BegleitStatic 'MidiNote
                                     Noten(n, 4) = AkkordLänge 'Dauer
-                                    Noten(n, 5) = MelodieLautstärke
+                                    Noten(n, 5) = Lautstärke
                                     Noten(n, 6) = Begleitung(k, 8)    'ZeilenNummer
                                     Noten(n, 7) = 0
 
@@ -1163,13 +1155,13 @@ Module SubroutinenMidi
     Private Sub MidiBegleitung()
         Dim i, k, i1 As Short
         Dim BegleitTemp, Offset, TonartTemp As Short
-        Dim BegleitNr, BegleitMidiNoteKey, BegleitTonangabe, BegleitMoll, BegleitMidiBogen As Short
-        Dim BegleitRes, Vt, MidiTemp, BegleitTaktartAktuell, TonartZähler, MaxKey1, BeginnPos As Short
+        Dim BegleitNr, BegleitAkkord, BegleitTonangabe, BegleitMoll, BegleitAkkordArt As Short
+        Dim BegleitRes, Vt, MidiTemp, BegleitTaktartAktuell, TonartAktuell, TaktGruppe, EndePos As Short
         Dim SchlussSprung As Short
         Dim RasterBreite As Integer
-        Dim BeatPos, BeatFaktor, taktpos As Integer
+        Dim BeatPos, RasterZähler, taktpos As Integer
         Dim ersteBegleitung As Boolean
-        Dim Melodie1 As Boolean
+        Dim BassMitAkkord As Boolean
 
         Array.Clear(Begleitung, 0, Begleitung.Length)
         Array.Clear(BegleitungTonart, 0, BegleitungTonart.Length)
@@ -1296,28 +1288,28 @@ Module SubroutinenMidi
 
             If NotenBild(Sort(k), 4) > 1 And NotenBild(Sort(k), 4) < 33 Then
                 If BegleitTaktartAktuell = 24 Or BegleitTaktartAktuell = 38 Or BegleitTaktartAktuell = 68 Or BegleitTaktartAktuell = 98 Then
-                    ' BeginnPos is the end of the last note in sorted order, doubled for meters
+                    ' EndePos is the end of the last note in sorted order, doubled for meters
                     ' 24, 38, 68 and 98 as in FaktorStrich. It sets the number of slots.
-                    BeginnPos = CShort((ZeitTaktArray(Sort(k)) + (NotenBild(Sort(k), 4) * 2)))
+                    EndePos = ZeitTaktArray(Sort(k)) + (NotenBild(Sort(k), 4) * 2)
                 Else
-                    BeginnPos = CShort((ZeitTaktArray(Sort(k)) + (NotenBild(Sort(k), 4))))
+                    EndePos = ZeitTaktArray(Sort(k)) + NotenBild(Sort(k), 4)
                 End If
             End If
 
         Next k
 
-        pBegleitungMax = Floor(BeginnPos / RasterBreite)
+        pBegleitungMax = Floor(EndePos / RasterBreite)
 
         ersteBegleitung = False
-        Melodie1 = False
+        BassMitAkkord = False
         TonartTemp = 0
 
         For i = 1 To pBegleitungMax
-            ' TonartZähler carries the last key found, so slots between chords keep it.
+            ' TonartAktuell carries the last key found, so slots between chords keep it.
             If BegleitungTonart(i) > 0 Then
-                TonartZähler = BegleitungTonart(i)
-                If TonartTemp <> TonartZähler Then
-                    TonartTemp = TonartZähler
+                TonartAktuell = BegleitungTonart(i)
+                If TonartTemp <> TonartAktuell Then
+                    TonartTemp = TonartAktuell
                 End If
             End If
 
@@ -1325,18 +1317,18 @@ Module SubroutinenMidi
             ' Group 2 counts beats 1–4, group 3 counts 1–3.
             Select Case BegleitTaktartAktuell
                 Case 14, 24, 44
-                    MaxKey1 = 2
+                    TaktGruppe = 2
                 Case 34, 38, 68, 98
-                    MaxKey1 = 3
+                    TaktGruppe = 3
             End Select
 
-            BegleitMidiNoteKey = Begleitung(i, 3) 'Midiwert
+            BegleitAkkord = Begleitung(i, 3) 'Midiwert
             BegleitTonangabe = Begleitung(i, 4) 'moll od. nicht leer(dur)
-            BegleitMidiBogen = Begleitung(i, 6)
+            BegleitAkkordArt = Begleitung(i, 6)
             MidiTemp = Begleitung(i, 8)
 
             If ersteBegleitung = False Then
-                If BegleitMidiNoteKey > 0 Then
+                If BegleitAkkord > 0 Then
                     ersteBegleitung = True
                     BeatPos = 1
                 End If
@@ -1349,43 +1341,43 @@ Module SubroutinenMidi
 
             ' The last chord stays in BegleitTemp and repeats on the following beats until a new
             ' chord, a 106 slot without a chord, or a stop flag clears it.
-            If BegleitMidiNoteKey > 0 Then
-                BegleitTemp = BegleitMidiNoteKey
+            If BegleitAkkord > 0 Then
+                BegleitTemp = BegleitAkkord
                 BegleitMoll = BegleitTonangabe
             End If
 
-            If BegleitMidiBogen = 106 And BegleitMidiNoteKey = 0 Then
+            If BegleitAkkordArt = 106 And BegleitAkkord = 0 Then
                 BegleitTemp = 0
                 BegleitMoll = 0
             End If
 
-            ' Melodie1 puts bass and chord together on the main beats. It is set by 106, or by 107
+            ' BassMitAkkord puts bass and chord together on the main beats. It is set by 106, or by 107
             ' with a chord, and cleared by a plain chord or a stop flag.
-            If (BegleitMidiBogen = 106) Or (BegleitMidiBogen = 107 And BegleitMidiNoteKey > 0) Then
-                Melodie1 = True
+            If (BegleitAkkordArt = 106) Or (BegleitAkkordArt = 107 And BegleitAkkord > 0) Then
+                BassMitAkkord = True
             End If
 
-            If BegleitMidiNoteKey > 0 And BegleitMidiBogen = 0 Then
-                Melodie1 = False
+            If BegleitAkkord > 0 And BegleitAkkordArt = 0 Then
+                BassMitAkkord = False
             End If
 
             If Begleitung(i, 10) = 1 Then 'StopSyncAkkord
-                Melodie1 = False
+                BassMitAkkord = False
             End If
 
             ' Group 2: bass on 1 and 3, chord on 2 and 4. Group 3: bass on 1 and chord on 2 and 3,
-            ' or on 3 only with "1+3". With Melodie1 both sound on 1, and also on 3 in group 2.
+            ' or on 3 only with "1+3". With BassMitAkkord both sound on 1, and also on 3 in group 2.
             If BegleitStatus = "n" Or BegleitStatus = "" Or BegleitStatus = "1+3" Then
 
-                If MaxKey1 = 2 Then
-                    If Melodie1 = True Then
+                If TaktGruppe = 2 Then
+                    If BassMitAkkord = True Then
                         Select Case BeatPos
                             Case 1, 3
                                 Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     Else
                         Select Case BeatPos
@@ -1393,26 +1385,26 @@ Module SubroutinenMidi
                                 Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = 0
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                             Case 2, 4
                                 Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = 0
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     End If
                 End If
 
-                If MaxKey1 = 3 Then
-                    If Melodie1 = True Then
+                If TaktGruppe = 3 Then
+                    If BassMitAkkord = True Then
                         Select Case BeatPos
                             Case 1
                                 Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     Else
                         If BegleitStatus = "1+3" Then
@@ -1421,13 +1413,13 @@ Module SubroutinenMidi
                                     Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = BegleitTemp  'base part
                                     Begleitung(i, 3) = 0  'melody part
-                                    BegleitungTonart(i) = TonartZähler
+                                    BegleitungTonart(i) = TonartAktuell
                                 Case 3
                                     Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = 0
                                     Begleitung(i, 3) = BegleitTemp
                                     Begleitung(i, 4) = BegleitMoll
-                                    BegleitungTonart(i) = TonartZähler
+                                    BegleitungTonart(i) = TonartAktuell
                             End Select
                         Else
                             Select Case BeatPos
@@ -1435,13 +1427,13 @@ Module SubroutinenMidi
                                     Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = BegleitTemp
                                     Begleitung(i, 3) = 0
-                                    BegleitungTonart(i) = TonartZähler
+                                    BegleitungTonart(i) = TonartAktuell
                                 Case 2, 3
                                     Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                     Begleitung(i, 2) = 0
                                     Begleitung(i, 3) = BegleitTemp
                                     Begleitung(i, 4) = BegleitMoll
-                                    BegleitungTonart(i) = TonartZähler
+                                    BegleitungTonart(i) = TonartAktuell
                             End Select
                         End If
                     End If
@@ -1449,17 +1441,17 @@ Module SubroutinenMidi
 
             End If
 
-            ' "es" fills only beat 1: chord alone, or bass and chord under Melodie1.
+            ' "es" fills only beat 1: chord alone, or bass and chord under BassMitAkkord.
             If BegleitStatus = "es" Then
-                If MaxKey1 = 2 Then
-                    If Melodie1 = True Then
+                If TaktGruppe = 2 Then
+                    If BassMitAkkord = True Then
                         Select Case BeatPos
                             Case 1
                                 Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     Else
                         Select Case BeatPos
@@ -1468,20 +1460,20 @@ Module SubroutinenMidi
                                 Begleitung(i, 2) = 0
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     End If
                 End If
 
-                If MaxKey1 = 3 Then
-                    If Melodie1 = True Then
+                If TaktGruppe = 3 Then
+                    If BassMitAkkord = True Then
                         Select Case BeatPos
                             Case 1
                                 Begleitung(i, 1) = CShort(Offset + ((i - 1) * RasterBreite))
                                 Begleitung(i, 2) = BegleitTemp
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     Else
                         Select Case BeatPos
@@ -1490,7 +1482,7 @@ Module SubroutinenMidi
                                 Begleitung(i, 2) = 0
                                 Begleitung(i, 3) = BegleitTemp
                                 Begleitung(i, 4) = BegleitMoll
-                                BegleitungTonart(i) = TonartZähler
+                                BegleitungTonart(i) = TonartAktuell
                         End Select
                     End If
                 End If
@@ -1499,18 +1491,18 @@ Module SubroutinenMidi
             Begleitung(i, 8) = MidiTemp
             'BeatPos = (Taktweiterschaltung)
             If BeatPos = 1 Then
-                BeatFaktor = 0
+                RasterZähler = 0
                 taktpos = BeatPos
             End If
 
             ' In meter 98, BeatPos advances once every three slots and is 0 in between, so those
             ' slots get no pattern.
             If BegleitTaktartAktuell = 98 Then
-                BeatFaktor = BeatFaktor + 1
-                If BeatFaktor = 3 Then
+                RasterZähler = RasterZähler + 1
+                If RasterZähler = 3 Then
                     BeatPos = taktpos + 1
                     taktpos = BeatPos
-                    BeatFaktor = 0
+                    RasterZähler = 0
                 Else
                     BeatPos = 0
                 End If
@@ -1519,14 +1511,14 @@ Module SubroutinenMidi
                 taktpos = BeatPos
             End If
 
-            If MaxKey1 = 2 Then
+            If TaktGruppe = 2 Then
                 If BeatPos > 4 Then
                     BeatPos = 1
                     taktpos = BeatPos
                 End If
             End If
 
-            If MaxKey1 = 3 Then
+            If TaktGruppe = 3 Then
                 If BeatPos > 3 Then
                     BeatPos = 1
                     taktpos = BeatPos
@@ -1546,7 +1538,7 @@ Module SubroutinenMidi
     ''' and time until it, used to move the cursor during playback.
     ''' </summary>
     Public Sub CursorPosVorbereitung()
-        Dim i, i1, AnzahlZeilen As Short
+        Dim i, i1, pCursorPos As Short
         Dim j As Integer
         Dim iNächste As Short
 
@@ -1556,7 +1548,7 @@ Module SubroutinenMidi
         'CursorPosArray( ,4) = zt
         'CursorPosArray( ,5) = ztDiff
 
-        AnzahlZeilen = 0
+        pCursorPos = 0
 
         For i = 1 To pNotenMax
 
@@ -1567,10 +1559,10 @@ Module SubroutinenMidi
                     ' for a backward x step, and caps the distance to the end of the line.
                     j = Noten(i, 4) * 2 'Verdoppelung des Abstands
 
-                    AnzahlZeilen = AnzahlZeilen + 1
-                    CursorPosArray(AnzahlZeilen, 1) = Noten(i, 6) 'Zeile
-                    CursorPosArray(AnzahlZeilen, 2) = Noten(i, 8) 'AnfangsPos
-                    CursorPosArray(AnzahlZeilen, 4) = Noten(i, 1)
+                    pCursorPos = pCursorPos + 1
+                    CursorPosArray(pCursorPos, 1) = Noten(i, 6) 'Zeile
+                    CursorPosArray(pCursorPos, 2) = Noten(i, 8) 'AnfangsPos
+                    CursorPosArray(pCursorPos, 4) = Noten(i, 1)
                     i1 = i
                     iNächste = 0
                     Do
@@ -1589,25 +1581,25 @@ Module SubroutinenMidi
 
                     If iNächste > 0 Then
                         If Noten(iNächste, 6) = Noten(i, 6) Then 'noch innerhalb der Zeile
-                            CursorPosArray(AnzahlZeilen, 5) = Noten(iNächste, 1) - Noten(i, 1)
-                            CursorPosArray(AnzahlZeilen, 3) = Noten(iNächste, 8) - Noten(i, 8)
-                            If CursorPosArray(AnzahlZeilen, 3) < 0 Then CursorPosArray(AnzahlZeilen, 3) = j
+                            CursorPosArray(pCursorPos, 5) = Noten(iNächste, 1) - Noten(i, 1)
+                            CursorPosArray(pCursorPos, 3) = Noten(iNächste, 8) - Noten(i, 8)
+                            If CursorPosArray(pCursorPos, 3) < 0 Then CursorPosArray(pCursorPos, 3) = j
                         Else
-                            CursorPosArray(AnzahlZeilen, 5) = (Noten(iNächste, 1) - Noten(i, 1))
+                            CursorPosArray(pCursorPos, 5) = (Noten(iNächste, 1) - Noten(i, 1))
                             ' Across a line break the distance runs to the end of the line, at
                             ' most j.
-                            CursorPosArray(AnzahlZeilen, 3) = NotenLinienLänge - NotenBlattLinkerRand - Noten(i, 8)
-                            If CursorPosArray(AnzahlZeilen, 3) > j Then
-                                CursorPosArray(AnzahlZeilen, 3) = j
+                            CursorPosArray(pCursorPos, 3) = NotenLinienLänge - NotenBlattLinkerRand - Noten(i, 8)
+                            If CursorPosArray(pCursorPos, 3) > j Then
+                                CursorPosArray(pCursorPos, 3) = j
                             End If
                         End If
                     Else 'für die letzte Note
                         'XDiff
-                        CursorPosArray(AnzahlZeilen, 3) = j
+                        CursorPosArray(pCursorPos, 3) = j
                         'zt
-                        CursorPosArray(AnzahlZeilen, 4) = Noten(i, 1)
+                        CursorPosArray(pCursorPos, 4) = Noten(i, 1)
                         'ztDiff
-                        CursorPosArray(AnzahlZeilen, 5) = Noten(i, 4)
+                        CursorPosArray(pCursorPos, 5) = Noten(i, 4)
                     End If
 
 
@@ -1617,13 +1609,13 @@ Module SubroutinenMidi
         Next i
 
         'letzte Note addieren
-        AnzahlZeilen = AnzahlZeilen + 1
+        pCursorPos = pCursorPos + 1
         ' Closing entry at the terminator time. It reuses the last j.
-        CursorPosArray(AnzahlZeilen, 3) = j  'xDiff
-        CursorPosArray(AnzahlZeilen, 4) = Noten(pNotenMax, 1) 'zt
-        CursorPosArray(AnzahlZeilen, 5) = CursorPosArray(AnzahlZeilen, 4) -
-                                          CursorPosArray(AnzahlZeilen - 1, 4)
-        pCursorPosMax = AnzahlZeilen
+        CursorPosArray(pCursorPos, 3) = j  'xDiff
+        CursorPosArray(pCursorPos, 4) = Noten(pNotenMax, 1) 'zt
+        CursorPosArray(pCursorPos, 5) = CursorPosArray(pCursorPos, 4) -
+                                          CursorPosArray(pCursorPos - 1, 4)
+        pCursorPosMax = pCursorPos
     End Sub 'GraficNoten positionen (CursorPos)
     ''' <summary>
     ''' Lengthens notes marked 119 and shifts later events by the extra time accumulated so far.
@@ -1631,7 +1623,7 @@ Module SubroutinenMidi
     Public Sub MidiFermate()
         Dim MteFa(,) As Integer
         Dim Res, i, k, c, d, y As Integer
-        Dim KZT, ZTN As Integer
+        Dim ZTN As Integer
         Dim FaktorBlatt As Single = 1
 
         ' Slot 31 holds the upper bound after at most 30 fermata times.
@@ -1650,9 +1642,8 @@ Module SubroutinenMidi
             ' 0.
             If Noten(k, 1) > ZTN Then
                 ZTN = Noten(k, 1)
-                KZT = k
                 If Noten(k, 7) = 119 Then
-                    For i = KZT To pNotenMax
+                    For i = k To pNotenMax
                         If Noten(i, 1) <> ZTN Then Exit For
                         'alle Noten zum gleichen ZeitTakt als Fermate markieren
                         If Noten(i, 7) = 0 And Noten(i, 9) > 1 Then Noten(i, 7) = 119
