@@ -87,31 +87,31 @@ Partial Public Class ZitherScanner
         Me.Top = frmZither.Top + 30
     End Sub
     Sub ScannerEinstellungSchreiben()						   'Scanner-Einstellungen festhalten
-        Dim pos As Integer
+        Dim nummer As Integer
         ' FreeFile returns a file number not in use at this moment.
-        pos = FreeFile()
+        nummer = FreeFile()
         ' Output mode overwrites the file. The three values must stay in the same order as the
         ' Input calls in ScannerEinstellungLesen.
-        FileOpen(pos, ScannerEinstellungen, OpenMode.Output)
-        WriteLine(pos, SchwellWertScrollBar)				 '...letzte Schwell-Einstellung
-        WriteLine(pos, TestGrafikEinstellung)					'...und letzte Test-Grafik
-        WriteLine(pos, TestAnzeige)								'...Test-Anzeige einschalten oder nicht
+        FileOpen(nummer, ScannerEinstellungen, OpenMode.Output)
+        WriteLine(nummer, SchwellWertScrollBar)				 '...letzte Schwell-Einstellung
+        WriteLine(nummer, TestGrafikEinstellung)					'...und letzte Test-Grafik
+        WriteLine(nummer, TestAnzeige)								'...Test-Anzeige einschalten oder nicht
         FileClose()
     End Sub
     Sub ScannerEinstellungLesen()								'Scanner-Einstellungen lesen
-        Dim pos As Integer
+        Dim nummer As Integer
         Try											'falls Fehler auftritt: Programm-Abbruch vermeiden
-            pos = FreeFile()
-            FileOpen(pos, ScannerEinstellungen, OpenMode.Input)
-            Input(pos, SchwellWertScrollBar)			  '...letzte Schwell-Einstellung
+            nummer = FreeFile()
+            FileOpen(nummer, ScannerEinstellungen, OpenMode.Input)
+            Input(nummer, SchwellWertScrollBar)			  '...letzte Schwell-Einstellung
             ' The stored threshold is capped at 250 before it reaches the scroll bar. If assigning
             ' it still raises an error, the Catch is taken and the test graphic and test display
             ' values are not read.
             If SchwellWertScrollBar > 250 Then SchwellWertScrollBar = 250
             hscSchwellWert.Value = SchwellWertScrollBar
             lblSchwellWert.Text = hscSchwellWert.Value
-            Input(pos, TestGrafikEinstellung)			  '...und letzte Test-Grafik
-            Input(pos, TestAnzeige)						  '...Test-Anzeige einschalten oder nicht 
+            Input(nummer, TestGrafikEinstellung)			  '...und letzte Test-Grafik
+            Input(nummer, TestAnzeige)						  '...Test-Anzeige einschalten oder nicht 
         Catch ex As Exception		  'Fehler- Einstellungs-Datei fehlt...--> Einstellungen nach Programm-Vorgaben
             MsgBox("Scanner-Einstellungs-Datei fehlt oder ist fehlerhaft !" & vbCrLf & "--> bitte frühere Einstellungen wieder setzen !", MsgBoxStyle.Exclamation, "Zither-Scanner")
         End Try
