@@ -1239,18 +1239,17 @@ Module ScanKorrekturen
         'durchgehen mit hilfe von BildTaktart
         Dim zeile1 As Integer
         Dim zeile2 As Integer
-        Dim zeile3 As Integer
         Dim zähler As Integer
         Dim zeileLetzter As Integer
-        Dim zeileAktuller As Integer
+        Dim zeileAktueller As Integer
         Dim taktwertGemessen As Integer
         Dim taktwertSoll As Integer
-        Dim zählerNoteAnzahlStimme As Integer
-        Dim spcParameter(30, 2) As Integer
-        Dim spcAfter(30) As Integer
+        Dim notenAnzahl As Integer
+        Dim taktNoten(30, 2) As Integer
+        Dim summeDavor(30) As Integer
         Dim summe As Integer
         Dim unterschied As Integer
-        Dim aktuellNoteParamet As Integer
+        Dim zeilenTaktart As Integer
 
         zeileLetzter = 1
 
@@ -1265,8 +1264,8 @@ Module ScanKorrekturen
 
                         ' The expected total follows the line of the current note; codes not
                         ' listed keep the previous expected value.
-                        aktuellNoteParamet = BildTaktart(BildNotenBild(BildSort(zeile1), 1))
-                        Select Case aktuellNoteParamet
+                        zeilenTaktart = BildTaktart(BildNotenBild(BildSort(zeile1), 1))
+                        Select Case zeilenTaktart
                             Case 38
                                 taktwertSoll = 12
                             Case 24
@@ -1285,29 +1284,29 @@ Module ScanKorrekturen
                     ' A bar line closes the bar, and unterschied is the measured total minus the
                     ' expected one.
                     Case 103
-                        zeileAktuller = zeile1
+                        zeileAktueller = zeile1
                         unterschied = taktwertGemessen - taktwertSoll
                         ' A bar whose range starts at row 1 is left unchanged, because
                         ' zeileLetzter is still 1 there.
                         If zeileLetzter > 1 And unterschied <> 0 Then
 
-                            Array.Clear(spcParameter, 0, spcParameter.Length)
-                            Array.Clear(spcAfter, 0, spcAfter.Length)
+                            Array.Clear(taktNoten, 0, taktNoten.Length)
+                            Array.Clear(summeDavor, 0, summeDavor.Length)
 
-                            zählerNoteAnzahlStimme = 0
+                            notenAnzahl = 0
                             summe = 0
-                            ' Collects the bar's voice 0 and 1 entries. Column 1 of spcParameter
-                            ' holds the sorted row and column 2 marks a changed entry; spcAfter
+                            ' Collects the bar's voice 0 and 1 entries. Column 1 of taktNoten
+                            ' holds the sorted row and column 2 marks a changed entry; summeDavor
                             ' holds the total before that entry. At most 30 entries are kept, and
                             ' more overwrite slot 30.
-                            For zeile2 = zeileLetzter To zeileAktuller
+                            For zeile2 = zeileLetzter To zeileAktueller
                                 If BildNotenBild(BildSort(zeile2), 1) > 0 Then
                                     If BildNotenBild(BildSort(zeile2), 4) >= 2 And BildNotenBild(BildSort(zeile2), 4) <= 32 Then
                                         If BildNotenBild(BildSort(zeile2), 9) = 0 Or BildNotenBild(BildSort(zeile2), 9) = 1 Then       '1. Stimme
 
-                                            If (zählerNoteAnzahlStimme < 30) Then zählerNoteAnzahlStimme = zählerNoteAnzahlStimme + 1
-                                            spcParameter(zählerNoteAnzahlStimme, 1) = zeile2
-                                            spcAfter(zählerNoteAnzahlStimme) = summe
+                                            If (notenAnzahl < 30) Then notenAnzahl = notenAnzahl + 1
+                                            taktNoten(notenAnzahl, 1) = zeile2
+                                            summeDavor(notenAnzahl) = summe
                                             summe = summe + BildNotenBild(BildSort(zeile2), 4)
                                         End If
                                     End If
@@ -1315,27 +1314,26 @@ Module ScanKorrekturen
                             Next zeile2
 
 
-                            zeile3 = zählerNoteAnzahlStimme
-                            For zähler = 1 To zeile3
-                                If spcParameter(zähler, 2) = 0 Then
-                                    Select Case aktuellNoteParamet
+                            For zähler = 1 To notenAnzahl
+                                If taktNoten(zähler, 2) = 0 Then
+                                    Select Case zeilenTaktart
                                         Case 44
                                             ' Example: 12, 8, 8, 8 totals 36, 4 over 32. The 12
                                             ' starts at 0, a multiple of 16, so the following 8
                                             ' becomes 4, giving 12, 4, 8, 8 = 32. Off such a
                                             ' boundary the 12 itself becomes 8 instead.
                                             If unterschied = 4 Then
-                                                If BildNotenBild(BildSort(spcParameter(zähler, 1)), 4) = 12 And BildNotenBild(BildSort(spcParameter(zähler + 1, 1)), 4) = 8 Then
-                                                    If spcAfter(zähler) Mod 16 = 0 Then
-                                                        BildNotenBild(BildSort(spcParameter(zähler + 1, 1)), 4) = 4
-                                                        spcParameter(zähler + 1, 2) = 1
+                                                If BildNotenBild(BildSort(taktNoten(zähler, 1)), 4) = 12 And BildNotenBild(BildSort(taktNoten(zähler + 1, 1)), 4) = 8 Then
+                                                    If summeDavor(zähler) Mod 16 = 0 Then
+                                                        BildNotenBild(BildSort(taktNoten(zähler + 1, 1)), 4) = 4
+                                                        taktNoten(zähler + 1, 2) = 1
                                                         'Wert Fehler Korrektur der zweiten Note 
-                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktuller, spcParameter(zähler + 1, 1))   'Wert wieder erstellen
+                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktueller, taktNoten(zähler + 1, 1))   'Wert wieder erstellen
                                                     Else
-                                                        BildNotenBild(BildSort(spcParameter(zähler, 1)), 4) = 8
-                                                        spcParameter(zähler, 2) = 1
+                                                        BildNotenBild(BildSort(taktNoten(zähler, 1)), 4) = 8
+                                                        taktNoten(zähler, 2) = 1
                                                         'Wert Fehler Korrektur der zweiten Note 
-                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktuller, spcParameter(zähler, 1))
+                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktueller, taktNoten(zähler, 1))
 
                                                     End If
                                                 End If
@@ -1345,18 +1343,18 @@ Module ScanKorrekturen
                                             ' at 0, so it becomes 12; off a 16 boundary the 4
                                             ' becomes 8 instead.
                                             If unterschied = -4 Then
-                                                If BildNotenBild(BildSort(spcParameter(zähler, 1)), 4) = 8 And BildNotenBild(BildSort(spcParameter(zähler + 1, 1)), 4) = 4 Then
-                                                    If spcAfter(zähler) Mod 16 = 0 Then
-                                                        BildNotenBild(BildSort(spcParameter(zähler, 1)), 4) = 12
-                                                        spcParameter(zähler, 2) = 1
+                                                If BildNotenBild(BildSort(taktNoten(zähler, 1)), 4) = 8 And BildNotenBild(BildSort(taktNoten(zähler + 1, 1)), 4) = 4 Then
+                                                    If summeDavor(zähler) Mod 16 = 0 Then
+                                                        BildNotenBild(BildSort(taktNoten(zähler, 1)), 4) = 12
+                                                        taktNoten(zähler, 2) = 1
                                                         'Wert Fehler Korrektur der zweiten Note 
-                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktuller, spcParameter(zähler, 1))
+                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktueller, taktNoten(zähler, 1))
 
                                                     Else
-                                                        BildNotenBild(BildSort(spcParameter(zähler + 1, 1)), 4) = 8
-                                                        spcParameter(zähler + 1, 2) = 1
+                                                        BildNotenBild(BildSort(taktNoten(zähler + 1, 1)), 4) = 8
+                                                        taktNoten(zähler + 1, 2) = 1
                                                         'Wert Fehler Korrektur der zweiten Note 
-                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktuller, spcParameter(zähler + 1, 1))
+                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktueller, taktNoten(zähler + 1, 1))
 
                                                     End If
                                                 End If
@@ -1364,11 +1362,11 @@ Module ScanKorrekturen
                                         Case 34
                                             ' Sicherheitskorrektur für Takt 
                                             If unterschied = -8 Then
-                                                If BildNotenBild(BildSort(spcParameter(zähler, 1)), 4) = 16 Then
-                                                    BildNotenBild(BildSort(spcParameter(zähler, 1)), 4) = 24
-                                                    spcParameter(zähler, 2) = 1
+                                                If BildNotenBild(BildSort(taktNoten(zähler, 1)), 4) = 16 Then
+                                                    BildNotenBild(BildSort(taktNoten(zähler, 1)), 4) = 24
+                                                    taktNoten(zähler, 2) = 1
                                                     'Wert Fehler Korrektur der zweiten Note 
-                                                    TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktuller, spcParameter(zähler, 1))
+                                                    TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktueller, taktNoten(zähler, 1))
                                                 End If
                                             End If
 
@@ -1380,7 +1378,7 @@ Module ScanKorrekturen
                         ' Reset for the next bar, which starts after this bar line.
                         taktwertGemessen = 0
                         unterschied = 0
-                        zeileLetzter = zeileAktuller + 1
+                        zeileLetzter = zeileAktueller + 1
                 End Select
             End If
         Next
