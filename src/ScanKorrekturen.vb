@@ -383,8 +383,8 @@ Module ScanKorrekturen
         Dim anfang As Integer
         Dim zwischen As Integer
         Dim ende As Integer
-        Dim letzTakt As Integer
-        Dim lage As Integer
+        Dim endeZeile As Integer
+        Dim x As Integer
         Dim neueZeile As Integer
 
 
@@ -395,23 +395,23 @@ Module ScanKorrekturen
 
         For aktuell = 1 To BildNotenBildMax
             If BildNotenBild(BildSort(aktuell), 1) > 0 Then     'Note
-                lage = BildNotenBild(BildSort(aktuell), 2)
+                x = BildNotenBild(BildSort(aktuell), 2)
                 Select Case BildNotenBild(BildSort(aktuell), 4) 'Schlüsselfindung
                     Case 121                                    'Start - End
                         ' A sign counts as seen only when its X is above 0, since the test below
                         ' compares the stored positions with 0.
-                        anfang = lage
+                        anfang = x
                     Case 105
-                        ende = lage
-                        letzTakt = BildNotenBild(BildSort(aktuell), 1)
+                        ende = x
+                        endeZeile = BildNotenBild(BildSort(aktuell), 1)
                     Case 122
-                        zwischen = lage
+                        zwischen = x
                     Case 2 To 32
                         If anfang > 0 And ende > 0 Then
                             If zwischen = 0 Then
                                 ' Capped at 2000 like the markers in OktaveKorrektur.
                                 If neueZeile < 2000 Then neueZeile = neueZeile + 1
-                                BildNotenBild(neueZeile, 1) = letzTakt
+                                BildNotenBild(neueZeile, 1) = endeZeile
                                 BildNotenBild(neueZeile, 2) = ende
                                 BildNotenBild(neueZeile, 3) = -45
                                 BildNotenBild(neueZeile, 4) = 122
