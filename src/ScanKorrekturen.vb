@@ -941,11 +941,11 @@ Module ScanKorrekturen
         Dim bereichAnzahl(6) As Integer
         Dim taktSummen(40) As Integer
         Dim taktart As Integer
-        Dim aktuellerWert As Integer
+        Dim stimme As Integer
         Dim alter As Integer
         Dim neuer As Integer
         Dim zeileNr As Integer
-        Dim tempi As Integer
+        Dim platz As Integer
         Dim resultat As Integer
         Dim taktAnsich As Boolean
         Dim tabellenEnde As Boolean
@@ -973,8 +973,8 @@ Module ScanKorrekturen
                     taktAnsich = False
                     ' zeile2 is one past the last stored total, so the extra slot holds 0 and
                     ' falls in no range.
-                    For tempi = 1 To zeile2
-                        Select Case taktSummen(tempi)
+                    For platz = 1 To zeile2
+                        Select Case taktSummen(platz)
                             ' Select Case takes the first matching range, so a total of 34 counts
                             ' for range 3 and never for range 5, which in effect covers 35 to 38.
                             Case 15 To 17
@@ -1085,11 +1085,11 @@ Module ScanKorrekturen
                     ' takes its own slot. When all notes in the bar are voice 0, the same total is
                     ' stored twice. Example: voice-1 values 8, 8, 8, 8 store 32, and pass 2 stores
                     ' nothing.
-                    For aktuellerWert = 1 To 2
+                    For stimme = 1 To 2
                         For zeileAktuell = neuer To zeileBis       'Summe aller Notenwerte des neuen Taktes
                             If BildNotenBild(BildSort(zeileAktuell), 1) > 0 Then
                                 If BildNotenBild(BildSort(zeileAktuell), 4) > 1 And BildNotenBild(BildSort(zeileAktuell), 4) < 33 Then    'nur Noten und Pausen
-                                    If BildNotenBild(BildSort(zeileAktuell), 9) = 0 Or BildNotenBild(BildSort(zeileAktuell), 9) = aktuellerWert Then      'Notenstimme
+                                    If BildNotenBild(BildSort(zeileAktuell), 9) = 0 Or BildNotenBild(BildSort(zeileAktuell), 9) = stimme Then      'Notenstimme
                                         taktSummen(zeile2) = taktSummen(zeile2) + BildNotenBild(BildSort(zeileAktuell), 4)
                                     End If
 
@@ -1097,7 +1097,7 @@ Module ScanKorrekturen
                             End If
                         Next
                         If taktSummen(zeile2) > 0 Then zeile2 = zeile2 + 1
-                    Next aktuellerWert
+                    Next stimme
                     neuer = zeileBis + 1
                 End If
             End If
