@@ -201,11 +201,9 @@ Partial Public Class ZitherScanner
 
 #Region "Menu Ansicht, Vergrößerung"
     Private Sub optLupeMal1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLupeMal1.CheckedChanged
-        Dim xAlt As Integer, yAlt As Integer
         If optLupeMal1.Checked = True And BildBedienungAktiv = True Then
             BildTypNeu = False
             Lupe = 1
-            xAlt = vscBild.Value : yAlt = hscBild.Value
             VertikalFaktor = CInt(Panel1.Height / 3)
             HorizontalFaktor = CInt(Panel1.Width / 3)
             vscBild.Maximum = CInt(BildHöhe / VertikalFaktor)
@@ -218,11 +216,9 @@ Partial Public Class ZitherScanner
         End If
     End Sub
     Private Sub optLupeMal2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLupeMal2.CheckedChanged
-        Dim xAlt As Integer, yAlt As Integer
         If optLupeMal2.Checked = True And BildBedienungAktiv = True Then
             Lupe = 2
             BildTypNeu = False
-            xAlt = vscBild.Value : yAlt = hscBild.Value
             ' One scroll step is a third of the visible panel height in image pixels. For example,
             ' a 600 px panel at zoom 2 gives 100, and a 3000 px image then gives Maximum 30. The
             ' factor must round to at least 1 for the divisions below.
@@ -238,11 +234,9 @@ Partial Public Class ZitherScanner
         End If
     End Sub
     Private Sub optLupeMal4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLupeMal4.CheckedChanged
-        Dim xAlt As Integer, yAlt As Integer
         If optLupeMal4.Checked = True And BildBedienungAktiv = True Then
             Lupe = 4
             BildTypNeu = False
-            xAlt = vscBild.Value : yAlt = hscBild.Value
             VertikalFaktor = CInt(Panel1.Height / 3 / Lupe)
             HorizontalFaktor = CInt(Panel1.Width / 3 / Lupe)
             vscBild.Maximum = CInt(BildHöhe / VertikalFaktor)
@@ -253,11 +247,9 @@ Partial Public Class ZitherScanner
         End If
     End Sub
     Private Sub optLupeMal6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optLupeMal6.CheckedChanged
-        Dim xAlt As Integer, yAlt As Integer
         If optLupeMal6.Checked = True And BildBedienungAktiv = True Then
             Lupe = 6
             BildTypNeu = False
-            xAlt = vscBild.Value : yAlt = hscBild.Value
             VertikalFaktor = CInt(Panel1.Height / 3 / Lupe)
             HorizontalFaktor = CInt(Panel1.Width / 3 / Lupe)
             vscBild.Maximum = CInt(BildHöhe / VertikalFaktor)
