@@ -204,10 +204,10 @@ Partial Public Class ZitherScanner
         If optLupeMal1.Checked = True And BildBedienungAktiv = True Then
             BildTypNeu = False
             Lupe = 1
-            VertikalFaktor = CInt(Panel1.Height / 3)
-            HorizontalFaktor = CInt(Panel1.Width / 3)
-            vscBild.Maximum = CInt(BildHöhe / VertikalFaktor)
-            hscBild.Maximum = CInt(BildBreite / HorizontalFaktor)
+            VertikalFaktor = Panel1.Height / 3
+            HorizontalFaktor = Panel1.Width / 3
+            vscBild.Maximum = BildHöhe / VertikalFaktor
+            hscBild.Maximum = BildBreite / HorizontalFaktor
             ' At zoom 1 the view always jumps back to the top left corner.
             vscBild.Value = 0
             hscBild.Value = 0
@@ -222,14 +222,14 @@ Partial Public Class ZitherScanner
             ' One scroll step is a third of the visible panel height in image pixels. For example,
             ' a 600 px panel at zoom 2 gives 100, and a 3000 px image then gives Maximum 30. The
             ' factor must round to at least 1 for the divisions below.
-            VertikalFaktor = CInt(Panel1.Height / 3 / Lupe)
-            HorizontalFaktor = CInt(Panel1.Width / 3 / Lupe)
-            vscBild.Maximum = CInt(BildHöhe / VertikalFaktor)
-            hscBild.Maximum = CInt(BildBreite / HorizontalFaktor)
+            VertikalFaktor = Panel1.Height / 3 / Lupe
+            HorizontalFaktor = Panel1.Width / 3 / Lupe
+            vscBild.Maximum = BildHöhe / VertikalFaktor
+            hscBild.Maximum = BildBreite / HorizontalFaktor
             ' The scroll position is derived from the current offset, so the same image area stays
             ' in view when the zoom changes.
-            vscBild.Value = CInt(BildOffsetY / VertikalFaktor)
-            hscBild.Value = CInt(BildOffsetX / HorizontalFaktor)
+            vscBild.Value = BildOffsetY / VertikalFaktor
+            hscBild.Value = BildOffsetX / HorizontalFaktor
             NeuZeichnenStart = True
         End If
     End Sub
@@ -237,12 +237,12 @@ Partial Public Class ZitherScanner
         If optLupeMal4.Checked = True And BildBedienungAktiv = True Then
             Lupe = 4
             BildTypNeu = False
-            VertikalFaktor = CInt(Panel1.Height / 3 / Lupe)
-            HorizontalFaktor = CInt(Panel1.Width / 3 / Lupe)
-            vscBild.Maximum = CInt(BildHöhe / VertikalFaktor)
-            hscBild.Maximum = CInt(BildBreite / HorizontalFaktor)
-            vscBild.Value = CInt(BildOffsetY / VertikalFaktor)
-            hscBild.Value = CInt(BildOffsetX / HorizontalFaktor)
+            VertikalFaktor = Panel1.Height / 3 / Lupe
+            HorizontalFaktor = Panel1.Width / 3 / Lupe
+            vscBild.Maximum = BildHöhe / VertikalFaktor
+            hscBild.Maximum = BildBreite / HorizontalFaktor
+            vscBild.Value = BildOffsetY / VertikalFaktor
+            hscBild.Value = BildOffsetX / HorizontalFaktor
             NeuZeichnenStart = True
         End If
     End Sub
@@ -250,12 +250,12 @@ Partial Public Class ZitherScanner
         If optLupeMal6.Checked = True And BildBedienungAktiv = True Then
             Lupe = 6
             BildTypNeu = False
-            VertikalFaktor = CInt(Panel1.Height / 3 / Lupe)
-            HorizontalFaktor = CInt(Panel1.Width / 3 / Lupe)
-            vscBild.Maximum = CInt(BildHöhe / VertikalFaktor)
-            hscBild.Maximum = CInt(BildBreite / HorizontalFaktor)
-            vscBild.Value = CInt(BildOffsetY / VertikalFaktor)
-            hscBild.Value = CInt(BildOffsetX / HorizontalFaktor)
+            VertikalFaktor = Panel1.Height / 3 / Lupe
+            HorizontalFaktor = Panel1.Width / 3 / Lupe
+            vscBild.Maximum = BildHöhe / VertikalFaktor
+            hscBild.Maximum = BildBreite / HorizontalFaktor
+            vscBild.Value = BildOffsetY / VertikalFaktor
+            hscBild.Value = BildOffsetX / HorizontalFaktor
             NeuZeichnenStart = True
         End If
     End Sub
@@ -266,12 +266,12 @@ Partial Public Class ZitherScanner
             If PictureBox1.Height > Panel1.Height Then
                 ' The scroll range is the overflow divided by the step, plus one. For example,
                 ' 2000 px in a 500 px panel with step 100 gives 16.
-                vscBild.Maximum = CInt((PictureBox1.Height - Panel1.Height) / yOffsetSchritt + 1)
+                vscBild.Maximum = (PictureBox1.Height - Panel1.Height) / yOffsetSchritt + 1
             Else
                 vscBild.Maximum = 1
             End If
             If PictureBox1.Width > Panel1.Width Then
-                hscBild.Maximum = CInt((PictureBox1.Width - Panel1.Width) / xOffsetSchritt + 1)
+                hscBild.Maximum = (PictureBox1.Width - Panel1.Width) / xOffsetSchritt + 1
             Else
                 hscBild.Maximum = 1
             End If
