@@ -936,7 +936,7 @@ Module ScanKorrekturen
         Dim zeile1 As Integer
         Dim zeileAktuell As Integer
         Dim zeileBis As Integer
-        Dim zeile2 As Integer
+        Dim freierPlatz As Integer
         Dim höchsteAnzahl As Integer
         Dim bereichAnzahl(6) As Integer
         Dim taktSummen(40) As Integer
@@ -950,11 +950,11 @@ Module ScanKorrekturen
         Dim taktAnsich As Boolean
         Dim tabellenEnde As Boolean
 
-        ' alter is the line being collected, neuer the first row of the current bar, and zeile2
+        ' alter is the line being collected, neuer the first row of the current bar, and freierPlatz
         ' the next free slot in taktSummen.
         alter = 1
         neuer = 1
-        zeile2 = 1
+        freierPlatz = 1
         tabellenEnde = False
 
 
@@ -971,9 +971,9 @@ Module ScanKorrekturen
                 If zeileNr > alter Then
                     Array.Clear(bereichAnzahl, 0, bereichAnzahl.Length)
                     taktAnsich = False
-                    ' zeile2 is one past the last stored total, so the extra slot holds 0 and
+                    ' freierPlatz is one past the last stored total, so the extra slot holds 0 and
                     ' falls in no range.
-                    For platz = 1 To zeile2
+                    For platz = 1 To freierPlatz
                         Select Case taktSummen(platz)
                             ' Select Case takes the first matching range, so a total of 34 counts
                             ' for range 3 and never for range 5, which in effect covers 35 to 38.
@@ -1043,8 +1043,8 @@ Module ScanKorrekturen
                         ' taktAnsich is set only for the combined values, which are never below
                         ' 100, so a good enough match stores 11. The match is good enough when the
                         ' winning range holds about half the slots or more. Example: three totals
-                        ' of 24 give zeile2 4, and |4 - 3| = 1 is within 2.
-                        If Math.Abs(zeile2 - bereichAnzahl(taktart)) <= zeile2 / 2 Then            'Vergleich von aktuellem Takt mit der richtigen Taktart
+                        ' of 24 give freierPlatz 4, and |4 - 3| = 1 is within 2.
+                        If Math.Abs(freierPlatz - bereichAnzahl(taktart)) <= freierPlatz / 2 Then            'Vergleich von aktuellem Takt mit der richtigen Taktart
                             If resultat < 100 Then
                                 BildTaktart(alter) = resultat
                             Else
@@ -1072,7 +1072,7 @@ Module ScanKorrekturen
                     Array.Clear(taktSummen, 0, taktSummen.Length)
 
                     alter = zeileNr
-                    zeile2 = 1
+                    freierPlatz = 1
                 End If
                 ' Only bar lines close a bar; zeileBis is the bar line's row in both branches.
                 If BildNotenBild(BildSort(zeile1), 4) = 103 Then   'Letzte Note und Takstrich finden
@@ -1090,13 +1090,13 @@ Module ScanKorrekturen
                             If BildNotenBild(BildSort(zeileAktuell), 1) > 0 Then
                                 If BildNotenBild(BildSort(zeileAktuell), 4) > 1 And BildNotenBild(BildSort(zeileAktuell), 4) < 33 Then    'nur Noten und Pausen
                                     If BildNotenBild(BildSort(zeileAktuell), 9) = 0 Or BildNotenBild(BildSort(zeileAktuell), 9) = stimme Then      'Notenstimme
-                                        taktSummen(zeile2) = taktSummen(zeile2) + BildNotenBild(BildSort(zeileAktuell), 4)
+                                        taktSummen(freierPlatz) = taktSummen(freierPlatz) + BildNotenBild(BildSort(zeileAktuell), 4)
                                     End If
 
                                 End If
                             End If
                         Next
-                        If taktSummen(zeile2) > 0 Then zeile2 = zeile2 + 1
+                        If taktSummen(freierPlatz) > 0 Then freierPlatz = freierPlatz + 1
                     Next stimme
                     neuer = zeileBis + 1
                 End If
