@@ -1117,7 +1117,7 @@ Module ScanKorrekturen
     Public Sub VorigeNotenLöschen()
         Dim zeile1 As Integer
         Dim zeile2 As Integer
-        Dim zeile3 As Integer
+        Dim klasse As Integer
         Dim zeileLetzter As Integer
         Dim zeileAktueller As Integer
         Dim anzahl(3) As Integer
@@ -1150,22 +1150,22 @@ Module ScanKorrekturen
                     For zeile2 = zeileLetzter To zeileAktueller
                         If BildNotenBild(BildSort(zeile1), 1) > 0 Then
                             If BildNotenBild(BildSort(zeile2), 5) <> 0 Then
-                                zeile3 = 0
-                                ' Values outside the three classes leave zeile3 at 0 and are not
+                                klasse = 0
+                                ' Values outside the three classes leave klasse at 0 and are not
                                 ' counted.
                                 Select Case BildNotenBild(BildSort(zeile2), 4)
                                     Case 2 To 12
-                                        zeile3 = 1
+                                        klasse = 1
                                     Case 16, 24
-                                        zeile3 = 2
+                                        klasse = 2
                                     Case 32
-                                        zeile3 = 3
+                                        klasse = 3
                                 End Select
-                                If zeile3 > 0 Then
-                                    anzahl(zeile3) = anzahl(zeile3) + 1
-                                    summe(zeile3) = summe(zeile3) + BildNotenBild(BildSort(zeile2), 7)
-                                    If BildNotenBild(BildSort(zeile2), 7) < tiefsteLage(zeile3) Then tiefsteLage(zeile3) = BildNotenBild(BildSort(zeile2), 7)
-                                    If BildNotenBild(BildSort(zeile2), 7) > höchsteLage(zeile3) Then höchsteLage(zeile3) = BildNotenBild(BildSort(zeile2), 7)
+                                If klasse > 0 Then
+                                    anzahl(klasse) = anzahl(klasse) + 1
+                                    summe(klasse) = summe(klasse) + BildNotenBild(BildSort(zeile2), 7)
+                                    If BildNotenBild(BildSort(zeile2), 7) < tiefsteLage(klasse) Then tiefsteLage(klasse) = BildNotenBild(BildSort(zeile2), 7)
+                                    If BildNotenBild(BildSort(zeile2), 7) > höchsteLage(klasse) Then höchsteLage(klasse) = BildNotenBild(BildSort(zeile2), 7)
                                 End If
                             End If
                         End If
