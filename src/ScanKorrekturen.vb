@@ -735,7 +735,7 @@ Module ScanKorrekturen
     ''' </summary>
     Public Sub StimmenZählen()
         Dim zeile1 As Integer
-        Dim aktuell As Integer
+        Dim stimme As Integer
 
         BildAnzahlStimme1 = 0
         BildAnzahlStimme2 = 0
@@ -745,8 +745,8 @@ Module ScanKorrekturen
             If BildNotenBild(BildSort(zeile1), 1) > 0 Then
                 If BildNotenBild(BildSort(zeile1), 5) <> 0 Then
                     If BildNotenBild(BildSort(zeile1), 4) > 1 And BildNotenBild(BildSort(zeile1), 4) < 33 Then
-                        aktuell = BildNotenBild(BildSort(zeile1), 9)
-                        Select Case aktuell
+                        stimme = BildNotenBild(BildSort(zeile1), 9)
+                        Select Case stimme
                             Case 1
                                 BildAnzahlStimme1 = BildAnzahlStimme1 + 1
                             Case 2
