@@ -773,7 +773,7 @@ Module ScanKorrekturen
         Dim aktuell As Integer
         Dim vorzeichenWert As Integer
         Dim zwischen As Integer
-        Dim lage As Integer
+        Dim notenX As Integer
         Dim aktuell2 As Integer
         Dim anzahl As Integer
         ' Rows 1 to 20 of neuerinhalt hold the line, X, value code and staff position of each
@@ -807,14 +807,14 @@ Module ScanKorrekturen
                                                     If BildNotenBild(BildSort(zeile1), 5) <> 0 Then     'triolische Note
                                                         If BildNotenBild(BildSort(zeile1), 9) <= 2 Then
                                                             If BildNotenBild(BildSort(zeile1), 7) = notenLage Then
-                                                                lage = BildNotenBild(BildSort(zeile1), 2)
+                                                                notenX = BildNotenBild(BildSort(zeile1), 2)
                                                                 ' anzahl stops at 20, so any further entry
                                                                 ' overwrites record 20.
                                                                 If anzahl < 20 Then anzahl = anzahl + 1
                                                                 neuerinhalt(anzahl, 1) = BildNotenBild(BildSort(zeile1), 1)
                                                                 ' Placed 12 units left of the receiving note: a note
                                                                 ' at X 260 gets the value at X 248.
-                                                                neuerinhalt(anzahl, 2) = lage - 12
+                                                                neuerinhalt(anzahl, 2) = notenX - 12
                                                                 neuerinhalt(anzahl, 3) = vorzeichenWert
                                                                 neuerinhalt(anzahl, 4) = notenLage
                                                                 Exit For
