@@ -383,8 +383,8 @@ Module ScanKorrekturen
         Dim anfang As Integer
         Dim zwischen As Integer
         Dim ende As Integer
-        Dim letzTakt As Integer
-        Dim lage As Integer
+        Dim endeZeile As Integer
+        Dim x As Integer
         Dim neueZeile As Integer
 
 
@@ -395,23 +395,23 @@ Module ScanKorrekturen
 
         For aktuell = 1 To BildNotenBildMax
             If BildNotenBild(BildSort(aktuell), 1) > 0 Then     'Note
-                lage = BildNotenBild(BildSort(aktuell), 2)
+                x = BildNotenBild(BildSort(aktuell), 2)
                 Select Case BildNotenBild(BildSort(aktuell), 4) 'Schlüsselfindung
                     Case 121                                    'Start - End
                         ' A sign counts as seen only when its X is above 0, since the test below
                         ' compares the stored positions with 0.
-                        anfang = lage
+                        anfang = x
                     Case 105
-                        ende = lage
-                        letzTakt = BildNotenBild(BildSort(aktuell), 1)
+                        ende = x
+                        endeZeile = BildNotenBild(BildSort(aktuell), 1)
                     Case 122
-                        zwischen = lage
+                        zwischen = x
                     Case 2 To 32
                         If anfang > 0 And ende > 0 Then
                             If zwischen = 0 Then
                                 ' Capped at 2000 like the markers in OktaveKorrektur.
                                 If neueZeile < 2000 Then neueZeile = neueZeile + 1
-                                BildNotenBild(neueZeile, 1) = letzTakt
+                                BildNotenBild(neueZeile, 1) = endeZeile
                                 BildNotenBild(neueZeile, 2) = ende
                                 BildNotenBild(neueZeile, 3) = -45
                                 BildNotenBild(neueZeile, 4) = 122
@@ -735,7 +735,7 @@ Module ScanKorrekturen
     ''' </summary>
     Public Sub StimmenZählen()
         Dim zeile1 As Integer
-        Dim aktuell As Integer
+        Dim stimme As Integer
 
         BildAnzahlStimme1 = 0
         BildAnzahlStimme2 = 0
@@ -745,8 +745,8 @@ Module ScanKorrekturen
             If BildNotenBild(BildSort(zeile1), 1) > 0 Then
                 If BildNotenBild(BildSort(zeile1), 5) <> 0 Then
                     If BildNotenBild(BildSort(zeile1), 4) > 1 And BildNotenBild(BildSort(zeile1), 4) < 33 Then
-                        aktuell = BildNotenBild(BildSort(zeile1), 9)
-                        Select Case aktuell
+                        stimme = BildNotenBild(BildSort(zeile1), 9)
+                        Select Case stimme
                             Case 1
                                 BildAnzahlStimme1 = BildAnzahlStimme1 + 1
                             Case 2
@@ -773,7 +773,7 @@ Module ScanKorrekturen
         Dim aktuell As Integer
         Dim vorzeichenWert As Integer
         Dim zwischen As Integer
-        Dim lage As Integer
+        Dim notenX As Integer
         Dim aktuell2 As Integer
         Dim anzahl As Integer
         ' Rows 1 to 20 of neuerinhalt hold the line, X, value code and staff position of each
@@ -807,14 +807,14 @@ Module ScanKorrekturen
                                                     If BildNotenBild(BildSort(zeile1), 5) <> 0 Then     'triolische Note
                                                         If BildNotenBild(BildSort(zeile1), 9) <= 2 Then
                                                             If BildNotenBild(BildSort(zeile1), 7) = notenLage Then
-                                                                lage = BildNotenBild(BildSort(zeile1), 2)
+                                                                notenX = BildNotenBild(BildSort(zeile1), 2)
                                                                 ' anzahl stops at 20, so any further entry
                                                                 ' overwrites record 20.
                                                                 If anzahl < 20 Then anzahl = anzahl + 1
                                                                 neuerinhalt(anzahl, 1) = BildNotenBild(BildSort(zeile1), 1)
                                                                 ' Placed 12 units left of the receiving note: a note
                                                                 ' at X 260 gets the value at X 248.
-                                                                neuerinhalt(anzahl, 2) = lage - 12
+                                                                neuerinhalt(anzahl, 2) = notenX - 12
                                                                 neuerinhalt(anzahl, 3) = vorzeichenWert
                                                                 neuerinhalt(anzahl, 4) = notenLage
                                                                 Exit For
@@ -936,25 +936,25 @@ Module ScanKorrekturen
         Dim zeile1 As Integer
         Dim zeileAktuell As Integer
         Dim zeileBis As Integer
-        Dim zeile2 As Integer
+        Dim freierPlatz As Integer
         Dim höchsteAnzahl As Integer
         Dim bereichAnzahl(6) As Integer
         Dim taktSummen(40) As Integer
         Dim taktart As Integer
-        Dim aktuellerWert As Integer
+        Dim stimme As Integer
         Dim alter As Integer
         Dim neuer As Integer
         Dim zeileNr As Integer
-        Dim tempi As Integer
+        Dim platz As Integer
         Dim resultat As Integer
         Dim taktAnsich As Boolean
         Dim tabellenEnde As Boolean
 
-        ' alter is the line being collected, neuer the first row of the current bar, and zeile2
+        ' alter is the line being collected, neuer the first row of the current bar, and freierPlatz
         ' the next free slot in taktSummen.
         alter = 1
         neuer = 1
-        zeile2 = 1
+        freierPlatz = 1
         tabellenEnde = False
 
 
@@ -971,10 +971,10 @@ Module ScanKorrekturen
                 If zeileNr > alter Then
                     Array.Clear(bereichAnzahl, 0, bereichAnzahl.Length)
                     taktAnsich = False
-                    ' zeile2 is one past the last stored total, so the extra slot holds 0 and
+                    ' freierPlatz is one past the last stored total, so the extra slot holds 0 and
                     ' falls in no range.
-                    For tempi = 1 To zeile2
-                        Select Case taktSummen(tempi)
+                    For platz = 1 To freierPlatz
+                        Select Case taktSummen(platz)
                             ' Select Case takes the first matching range, so a total of 34 counts
                             ' for range 3 and never for range 5, which in effect covers 35 to 38.
                             Case 15 To 17
@@ -1043,8 +1043,8 @@ Module ScanKorrekturen
                         ' taktAnsich is set only for the combined values, which are never below
                         ' 100, so a good enough match stores 11. The match is good enough when the
                         ' winning range holds about half the slots or more. Example: three totals
-                        ' of 24 give zeile2 4, and |4 - 3| = 1 is within 2.
-                        If Math.Abs(zeile2 - bereichAnzahl(taktart)) <= zeile2 / 2 Then            'Vergleich von aktuellem Takt mit der richtigen Taktart
+                        ' of 24 give freierPlatz 4, and |4 - 3| = 1 is within 2.
+                        If Math.Abs(freierPlatz - bereichAnzahl(taktart)) <= freierPlatz / 2 Then            'Vergleich von aktuellem Takt mit der richtigen Taktart
                             If resultat < 100 Then
                                 BildTaktart(alter) = resultat
                             Else
@@ -1072,7 +1072,7 @@ Module ScanKorrekturen
                     Array.Clear(taktSummen, 0, taktSummen.Length)
 
                     alter = zeileNr
-                    zeile2 = 1
+                    freierPlatz = 1
                 End If
                 ' Only bar lines close a bar; zeileBis is the bar line's row in both branches.
                 If BildNotenBild(BildSort(zeile1), 4) = 103 Then   'Letzte Note und Takstrich finden
@@ -1085,19 +1085,19 @@ Module ScanKorrekturen
                     ' takes its own slot. When all notes in the bar are voice 0, the same total is
                     ' stored twice. Example: voice-1 values 8, 8, 8, 8 store 32, and pass 2 stores
                     ' nothing.
-                    For aktuellerWert = 1 To 2
+                    For stimme = 1 To 2
                         For zeileAktuell = neuer To zeileBis       'Summe aller Notenwerte des neuen Taktes
                             If BildNotenBild(BildSort(zeileAktuell), 1) > 0 Then
                                 If BildNotenBild(BildSort(zeileAktuell), 4) > 1 And BildNotenBild(BildSort(zeileAktuell), 4) < 33 Then    'nur Noten und Pausen
-                                    If BildNotenBild(BildSort(zeileAktuell), 9) = 0 Or BildNotenBild(BildSort(zeileAktuell), 9) = aktuellerWert Then      'Notenstimme
-                                        taktSummen(zeile2) = taktSummen(zeile2) + BildNotenBild(BildSort(zeileAktuell), 4)
+                                    If BildNotenBild(BildSort(zeileAktuell), 9) = 0 Or BildNotenBild(BildSort(zeileAktuell), 9) = stimme Then      'Notenstimme
+                                        taktSummen(freierPlatz) = taktSummen(freierPlatz) + BildNotenBild(BildSort(zeileAktuell), 4)
                                     End If
 
                                 End If
                             End If
                         Next
-                        If taktSummen(zeile2) > 0 Then zeile2 = zeile2 + 1
-                    Next aktuellerWert
+                        If taktSummen(freierPlatz) > 0 Then freierPlatz = freierPlatz + 1
+                    Next stimme
                     neuer = zeileBis + 1
                 End If
             End If
@@ -1117,7 +1117,7 @@ Module ScanKorrekturen
     Public Sub VorigeNotenLöschen()
         Dim zeile1 As Integer
         Dim zeile2 As Integer
-        Dim zeile3 As Integer
+        Dim klasse As Integer
         Dim zeileLetzter As Integer
         Dim zeileAktueller As Integer
         Dim anzahl(3) As Integer
@@ -1150,22 +1150,22 @@ Module ScanKorrekturen
                     For zeile2 = zeileLetzter To zeileAktueller
                         If BildNotenBild(BildSort(zeile1), 1) > 0 Then
                             If BildNotenBild(BildSort(zeile2), 5) <> 0 Then
-                                zeile3 = 0
-                                ' Values outside the three classes leave zeile3 at 0 and are not
+                                klasse = 0
+                                ' Values outside the three classes leave klasse at 0 and are not
                                 ' counted.
                                 Select Case BildNotenBild(BildSort(zeile2), 4)
                                     Case 2 To 12
-                                        zeile3 = 1
+                                        klasse = 1
                                     Case 16, 24
-                                        zeile3 = 2
+                                        klasse = 2
                                     Case 32
-                                        zeile3 = 3
+                                        klasse = 3
                                 End Select
-                                If zeile3 > 0 Then
-                                    anzahl(zeile3) = anzahl(zeile3) + 1
-                                    summe(zeile3) = summe(zeile3) + BildNotenBild(BildSort(zeile2), 7)
-                                    If BildNotenBild(BildSort(zeile2), 7) < tiefsteLage(zeile3) Then tiefsteLage(zeile3) = BildNotenBild(BildSort(zeile2), 7)
-                                    If BildNotenBild(BildSort(zeile2), 7) > höchsteLage(zeile3) Then höchsteLage(zeile3) = BildNotenBild(BildSort(zeile2), 7)
+                                If klasse > 0 Then
+                                    anzahl(klasse) = anzahl(klasse) + 1
+                                    summe(klasse) = summe(klasse) + BildNotenBild(BildSort(zeile2), 7)
+                                    If BildNotenBild(BildSort(zeile2), 7) < tiefsteLage(klasse) Then tiefsteLage(klasse) = BildNotenBild(BildSort(zeile2), 7)
+                                    If BildNotenBild(BildSort(zeile2), 7) > höchsteLage(klasse) Then höchsteLage(klasse) = BildNotenBild(BildSort(zeile2), 7)
                                 End If
                             End If
                         End If
@@ -1239,18 +1239,17 @@ Module ScanKorrekturen
         'durchgehen mit hilfe von BildTaktart
         Dim zeile1 As Integer
         Dim zeile2 As Integer
-        Dim zeile3 As Integer
         Dim zähler As Integer
         Dim zeileLetzter As Integer
-        Dim zeileAktuller As Integer
+        Dim zeileAktueller As Integer
         Dim taktwertGemessen As Integer
         Dim taktwertSoll As Integer
-        Dim zählerNoteAnzahlStimme As Integer
-        Dim spcParameter(30, 2) As Integer
-        Dim spcAfter(30) As Integer
+        Dim notenAnzahl As Integer
+        Dim taktNoten(30, 2) As Integer
+        Dim summeDavor(30) As Integer
         Dim summe As Integer
         Dim unterschied As Integer
-        Dim aktuellNoteParamet As Integer
+        Dim zeilenTaktart As Integer
 
         zeileLetzter = 1
 
@@ -1265,8 +1264,8 @@ Module ScanKorrekturen
 
                         ' The expected total follows the line of the current note; codes not
                         ' listed keep the previous expected value.
-                        aktuellNoteParamet = BildTaktart(BildNotenBild(BildSort(zeile1), 1))
-                        Select Case aktuellNoteParamet
+                        zeilenTaktart = BildTaktart(BildNotenBild(BildSort(zeile1), 1))
+                        Select Case zeilenTaktart
                             Case 38
                                 taktwertSoll = 12
                             Case 24
@@ -1285,29 +1284,29 @@ Module ScanKorrekturen
                     ' A bar line closes the bar, and unterschied is the measured total minus the
                     ' expected one.
                     Case 103
-                        zeileAktuller = zeile1
+                        zeileAktueller = zeile1
                         unterschied = taktwertGemessen - taktwertSoll
                         ' A bar whose range starts at row 1 is left unchanged, because
                         ' zeileLetzter is still 1 there.
                         If zeileLetzter > 1 And unterschied <> 0 Then
 
-                            Array.Clear(spcParameter, 0, spcParameter.Length)
-                            Array.Clear(spcAfter, 0, spcAfter.Length)
+                            Array.Clear(taktNoten, 0, taktNoten.Length)
+                            Array.Clear(summeDavor, 0, summeDavor.Length)
 
-                            zählerNoteAnzahlStimme = 0
+                            notenAnzahl = 0
                             summe = 0
-                            ' Collects the bar's voice 0 and 1 entries. Column 1 of spcParameter
-                            ' holds the sorted row and column 2 marks a changed entry; spcAfter
+                            ' Collects the bar's voice 0 and 1 entries. Column 1 of taktNoten
+                            ' holds the sorted row and column 2 marks a changed entry; summeDavor
                             ' holds the total before that entry. At most 30 entries are kept, and
                             ' more overwrite slot 30.
-                            For zeile2 = zeileLetzter To zeileAktuller
+                            For zeile2 = zeileLetzter To zeileAktueller
                                 If BildNotenBild(BildSort(zeile2), 1) > 0 Then
                                     If BildNotenBild(BildSort(zeile2), 4) >= 2 And BildNotenBild(BildSort(zeile2), 4) <= 32 Then
                                         If BildNotenBild(BildSort(zeile2), 9) = 0 Or BildNotenBild(BildSort(zeile2), 9) = 1 Then       '1. Stimme
 
-                                            If (zählerNoteAnzahlStimme < 30) Then zählerNoteAnzahlStimme = zählerNoteAnzahlStimme + 1
-                                            spcParameter(zählerNoteAnzahlStimme, 1) = zeile2
-                                            spcAfter(zählerNoteAnzahlStimme) = summe
+                                            If (notenAnzahl < 30) Then notenAnzahl = notenAnzahl + 1
+                                            taktNoten(notenAnzahl, 1) = zeile2
+                                            summeDavor(notenAnzahl) = summe
                                             summe = summe + BildNotenBild(BildSort(zeile2), 4)
                                         End If
                                     End If
@@ -1315,27 +1314,26 @@ Module ScanKorrekturen
                             Next zeile2
 
 
-                            zeile3 = zählerNoteAnzahlStimme
-                            For zähler = 1 To zeile3
-                                If spcParameter(zähler, 2) = 0 Then
-                                    Select Case aktuellNoteParamet
+                            For zähler = 1 To notenAnzahl
+                                If taktNoten(zähler, 2) = 0 Then
+                                    Select Case zeilenTaktart
                                         Case 44
                                             ' Example: 12, 8, 8, 8 totals 36, 4 over 32. The 12
                                             ' starts at 0, a multiple of 16, so the following 8
                                             ' becomes 4, giving 12, 4, 8, 8 = 32. Off such a
                                             ' boundary the 12 itself becomes 8 instead.
                                             If unterschied = 4 Then
-                                                If BildNotenBild(BildSort(spcParameter(zähler, 1)), 4) = 12 And BildNotenBild(BildSort(spcParameter(zähler + 1, 1)), 4) = 8 Then
-                                                    If spcAfter(zähler) Mod 16 = 0 Then
-                                                        BildNotenBild(BildSort(spcParameter(zähler + 1, 1)), 4) = 4
-                                                        spcParameter(zähler + 1, 2) = 1
+                                                If BildNotenBild(BildSort(taktNoten(zähler, 1)), 4) = 12 And BildNotenBild(BildSort(taktNoten(zähler + 1, 1)), 4) = 8 Then
+                                                    If summeDavor(zähler) Mod 16 = 0 Then
+                                                        BildNotenBild(BildSort(taktNoten(zähler + 1, 1)), 4) = 4
+                                                        taktNoten(zähler + 1, 2) = 1
                                                         'Wert Fehler Korrektur der zweiten Note 
-                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktuller, spcParameter(zähler + 1, 1))   'Wert wieder erstellen
+                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktueller, taktNoten(zähler + 1, 1))   'Wert wieder erstellen
                                                     Else
-                                                        BildNotenBild(BildSort(spcParameter(zähler, 1)), 4) = 8
-                                                        spcParameter(zähler, 2) = 1
+                                                        BildNotenBild(BildSort(taktNoten(zähler, 1)), 4) = 8
+                                                        taktNoten(zähler, 2) = 1
                                                         'Wert Fehler Korrektur der zweiten Note 
-                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktuller, spcParameter(zähler, 1))
+                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktueller, taktNoten(zähler, 1))
 
                                                     End If
                                                 End If
@@ -1345,18 +1343,18 @@ Module ScanKorrekturen
                                             ' at 0, so it becomes 12; off a 16 boundary the 4
                                             ' becomes 8 instead.
                                             If unterschied = -4 Then
-                                                If BildNotenBild(BildSort(spcParameter(zähler, 1)), 4) = 8 And BildNotenBild(BildSort(spcParameter(zähler + 1, 1)), 4) = 4 Then
-                                                    If spcAfter(zähler) Mod 16 = 0 Then
-                                                        BildNotenBild(BildSort(spcParameter(zähler, 1)), 4) = 12
-                                                        spcParameter(zähler, 2) = 1
+                                                If BildNotenBild(BildSort(taktNoten(zähler, 1)), 4) = 8 And BildNotenBild(BildSort(taktNoten(zähler + 1, 1)), 4) = 4 Then
+                                                    If summeDavor(zähler) Mod 16 = 0 Then
+                                                        BildNotenBild(BildSort(taktNoten(zähler, 1)), 4) = 12
+                                                        taktNoten(zähler, 2) = 1
                                                         'Wert Fehler Korrektur der zweiten Note 
-                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktuller, spcParameter(zähler, 1))
+                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktueller, taktNoten(zähler, 1))
 
                                                     Else
-                                                        BildNotenBild(BildSort(spcParameter(zähler + 1, 1)), 4) = 8
-                                                        spcParameter(zähler + 1, 2) = 1
+                                                        BildNotenBild(BildSort(taktNoten(zähler + 1, 1)), 4) = 8
+                                                        taktNoten(zähler + 1, 2) = 1
                                                         'Wert Fehler Korrektur der zweiten Note 
-                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktuller, spcParameter(zähler + 1, 1))
+                                                        TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktueller, taktNoten(zähler + 1, 1))
 
                                                     End If
                                                 End If
@@ -1364,11 +1362,11 @@ Module ScanKorrekturen
                                         Case 34
                                             ' Sicherheitskorrektur für Takt 
                                             If unterschied = -8 Then
-                                                If BildNotenBild(BildSort(spcParameter(zähler, 1)), 4) = 16 Then
-                                                    BildNotenBild(BildSort(spcParameter(zähler, 1)), 4) = 24
-                                                    spcParameter(zähler, 2) = 1
+                                                If BildNotenBild(BildSort(taktNoten(zähler, 1)), 4) = 16 Then
+                                                    BildNotenBild(BildSort(taktNoten(zähler, 1)), 4) = 24
+                                                    taktNoten(zähler, 2) = 1
                                                     'Wert Fehler Korrektur der zweiten Note 
-                                                    TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktuller, spcParameter(zähler, 1))
+                                                    TaktWertZweiteStimmeKorrigieren(zeileLetzter, zeileAktueller, taktNoten(zähler, 1))
                                                 End If
                                             End If
 
@@ -1380,7 +1378,7 @@ Module ScanKorrekturen
                         ' Reset for the next bar, which starts after this bar line.
                         taktwertGemessen = 0
                         unterschied = 0
-                        zeileLetzter = zeileAktuller + 1
+                        zeileLetzter = zeileAktueller + 1
                 End Select
             End If
         Next
