@@ -203,6 +203,8 @@ Partial Module SubRoutinen
     Public Sub BildLesen()
         ' BildFeld ist gerade geladen (Datei → Öffnen Bild oder DateiLesen)
         BildAuflösung = BildFeld.HorizontalResolution
+        ' Als 32-Bit-ARGB-Kopie: Monos PictureBox zeigt ein 24-Bit-Bild (RGB-PNG, JPEG) ohne Rahmen nur in BackColor
+        BildFeld = New System.Drawing.Bitmap(BildFeld)
         BildVorhanden = True
         DatenGeändert = True
         BildFeldSetzen()
